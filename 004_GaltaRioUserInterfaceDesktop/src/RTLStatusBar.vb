@@ -1,0 +1,48 @@
+Imports System
+Imports System.Windows.Forms
+Imports System.ComponentModel
+
+Public Class RTLStatusBar
+    Inherits StatusBar
+
+    ''' <summary>
+    ''' Mirrored layout kept from child windows, such as progress bars placed on panels.
+    ''' </summary>
+    Const WS_EX_LAYOUTRTL As Integer = &H400000
+    Const WS_EX_NOINHERITLAYOUT As Integer = &H100000
+
+#Region "Localizable Property"
+
+    Private _RTL As Boolean = False
+
+    <Category("Appearance"), DefaultValue(False), Localizable(True), _
+     Description("Change to the right-to-left layout.")> _
+    Public Property Mirrored() As Boolean
+        Get
+            Mirrored = _RTL
+        End Get
+        Set(ByVal Value As Boolean)
+            ' Raises RightToLeftChanged only when the value changes. The style applies at handle
+            ' creation.
+            If Not _RTL.Equals(Value) Then
+                _RTL = Value
+                OnRightToLeftChanged(EventArgs.Empty)
+            End If
+        End Set
+    End Property
+
+    Protected Overrides ReadOnly Property CreateParams() As System.Windows.Forms.CreateParams
+        Get
+            Dim cp As New CreateParams
+            cp = MyBase.CreateParams
+            ' Left unmirrored in the designer so the status bar can be edited normally.
+            If Me.Mirrored AndAlso Not Me.DesignMode Then
+                cp.ExStyle = cp.ExStyle Or WS_EX_LAYOUTRTL Or WS_EX_NOINHERITLAYOUT
+            End If
+            Return cp
+        End Get
+    End Property
+
+#End Region
+
+End Class

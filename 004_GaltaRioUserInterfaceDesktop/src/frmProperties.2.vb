@@ -1,0 +1,6 @@
+Imports GaltaRio.Lib.DI_LibBAL.UI.UIControls
+
+Partial Public Class frmProperties
+	Inherits RTLForm
+
+   End Class 'frmProperties

@@ -1,0 +1,57 @@
+Partial Public Class frmProperties
+    Inherits RTLForm
+
+    Friend WithEvents optTheme As System.Windows.Forms.RadioButton
+    Friend WithEvents chkCF As System.Windows.Forms.CheckBox
+    Friend WithEvents optCF As System.Windows.Forms.RadioButton
+    Friend WithEvents chkGoal As System.Windows.Forms.CheckBox
+    Friend WithEvents optGoal As System.Windows.Forms.RadioButton
+    Friend WithEvents chkSector As System.Windows.Forms.CheckBox
+    Friend WithEvents optSector As System.Windows.Forms.RadioButton
+    Friend WithEvents pnlTvwSelection As GaltaRio.UserInterface.Desktop.RTLPanel
+    Friend WithEvents lblProductPath As System.Windows.Forms.Label
+    Friend WithEvents txtProductPath As System.Windows.Forms.TextBox
+    Friend WithEvents lblProductName As System.Windows.Forms.Label
+    Friend WithEvents txtProductName As System.Windows.Forms.TextBox
+    Friend WithEvents txtPagesize As System.Windows.Forms.TextBox
+    Friend WithEvents chkPaging As System.Windows.Forms.CheckBox
+    Friend WithEvents lblGlobalColor As System.Windows.Forms.Label
+    Friend WithEvents chkGlobalColor As System.Windows.Forms.CheckBox
+    Friend WithEvents chkAutoSelectFilter As System.Windows.Forms.CheckBox
+    Friend WithEvents lblSelectIndicatorsBy As System.Windows.Forms.Label
+    Friend WithEvents chkShowIUS As System.Windows.Forms.CheckBox
+    Friend WithEvents lblColumnArrangement As System.Windows.Forms.Label
+    Friend WithEvents lblSortSep As System.Windows.Forms.Label
+    Friend WithEvents spltSort As GaltaRio.UserInterface.Desktop.RTLSplitter
+    Friend WithEvents pnlDataView As GaltaRio.UserInterface.Desktop.RTLPanel
+    Friend WithEvents pnlDVSel As GaltaRio.UserInterface.Desktop.RTLPanel
+    Friend WithEvents pnlDVSelTop As GaltaRio.UserInterface.Desktop.RTLPanel
+    Friend WithEvents pnlDVAvl As GaltaRio.UserInterface.Desktop.RTLPanel
+    Friend WithEvents pnlDVAvlTop As GaltaRio.UserInterface.Desktop.RTLPanel
+    Friend WithEvents tbMap As System.Windows.Forms.TabPage
+    Friend WithEvents lblMapClr1Fill As System.Windows.Forms.Label
+    Friend WithEvents lblMapClr2Fill As System.Windows.Forms.Label
+    Friend WithEvents lblMapClr3Fill As System.Windows.Forms.Label
+    Friend WithEvents lblMapClr4Fill As System.Windows.Forms.Label
+    Friend WithEvents chkAreaTree As System.Windows.Forms.CheckBox
+    Friend WithEvents tbDataView As GaltaRio.UserInterface.Desktop.RTLTabPage
+    Friend WithEvents btnDVRemove As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
+    Friend WithEvents btnDVUp As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
+    Friend WithEvents btnDVSelect As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
+    Friend WithEvents btnDVSelectAll As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
+    Friend WithEvents lblDVAltClr As System.Windows.Forms.Label
+    Friend WithEvents chkDVAltClr As System.Windows.Forms.CheckBox
+    Friend WithEvents lblMapDefClrs As System.Windows.Forms.Label
+    Friend WithEvents lstDVSel As GaltaRio.UserInterface.Desktop.RTLListView
+    Friend WithEvents lstDVAvl As GaltaRio.UserInterface.Desktop.RTLListView
+    Friend WithEvents lblInterfaceLanguage As System.Windows.Forms.Label
+    Friend WithEvents lblDatabaseLanguage As System.Windows.Forms.Label
+    Friend WithEvents cmbDatabaseLanguage As System.Windows.Forms.ComboBox
+    Friend WithEvents lblAvlHeader As DI5_LabelPanel.DI5_LabelPanel
+    Friend WithEvents lblDVSelHeader As DI5_LabelPanel.DI5_LabelPanel
+    Friend WithEvents pnlAvlGrad1 As GaltaRio.UserInterface.Desktop.RTLPanel
+    Friend WithEvents pnlAvlGrad2 As GaltaRio.UserInterface.Desktop.RTLPanel
+    Friend WithEvents pnlS1SelGrad2 As GaltaRio.UserInterface.Desktop.RTLPanel
+    Friend WithEvents pnlS1SelGrad1 As GaltaRio.UserInterface.Desktop.RTLPanel
+    Friend WithEvents pnlGeneral As GaltaRio.UserInterface.Desktop.RTLPanel
+End Class
