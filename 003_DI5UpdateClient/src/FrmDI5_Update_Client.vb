@@ -222,6 +222,9 @@ Public Class FrmDI5_Update_Client
                 iIndexAdapation = sCmdLnArg.LastIndexOf("/p")
 
                 msAdaptation = sCmdLnArg.Substring(iIndexAdapation + 2)
+                If msAdaptation.IndexOf(" /") > 0 Then
+                    msAdaptation = msAdaptation.Substring(0, msAdaptation.IndexOf(" /"))
+                End If
                 msAdaptation = msAdaptation.Trim()
                 mdtsUpdateRecords = objQuery.check_update_for_DI
                 msMessage = "No updates Available for GaltaRio 5.0"
