@@ -74,6 +74,7 @@ Public Class MDGReport
 
     Public Sub New(ByVal userSelection As Queries.UserSelections, ByVal globalObjects As GlobalObjects)
         datahelper = New DataHelper(userSelection)
+        Me.globalObjects = globalObjects
         setDefaultTrafficLights()
     End Sub
 

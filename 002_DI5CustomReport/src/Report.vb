@@ -36,10 +36,12 @@ Public MustInherit Class Report
 
 #Region " Nested Enumerations "
 
-    ' Represents the report format: Excel or MHT
+    ' Represents the report format: Excel or MHT. DFID (the MDG wizard's traffic-light report)
+    ' is written as an Excel workbook.
     Public Enum ReportFormat
         Excel = 1
         MHT = 2
+        DFID = Excel
     End Enum
 
 #End Region

@@ -8,7 +8,7 @@ Namespace Global.Galtario.Userinterface.Queries
     ''' DataView. Lists of NIds (and of quoted GIds or time periods) are joined into IN (...) as
     ''' the callers pass them. After a paged query PagingRequired, Records and Pages describe it.
     ''' </summary>
-    Public Class QueryBase
+    Partial Public Class QueryBase
 
 #Region "Declarations"
         Private moUserSelections As UserSelections
@@ -18,7 +18,8 @@ Namespace Global.Galtario.Userinterface.Queries
         Private miTreeLevels As Integer = 0
 
         ''' <summary>
-        ''' The columns of every data-row query, in this order. CAPReport sorts CAP_GetDataView on
+        ''' The columns of every data-row query, in this order. FootNote is "" and RecommendedSource
+        ''' False where the row has none, as the report code hands them on as String and Boolean. CAPReport sorts CAP_GetDataView on
         ''' columns 10, 11, 1, 6, 5 (Indicator_NId, IUSNId, TimePeriod, IC_Name, Area_Name) and
         ''' Data_CAPGetFilteredDataView_Fast_NEW on column 11 (IUSNId), so that the rows of one
         ''' indicator and of one IUS stay together. IC_Name and IC_NId are the data row's source.
@@ -26,7 +27,7 @@ Namespace Global.Galtario.Userinterface.Queries
         Private Const DATA_COLUMNS As String = "D.Data_NId, T.TimePeriod, D.TimePeriod_NId, D.Area_NId, A.Area_ID, A.Area_Name, " & _
             "SR.IC_Name, SR.IC_NId, D.Data_Value, D.FootNote_NId, IUS.Indicator_NId, D.IUSNId, I.Indicator_Name, " & _
             "IUS.Unit_NId, U.Unit_Name, IUS.Subgroup_Val_NId, S.Subgroup_Val, D.Source_NId, ICI.RecommendedSource, " & _
-            "FN.FootNote, A.Area_GId, A.Area_Level, I.Indicator_GId, U.Unit_GId, S.Subgroup_Val_GId, " & _
+            "COALESCE(FN.FootNote, '') AS FootNote, A.Area_GId, A.Area_Level, I.Indicator_GId, U.Unit_GId, S.Subgroup_Val_GId, " & _
             "I.Indicator_Global, U.Unit_Global, S.Subgroup_Val_Global, A.Area_Global"
 
         Private Const IUS_COLUMNS As String = "IUS.IUSNId, IUS.Indicator_NId, I.Indicator_Name, I.Indicator_GId, I.Indicator_Global, " & _
@@ -388,7 +389,7 @@ Namespace Global.Galtario.Userinterface.Queries
                 InFilter("T.TimePeriod", p_TimePeriods) & InFilter("D.Area_NId", p_AreaNIds) & _
                 " AND EXISTS (SELECT D2.Data_NId FROM " & Tbl("Data") & " D2 WHERE D2.IUSNId = D.IUSNId AND D2.Area_NId = D.Area_NId" & _
                 " AND D2.TimePeriod_NId = D.TimePeriod_NId AND D2.Source_NId <> D.Source_NId)"
-            If p_MostRecent Then sSQL &= LatestOnly("")
+            If p_MostRecent Then sSQL &= LatestOnly(InFilter("T2.TimePeriod", p_TimePeriods))
             Return GetDataView(sSQL & " ORDER BY IUS.Indicator_NId, D.IUSNId, A.Area_Name, T.TimePeriod, SR.IC_Name")
         End Function
 
@@ -402,7 +403,8 @@ Namespace Global.Galtario.Userinterface.Queries
                                                                 Optional ByVal p_ICType As String = "") As DataView
             Dim sExclude As String = IIf(p_ExcludeYear2015, " AND T.TimePeriod NOT LIKE '2015%'", "").ToString
             Dim sSQL As String = DataSelect() & SelectedIUSFilter("D") & InFilter("D.Area_NId", moUserSelections.Areas) & _
-                InFilter("D.TimePeriod_NId", moUserSelections.Time) & sExclude & LatestOnly(sExclude.Replace("T.", "T2."))
+                InFilter("D.TimePeriod_NId", moUserSelections.Time) & sExclude & _
+                LatestOnly(sExclude.Replace("T.", "T2.") & InFilter("D2.TimePeriod_NId", moUserSelections.Time))
             Dim oValues As New ArrayList
             If p_ICType.Trim.Length > 0 Then
                 oValues.Add(p_ICType)
@@ -486,10 +488,13 @@ Namespace Global.Galtario.Userinterface.Queries
                 " WHERE 1 = 1"
         End Function
 
-        ''' <summary>Keeps the data rows in the latest time period of their IUS and area.</summary>
-        Private Function LatestOnly(ByVal p_Exclude As String) As String
+        ''' <summary>
+        ''' Keeps the data rows in the latest time period of their IUS and area, among the periods
+        ''' that p_Limit (conditions on D2 and T2) leaves.
+        ''' </summary>
+        Private Function LatestOnly(ByVal p_Limit As String) As String
             Return " AND NOT EXISTS (SELECT D2.Data_NId FROM " & Tbl("Data") & " D2 INNER JOIN " & Tbl("TimePeriod") & _
-                " T2 ON T2.TimePeriod_NId = D2.TimePeriod_NId WHERE D2.IUSNId = D.IUSNId AND D2.Area_NId = D.Area_NId AND T2.TimePeriod > T.TimePeriod" & p_Exclude & ")"
+                " T2 ON T2.TimePeriod_NId = D2.TimePeriod_NId WHERE D2.IUSNId = D.IUSNId AND D2.Area_NId = D.Area_NId AND T2.TimePeriod > T.TimePeriod" & p_Limit & ")"
         End Function
 
         ''' <summary>
@@ -635,8 +640,8 @@ Namespace Global.Galtario.Userinterface.Queries
 
         ''' <summary>
         ''' Runs p_SQL on the selected database with p_Values as @p0, @p1, ... and reads the rows
-        ''' into a table. RecommendedSource comes back as a Boolean column whatever the provider
-        ''' makes of it.
+        ''' into a table. Boolean columns (and RecommendedSource, whatever the provider makes of it)
+        ''' come back as Boolean, False for a missing value.
         ''' </summary>
         Private Function GetDataTable(ByVal p_SQL As String, ByVal ParamArray p_Values() As Object) As DataTable
             Dim dtResult As New DataTable
@@ -660,8 +665,8 @@ Namespace Global.Galtario.Userinterface.Queries
                             While oReader.Read()
                                 For iColumn As Integer = 0 To oReader.FieldCount - 1
                                     oRow(iColumn) = oReader.GetValue(iColumn)
-                                    If dtResult.Columns(iColumn).DataType Is GetType(Boolean) AndAlso Not IsDBNull(oRow(iColumn)) Then
-                                        oRow(iColumn) = CBool(oRow(iColumn))
+                                    If dtResult.Columns(iColumn).DataType Is GetType(Boolean) Then
+                                        oRow(iColumn) = Not IsDBNull(oRow(iColumn)) AndAlso CBool(oRow(iColumn))
                                     End If
                                 Next
                                 dtResult.Rows.Add(oRow)

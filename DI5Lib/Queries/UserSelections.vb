@@ -331,7 +331,9 @@ Namespace Global.Galtario.Userinterface.Queries
         ''' Writes the selections to StoragePath as XML, creating its folder when missing.
         ''' </summary>
         Public Sub Save()
-            Dim sFolder As String = IO.Path.GetDirectoryName(msStoragePath)
+            ' Callers join paths with "\" (gsFldrStock & "Temp\..."); the folder is found the same
+            ' way on every platform.
+            Dim sFolder As String = IO.Path.GetDirectoryName(msStoragePath.Replace("\"c, IO.Path.DirectorySeparatorChar))
             If sFolder.Length > 0 AndAlso Not IO.Directory.Exists(sFolder) Then
                 IO.Directory.CreateDirectory(sFolder)
             End If
