@@ -1,0 +1,154 @@
+Namespace Global.Galtario.Userinterface.Mapping
+
+    ''' <summary>
+    ''' The six kinds of theme. The map screens call them under several names; names that mean the
+    ''' same kind share one value.
+    ''' </summary>
+    Public Enum ThemeType
+        Color = 0
+        GeoRelatedColor = 0
+        Choropleth = 0
+        Normal = 0
+        ByAttribute = 0
+        UniqueValues = 0
+        Area = 0
+        theme_Color = 0
+        Hatch = 1
+        GeoRelatedColorPolygon = 1
+        HatchTheme = 1
+        PolyHatching = 1
+        ByScale = 1
+        theme_Hatch = 1
+        Symbol = 2
+        SymbolTheme = 2
+        Raster = 2
+        theme_Symbol = 2
+        Label = 3
+        LabelTheme = 3
+        theme_Label = 3
+        DotDensity = 4
+        theme_Density = 4
+        Chart = 5
+        ChartTheme = 5
+        SubGroup = 5
+        theme_Chart = 5
+    End Enum
+
+    ''' <summary>
+    ''' Layer kinds. Point, line and polygon come first (callers compare "&lt;= Polyline"), then
+    ''' the same three drawn as custom (image) layers, as feature layers, a buffer and an image.
+    ''' </summary>
+    Public Enum ShapeType
+        Point = 0
+        MIF = 0
+        lPointLayer = 0
+        PointMap = 0
+        cText = 0
+        stPointLayer = 0
+        PolyLine = 1
+        shp = 1
+        lLineLayer = 1
+        PolyLineMap = 1
+        stArc = 1
+        Polygon = 2
+        TAB = 2
+        lPolygonLayer = 2
+        PolygonMap = 2
+        cPolygon = 2
+        stPolygonLayer = 2
+        PointCustom = 3
+        MIFCustom = 3
+        lImagePointLayer = 3
+        MultiPoint = 3
+        cTheme = 3
+        stPolylineCordinate = 3
+        PolyLineCustom = 4
+        shpCustom = 4
+        lImageLineLayer = 4
+        PolylineZ = 4
+        stCircleLayer = 4
+        PolygonCustom = 5
+        TABCustom = 5
+        lImagePolygonLayer = 5
+        Polygon_Vector = 5
+        cRectangle = 5
+        stSurface = 5
+        PointFeature = 6
+        MIFFeature = 6
+        PointZMMap = 6
+        ChartLayer = 6
+        Attribute = 6
+        cPoint = 6
+        stPolygonCordinate = 6
+        PolyLineFeature = 7
+        shpFeature = 7
+        PolyLineZMMap = 7
+        Polyline_Vector = 7
+        Text = 7
+        stRasterImage = 7
+        PolygonFeature = 8
+        Annotation = 8
+        PolygonZMMap = 8
+        SimplePolygon_Vector = 8
+        Offset = 8
+        cEllipse = 8
+        stPolylineLayer = 8
+        PolygonBuffer = 9
+        cBuffer = 9
+        Image = 10
+    End Enum
+
+    ''' <summary>How a theme's ranges are computed (the index of the break-method list).</summary>
+    Public Enum BreakType
+        ''' <summary>Equal count: each range holds about as many areas.</summary>
+        Quantile = 0
+        ''' <summary>Equal size: Minimum to Maximum in ranges of one width.</summary>
+        EqualInterval = 1
+        ''' <summary>Standard deviation: ranges one deviation wide around the mean.</summary>
+        StdDev = 2
+        ''' <summary>Custom: the ranges the user typed are kept.</summary>
+        CustomBreak = 3
+    End Enum
+
+    ''' <summary>Point marker: circle, square, triangle, cross or a character of a font.</summary>
+    Public Enum MarkerStyle
+        Circle = 0
+        VEctorMarker = 0
+        Square = 1
+        BirdMarker = 1
+        Triangle = 2
+        PictureMarker = 2
+        Cross = 3
+        TrueTypeMarker = 3
+        Custom = 4
+        UnicodeMarkers = 4
+        Font = 4
+        CharMarker = 4
+    End Enum
+
+    ''' <summary>Polygon fill: 0 to 52 are the hatch styles of System.Drawing.Drawing2D.HatchStyle.</summary>
+    Public Enum FillStyle
+        Solid = 100
+        Transparent = 101
+        Clear = 101
+    End Enum
+
+    ''' <summary>A custom buffer is drawn around single points or along a line.</summary>
+    Public Enum BufferStyle
+        Points = 0
+        Line = 1
+    End Enum
+
+    ''' <summary>Where a replacing base layer comes from: the spatial-maps folder or the database.</summary>
+    Public Enum SourceType
+        Spatial = 0
+        MDB = 1
+    End Enum
+
+    ''' <summary>Holds the mapping enums for callers that import it; the enums stand in the namespace.</summary>
+    Public NotInheritable Class clsEnums
+        Private Sub New()
+        End Sub
+    End Class
+
+End Namespace
