@@ -2,8 +2,12 @@
 ' callers use: a DataGridView that binds its DataSource, shows, hides, orders and captions the
 ' columns by key, edits cells with value lists (drop-down) and buttons, and raises the grid's
 ' events (AfterCellUpdate, CellChange, ClickCellButton, DoubleClickRow, CellDataError, Error,
-' InitializeRow, BeforeCellUpdate, AfterSortChange). Layout settings that only decorate a grid
-' (gradients, scroll regions, the group-by box) are kept and not drawn.
+' InitializeRow, BeforeCellUpdate, AfterSortChange, InitializeGroupByRow). Rows are grouped by the
+' band's group-by columns (SortedColumns, or a column header dragged into the group-by box drawn
+' above the headers): the data are sorted by those columns and each group's header is drawn above
+' its first row, with its image; Rows then holds the group-by rows, whose ChildBands(0).Rows hold
+' the next level. Cells show their appearance's image. Layout settings that only decorate a grid
+' (gradients, scroll regions) are kept and not drawn.
 
 Namespace Infragistics.Win.UltraWinGrid
 
@@ -70,6 +74,12 @@ Namespace Infragistics.Win.UltraWinGrid
     Public Enum ButtonDisplayStyle
         OnMouseEnter = 0
         Always = 1
+    End Enum
+
+    Public Enum GroupByRowInitialExpansionState
+        [Default] = 0
+        Expanded = 1
+        Collapsed = 2
     End Enum
 
     Public Enum SortIndicator
@@ -140,6 +150,17 @@ Namespace Infragistics.Win.UltraWinGrid
         End Sub
     End Class
 
+    Public Class InitializeGroupByRowEventArgs
+        Inherits EventArgs
+        Public ReadOnly Property Row() As UltraGridGroupByRow
+        Public ReadOnly Property ReInitialize() As Boolean
+
+        Public Sub New(ByVal row As UltraGridGroupByRow, ByVal reInitialize As Boolean)
+            Me.Row = row
+            Me.ReInitialize = reInitialize
+        End Sub
+    End Class
+
     Public Class BandEventArgs
         Inherits EventArgs
         Public ReadOnly Property Band() As UltraGridBand
@@ -161,6 +182,19 @@ Namespace Infragistics.Win.UltraWinGrid
         Friend ReadOnly ColumnSettings As New Dictionary(Of String, UltraGridColumn)(StringComparer.OrdinalIgnoreCase)
         Private mbApplying As Boolean
         Private moEditingControl As Control
+        ' Group-by rows: the top level, the groups whose header stands above a data row, and each
+        ' data row's innermost group. No groups when the band groups by no column.
+        Private moGroups As List(Of UltraGridRow)
+        Private ReadOnly moGroupStarts As New Dictionary(Of DataGridViewRow, List(Of UltraGridGroupByRow))
+        Private ReadOnly moRowGroups As New Dictionary(Of DataGridViewRow, UltraGridGroupByRow)
+        ' Cells whose appearance has an image.
+        Private ReadOnly moCellImages As New Dictionary(Of DataGridViewCell, Appearance)
+        ' The group-by box: a strip on top of the column headers holding one box per group-by column.
+        Private ReadOnly moBoxes As New List(Of KeyValuePair(Of Rectangle, UltraGridColumn))
+        Private miDragColumn As Integer = -1
+        Private mbSuppressHeaderClick As Boolean
+        Private Const GROUP_HEADER_HEIGHT As Integer = 20
+        Private Const GROUP_BOX_HEIGHT As Integer = 26
 
         Public Event AfterCellUpdate As EventHandler(Of CellEventArgs)
         Public Event CellChange As EventHandler(Of CellEventArgs)
@@ -171,12 +205,17 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Event [Error] As EventHandler(Of ErrorEventArgs)
         Public Event InitializeRow As EventHandler(Of InitializeRowEventArgs)
         Public Event AfterSortChange As EventHandler(Of BandEventArgs)
+        Public Event InitializeGroupByRow As EventHandler(Of InitializeGroupByRowEventArgs)
 
         Public Sub New()
             moLayout = New UltraGridLayout(Me)
             Me.AllowUserToAddRows = False
             Me.AutoGenerateColumns = True
+            Selected = New SelectedItems(Me)
         End Sub
+
+        ''' <summary>What the user has selected.</summary>
+        Public ReadOnly Property Selected() As SelectedItems
 
         Public ReadOnly Property DisplayLayout() As UltraGridLayout
             Get
@@ -184,10 +223,11 @@ Namespace Infragistics.Win.UltraWinGrid
             End Get
         End Property
 
-        ''' <summary>The data rows (without DataGridView's new-row line).</summary>
+        ''' <summary>The data rows (without DataGridView's new-row line), or the top group-by rows
+        ''' while the band groups by columns.</summary>
         Public Shadows ReadOnly Property Rows() As RowsCollection
             Get
-                Return New RowsCollection(Me)
+                Return New RowsCollection(Me, moGroups)
             End Get
         End Property
 
@@ -238,6 +278,8 @@ Namespace Infragistics.Win.UltraWinGrid
                     .HeaderAppearance.ApplyTo(ColumnHeadersDefaultCellStyle)
                     If Not .ActiveRowAppearance.BackColor.IsEmpty Then DefaultCellStyle.SelectionBackColor = .ActiveRowAppearance.BackColor
                     If Not .ActiveRowAppearance.ForeColor.IsEmpty Then DefaultCellStyle.SelectionForeColor = .ActiveRowAppearance.ForeColor
+                    ' A fully transparent colour asks for no alternate colour.
+                    AlternatingRowsDefaultCellStyle.BackColor = If(.RowAlternateAppearance.BackColor.A = 0, Color.Empty, .RowAlternateAppearance.BackColor)
                     Select Case .CellClickAction
                         Case CellClickAction.RowSelect
                             SelectionMode = DataGridViewSelectionMode.FullRowSelect
@@ -254,6 +296,13 @@ Namespace Infragistics.Win.UltraWinGrid
                         Next
                     End If
                 End With
+                ' The group-by box stands on top of the column headers.
+                Dim iBox As Integer = If(GroupByBoxShown(), GROUP_BOX_HEIGHT, 0)
+                If ColumnHeadersDefaultCellStyle.Padding.Top <> iBox Then
+                    ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing
+                    ColumnHeadersHeight = ColumnHeadersHeight - ColumnHeadersDefaultCellStyle.Padding.Top + iBox
+                    ColumnHeadersDefaultCellStyle.Padding = New Padding(0, iBox, 0, 0)
+                End If
                 ' The last shown column takes up the room left over.
                 Dim oLast As DataGridViewColumn = Columns.GetLastColumn(DataGridViewElementStates.Visible, DataGridViewElementStates.None)
                 For Each oColumn As DataGridViewColumn In Columns
@@ -351,12 +400,14 @@ Namespace Infragistics.Win.UltraWinGrid
         Protected Overrides Sub OnDataBindingComplete(ByVal e As DataGridViewBindingCompleteEventArgs)
             MyBase.OnDataBindingComplete(e)
             If mbApplying Then Return
+            If e.ListChangedType = System.ComponentModel.ListChangedType.Reset Then moCellImages.Clear()
             ApplyAll()
             If e.ListChangedType = System.ComponentModel.ListChangedType.Reset Then
                 For Each oRow As DataGridViewRow In MyBase.Rows
                     If Not oRow.IsNewRow Then RaiseEvent InitializeRow(Me, New InitializeRowEventArgs(RowFor(oRow), False))
                 Next
             End If
+            BuildGroups()
         End Sub
 
         Protected Overrides Sub OnColumnAdded(ByVal e As DataGridViewColumnEventArgs)
@@ -419,7 +470,272 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Protected Overrides Sub OnSorted(ByVal e As EventArgs)
             MyBase.OnSorted(e)
+            If SortedColumn IsNot Nothing Then moLayout.Bands(0).SortedColumns.SortedBy(SortedColumn.Name, SortOrder = System.Windows.Forms.SortOrder.Descending)
+            BuildGroups()
             RaiseEvent AfterSortChange(Me, New BandEventArgs(moLayout.Bands(0)))
+        End Sub
+
+        ''' <summary>Tab skips the columns whose TabStop is off.</summary>
+        Protected Overrides Function ProcessDataGridViewKey(ByVal e As KeyEventArgs) As Boolean
+            Dim bDone As Boolean = MyBase.ProcessDataGridViewKey(e)
+            If e.KeyCode <> Keys.Tab Then Return bDone
+            Dim iTries As Integer = Columns.Count
+            While bDone AndAlso iTries > 0 AndAlso CurrentCell IsNot Nothing AndAlso Not StopsAt(CurrentCell.OwningColumn)
+                bDone = MyBase.ProcessDataGridViewKey(e)
+                iTries -= 1
+            End While
+            Return bDone
+        End Function
+
+        Private Function StopsAt(ByVal column As DataGridViewColumn) As Boolean
+            Dim oSetting As UltraGridColumn = Nothing
+            Return Not ColumnSettings.TryGetValue(column.Name, oSetting) OrElse oSetting.TabStop
+        End Function
+#End Region
+
+#Region "Group-by rows"
+        Private Function GroupByBoxShown() As Boolean
+            Return moLayout.ViewStyleBand = ViewStyleBand.OutlookGroupBy AndAlso Not moLayout.GroupByBox.Hidden
+        End Function
+
+        ''' <summary>Sorts the data by the band's sorted columns (group-by columns first) and groups it.</summary>
+        Friend Sub ApplySort()
+            Dim sSort As String = moLayout.Bands(0).SortedColumns.SortText(Me)
+            Dim oView As DataView = TryCast(DataSource, DataView)
+            If oView Is Nothing AndAlso TypeOf DataSource Is DataTable Then oView = DirectCast(DataSource, DataTable).DefaultView
+            If oView IsNot Nothing Then
+                If oView.Sort <> sSort Then oView.Sort = sSort
+            Else
+                Dim oFirst As SortedColumn = moLayout.Bands(0).SortedColumns.First()
+                If oFirst IsNot Nothing AndAlso Columns.Contains(oFirst.Column.Key) Then
+                    Sort(Columns(oFirst.Column.Key), If(oFirst.Descending, System.ComponentModel.ListSortDirection.Descending, System.ComponentModel.ListSortDirection.Ascending))
+                End If
+            End If
+            BuildGroups()
+            RaiseEvent AfterSortChange(Me, New BandEventArgs(moLayout.Bands(0)))
+        End Sub
+
+        ''' <summary>Makes the group-by rows from the data rows in their order: a new group starts
+        ''' where a group-by column's value (or an outer group) changes.</summary>
+        Friend Sub BuildGroups()
+            For Each oRow As DataGridViewRow In moGroupStarts.Keys
+                If oRow.Index >= 0 Then oRow.Height = RowTemplate.Height
+            Next
+            moGroupStarts.Clear()
+            moRowGroups.Clear()
+            moGroups = Nothing
+            Dim arrColumns As List(Of UltraGridColumn) = moLayout.Bands(0).SortedColumns.GroupByColumns()
+            arrColumns.RemoveAll(Function(c) Not Columns.Contains(c.Key))
+            If arrColumns.Count = 0 Then
+                Invalidate()
+                Return
+            End If
+            ' Header clicks sort within the groups (OnColumnHeaderMouseClick).
+            For Each oColumn As DataGridViewColumn In Columns
+                If oColumn.SortMode = DataGridViewColumnSortMode.Automatic Then oColumn.SortMode = DataGridViewColumnSortMode.Programmatic
+            Next
+            moGroups = New List(Of UltraGridRow)
+            Dim arrOpen(arrColumns.Count - 1) As UltraGridGroupByRow
+            For Each oRow As DataGridViewRow In MyBase.Rows
+                If oRow.IsNewRow Then Continue For
+                Dim bChanged As Boolean = False
+                For iLevel As Integer = 0 To arrColumns.Count - 1
+                    Dim oValue As Object = oRow.Cells(arrColumns(iLevel).Key).Value
+                    If bChanged OrElse arrOpen(iLevel) Is Nothing OrElse Not Object.Equals(arrOpen(iLevel).Value, oValue) Then
+                        bChanged = True
+                        Dim oParent As UltraGridGroupByRow = If(iLevel = 0, Nothing, arrOpen(iLevel - 1))
+                        Dim oGroup As New UltraGridGroupByRow(Me, arrColumns(iLevel), oValue, oParent, iLevel)
+                        If oParent Is Nothing Then moGroups.Add(oGroup) Else oParent.ChildRows.Add(oGroup)
+                        arrOpen(iLevel) = oGroup
+                        If Not moGroupStarts.ContainsKey(oRow) Then moGroupStarts(oRow) = New List(Of UltraGridGroupByRow)
+                        moGroupStarts(oRow).Add(oGroup)
+                    End If
+                Next
+                arrOpen(arrColumns.Count - 1).ChildRows.Add(RowFor(oRow))
+                moRowGroups(oRow) = arrOpen(arrColumns.Count - 1)
+            Next
+            For Each oStart As KeyValuePair(Of DataGridViewRow, List(Of UltraGridGroupByRow)) In moGroupStarts
+                oStart.Key.Height = RowTemplate.Height + oStart.Value.Count * GROUP_HEADER_HEIGHT
+            Next
+            For Each oGroup As UltraGridGroupByRow In AllGroups(moGroups)
+                RaiseEvent InitializeGroupByRow(Me, New InitializeGroupByRowEventArgs(oGroup, False))
+            Next
+            Invalidate()
+        End Sub
+
+        Private Shared Function AllGroups(ByVal rows As List(Of UltraGridRow)) As List(Of UltraGridGroupByRow)
+            Dim arrGroups As New List(Of UltraGridGroupByRow)
+            For Each oRow As UltraGridRow In rows
+                Dim oGroup As UltraGridGroupByRow = TryCast(oRow, UltraGridGroupByRow)
+                If oGroup Is Nothing Then Continue For
+                arrGroups.Add(oGroup)
+                arrGroups.AddRange(AllGroups(oGroup.ChildRows))
+            Next
+            Return arrGroups
+        End Function
+
+        Friend Function GroupOf(ByVal row As DataGridViewRow) As UltraGridGroupByRow
+            Dim oGroup As UltraGridGroupByRow = Nothing
+            If row IsNot Nothing Then moRowGroups.TryGetValue(row, oGroup)
+            Return oGroup
+        End Function
+
+        Friend Sub SetCellImage(ByVal cell As DataGridViewCell, ByVal appearance As Appearance)
+            If TypeOf appearance.Image Is Image Then
+                moCellImages(cell) = appearance
+            Else
+                moCellImages.Remove(cell)
+            End If
+            InvalidateCell(cell)
+        End Sub
+
+        Protected Overrides Sub OnCellPainting(ByVal e As DataGridViewCellPaintingEventArgs)
+            MyBase.OnCellPainting(e)
+            If e.Handled OrElse e.ColumnIndex < 0 Then Return
+            If e.RowIndex < 0 Then
+                ' A column header below the group-by box: its caption in the lower part.
+                If Not GroupByBoxShown() Then Return
+                e.PaintBackground(e.ClipBounds, False)
+                Dim rText As New Rectangle(e.CellBounds.Left + 4, e.CellBounds.Top + GROUP_BOX_HEIGHT, Math.Max(1, e.CellBounds.Width - 8), Math.Max(1, e.CellBounds.Height - GROUP_BOX_HEIGHT))
+                TextRenderer.DrawText(e.Graphics, CStr(e.FormattedValue), e.CellStyle.Font, rText, e.CellStyle.ForeColor,
+                                      TextFormatFlags.VerticalCenter Or TextFormatFlags.SingleLine Or TextFormatFlags.EndEllipsis)
+                e.Handled = True
+                Return
+            End If
+            ' A row that carries group headers shows its cells below them; a cell with an image
+            ' shows it beside its content.
+            Dim oRow As DataGridViewRow = MyBase.Rows(e.RowIndex)
+            Dim arrGroups As List(Of UltraGridGroupByRow) = Nothing
+            Dim iTop As Integer = If(moGroupStarts.TryGetValue(oRow, arrGroups), arrGroups.Count * GROUP_HEADER_HEIGHT, 0)
+            Dim oAppearance As Appearance = Nothing
+            Dim oImage As Image = Nothing
+            If moCellImages.TryGetValue(oRow.Cells(e.ColumnIndex), oAppearance) Then oImage = TryCast(oAppearance.Image, Image)
+            If iTop = 0 AndAlso oImage Is Nothing Then Return
+            e.Paint(e.ClipBounds, DataGridViewPaintParts.All And Not DataGridViewPaintParts.ContentForeground)
+            Dim rContent As New Rectangle(e.CellBounds.Left, e.CellBounds.Top + iTop, e.CellBounds.Width, e.CellBounds.Height - iTop)
+            Dim iShift As Integer = 0
+            If oImage IsNot Nothing Then
+                Dim bRight As Boolean = oAppearance.ImageHAlign = HAlign.Right
+                Dim iLeft As Integer = If(bRight, rContent.Right - oImage.Width - 2, rContent.Left + 2)
+                e.Graphics.DrawImage(oImage, iLeft, rContent.Top + (rContent.Height - oImage.Height) \ 2, oImage.Width, oImage.Height)
+                iShift = If(bRight, -(oImage.Width + 2), oImage.Width + 2)
+            End If
+            Dim oState As Drawing2D.GraphicsState = e.Graphics.Save()
+            e.Graphics.SetClip(If(oImage Is Nothing, rContent, New Rectangle(rContent.Left + Math.Max(0, iShift), rContent.Top, rContent.Width - Math.Abs(iShift), rContent.Height)))
+            e.Graphics.TranslateTransform(iShift, iTop \ 2)
+            e.Paint(e.CellBounds, DataGridViewPaintParts.ContentForeground)
+            e.Graphics.Restore(oState)
+            e.Handled = True
+        End Sub
+
+        ''' <summary>Draws the headers of the groups that start at the row above its cells.</summary>
+        Protected Overrides Sub OnRowPostPaint(ByVal e As DataGridViewRowPostPaintEventArgs)
+            MyBase.OnRowPostPaint(e)
+            Dim arrGroups As List(Of UltraGridGroupByRow) = Nothing
+            If Not moGroupStarts.TryGetValue(MyBase.Rows(e.RowIndex), arrGroups) Then Return
+            Dim oAppearance As Appearance = moLayout.Override.GroupByRowAppearance
+            For iGroup As Integer = 0 To arrGroups.Count - 1
+                Dim oGroup As UltraGridGroupByRow = arrGroups(iGroup)
+                Dim iIndent As Integer = 4 + oGroup.Level * 16
+                Dim rHeader As New Rectangle(e.RowBounds.Left, e.RowBounds.Top + iGroup * GROUP_HEADER_HEIGHT, e.RowBounds.Width, GROUP_HEADER_HEIGHT)
+                Using oBrush As New SolidBrush(If(oAppearance.BackColor.IsEmpty, SystemColors.Control, oAppearance.BackColor))
+                    e.Graphics.FillRectangle(oBrush, rHeader)
+                End Using
+                e.Graphics.DrawLine(SystemPens.ControlDark, rHeader.Left, rHeader.Bottom - 1, rHeader.Right, rHeader.Bottom - 1)
+                Dim oImage As Image = TryCast(oGroup.Appearance.Image, Image)
+                If oImage Is Nothing Then oImage = TryCast(oAppearance.Image, Image)
+                If oImage IsNot Nothing Then
+                    e.Graphics.DrawImage(oImage, rHeader.Left + iIndent, rHeader.Top + (rHeader.Height - Math.Min(16, oImage.Height)) \ 2, Math.Min(16, oImage.Width), Math.Min(16, oImage.Height))
+                    iIndent += 20
+                End If
+                Dim oColor As Color = If(oGroup.Appearance.ForeColor.IsEmpty, If(oAppearance.ForeColor.IsEmpty, SystemColors.ControlText, oAppearance.ForeColor), oGroup.Appearance.ForeColor)
+                TextRenderer.DrawText(e.Graphics, oGroup.Description, Font, New Rectangle(rHeader.Left + iIndent, rHeader.Top, Math.Max(1, rHeader.Width - iIndent), rHeader.Height), oColor,
+                                      TextFormatFlags.VerticalCenter Or TextFormatFlags.SingleLine Or TextFormatFlags.EndEllipsis)
+            Next
+        End Sub
+
+        ''' <summary>Draws the group-by box: a prompt, or one box per group-by column.</summary>
+        Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+            MyBase.OnPaint(e)
+            moBoxes.Clear()
+            If Not GroupByBoxShown() OrElse Not ColumnHeadersVisible Then Return
+            Dim oBox As GroupByBox = moLayout.GroupByBox
+            Dim rStrip As New Rectangle(0, 0, ClientSize.Width, GROUP_BOX_HEIGHT)
+            Using oBrush As New SolidBrush(If(oBox.Appearance.BackColor.IsEmpty, SystemColors.ControlDark, oBox.Appearance.BackColor))
+                e.Graphics.FillRectangle(oBrush, rStrip)
+            End Using
+            Dim arrColumns As List(Of UltraGridColumn) = moLayout.Bands(0).SortedColumns.GroupByColumns()
+            If arrColumns.Count = 0 Then
+                TextRenderer.DrawText(e.Graphics, oBox.Prompt, Font, Rectangle.Inflate(rStrip, -6, 0),
+                                      If(oBox.PromptAppearance.ForeColor.IsEmpty, SystemColors.ControlLightLight, oBox.PromptAppearance.ForeColor),
+                                      TextFormatFlags.VerticalCenter Or TextFormatFlags.SingleLine Or TextFormatFlags.EndEllipsis)
+                Return
+            End If
+            Dim iLeft As Integer = 4
+            For Each oColumn As UltraGridColumn In arrColumns
+                Dim sCaption As String = If(Columns.Contains(oColumn.Key), Columns(oColumn.Key).HeaderText, oColumn.Header.Caption)
+                Dim rBox As New Rectangle(iLeft, 3, TextRenderer.MeasureText(sCaption, Font).Width + 12, GROUP_BOX_HEIGHT - 6)
+                e.Graphics.FillRectangle(SystemBrushes.Control, rBox)
+                e.Graphics.DrawRectangle(SystemPens.ControlDarkDark, rBox)
+                TextRenderer.DrawText(e.Graphics, sCaption, Font, rBox, SystemColors.ControlText, TextFormatFlags.VerticalCenter Or TextFormatFlags.HorizontalCenter Or TextFormatFlags.SingleLine)
+                moBoxes.Add(New KeyValuePair(Of Rectangle, UltraGridColumn)(rBox, oColumn))
+                iLeft = rBox.Right + 6
+            Next
+        End Sub
+
+        Private Function InGroupByBox(ByVal point As Point) As Boolean
+            Return GroupByBoxShown() AndAlso ColumnHeadersVisible AndAlso point.Y >= 0 AndAlso point.Y < GROUP_BOX_HEIGHT
+        End Function
+
+        Friend Function GroupByBoxColumnAt(ByVal point As Point) As UltraGridColumn
+            If Not InGroupByBox(point) Then Return Nothing
+            Dim iBox As Integer = moBoxes.FindIndex(Function(b) b.Key.Contains(point))
+            Return If(iBox < 0, Nothing, moBoxes(iBox).Value)
+        End Function
+
+        Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+            miDragColumn = -1
+            If Not InGroupByBox(e.Location) AndAlso e.Button = MouseButtons.Left Then
+                Dim oHit As HitTestInfo = HitTest(e.X, e.Y)
+                If oHit.Type = DataGridViewHitTestType.ColumnHeader Then miDragColumn = oHit.ColumnIndex
+            End If
+            MyBase.OnMouseDown(e)
+        End Sub
+
+        ''' <summary>A column header dropped on the group-by box groups by its column; a click on a
+        ''' column's box in the group-by box stops grouping by it.</summary>
+        Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
+            Dim oAction As Action = Nothing
+            If InGroupByBox(e.Location) AndAlso e.Button = MouseButtons.Left Then
+                mbSuppressHeaderClick = True
+                Dim oSorted As SortedColumnsCollection = moLayout.Bands(0).SortedColumns
+                If miDragColumn >= 0 AndAlso miDragColumn < Columns.Count Then
+                    Dim oColumn As UltraGridColumn = moLayout.Bands(0).Columns(Columns(miDragColumn).Name)
+                    If Not oSorted.GroupByColumns().Contains(oColumn) Then oAction = Sub() oSorted.Add(oColumn, False, True)
+                Else
+                    Dim oColumn As UltraGridColumn = GroupByBoxColumnAt(e.Location)
+                    If oColumn IsNot Nothing Then oAction = Sub() oSorted.Remove(oColumn)
+                End If
+            End If
+            miDragColumn = -1
+            MyBase.OnMouseUp(e)
+            mbSuppressHeaderClick = False
+            If oAction IsNot Nothing Then oAction()
+        End Sub
+
+        ''' <summary>While grouped, a header click sorts by its column within the groups.</summary>
+        Protected Overrides Sub OnColumnHeaderMouseClick(ByVal e As DataGridViewCellMouseEventArgs)
+            If mbSuppressHeaderClick Then Return
+            MyBase.OnColumnHeaderMouseClick(e)
+            If moGroups Is Nothing OrElse e.Button <> MouseButtons.Left OrElse Columns(e.ColumnIndex).SortMode <> DataGridViewColumnSortMode.Programmatic Then Return
+            Dim oSorted As SortedColumnsCollection = moLayout.Bands(0).SortedColumns
+            Dim oColumn As UltraGridColumn = moLayout.Bands(0).Columns(Columns(e.ColumnIndex).Name)
+            If oSorted.GroupByColumns().Contains(oColumn) Then
+                oSorted.Toggle(oColumn)
+            Else
+                oSorted.SortedBy(oColumn.Key, oSorted.IsSortedAscending(oColumn))
+                ApplySort()
+            End If
         End Sub
 #End Region
     End Class
@@ -446,6 +762,13 @@ Namespace Infragistics.Win.UltraWinGrid
         Public ReadOnly Property Rows() As RowsCollection
             Get
                 Return moGrid.Rows
+            End Get
+        End Property
+
+        ''' <summary>The grid's drawn area, to find what stands at a point.</summary>
+        Public ReadOnly Property UIElement() As UltraGridUIElement
+            Get
+                Return New UltraGridUIElement(moGrid)
             End Get
         End Property
 
@@ -486,8 +809,10 @@ Namespace Infragistics.Win.UltraWinGrid
         Public Property ViewStyleBand() As ViewStyleBand
     End Class
 
-    ''' <summary>The group-by box above the grid; this grid shows none.</summary>
+    ''' <summary>The group-by box on top of the column headers (shown in the OutlookGroupBy view
+        ''' unless hidden); its colours come from Appearance and PromptAppearance.</summary>
     Public Class GroupByBox
+        Public Property Prompt() As String = "Drag a column header here to group by that column."
         Public Property Appearance() As New Appearance
         Public Property BandLabelAppearance() As New Appearance
         Public Property PromptAppearance() As New Appearance
@@ -512,6 +837,7 @@ Namespace Infragistics.Win.UltraWinGrid
             CellAppearance = New Appearance()
             HeaderAppearance = New Appearance()
             ActiveRowAppearance = New Appearance()
+            RowAlternateAppearance = Own(New Appearance(), grid)
         End Sub
 
         ''' <summary>Has a change to the appearance put on the grid at once.</summary>
@@ -589,6 +915,9 @@ Namespace Infragistics.Win.UltraWinGrid
             End Set
         End Property
 
+        Public ReadOnly Property RowAlternateAppearance() As Appearance
+
+        Public Property GroupByRowInitialExpansionState() As GroupByRowInitialExpansionState
         Public Property ActiveCellAppearance() As New Appearance
         Public Property CardAreaAppearance() As New Appearance
         Public Property GroupByRowAppearance() As New Appearance
@@ -625,11 +954,35 @@ Namespace Infragistics.Win.UltraWinGrid
     End Class
 
     Public Class UltraGridBand
+        Private ReadOnly moGrid As UltraGrid
+
         Friend Sub New(ByVal grid As UltraGrid)
+            moGrid = grid
             Columns = New ColumnsCollection(grid)
+            SortedColumns = New SortedColumnsCollection(grid)
         End Sub
 
         Public ReadOnly Property Columns() As ColumnsCollection
+        ''' <summary>The columns the rows are sorted by, group-by columns first.</summary>
+        Public ReadOnly Property SortedColumns() As SortedColumnsCollection
+
+        ''' <summary>Puts the band's columns back as the data source gives them (every setting dropped).</summary>
+        Public Sub Reset()
+            moGrid.ColumnSettings.Clear()
+            For Each oColumn As DataGridViewColumn In moGrid.Columns
+                oColumn.Visible = True
+                oColumn.ReadOnly = False
+                oColumn.HeaderText = If(String.IsNullOrEmpty(oColumn.DataPropertyName), oColumn.Name, oColumn.DataPropertyName)
+                oColumn.DisplayIndex = oColumn.Index
+            Next
+        End Sub
+
+        ''' <summary>The grid shows one band: its settings are the layout's.</summary>
+        Public ReadOnly Property Override() As UltraGridOverride
+            Get
+                Return moGrid.DisplayLayout.Override
+            End Get
+        End Property
 
         Public ReadOnly Property Index() As Integer
             Get
@@ -675,6 +1028,106 @@ Namespace Infragistics.Win.UltraWinGrid
         End Function
     End Class
 
+    Public Class SortedColumn
+        Friend Sub New(ByVal column As UltraGridColumn, ByVal descending As Boolean, ByVal groupBy As Boolean)
+            Me.Column = column
+            Me.Descending = descending
+            Me.IsGroupByColumn = groupBy
+        End Sub
+
+        Public ReadOnly Property Column() As UltraGridColumn
+        Public Property Descending() As Boolean
+        Public ReadOnly Property IsGroupByColumn() As Boolean
+    End Class
+
+    ''' <summary>The band's sort: group-by columns first, then the columns sorted within the groups.
+    ''' Each change sorts and groups the rows again.</summary>
+    Public Class SortedColumnsCollection
+        Implements IEnumerable
+
+        Private ReadOnly moGrid As UltraGrid
+        Private ReadOnly moSorted As New List(Of SortedColumn)
+
+        Friend Sub New(ByVal grid As UltraGrid)
+            moGrid = grid
+        End Sub
+
+        ''' <summary>The column at a place in the sort.</summary>
+        Default Public ReadOnly Property Item(ByVal index As Integer) As UltraGridColumn
+            Get
+                Return moSorted(index).Column
+            End Get
+        End Property
+
+        Public ReadOnly Property Count() As Integer
+            Get
+                Return moSorted.Count
+            End Get
+        End Property
+
+        ''' <summary>Sorts by the column (after the group-by columns when not one itself).</summary>
+        Public Function Add(ByVal column As UltraGridColumn, ByVal descending As Boolean, Optional ByVal groupBy As Boolean = False) As Integer
+            moSorted.RemoveAll(Function(s) s.Column Is column)
+            Dim iIndex As Integer = If(groupBy, moSorted.FindLastIndex(Function(s) s.IsGroupByColumn) + 1, moSorted.Count)
+            moSorted.Insert(iIndex, New SortedColumn(column, descending, groupBy))
+            moGrid.ApplySort()
+            Return iIndex
+        End Function
+
+        Public Sub Remove(ByVal column As UltraGridColumn)
+            moSorted.RemoveAll(Function(s) s.Column Is column)
+            moGrid.ApplySort()
+        End Sub
+
+        Public Sub Clear()
+            moSorted.Clear()
+            moGrid.ApplySort()
+        End Sub
+
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return moSorted.ConvertAll(Function(s) s.Column).GetEnumerator()
+        End Function
+
+        Friend Function GroupByColumns() As List(Of UltraGridColumn)
+            Return moSorted.FindAll(Function(s) s.IsGroupByColumn).ConvertAll(Function(s) s.Column)
+        End Function
+
+        Friend Function First() As SortedColumn
+            Return If(moSorted.Count = 0, Nothing, moSorted(0))
+        End Function
+
+        Friend Function IsSortedAscending(ByVal column As UltraGridColumn) As Boolean
+            Return moSorted.Exists(Function(s) s.Column Is column AndAlso Not s.Descending)
+        End Function
+
+        ''' <summary>The rows are sorted by one column within the groups (the grid's own header sort).</summary>
+        Friend Sub SortedBy(ByVal key As String, ByVal descending As Boolean)
+            moSorted.RemoveAll(Function(s) Not s.IsGroupByColumn)
+            Dim oColumn As UltraGridColumn = moGrid.DisplayLayout.Bands(0).Columns(key)
+            If Not moSorted.Exists(Function(s) s.Column Is oColumn) Then moSorted.Add(New SortedColumn(oColumn, descending, False))
+        End Sub
+
+        ''' <summary>Turns a group-by column's order round.</summary>
+        Friend Sub Toggle(ByVal column As UltraGridColumn)
+            Dim oSorted As SortedColumn = moSorted.Find(Function(s) s.Column Is column)
+            If oSorted Is Nothing Then Return
+            oSorted.Descending = Not oSorted.Descending
+            moGrid.ApplySort()
+        End Sub
+
+        ''' <summary>The sort as a DataView sorts: "[Key] ASC, [Key2] DESC".</summary>
+        Friend Function SortText(ByVal grid As DataGridView) As String
+            Dim arrParts As New List(Of String)
+            For Each oSorted As SortedColumn In moSorted
+                If Not grid.Columns.Contains(oSorted.Column.Key) Then Continue For
+                Dim sField As String = grid.Columns(oSorted.Column.Key).DataPropertyName
+                If String.IsNullOrEmpty(sField) Then Continue For
+                arrParts.Add("[" & sField & "]" & If(oSorted.Descending, " DESC", " ASC"))
+            Next
+            Return String.Join(", ", arrParts)
+        End Function
+    End Class
+
     Public Class ColumnHeader
         Private ReadOnly moColumn As UltraGridColumn
         Private msCaption As String
@@ -683,6 +1136,14 @@ Namespace Infragistics.Win.UltraWinGrid
         Friend Sub New(ByVal column As UltraGridColumn)
             moColumn = column
         End Sub
+
+        Public ReadOnly Property Column() As UltraGridColumn
+            Get
+                Return moColumn
+            End Get
+        End Property
+
+        Public Property Tag() As Object
 
         Public Property Caption() As String
             Get
@@ -732,6 +1193,22 @@ Namespace Infragistics.Win.UltraWinGrid
         Public ReadOnly Property Key() As String
         Public ReadOnly Property Header() As ColumnHeader
         Public Property ButtonDisplayStyle() As ButtonDisplayStyle
+        ''' <summary>Whether the rows are grouped by the column.</summary>
+        Public ReadOnly Property IsGroupByColumn() As Boolean
+            Get
+                Return moGrid.DisplayLayout.Bands(0).SortedColumns.GroupByColumns().Contains(Me)
+            End Get
+        End Property
+
+        ''' <summary>Whether Tab stops at the column's cells.</summary>
+        Public Property TabStop() As Boolean = True
+
+        ''' <summary>The type of the column's values, as the data source gives it.</summary>
+        Public ReadOnly Property DataType() As Type
+            Get
+                Return If(moGrid.Columns.Contains(Key), moGrid.Columns(Key).ValueType, Nothing)
+            End Get
+        End Property
 
         Public ReadOnly Property Index() As Integer
             Get
@@ -833,30 +1310,69 @@ Namespace Infragistics.Win.UltraWinGrid
     End Class
 #End Region
 
-#Region "Rows and cells"
-    Public Class RowsCollection
-        Implements IEnumerable
+#Region "Drawn elements"
+    ''' <summary>The grid's drawn area: finds the element at a point (a column's header or cell,
+    ''' or a column's box in the group-by box).</summary>
+    Public Class UltraGridUIElement
+        Inherits UIElement
 
         Private ReadOnly moGrid As UltraGrid
 
         Friend Sub New(ByVal grid As UltraGrid)
+            MyBase.New(Nothing, grid, Nothing)
             moGrid = grid
+        End Sub
+
+        Public Function ElementFromPoint(ByVal point As Point) As UIElement
+            Dim oBoxColumn As UltraGridColumn = moGrid.GroupByBoxColumnAt(point)
+            If oBoxColumn IsNot Nothing Then
+                ' The caption inside the column's box; the box stands for the column's header.
+                Return New UIElement(New UIElement(Me, oBoxColumn.Header, Nothing), Nothing, Nothing)
+            End If
+            Dim oHit As DataGridView.HitTestInfo = moGrid.HitTest(point.X, point.Y)
+            If oHit.ColumnIndex < 0 Then Return Me
+            Dim oColumn As UltraGridColumn = moGrid.DisplayLayout.Bands(0).Columns(moGrid.Columns(oHit.ColumnIndex).Name)
+            If oHit.RowIndex < 0 Then Return New UIElement(Me, oColumn.Header, New Object() {oColumn})
+            Dim oRow As UltraGridRow = moGrid.RowFor(moGrid.BaseRows()(oHit.RowIndex))
+            Return New UIElement(Me, oRow.Cells(oColumn.Key), New Object() {oColumn, oRow})
+        End Function
+    End Class
+#End Region
+
+#Region "Rows and cells"
+    ''' <summary>The grid's data rows, or a list of rows (group-by rows, or the rows of a group).</summary>
+    Public Class RowsCollection
+        Implements IEnumerable
+
+        Private ReadOnly moGrid As UltraGrid
+        Private ReadOnly moList As List(Of UltraGridRow)
+
+        Friend Sub New(ByVal grid As UltraGrid, Optional ByVal list As List(Of UltraGridRow) = Nothing)
+            moGrid = grid
+            moList = list
         End Sub
 
         Default Public ReadOnly Property Item(ByVal index As Integer) As UltraGridRow
             Get
                 If index < 0 OrElse index >= Count Then Throw New ArgumentOutOfRangeException(NameOf(index))
+                If moList IsNot Nothing Then Return moList(index)
                 Return moGrid.RowFor(moGrid.BaseRows()(index))
             End Get
         End Property
 
         Public ReadOnly Property Count() As Integer
             Get
+                If moList IsNot Nothing Then Return moList.Count
                 Dim iCount As Integer = moGrid.BaseRows().Count
                 If moGrid.AllowUserToAddRows AndAlso iCount > 0 Then iCount -= 1
                 Return iCount
             End Get
         End Property
+
+        Friend Function IndexOf(ByVal row As UltraGridRow) As Integer
+            If moList IsNot Nothing Then Return moList.IndexOf(row)
+            Return If(row.Row Is Nothing, -1, row.Row.Index)
+        End Function
 
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Dim arrRows As New List(Of UltraGridRow)
@@ -867,33 +1383,64 @@ Namespace Infragistics.Win.UltraWinGrid
         End Function
     End Class
 
+    ''' <summary>A data row, or (as UltraGridGroupByRow) the header of a group of rows.</summary>
     Public Class UltraGridRow
-        Private ReadOnly moGrid As UltraGrid
+        Protected ReadOnly moGrid As UltraGrid
         Friend ReadOnly Row As DataGridViewRow
         Private moAppearance As Appearance
 
         Friend Sub New(ByVal grid As UltraGrid, ByVal row As DataGridViewRow)
             moGrid = grid
             Me.Row = row
-            Cells = New CellsCollection(grid, Me)
+            If row IsNot Nothing Then Cells = New CellsCollection(grid, Me)
             Appearance = New Appearance()
         End Sub
 
+        ''' <summary>The row's cells; a group-by row has none.</summary>
         Public ReadOnly Property Cells() As CellsCollection
 
-        Public ReadOnly Property Index() As Integer
+        Public Overridable ReadOnly Property Index() As Integer
             Get
                 Return Row.Index
             End Get
         End Property
 
+        ''' <summary>The group-by row the row stands in, or Nothing.</summary>
+        Public Overridable ReadOnly Property ParentRow() As UltraGridRow
+            Get
+                Return moGrid.GroupOf(Row)
+            End Get
+        End Property
+
+        ''' <summary>Whether rows stand under this one (only under group-by rows).</summary>
+        Public Overridable Function HasChild(Optional ByVal band As UltraGridBand = Nothing) As Boolean
+            Return False
+        End Function
+
+        Public Overridable ReadOnly Property IsExpandable() As Boolean
+            Get
+                Return False
+            End Get
+        End Property
+
+        ''' <summary>The rows under this one, by band; Nothing for a data row.</summary>
+        Public Overridable ReadOnly Property ChildBands() As ChildBandsCollection
+            Get
+                Return Nothing
+            End Get
+        End Property
+
+        ''' <summary>The row's colours (and, for a group-by row, the image of its header).</summary>
         Public Property Appearance() As Appearance
             Get
                 Return moAppearance
             End Get
             Set(ByVal value As Appearance)
                 moAppearance = value
-                If value IsNot Nothing Then
+                If value Is Nothing Then Return
+                If Row Is Nothing Then
+                    value.OnChange = Sub(a) moGrid.Invalidate()
+                Else
                     value.OnChange = Sub(a) a.ApplyTo(Row.DefaultCellStyle)
                     value.ApplyTo(Row.DefaultCellStyle)
                 End If
@@ -925,6 +1472,16 @@ Namespace Infragistics.Win.UltraWinGrid
             End Set
         End Property
 
+        ''' <summary>Ends any edit of the row and writes it into its data source row.</summary>
+        Public Overridable Function Update() As Boolean
+            If moGrid.CurrentRow Is Row AndAlso moGrid.IsCurrentCellInEditMode Then
+                If Not moGrid.EndEdit() Then Return False
+            End If
+            Dim oItem As System.ComponentModel.IEditableObject = TryCast(Row.DataBoundItem, System.ComponentModel.IEditableObject)
+            If oItem IsNot Nothing Then oItem.EndEdit()
+            Return True
+        End Function
+
         ''' <summary>Removes the row (and its data source row); with a prompt, only when the user agrees.</summary>
         Public Function Delete(Optional ByVal displayPrompt As Boolean = True) As Boolean
             If displayPrompt AndAlso MessageBox.Show("You have selected 1 row for deletion." & ControlChars.CrLf & "Choose Yes to delete the row or No to exit.", "Delete Rows", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) <> DialogResult.Yes Then
@@ -932,6 +1489,155 @@ Namespace Infragistics.Win.UltraWinGrid
             End If
             moGrid.BaseRows().Remove(Row)
             Return True
+        End Function
+    End Class
+
+    ''' <summary>The header of the rows that share a group-by column's value; it is drawn above the
+    ''' group's first data row.</summary>
+    Public Class UltraGridGroupByRow
+        Inherits UltraGridRow
+
+        Private ReadOnly moParent As UltraGridGroupByRow
+        Friend ReadOnly ChildRows As New List(Of UltraGridRow)
+        Friend ReadOnly Level As Integer
+
+        Friend Sub New(ByVal grid As UltraGrid, ByVal column As UltraGridColumn, ByVal value As Object, ByVal parent As UltraGridGroupByRow, ByVal level As Integer)
+            MyBase.New(grid, Nothing)
+            Me.Column = column
+            Me.Value = value
+            moParent = parent
+            Me.Level = level
+        End Sub
+
+        Public ReadOnly Property Column() As UltraGridColumn
+        Public ReadOnly Property Value() As Object
+        Public Property Expanded() As Boolean = True
+
+        ''' <summary>The rows of the group: data rows, or the groups of the next group-by column.</summary>
+        Public ReadOnly Property Rows() As RowsCollection
+            Get
+                Return New RowsCollection(moGrid, ChildRows)
+            End Get
+        End Property
+
+        ''' <summary>"Caption : value (n items)".</summary>
+        Public ReadOnly Property Description() As String
+            Get
+                Dim sCaption As String = If(moGrid.Columns.Contains(Column.Key), moGrid.Columns(Column.Key).HeaderText, Column.Header.Caption)
+                Dim sValue As String = If(Value Is Nothing OrElse TypeOf Value Is DBNull, "(null)", Value.ToString())
+                Return sCaption & " : " & sValue & " (" & ChildRows.Count & If(ChildRows.Count = 1, " item)", " items)")
+            End Get
+        End Property
+
+        Public Overrides ReadOnly Property Index() As Integer
+            Get
+                Return If(moParent Is Nothing, moGrid.Rows.IndexOf(Me), moParent.ChildRows.IndexOf(Me))
+            End Get
+        End Property
+
+        Public Overrides ReadOnly Property ParentRow() As UltraGridRow
+            Get
+                Return moParent
+            End Get
+        End Property
+
+        Public Overrides Function HasChild(Optional ByVal band As UltraGridBand = Nothing) As Boolean
+            Return ChildRows.Count > 0
+        End Function
+
+        Public Overrides ReadOnly Property IsExpandable() As Boolean
+            Get
+                Return True
+            End Get
+        End Property
+
+        Public Overrides ReadOnly Property ChildBands() As ChildBandsCollection
+            Get
+                Return New ChildBandsCollection(New UltraGridChildBand(Rows))
+            End Get
+        End Property
+
+        Public Overrides Function Update() As Boolean
+            Return True
+        End Function
+    End Class
+
+    ''' <summary>The rows under a row in one band.</summary>
+    Public Class UltraGridChildBand
+        Friend Sub New(ByVal rows As RowsCollection)
+            Me.Rows = rows
+        End Sub
+
+        Public ReadOnly Property Rows() As RowsCollection
+    End Class
+
+    Public Class ChildBandsCollection
+        Private ReadOnly moBand As UltraGridChildBand
+
+        Friend Sub New(ByVal band As UltraGridChildBand)
+            moBand = band
+        End Sub
+
+        Default Public ReadOnly Property Item(ByVal index As Integer) As UltraGridChildBand
+            Get
+                If index <> 0 Then Throw New ArgumentOutOfRangeException(NameOf(index))
+                Return moBand
+            End Get
+        End Property
+
+        Public ReadOnly Property Count() As Integer
+            Get
+                Return 1
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>What the user has selected in the grid.</summary>
+    Public Class SelectedItems
+        Friend Sub New(ByVal grid As UltraGrid)
+            Rows = New SelectedRowsCollection(grid)
+        End Sub
+
+        Public ReadOnly Property Rows() As SelectedRowsCollection
+    End Class
+
+    Public Class SelectedRowsCollection
+        Implements IEnumerable
+
+        Private ReadOnly moGrid As UltraGrid
+
+        Friend Sub New(ByVal grid As UltraGrid)
+            moGrid = grid
+        End Sub
+
+        ''' <summary>The selected rows in the order they are shown.</summary>
+        Private Function List() As List(Of UltraGridRow)
+            Dim arrRows As New List(Of DataGridViewRow)
+            For Each oRow As DataGridViewRow In moGrid.SelectedRows
+                If Not oRow.IsNewRow Then arrRows.Add(oRow)
+            Next
+            arrRows.Sort(Function(a, b) a.Index.CompareTo(b.Index))
+            Return arrRows.ConvertAll(Function(r) moGrid.RowFor(r))
+        End Function
+
+        Default Public ReadOnly Property Item(ByVal index As Integer) As UltraGridRow
+            Get
+                Return List()(index)
+            End Get
+        End Property
+
+        Public ReadOnly Property Count() As Integer
+            Get
+                Return List().Count
+            End Get
+        End Property
+
+        Public Sub Clear()
+            moGrid.ClearSelection()
+        End Sub
+
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return List().GetEnumerator()
         End Function
     End Class
 
@@ -1026,7 +1732,12 @@ Namespace Infragistics.Win.UltraWinGrid
             End Get
             Set(ByVal value As Appearance)
                 moAppearance = value
-                If value IsNot Nothing Then value.OnChange = Sub(a) a.ApplyTo(Cell.Style)
+                If value IsNot Nothing Then
+                    value.OnChange = Sub(a)
+                                         a.ApplyTo(Cell.Style)
+                                         moGrid.SetCellImage(Cell, a)
+                                     End Sub
+                End If
             End Set
         End Property
 

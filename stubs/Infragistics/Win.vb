@@ -15,6 +15,7 @@ Namespace Infragistics.Win
         [Default] = 0
         None = 1
         Solid = 2
+        InsetSoft = 3
         Dotted = 5
     End Enum
 
@@ -109,7 +110,29 @@ Namespace Infragistics.Win
         Public Property BackGradientAlignment() As GradientAlignment = GradientAlignment.Default
         Public Property BorderColor() As Color = Color.Empty
         Public Property TextTrimming() As TextTrimming = TextTrimming.Default
+
+        ''' <summary>An image shown beside the text (an Image, or an index the control does not read).</summary>
         Public Property Image() As Object
+            Get
+                Return moImage
+            End Get
+            Set(ByVal value As Object)
+                moImage = value
+                Changed()
+            End Set
+        End Property
+        Private moImage As Object
+
+        Public Property ImageHAlign() As HAlign
+            Get
+                Return meImageHAlign
+            End Get
+            Set(ByVal value As HAlign)
+                meImageHAlign = value
+                Changed()
+            End Set
+        End Property
+        Private meImageHAlign As HAlign = HAlign.Default
 
         Private Sub Changed()
             If OnChange IsNot Nothing Then OnChange(Me)
@@ -125,6 +148,29 @@ Namespace Infragistics.Win
                 Case HAlign.Right : style.Alignment = DataGridViewContentAlignment.MiddleRight
             End Select
         End Sub
+    End Class
+
+    ''' <summary>A drawn part of a control: what it stands for (SelectableItem), the objects it
+    ''' belongs to (GetContext) and the part it lies in (Parent).</summary>
+    Public Class UIElement
+        Private ReadOnly marrContexts As Object()
+
+        Public Sub New(ByVal parent As UIElement, ByVal selectableItem As Object, ByVal contexts As Object())
+            Me.Parent = parent
+            Me.SelectableItem = selectableItem
+            marrContexts = If(contexts, New Object() {})
+        End Sub
+
+        Public ReadOnly Property Parent() As UIElement
+        Public ReadOnly Property SelectableItem() As Object
+
+        ''' <summary>The object of the type that the element (or the part it lies in) belongs to, or Nothing.</summary>
+        Public Function GetContext(ByVal type As Type) As Object
+            For Each oContext As Object In marrContexts
+                If oContext IsNot Nothing AndAlso type.IsInstanceOfType(oContext) Then Return oContext
+            Next
+            Return Nothing
+        End Function
     End Class
 
 #Region "Value lists"

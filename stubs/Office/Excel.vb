@@ -21,6 +21,14 @@ Namespace Microsoft.Office.Interop.Excel
         xlWorkbookNormal = -4143
     End Enum
 
+    ''' <summary>The chart types the callers pick (a chart keeps its type as data).</summary>
+    Public Enum XlChartType
+        xlLine = 4
+        xlPie = 5
+        xlColumnClustered = 51
+        xlBarClustered = 57
+    End Enum
+
     Public Enum XlWindowState
         xlMaximized = -4137
         xlMinimized = -4140
