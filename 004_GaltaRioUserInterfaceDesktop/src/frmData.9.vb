@@ -328,12 +328,12 @@ Partial Public Class frmData
             If goUserSelection.FilterByUnit Then
 
                 lstUnitAvl.Columns.Add(GetLngStringValue(lxmlDoc, "UNIT"), _
-                                       lstUnitAvl.Width * 0.95, _
+                                       CInt(lstUnitAvl.Width * 0.95), _
                                        System.Windows.Forms.HorizontalAlignment.Left)
                 lstUnitAvl.SmallImageList = goFrmMain.imgLst_16x16
 
                 lstUnitSel.Columns.Add(GetLngStringValue(lxmlDoc, "UNIT"), _
-                                       lstUnitSel.Width * 0.95, _
+                                       CInt(lstUnitSel.Width * 0.95), _
                                        System.Windows.Forms.HorizontalAlignment.Left)
                 lstUnitSel.SmallImageList = goFrmMain.imgLst_16x16
 
@@ -362,19 +362,19 @@ Partial Public Class frmData
 
             Else
                 lstUnitAvl.Columns.Add(GetLngStringValue(lxmlDoc, "INDICATOR"), _
-                                          lstUnitAvl.Width * 0.5, _
+                                          CInt(lstUnitAvl.Width * 0.5), _
                                           System.Windows.Forms.HorizontalAlignment.Left)
 
                 lstUnitAvl.Columns.Add(GetLngStringValue(lxmlDoc, "UNIT"), _
-                                       lstUnitAvl.Width * 0.45, _
+                                       CInt(lstUnitAvl.Width * 0.45), _
                                        System.Windows.Forms.HorizontalAlignment.Left)
                 lstUnitAvl.SmallImageList = goFrmMain.imgLst_16x16
 
                 lstUnitSel.Columns.Add(GetLngStringValue(lxmlDoc, "INDICATOR"), _
-                                           lstUnitSel.Width * 0.5, _
+                                           CInt(lstUnitSel.Width * 0.5), _
                                            System.Windows.Forms.HorizontalAlignment.Left)
                 lstUnitSel.Columns.Add(GetLngStringValue(lxmlDoc, "UNIT"), _
-                                       lstUnitSel.Width * 0.45, _
+                                       CInt(lstUnitSel.Width * 0.45), _
                                        System.Windows.Forms.HorizontalAlignment.Left)
                 lstUnitSel.SmallImageList = goFrmMain.imgLst_16x16
 

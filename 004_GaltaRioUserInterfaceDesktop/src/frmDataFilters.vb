@@ -557,20 +557,20 @@ Public Class frmDataFilters
     ''' Returns an expression that makes the field compare as a number on the given server. Access
     ''' wraps it in val(). FoxPro and SQL Server use the field as is.
     ''' </summary>
-    Public Shared Function MakeNumericData(ByVal p_ServerType As DBServerType, _
+    Public Shared Function MakeNumericData(ByVal p_ServerType As DI5_DB.DBServerType, _
         ByVal p_FieldName As String) As String
         Dim ls_fieldname As String
         Select Case p_ServerType
-            Case DBServerType.ACCESS
+            Case DI5_DB.DBServerType.ACCESS
                 ls_fieldname = "val(" & p_FieldName & ")"
                 Return (ls_fieldname)
-            Case DBServerType.FOXPRO
+            Case DI5_DB.DBServerType.FOXPRO
                 ls_fieldname = p_FieldName
                 Return (ls_fieldname)
-            Case DBServerType.MSSQLSERVER
+            Case DI5_DB.DBServerType.MSSQLSERVER
                 ls_fieldname = p_FieldName
                 Return (ls_fieldname)
-            Case DBServerType.MYSQL
+            Case DI5_DB.DBServerType.MYSQL
                 ls_fieldname = "CASE WHEN (PATINDEX('%[^0-9.]%', Data_Value) > 0) THEN (CAST(LEFT(Data_Value, PATINDEX('%[^0-9.]%', Data_Value) - 1) AS Real)) ELSE (CAST(Data_Value AS Real)) END"
                 Return (ls_fieldname)
 

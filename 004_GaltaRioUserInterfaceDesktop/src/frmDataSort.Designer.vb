@@ -16,21 +16,21 @@ Partial Class frmDataSort
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents pnlSort As GaltaRio.Lib.DI_LibBAL.UserInterface.RTLPanel
-    Friend WithEvents pnlSortSel As GaltaRio.Lib.DI_LibBAL.UserInterface.RTLPanel
-    Friend WithEvents lstSortSel As GaltaRio.Lib.DI_LibBAL.UserInterface.RTLListView
-    Friend WithEvents pnlSortSelTop As GaltaRio.Lib.DI_LibBAL.UserInterface.RTLPanel
+    Friend WithEvents pnlSort As RTLPanel
+    Friend WithEvents pnlSortSel As RTLPanel
+    Friend WithEvents lstSortSel As RTLListView
+    Friend WithEvents pnlSortSelTop As RTLPanel
     Friend WithEvents btnSortRemove As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents btnSortRemoveAll As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents lblSortSep As System.Windows.Forms.Label
     Friend WithEvents btnSortUp As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents btnSortDown As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
-    Friend WithEvents pnlSortAvl As GaltaRio.Lib.DI_LibBAL.UserInterface.RTLPanel
-    Friend WithEvents lstSortAvl As GaltaRio.Lib.DI_LibBAL.UserInterface.RTLListView
-    Friend WithEvents pnlSortAvlTop As GaltaRio.Lib.DI_LibBAL.UserInterface.RTLPanel
+    Friend WithEvents pnlSortAvl As RTLPanel
+    Friend WithEvents lstSortAvl As RTLListView
+    Friend WithEvents pnlSortAvlTop As RTLPanel
     Friend WithEvents btnSortSelect As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents btnSortSelectAll As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
-    Friend WithEvents pnlClose As GaltaRio.Lib.DI_LibBAL.UserInterface.RTLPanel
+    Friend WithEvents pnlClose As RTLPanel
     Friend WithEvents btnCancel As System.Windows.Forms.Button
     Friend WithEvents btnOk As System.Windows.Forms.Button
     Friend WithEvents lblSortAvlHeader As DI5_LabelPanel.DI5_LabelPanel
@@ -39,35 +39,35 @@ Partial Class frmDataSort
     Friend WithEvents pnlAvlGrad2 As System.Windows.Forms.Panel
     Friend WithEvents pnlSelGrad1 As System.Windows.Forms.Panel
     Friend WithEvents pnlSelGrad2 As System.Windows.Forms.Panel
-    Friend WithEvents spltSort As GaltaRio.Lib.DI_LibBAL.UserInterface.RTLSplitter
+    Friend WithEvents spltSort As RTLSplitter
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.pnlSort = New GaltaRio.Lib.DI_LibBAL.UserInterface.RTLPanel
-        Me.pnlSortSel = New GaltaRio.Lib.DI_LibBAL.UserInterface.RTLPanel
-        Me.lstSortSel = New GaltaRio.Lib.DI_LibBAL.UserInterface.RTLListView
+        Me.pnlSort = New RTLPanel
+        Me.pnlSortSel = New RTLPanel
+        Me.lstSortSel = New RTLListView
         Me.pnlSelGrad2 = New System.Windows.Forms.Panel
         Me.pnlSelGrad1 = New System.Windows.Forms.Panel
-        Me.pnlSortSelTop = New GaltaRio.Lib.DI_LibBAL.UserInterface.RTLPanel
+        Me.pnlSortSelTop = New RTLPanel
         Me.lblSortSelHeader = New DI5_LabelPanel.DI5_LabelPanel
         Me.btnSortRemove = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
         Me.btnSortRemoveAll = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
         Me.lblSortSep = New System.Windows.Forms.Label
         Me.btnSortUp = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
         Me.btnSortDown = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
-        Me.spltSort = New GaltaRio.Lib.DI_LibBAL.UserInterface.RTLSplitter
-        Me.pnlSortAvl = New GaltaRio.Lib.DI_LibBAL.UserInterface.RTLPanel
-        Me.lstSortAvl = New GaltaRio.Lib.DI_LibBAL.UserInterface.RTLListView
+        Me.spltSort = New RTLSplitter
+        Me.pnlSortAvl = New RTLPanel
+        Me.lstSortAvl = New RTLListView
         Me.pnlAvlGrad2 = New System.Windows.Forms.Panel
         Me.pnlAvlGrad1 = New System.Windows.Forms.Panel
-        Me.pnlSortAvlTop = New GaltaRio.Lib.DI_LibBAL.UserInterface.RTLPanel
+        Me.pnlSortAvlTop = New RTLPanel
         Me.lblSortAvlHeader = New DI5_LabelPanel.DI5_LabelPanel
         Me.btnSortSelect = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
         Me.btnSortSelectAll = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
-        Me.pnlClose = New GaltaRio.Lib.DI_LibBAL.UserInterface.RTLPanel
+        Me.pnlClose = New RTLPanel
         Me.btnOk = New System.Windows.Forms.Button
         Me.btnCancel = New System.Windows.Forms.Button
         Me.pnlSort.SuspendLayout()

@@ -370,7 +370,7 @@ Public Class frmDataSort
 
         ' The zero-width second and third columns keep the subitems hidden. Subitem 1 carries
         ' ASC or DESC.
-        lstSortAvl.Columns.Add(GetLngStringValue(oLanguage, "SORT"), Me.lstSortAvl.Width * 0.95, HorizontalAlignment.Left)
+        lstSortAvl.Columns.Add(GetLngStringValue(oLanguage, "SORT"), CInt(Me.lstSortAvl.Width * 0.95), HorizontalAlignment.Left)
         lstSortAvl.Columns.Add("", 0, HorizontalAlignment.Left)
         lstSortAvl.Columns.Add("", 0, HorizontalAlignment.Left)
         lstSortAvl.SmallImageList = goFrmMain.imgLst_16x16
@@ -379,7 +379,7 @@ Public Class frmDataSort
             AddSort(False, sNarrativeLine(1), GetLngStringValue(oLanguage, sNarrativeLine(0)), True, sNarrativeLine(2))
         Next
 
-        lstSortSel.Columns.Add(GetLngStringValue(oLanguage, "SORT"), Me.lstSortSel.Width * 0.95, HorizontalAlignment.Left)
+        lstSortSel.Columns.Add(GetLngStringValue(oLanguage, "SORT"), CInt(Me.lstSortSel.Width * 0.95), HorizontalAlignment.Left)
         lstSortSel.Columns.Add("", 0, HorizontalAlignment.Left)
         lstSortSel.Columns.Add("", 0, HorizontalAlignment.Left)
         lstSortSel.SmallImageList = goFrmMain.imgLst_16x16

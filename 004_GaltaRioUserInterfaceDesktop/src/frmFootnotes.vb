@@ -27,7 +27,7 @@ Public Class frmFootnotes
         ApplyFont(Me)
         pnlFootNote.Mirrored = gbRTL
 
-        Dim iRTL As Integer = Math.Abs(gbRTL)
+        Dim iRTL As Integer = Math.Abs(CInt(gbRTL))
         pnlFootNote.Mirrored = gbRTL
         pnlBottom.Mirrored = gbRTL
         Tabs.Mirrored = gbRTL

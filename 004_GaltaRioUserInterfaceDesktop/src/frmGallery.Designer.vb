@@ -13,23 +13,23 @@ Partial Class frmGallery
     Private components As System.ComponentModel.IContainer
 
     Friend WithEvents DI5_ToolBar1 As DI5_ToolBar.DI5_ToolBar
-    Friend WithEvents spltExcel As Utility.RTLSplitter
-    Friend WithEvents pnlFolders As Utility.RTLPanel
-    Friend WithEvents pnlExcel As Utility.RTLPanel
-    Friend WithEvents spltPPT As Utility.RTLSplitter
-    Friend WithEvents pnlPPT As Utility.RTLPanel
-    Friend WithEvents pnlTreeTop As Utility.RTLPanel
+    Friend WithEvents spltExcel As RTLSplitter
+    Friend WithEvents pnlFolders As RTLPanel
+    Friend WithEvents pnlExcel As RTLPanel
+    Friend WithEvents spltPPT As RTLSplitter
+    Friend WithEvents pnlPPT As RTLPanel
+    Friend WithEvents pnlTreeTop As RTLPanel
     Friend WithEvents lblPanTreeHeader As DI5_LabelPanel.DI5_LabelPanel
     Friend WithEvents pnlTreeGrad1 As System.Windows.Forms.Panel
     Friend WithEvents pnlTreeGrad2 As System.Windows.Forms.Panel
     Friend WithEvents trvFolders As System.Windows.Forms.TreeView
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents Panel2 As System.Windows.Forms.Panel
-    Friend WithEvents pnlExlHEader As Utility.RTLPanel
+    Friend WithEvents pnlExlHEader As RTLPanel
     Friend WithEvents lblPanExlHeader As DI5_LabelPanel.DI5_LabelPanel
     Friend WithEvents pnlExlApp As System.Windows.Forms.Panel
     Friend WithEvents Panel3 As System.Windows.Forms.Panel
-    Friend WithEvents RtlPanel1 As Utility.RTLPanel
+    Friend WithEvents RtlPanel1 As RTLPanel
     Friend WithEvents Panel4 As System.Windows.Forms.Panel
     Friend WithEvents pnlPPTApp As System.Windows.Forms.Panel
     Friend WithEvents lblPanPPTHeader As DI5_LabelPanel.DI5_LabelPanel
@@ -44,27 +44,27 @@ Partial Class frmGallery
     Private Sub InitializeComponent()
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmGallery))
         Me.DI5_ToolBar1 = New DI5_ToolBar.DI5_ToolBar
-        Me.pnlFolders = New Utility.RTLPanel
+        Me.pnlFolders = New RTLPanel
         Me.trvFolders = New System.Windows.Forms.TreeView
         Me.pnlTreeGrad2 = New System.Windows.Forms.Panel
         Me.pnlTreeGrad1 = New System.Windows.Forms.Panel
-        Me.pnlTreeTop = New Utility.RTLPanel
+        Me.pnlTreeTop = New RTLPanel
         Me.butDelPresentation = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
         Me.lblPanTreeHeader = New DI5_LabelPanel.DI5_LabelPanel
-        Me.spltExcel = New Utility.RTLSplitter
-        Me.pnlExcel = New Utility.RTLPanel
+        Me.spltExcel = New RTLSplitter
+        Me.pnlExcel = New RTLPanel
         Me.pnlExlApp = New System.Windows.Forms.Panel
         Me.Panel2 = New System.Windows.Forms.Panel
         Me.Panel1 = New System.Windows.Forms.Panel
-        Me.pnlExlHEader = New Utility.RTLPanel
+        Me.pnlExlHEader = New RTLPanel
         Me.butCopytoPPT = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
         Me.lblPanExlHeader = New DI5_LabelPanel.DI5_LabelPanel
-        Me.spltPPT = New Utility.RTLSplitter
-        Me.pnlPPT = New Utility.RTLPanel
+        Me.spltPPT = New RTLSplitter
+        Me.pnlPPT = New RTLPanel
         Me.pnlPPTApp = New System.Windows.Forms.Panel
         Me.Panel4 = New System.Windows.Forms.Panel
         Me.Panel3 = New System.Windows.Forms.Panel
-        Me.RtlPanel1 = New Utility.RTLPanel
+        Me.RtlPanel1 = New RTLPanel
         Me.cmdClosePPT = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
         Me.lblPanPPTHeader = New DI5_LabelPanel.DI5_LabelPanel
         Me.pnlFolders.SuspendLayout()

@@ -58,7 +58,7 @@ Partial Public Class frmGraphWizard
                         ' drop.
                         sIndIndex = sIndIndex & lstSelectedItemsView.IndexOf(oItem) & ","
 
-                        ShowMsg(MessageStrings.Invalid_selections, Msg_IconType.ErrorIcon, Msg_ButtonType.OK, MsgBoxResult.OK)
+                        ShowMsg(MessageStrings.Invalid_selections, DI5_MessageBox.frmMessage.Msg_IconType.ErrorIcon, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, MsgBoxResult.OK)
                     Else
                         lstrSelItems.Items.Add(oItem.Text).Tag = oItem.Tag
                     End If
@@ -287,7 +287,7 @@ Partial Public Class frmGraphWizard
 
             If cmbTemplate.Text = GetLngStringValue(GetLanguageFile, "NONE") Then
                 If txtSelTemplate.Text.Length <= 0 Then
-                    ShowMsg(MessageStrings.Enter_FileName, Msg_IconType.InformationIcon)
+                    ShowMsg(MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.InformationIcon)
                     Exit Sub
                 End If
                 ' gsFldrStock must end with a path separator. The path differs from
@@ -652,7 +652,7 @@ Partial Public Class frmGraphWizard
             Return True
 
         Catch ex As Exception
-            ShowMsg(MessageStrings.Invalid_file_format, Msg_IconType.WarningIcon, Msg_ButtonType.OK, MsgBoxResult.OK)
+            ShowMsg(MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.WarningIcon, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, MsgBoxResult.OK)
             Return False
         End Try
 

@@ -1,5 +1,5 @@
 Partial Class frmHome
-    Inherits GaltaRio.UserInterface.Base.RTLForm
+    Inherits RTLForm
 
     'Form overrides dispose to clean up the component list.
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
@@ -17,12 +17,12 @@ Partial Class frmHome
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
-    Friend WithEvents pnlClassicView As Base.RTLPanel
-    Friend WithEvents pnlClscCenter As GaltaRio.UserInterface.Base.RTLPanel
-    Friend WithEvents pnlClscCenterInner As GaltaRio.UserInterface.Base.RTLPanel
-    Friend WithEvents pnlClscCenterTop As GaltaRio.UserInterface.Base.RTLPanel
-    Friend WithEvents pnlClscCenterMiddle As GaltaRio.UserInterface.Base.RTLPanel
-    Friend WithEvents pnlClscCenterBottom As GaltaRio.UserInterface.Base.RTLPanel
+    Friend WithEvents pnlClassicView As RTLPanel
+    Friend WithEvents pnlClscCenter As RTLPanel
+    Friend WithEvents pnlClscCenterInner As RTLPanel
+    Friend WithEvents pnlClscCenterTop As RTLPanel
+    Friend WithEvents pnlClscCenterMiddle As RTLPanel
+    Friend WithEvents pnlClscCenterBottom As RTLPanel
     Friend WithEvents picLogo As System.Windows.Forms.PictureBox
     Friend WithEvents lblOrganization As System.Windows.Forms.Label
     Friend WithEvents lblProduct As System.Windows.Forms.Label
@@ -40,30 +40,30 @@ Partial Class frmHome
     Friend WithEvents lblTour As System.Windows.Forms.Label
     Friend WithEvents lblContent As System.Windows.Forms.Label
     Friend WithEvents lblHelpHd As System.Windows.Forms.Label
-    Friend WithEvents Panel1 As GaltaRio.UserInterface.Base.RTLPanel
-    Friend WithEvents Panel2 As GaltaRio.UserInterface.Base.RTLPanel
+    Friend WithEvents Panel1 As RTLPanel
+    Friend WithEvents Panel2 As RTLPanel
     Friend WithEvents picData As System.Windows.Forms.PictureBox
     Friend WithEvents picArea As System.Windows.Forms.PictureBox
     Friend WithEvents picTime As System.Windows.Forms.PictureBox
     Friend WithEvents picIndicator As System.Windows.Forms.PictureBox
     Friend WithEvents AxShockwaveFlash1 As AxShockwaveFlashObjects.AxShockwaveFlash
-    Friend WithEvents pnlNewView As Base.RTLPanel
-    Friend WithEvents pnlNewInner As Base.RTLPanel
+    Friend WithEvents pnlNewView As RTLPanel
+    Friend WithEvents pnlNewInner As RTLPanel
     Friend WithEvents picNewA As System.Windows.Forms.PictureBox
     Friend WithEvents picNewC As System.Windows.Forms.PictureBox
     Friend WithEvents picNewD As System.Windows.Forms.PictureBox
     Friend WithEvents picNewB As System.Windows.Forms.PictureBox
-    Friend WithEvents pnlNewFlash As Base.RTLPanel
-    Friend WithEvents pnlNewLeft As Base.RTLPanel
-    Friend WithEvents pnlNewLinks As Base.RTLPanel
-    Friend WithEvents pnlNewLinksInner As Base.RTLPanel
+    Friend WithEvents pnlNewFlash As RTLPanel
+    Friend WithEvents pnlNewLeft As RTLPanel
+    Friend WithEvents pnlNewLinks As RTLPanel
+    Friend WithEvents pnlNewLinksInner As RTLPanel
     Friend WithEvents lblNewLinksHEader As System.Windows.Forms.Label
     Friend WithEvents picNewLink_Hd_Help As System.Windows.Forms.PictureBox
     Friend WithEvents picNewLink_Hd_Gallery As System.Windows.Forms.PictureBox
     Friend WithEvents picNewLink_Hd_Data As System.Windows.Forms.PictureBox
     Friend WithEvents picNewLink_Hd_Info As System.Windows.Forms.PictureBox
     Friend WithEvents picNewLink_Hd_Others As System.Windows.Forms.PictureBox
-    Friend WithEvents pnlNewLinksInnerInner As Base.RTLPanel
+    Friend WithEvents pnlNewLinksInnerInner As RTLPanel
     Friend WithEvents swf_new As AxShockwaveFlashObjects.AxShockwaveFlash
     Friend WithEvents picBanner_New As System.Windows.Forms.PictureBox
     Friend WithEvents lblImages As System.Windows.Forms.Label
@@ -76,16 +76,16 @@ Partial Class frmHome
     Friend WithEvents picGoClassic As System.Windows.Forms.PictureBox
     Friend WithEvents cboDatabase As System.Windows.Forms.ComboBox
     Friend WithEvents lblDatabase As System.Windows.Forms.Label
-    Friend WithEvents pnlButton As Base.RTLPanel
+    Friend WithEvents pnlButton As RTLPanel
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmHome))
-        Me.pnlClassicView = New GaltaRio.UserInterface.Base.RTLPanel
+        Me.pnlClassicView = New RTLPanel
         Me.picGoClassic = New System.Windows.Forms.PictureBox
         Me.picSearch_Classic = New System.Windows.Forms.PictureBox
         Me.txtSearch_ClassicView = New System.Windows.Forms.TextBox
-        Me.pnlClscCenter = New GaltaRio.UserInterface.Base.RTLPanel
-        Me.pnlClscCenterInner = New GaltaRio.UserInterface.Base.RTLPanel
-        Me.pnlClscCenterBottom = New GaltaRio.UserInterface.Base.RTLPanel
+        Me.pnlClscCenter = New RTLPanel
+        Me.pnlClscCenterInner = New RTLPanel
+        Me.pnlClscCenterBottom = New RTLPanel
         Me.lblData = New System.Windows.Forms.Label
         Me.lblArea = New System.Windows.Forms.Label
         Me.lblTime = New System.Windows.Forms.Label
@@ -96,11 +96,11 @@ Partial Class frmHome
         Me.picIndicator = New System.Windows.Forms.PictureBox
         Me.picBottom2 = New System.Windows.Forms.PictureBox
         Me.picBottom1 = New System.Windows.Forms.PictureBox
-        Me.pnlClscCenterMiddle = New GaltaRio.UserInterface.Base.RTLPanel
+        Me.pnlClscCenterMiddle = New RTLPanel
         Me.AxShockwaveFlash1 = New AxShockwaveFlashObjects.AxShockwaveFlash
-        Me.Panel2 = New GaltaRio.UserInterface.Base.RTLPanel
-        Me.Panel1 = New GaltaRio.UserInterface.Base.RTLPanel
-        Me.pnlClscCenterTop = New GaltaRio.UserInterface.Base.RTLPanel
+        Me.Panel2 = New RTLPanel
+        Me.Panel1 = New RTLPanel
+        Me.pnlClscCenterTop = New RTLPanel
         Me.lblHelpdesk = New System.Windows.Forms.Label
         Me.lblImages = New System.Windows.Forms.Label
         Me.lblTour = New System.Windows.Forms.Label
@@ -114,31 +114,31 @@ Partial Class frmHome
         Me.lblOrganization = New System.Windows.Forms.Label
         Me.lblInformationHd = New System.Windows.Forms.Label
         Me.picLogo = New System.Windows.Forms.PictureBox
-        Me.pnlNewView = New GaltaRio.UserInterface.Base.RTLPanel
+        Me.pnlNewView = New RTLPanel
         Me.cboDatabase = New System.Windows.Forms.ComboBox
         Me.picGo = New System.Windows.Forms.PictureBox
         Me.picSearch_New = New System.Windows.Forms.PictureBox
         Me.txtSearch = New System.Windows.Forms.TextBox
-        Me.pnlNewLinks = New GaltaRio.UserInterface.Base.RTLPanel
+        Me.pnlNewLinks = New RTLPanel
         Me.picNewLink_Hd_Others = New System.Windows.Forms.PictureBox
-        Me.pnlNewLinksInner = New GaltaRio.UserInterface.Base.RTLPanel
-        Me.pnlNewLinksInnerInner = New GaltaRio.UserInterface.Base.RTLPanel
+        Me.pnlNewLinksInner = New RTLPanel
+        Me.pnlNewLinksInnerInner = New RTLPanel
         Me.lblNewLinksHEader = New System.Windows.Forms.Label
         Me.picNewLink_Hd_Help = New System.Windows.Forms.PictureBox
         Me.picNewLink_Hd_Gallery = New System.Windows.Forms.PictureBox
         Me.picNewLink_Hd_Data = New System.Windows.Forms.PictureBox
         Me.picNewLink_Hd_Info = New System.Windows.Forms.PictureBox
-        Me.pnlNewInner = New GaltaRio.UserInterface.Base.RTLPanel
-        Me.pnlNewLeft = New GaltaRio.UserInterface.Base.RTLPanel
+        Me.pnlNewInner = New RTLPanel
+        Me.pnlNewLeft = New RTLPanel
         Me.picBanner_New = New System.Windows.Forms.PictureBox
-        Me.pnlNewFlash = New GaltaRio.UserInterface.Base.RTLPanel
+        Me.pnlNewFlash = New RTLPanel
         Me.swf_new = New AxShockwaveFlashObjects.AxShockwaveFlash
         Me.picNewB = New System.Windows.Forms.PictureBox
         Me.picNewD = New System.Windows.Forms.PictureBox
         Me.picNewC = New System.Windows.Forms.PictureBox
         Me.picNewA = New System.Windows.Forms.PictureBox
         Me.lblDatabase = New System.Windows.Forms.Label
-        Me.pnlButton = New GaltaRio.UserInterface.Base.RTLPanel
+        Me.pnlButton = New RTLPanel
         Me.pnlClassicView.SuspendLayout()
         CType(Me.picGoClassic, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.picSearch_Classic, System.ComponentModel.ISupportInitialize).BeginInit()

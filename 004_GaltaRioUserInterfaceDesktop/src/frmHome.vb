@@ -94,14 +94,14 @@ Public Class frmHome
         ResizeScreen()
     End Sub
     Private Sub lblBottomOptions(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblData.Click, lblArea.Click, lblTime.Click, lblIndicator.Click
-        Dim frmMain As Main.frmMain
+        Dim frmMain As GaltaRio.UserInterface.Desktop.frmMain
         If Not DatabaseAvailable() Then
             ShowMsg(MessageStrings.Select_Database, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
             Exit Sub
         End If
         ' Requires this form to be an MDI child of frmMain; otherwise frmMain is Nothing and the
         ' call below fails.
-        frmMain = CType(Me.MdiParent, Main.frmMain)
+        frmMain = CType(Me.MdiParent, GaltaRio.UserInterface.Desktop.frmMain)
         'check if there's indicator selection in case of data
         If Replace(CType(sender, Label).Name.ToLower, "lbl", "frm") = "frmdata" Then
             If goUserSelection.Indicators.Length = 0 OrElse goUserSelection.Time.Length = 0 OrElse goUserSelection.Areas.Length = 0 Then

@@ -285,7 +285,7 @@ Public Class frmMapIdentify : Inherits RTLForm
    Private Sub ApplyLanguageSettings()
       ' A True Boolean converts to -1, so Abs maps True to 1 (RightToLeft.Yes) and False to 0
       ' (No).
-      Dim nRTL As Integer = Math.Abs(gbRTL)
+      Dim nRTL As Integer = Math.Abs(CInt(gbRTL))
       lblLayer.RightToLeft = nRTL
       lvIdentify.RightToLeft = nRTL
    End Sub

@@ -5,7 +5,7 @@ Imports GaltaRio.Lib.DI_LibBAL.UserInterface
 Imports System.Drawing
 
 Partial Public Class frmMap
-	Inherits GaltaRio.Lib.DI_LibBAL.UserInterface.RTLForm
+	Inherits RTLForm
 
 #Region " Windows Form Designer generated code "
 

@@ -45,7 +45,7 @@ Partial Public Class frmProperties
 
             ' In VB, True converts to -1, so Abs is needed. True gives 1 (RightToLeft.Yes) and
             ' False gives 0 (RightToLeft.No).
-            Dim aHAlign As Integer = Math.Abs([Global].gbRTL) 'converts boolean into integer (True = 1, False = 0) for Alignment
+            Dim aHAlign As Integer = Math.Abs(CInt([Global].gbRTL)) 'converts boolean into integer (True = 1, False = 0) for Alignment
 
             ' The tooltip object is kept between calls. RemoveAll clears the old captions so that
             ' a repeat call replaces them with the new language instead of keeping the old ones.
@@ -95,16 +95,16 @@ Partial Public Class frmProperties
             lstDVSel.Mirrored = [Global].gbRTL
             spltSort.Mirrored = [Global].gbRTL
 
-            cmbDatabaseLanguage.RightToLeft = Math.Abs([Global].gbRTL)
-            cmbFontName.RightToLeft = Math.Abs([Global].gbRTL)
-            cmbFontSize1.RightToLeft = Math.Abs([Global].gbRTL)
-            cmbFontStyle.RightToLeft = Math.Abs([Global].gbRTL)
-            cmbLanguages.RightToLeft = Math.Abs([Global].gbRTL)
-            cmbSounds.RightToLeft = Math.Abs([Global].gbRTL)
+            cmbDatabaseLanguage.RightToLeft = Math.Abs(CInt([Global].gbRTL))
+            cmbFontName.RightToLeft = Math.Abs(CInt([Global].gbRTL))
+            cmbFontSize1.RightToLeft = Math.Abs(CInt([Global].gbRTL))
+            cmbFontStyle.RightToLeft = Math.Abs(CInt([Global].gbRTL))
+            cmbLanguages.RightToLeft = Math.Abs(CInt([Global].gbRTL))
+            cmbSounds.RightToLeft = Math.Abs(CInt([Global].gbRTL))
 
-            txtProductName.RightToLeft = Math.Abs([Global].gbRTL)
-            txtPagesize.RightToLeft = Math.Abs([Global].gbRTL)
-            txtProductPath.RightToLeft = Math.Abs([Global].gbRTL)
+            txtProductName.RightToLeft = Math.Abs(CInt([Global].gbRTL))
+            txtPagesize.RightToLeft = Math.Abs(CInt([Global].gbRTL))
+            txtProductPath.RightToLeft = Math.Abs(CInt([Global].gbRTL))
 
             'Tab language
             tbGeneral.Text = [Global].GetLngStringValue(oLngDoc, "GENERAL")

@@ -92,13 +92,13 @@ Partial Public Class frmProperties
     Private components As System.ComponentModel.IContainer
 
     Friend WithEvents ilCheckBoxes As System.Windows.Forms.ImageList
-    Friend WithEvents Tabs As GaltaRio.Lib.DI_LibBAL.UI.RTLTabControl
-    Friend WithEvents tbGeneral As GaltaRio.Lib.DI_LibBAL.UI.RTLTabPage
-    Friend WithEvents tbLanguage As GaltaRio.Lib.DI_LibBAL.UI.RTLTabPage
+    Friend WithEvents Tabs As RTLTabControl
+    Friend WithEvents tbGeneral As RTLTabPage
+    Friend WithEvents tbLanguage As RTLTabPage
 
-    Friend WithEvents tbSound As GaltaRio.Lib.DI_LibBAL.UI.RTLTabPage
+    Friend WithEvents tbSound As RTLTabPage
 
-    Friend WithEvents tbIndicator As GaltaRio.Lib.DI_LibBAL.UI.RTLTabPage
+    Friend WithEvents tbIndicator As RTLTabPage
     Friend WithEvents ColorDialog As System.Windows.Forms.ColorDialog
     Friend WithEvents btnApply As System.Windows.Forms.Button
     Friend WithEvents btnCancel As System.Windows.Forms.Button
@@ -108,7 +108,7 @@ Partial Public Class frmProperties
     Friend WithEvents lblFontSize As System.Windows.Forms.Label
     Friend WithEvents lblFontStyle As System.Windows.Forms.Label
     Friend WithEvents lblFontName As System.Windows.Forms.Label
-    Friend WithEvents pnlPreview As GaltaRio.Lib.DI_LibBAL.UI.RTLPanel
+    Friend WithEvents pnlPreview As RTLPanel
     Friend WithEvents lblPreview As System.Windows.Forms.Label
     Friend WithEvents cmbFontStyle As System.Windows.Forms.ComboBox
     Friend WithEvents cmbFontName As System.Windows.Forms.ComboBox
@@ -124,10 +124,10 @@ Partial Public Class frmProperties
     Friend WithEvents chkTheme As System.Windows.Forms.CheckBox
 
 
-    Friend WithEvents pnlLanguage As GaltaRio.Lib.DI_LibBAL.UI.RTLPanel
-    Friend WithEvents pnlDV As GaltaRio.Lib.DI_LibBAL.UI.RTLPanel
-    Friend WithEvents pnlMap As GaltaRio.Lib.DI_LibBAL.UI.RTLPanel
-    Friend WithEvents pnlSound As GaltaRio.Lib.DI_LibBAL.UI.RTLPanel
+    Friend WithEvents pnlLanguage As RTLPanel
+    Friend WithEvents pnlDV As RTLPanel
+    Friend WithEvents pnlMap As RTLPanel
+    Friend WithEvents pnlSound As RTLPanel
     Friend WithEvents btnDvdown As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents btnPlay As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents lblSound As System.Windows.Forms.Label

@@ -19,7 +19,7 @@ Partial Class frmPropertiesDataField
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.tvFields = New Utility.RTLTreeView
+        Me.tvFields = New RTLTreeView
         Me.btnOk = New System.Windows.Forms.Button
         Me.btnCancel = New System.Windows.Forms.Button
         Me.SuspendLayout()
@@ -72,7 +72,7 @@ Partial Class frmPropertiesDataField
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents tvFields As Utility.RTLTreeView
+    Friend WithEvents tvFields As RTLTreeView
     Friend WithEvents btnOk As System.Windows.Forms.Button
     Friend WithEvents btnCancel As System.Windows.Forms.Button
 End Class

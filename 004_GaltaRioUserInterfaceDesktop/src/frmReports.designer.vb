@@ -20,9 +20,9 @@ Partial Class frmReports
     Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
     Friend WithEvents tpStandardReports As System.Windows.Forms.TabPage
     Friend WithEvents TPSR As System.Windows.Forms.TabPage
-    Friend WithEvents RtlPanel2 As DI5_ToolBar.RTLPanel
+    Friend WithEvents RtlPanel2 As RTLPanel
     Friend WithEvents RtlSplitter1 As RTLSplitter
-    Friend WithEvents RtlPanel1 As DI5_NavigationBar.RTLPanel
+    Friend WithEvents RtlPanel1 As RTLPanel
     Friend WithEvents lstAvl As RTLListView
     Friend WithEvents trvReports As RTLTreeView
     Friend WithEvents rbReport As System.Windows.Forms.RadioButton
@@ -45,10 +45,10 @@ Partial Class frmReports
         Me.RtlTCReports = New RTLTabControl
         Me.TabPage1 = New System.Windows.Forms.TabPage
         Me.TPSR = New System.Windows.Forms.TabPage
-        Me.RtlPanel2 = New DI5_ToolBar.RTLPanel
+        Me.RtlPanel2 = New RTLPanel
         Me.lstAvl = New RTLListView
         Me.RtlSplitter1 = New RTLSplitter
-        Me.RtlPanel1 = New DI5_NavigationBar.RTLPanel
+        Me.RtlPanel1 = New RTLPanel
         Me.trvReports = New RTLTreeView
         Me.pnlReportsBottom.SuspendLayout()
         Me.RtlTCReports.SuspendLayout()

@@ -1,4 +1,5 @@
 Partial Public Class frmSplash
+    Inherits System.Windows.Forms.Form
 
 #Region " Windows Form Designer generated code "
 

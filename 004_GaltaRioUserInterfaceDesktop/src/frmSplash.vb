@@ -211,6 +211,14 @@ Partial Public Class frmSplash
         End If
     End Sub
 
+    ''' <summary>
+    ''' Keeps where the window was grabbed, as the offset from the cursor to the window's corner,
+    ''' for the dragging in frmSplash_MouseMove.
+    ''' </summary>
+    Private Sub frmSplash_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        mouse_offset = New Point(-e.X, -e.Y)
+    End Sub
+
     Private Sub frmSplash_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.DoubleClick
         Me.Close()
     End Sub

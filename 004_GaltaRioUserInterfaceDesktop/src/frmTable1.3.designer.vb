@@ -3,62 +3,62 @@ Partial Class frmTable1
 
 
     Friend WithEvents lblSubTitleBackcolor As System.Windows.Forms.Label
-    Friend WithEvents btnSubTitleBackColor As DI5_XPControls.RTLPanel
-    Friend WithEvents btnSubTitleForeColor As DI5_XPControls.RTLPanel
+    Friend WithEvents btnSubTitleBackColor As RTLPanel
+    Friend WithEvents btnSubTitleForeColor As RTLPanel
     Friend WithEvents cmbSubTitleFontStyle As System.Windows.Forms.ComboBox
     Friend WithEvents lblSubTitleFontStyle As System.Windows.Forms.Label
     Friend WithEvents nudSubTitle As System.Windows.Forms.NumericUpDown
     Friend WithEvents lblSubTitleFontSize As System.Windows.Forms.Label
     Friend WithEvents cmbSubTitleFontName As System.Windows.Forms.ComboBox
     Friend WithEvents lblSubTitleFontName As System.Windows.Forms.Label
-    Friend WithEvents pnlGAgg As DI5_XPControls.RTLPanel
+    Friend WithEvents pnlGAgg As RTLPanel
     Friend WithEvents lblGAggForeColor As System.Windows.Forms.Label
     Friend WithEvents lblGAggBackcolor As System.Windows.Forms.Label
-    Friend WithEvents btnGAggBackColor As DI5_XPControls.RTLPanel
-    Friend WithEvents btnGAggForeColor As DI5_XPControls.RTLPanel
+    Friend WithEvents btnGAggBackColor As RTLPanel
+    Friend WithEvents btnGAggForeColor As RTLPanel
     Friend WithEvents cmbGAggFontStyle As System.Windows.Forms.ComboBox
     Friend WithEvents lblGAggFontStyle As System.Windows.Forms.Label
     Friend WithEvents nudGAgg As System.Windows.Forms.NumericUpDown
     Friend WithEvents lblGAggFontSize As System.Windows.Forms.Label
     Friend WithEvents cmbGAggFontName As System.Windows.Forms.ComboBox
     Friend WithEvents lblGAggFontName As System.Windows.Forms.Label
-    Friend WithEvents pnlGrpHdr As DI5_XPControls.RTLPanel
+    Friend WithEvents pnlGrpHdr As RTLPanel
     Friend WithEvents lblGrpHdrFColor As System.Windows.Forms.Label
     Friend WithEvents lblGrpHdrBgColor As System.Windows.Forms.Label
-    Friend WithEvents btnGrpHdrBgColor As DI5_XPControls.RTLPanel
-    Friend WithEvents btnGrpHdrFColor As DI5_XPControls.RTLPanel
+    Friend WithEvents btnGrpHdrBgColor As RTLPanel
+    Friend WithEvents btnGrpHdrFColor As RTLPanel
     Friend WithEvents cmbGrpHdrFontStyle As System.Windows.Forms.ComboBox
     Friend WithEvents lblGrpHdrFontStyle As System.Windows.Forms.Label
     Friend WithEvents nudGrpHdr As System.Windows.Forms.NumericUpDown
     Friend WithEvents lblGrpHdrFontSize As System.Windows.Forms.Label
     Friend WithEvents cmbGrpHdrFontName As System.Windows.Forms.ComboBox
     Friend WithEvents lblGrpHdrFontName As System.Windows.Forms.Label
-    Friend WithEvents pnlContent As DI5_XPControls.RTLPanel
+    Friend WithEvents pnlContent As RTLPanel
     Friend WithEvents lblContentForeColor As System.Windows.Forms.Label
     Friend WithEvents lblContentBgColor As System.Windows.Forms.Label
-    Friend WithEvents btnContentBgColor As DI5_XPControls.RTLPanel
-    Friend WithEvents btnContentForeColor As DI5_XPControls.RTLPanel
+    Friend WithEvents btnContentBgColor As RTLPanel
+    Friend WithEvents btnContentForeColor As RTLPanel
     Friend WithEvents cmbContentFontStyle As System.Windows.Forms.ComboBox
     Friend WithEvents lblContentFontStyle As System.Windows.Forms.Label
     Friend WithEvents nudContent As System.Windows.Forms.NumericUpDown
     Friend WithEvents lblContentFontSize As System.Windows.Forms.Label
     Friend WithEvents cmbContentFName As System.Windows.Forms.ComboBox
     Friend WithEvents lblContentFName As System.Windows.Forms.Label
-    Friend WithEvents pnlStep6 As DI5_XPControls.RTLPanel
-    Friend WithEvents pnlStep7 As DI5_XPControls.RTLPanel
-    Friend WithEvents pnlStep5 As DI5_XPControls.RTLPanel
-    Friend WithEvents pnlStep4 As DI5_XPControls.RTLPanel
-    Friend WithEvents lstRowsSortSel As DI5_XPControls.RTLListView
-    Friend WithEvents lstRowsSortAvl As DI5_XPControls.RTLListView
-    Friend WithEvents pnlRowSortAvl As DI5_XPControls.RTLPanel
-    Friend WithEvents pnlRSAvlTop As DI5_XPControls.RTLPanel
-    Friend WithEvents pnlRowSortSel As DI5_XPControls.RTLPanel
-    Friend WithEvents pnlRSSelTop As DI5_XPControls.RTLPanel
-    Friend WithEvents Splitter1 As DI5_XPControls.RTLSplitter
-    Friend WithEvents pnlRowSortAvlGrad1 As DI5_XPControls.RTLPanel
-    Friend WithEvents pnlRowSortAvlGrad2 As DI5_XPControls.RTLPanel
-    Friend WithEvents pnlRowSortSelGrad1 As DI5_XPControls.RTLPanel
-    Friend WithEvents pnlRowSortSelGrad2 As DI5_XPControls.RTLPanel
+    Friend WithEvents pnlStep6 As RTLPanel
+    Friend WithEvents pnlStep7 As RTLPanel
+    Friend WithEvents pnlStep5 As RTLPanel
+    Friend WithEvents pnlStep4 As RTLPanel
+    Friend WithEvents lstRowsSortSel As RTLListView
+    Friend WithEvents lstRowsSortAvl As RTLListView
+    Friend WithEvents pnlRowSortAvl As RTLPanel
+    Friend WithEvents pnlRSAvlTop As RTLPanel
+    Friend WithEvents pnlRowSortSel As RTLPanel
+    Friend WithEvents pnlRSSelTop As RTLPanel
+    Friend WithEvents Splitter1 As RTLSplitter
+    Friend WithEvents pnlRowSortAvlGrad1 As RTLPanel
+    Friend WithEvents pnlRowSortAvlGrad2 As RTLPanel
+    Friend WithEvents pnlRowSortSelGrad1 As RTLPanel
+    Friend WithEvents pnlRowSortSelGrad2 As RTLPanel
     Friend WithEvents lblRowSortAvlHeader As DI5_LabelPanel.DI5_LabelPanel
     Friend WithEvents lblRowSortSelHeader As DI5_LabelPanel.DI5_LabelPanel
 End Class

@@ -519,15 +519,15 @@ Fillover:
 
         ' Widths are proportions of the panel at call time. A 400 px panel gives columns of 200,
         ' 96 and 96 px.
-        Me.lstAvl.Columns.Add(GetLngStringValue(XMLStringLst, "AVAILABLE"), Me.pnlAvl.Width * 0.5, HorizontalAlignment.Left)
-        Me.lstAvl.Columns.Add(GetLngStringValue(XMLStringLst, "ROWS"), Me.pnlAvl.Width * 0.24, HorizontalAlignment.Left)
-        Me.lstAvl.Columns.Add(GetLngStringValue(XMLStringLst, "COLUMNS"), Me.pnlAvl.Width * 0.24, HorizontalAlignment.Left)
+        Me.lstAvl.Columns.Add(GetLngStringValue(XMLStringLst, "AVAILABLE"), CInt(Me.pnlAvl.Width * 0.5), HorizontalAlignment.Left)
+        Me.lstAvl.Columns.Add(GetLngStringValue(XMLStringLst, "ROWS"), CInt(Me.pnlAvl.Width * 0.24), HorizontalAlignment.Left)
+        Me.lstAvl.Columns.Add(GetLngStringValue(XMLStringLst, "COLUMNS"), CInt(Me.pnlAvl.Width * 0.24), HorizontalAlignment.Left)
 
         Me.lstRows.Columns.Clear()
-        Me.lstRows.Columns.Add(GetLngStringValue(XMLStringLst, "ROWS"), Me.pnlRows.Width * 0.98, HorizontalAlignment.Left)
+        Me.lstRows.Columns.Add(GetLngStringValue(XMLStringLst, "ROWS"), CInt(Me.pnlRows.Width * 0.98), HorizontalAlignment.Left)
 
         Me.lstColumns.Columns.Clear()
-        Me.lstColumns.Columns.Add(GetLngStringValue(XMLStringLst, "COLUMNS"), Me.pnlCol.Width * 0.98, HorizontalAlignment.Left)
+        Me.lstColumns.Columns.Add(GetLngStringValue(XMLStringLst, "COLUMNS"), CInt(Me.pnlCol.Width * 0.98), HorizontalAlignment.Left)
 
         XMLStringLst = Nothing
     End Sub

@@ -67,7 +67,7 @@ Partial Public Class frmTable1
 
                     ' Column widths share 95% of the panel width evenly, so a 400-pixel panel with
                     ' 4 columns gives 95 pixels each.
-                    lstColVal.Columns.Add(cols, pnlIndiClassi.Width * 0.95 / lstColumns.Items.Count, HorizontalAlignment.Left)
+                    lstColVal.Columns.Add(cols, CInt(pnlIndiClassi.Width * 0.95 / lstColumns.Items.Count), HorizontalAlignment.Left)
                 Next
 
                 tblNewCols = New DataTable

@@ -89,6 +89,7 @@ Namespace Global.DI5_MessageBox
             Msg_Button_Ok = 0
             Msg_OK = 0
             Msg_btnOK = 0
+            cMsgOK = 0
             msg_button1 = 0
             OKCancel = 1
             DI_OK_CANCEL = 1
