@@ -61,6 +61,17 @@ Module AppGeneral
     Public Const DI5_TLB_POS_DOCK As Integer = 7
     Public Const DI5_TLB_POS_SORT As Integer = 6
     Public Const DI5_TLB_POS_FILTER As Integer = 7
+    ''' <summary>
+    ''' Locations the tool bar reports for its buttons (the same numbers as above).
+    ''' </summary>
+    Public Enum ToolBarButtonLocation
+        Import = DI5_TLB_POS_IMPORT
+    End Enum
+
+    'Trace messages: file name, message and category (trace level)
+    Public Const FN_FILE_GRIDRANGE As String = "frmTimeRange"
+    Public Const MN_LOAD_COMPLETED As String = "Load completed"
+    Public Const TRACELEVEL2_LOW As String = "Level2 Low"
 
     Public goDE_DB As DataBase
     Public geDBLocation As DBLocation
@@ -92,7 +103,7 @@ Module AppGeneral
     Public gsCURFRM As String 'Current form Name
     Public gbDockHorizontally As Boolean 'Dockstate
 
-    Public goUserSelection As UserSelections
+    Public goUserSelection As New UserSelections
     Public goRSourceColor As System.Drawing.Color
 
     Public giUser_Nid As Integer ' Logged in User Nid
@@ -114,7 +125,7 @@ Module AppGeneral
     Public gsOnlineConnectionName As String = ""
     Public gsDBSource As String = ""
     Public gsOnlineDataPrefix As String = ""
-    Public gsServerType As DBServerType
+    Public gsServerType As DI5_DB.DBServerType
     Public gsPortNo As String = ""
     Public gsUserName, gsPassword As String
     Public gbShowGlobalColor As Boolean
@@ -294,18 +305,18 @@ Module AppGeneral
                 oCtrl.Mirrored = gbRTL
 
                 If gbRTL Then
-                    oCtrl.RightToLeft = RightToLeft.Yes
+                    oCtrl.RightToLeft = System.Windows.Forms.RightToLeft.Yes
                 Else
-                    oCtrl.RightToLeft = RightToLeft.No
+                    oCtrl.RightToLeft = System.Windows.Forms.RightToLeft.No
                 End If
             End If
         Next
     End Sub
     Public Sub SetRightToLeft(ByVal oCtrl As Object)
         If gbRTL Then
-            oCtrl.RightToLeft = RightToLeft.Yes
+            oCtrl.RightToLeft = System.Windows.Forms.RightToLeft.Yes
         Else
-            oCtrl.RightToLeft = RightToLeft.No
+            oCtrl.RightToLeft = System.Windows.Forms.RightToLeft.No
         End If
     End Sub
     'Get Language XML
@@ -748,7 +759,7 @@ Module AppGeneral
         oPrefIniFileReader = New DI5_INIFileReader(sPath & "\pref.xml")
         Dim sSection As String = "database"
         If geDBLocation = DBLocation.offline Then
-            gsServerType = DBServerType.ACCESS
+            gsServerType = DI5_DB.DBServerType.ACCESS
         End If
         oPrefIniFileReader.SetIniValue(sSection, "servertype", CInt(gsServerType).ToString)
         oPrefIniFileReader.SetIniValue(sSection, "location", CInt(geDBLocation).ToString)
@@ -776,13 +787,13 @@ Module AppGeneral
         Try
             Select Case iSelDBType
                 Case 0
-                    oDB = New DataBase(DBServerType.SYSADMIN, sDBName, sPWD, sServer, sUID)
+                    oDB = New DataBase(DI5_DB.DBServerType.SYSADMIN, sDBName, sPWD, sServer, sUID)
                 Case 2
-                    oDB = New DataBase(DBServerType.ORACLE, sDBName, sPWD, sServer, sUID)
+                    oDB = New DataBase(DI5_DB.DBServerType.ORACLE, sDBName, sPWD, sServer, sUID)
                 Case 3
-                    oDB = New DataBase(DBServerType.MYSQL, sDBName, sPWD, sServer, sUID)
+                    oDB = New DataBase(DI5_DB.DBServerType.MYSQL, sDBName, sPWD, sServer, sUID)
                 Case 4
-                    oDB = New DataBase(DBServerType.POSTGRES, sDBName, sPWD, sServer, sUID)
+                    oDB = New DataBase(DI5_DB.DBServerType.POSTGRES, sDBName, sPWD, sServer, sUID)
             End Select
             If IsNothing(oDB) Then
                 Return Nothing
@@ -812,7 +823,7 @@ Module AppGeneral
         Dim sTbl As String = ""
         Dim bValidDB As Boolean = True
         Try
-            dbTempDes = New DataBase(DBServerType.ACCESS, sSrcFile, gsMSACCESSPWD, "", "")
+            dbTempDes = New DataBase(DI5_DB.DBServerType.ACCESS, sSrcFile, gsMSACCESSPWD, "", "")
             sTablePrefix = dbTempDes.ExecuteScalar(New DI5_DAQuery.Queries().Import_Prefix) & "_"
 
 
@@ -1192,6 +1203,8 @@ Module AppGeneral
                 sRet = "mru_spss_spo"
             Case MRU_KEY.MRU_DX_LANGUAGE
                 sRet = "mru_dx_language"
+            Case MRU_KEY.INDICATOR_SELECTION
+                sRet = "mru_indicator_selection"
         End Select
         Return sRet
     End Function
@@ -1344,7 +1357,7 @@ FoundMRU:
     Public Function ExtractDataView(ByVal p_SqlString As String) As DataView
         Dim oDataView As DataView
         Dim oDB As DI5_DB.DataBase
-        Dim eServerType As DBServerType = goUserSelection.ServerType
+        Dim eServerType As DI5_DB.DBServerType = goUserSelection.ServerType
         If IsNothing(oDB) Then
             oDB = New DataBase(eServerType, goUserSelection.DbName, goUserSelection.Password, goUserSelection.DBSource, goUserSelection.UserName)
         End If
@@ -1460,6 +1473,7 @@ FoundMRU:
         MRU_SPS = 6
         MRU_SPO = 7
         MRU_DX_LANGUAGE = 8
+        INDICATOR_SELECTION = 9
     End Enum
 
     Public Enum geQueryType

@@ -20,23 +20,23 @@ Partial Class frmArea
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmArea))
-        Me.pnlSelectList = New DI5_SelectionList.RTLPanel
+        Me.pnlSelectList = New RTLPanel
         Me.Splitter2 = New System.Windows.Forms.Splitter
-        Me.pnlSel = New DI5_SelectionList.RTLPanel
-        Me.lstSel = New DI5_SelectionList.RTLListView
-        Me.pnlSelTop = New DI5_SelectionList.RTLPanel
+        Me.pnlSel = New RTLPanel
+        Me.lstSel = New RTLListView
+        Me.pnlSelTop = New RTLPanel
         Me.lblPanSel = New DI5_LabelPanel.DI5_LabelPanel
         Me.btnSelRemoveHighlighted = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
-        Me.pnlAvl = New DI5_SelectionList.RTLPanel
-        Me.lstAvl = New DI5_SelectionList.RTLListView
-        Me.pnlAvlTop = New DI5_SelectionList.RTLPanel
+        Me.pnlAvl = New RTLPanel
+        Me.lstAvl = New RTLListView
+        Me.pnlAvlTop = New RTLPanel
         Me.CmbLevel = New System.Windows.Forms.ComboBox
         Me.btnAvlSelHighlighted = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
         Me.lblPanAvl = New DI5_LabelPanel.DI5_LabelPanel
         Me.ucDI5NavigationBar = New DI5_NavigationBar.DI5_NavigationBar
-        Me.pnlTopToolbar = New DI5_SelectionList.RTLPanel
+        Me.pnlTopToolbar = New RTLPanel
         Me.ucDI5ToolBar = New DI5_ToolBar.DI5_ToolBar
-        Me.pnlCenter = New DI5_SelectionList.RTLPanel
+        Me.pnlCenter = New RTLPanel
         Me.pnlSelectList.SuspendLayout()
         Me.pnlSel.SuspendLayout()
         Me.pnlSelTop.SuspendLayout()
@@ -283,21 +283,21 @@ Partial Class frmArea
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents pnlSelectList As DI5_SelectionList.RTLPanel
+    Friend WithEvents pnlSelectList As RTLPanel
     Friend WithEvents ucDI5NavigationBar As DI5_NavigationBar.DI5_NavigationBar
-    Friend WithEvents pnlSel As DI5_SelectionList.RTLPanel
-    Friend WithEvents pnlSelTop As DI5_SelectionList.RTLPanel
+    Friend WithEvents pnlSel As RTLPanel
+    Friend WithEvents pnlSelTop As RTLPanel
     Friend WithEvents lblPanSel As DI5_LabelPanel.DI5_LabelPanel
     Friend WithEvents btnSelRemoveHighlighted As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
-    Friend WithEvents pnlAvl As DI5_SelectionList.RTLPanel
-    Friend WithEvents pnlAvlTop As DI5_SelectionList.RTLPanel
+    Friend WithEvents pnlAvl As RTLPanel
+    Friend WithEvents pnlAvlTop As RTLPanel
     Friend WithEvents btnAvlSelHighlighted As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents lblPanAvl As DI5_LabelPanel.DI5_LabelPanel
-    Friend WithEvents lstSel As DI5_SelectionList.RTLListView
-    Friend WithEvents lstAvl As DI5_SelectionList.RTLListView
+    Friend WithEvents lstSel As RTLListView
+    Friend WithEvents lstAvl As RTLListView
     Friend WithEvents Splitter2 As System.Windows.Forms.Splitter
     Friend WithEvents CmbLevel As System.Windows.Forms.ComboBox
-    Friend WithEvents pnlTopToolbar As DI5_SelectionList.RTLPanel
-    Friend WithEvents pnlCenter As DI5_SelectionList.RTLPanel
+    Friend WithEvents pnlTopToolbar As RTLPanel
+    Friend WithEvents pnlCenter As RTLPanel
     Friend WithEvents ucDI5ToolBar As DI5_ToolBar.DI5_ToolBar
 End Class

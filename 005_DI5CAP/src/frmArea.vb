@@ -494,13 +494,13 @@ Public Class frmArea
         End If
 
         ' Each column gets a third of the list width; for example, 308 / 3 rounds to 103.
-        lstAvl.Columns.Add(strAreaName, lstAvl.Width / 3, HorizontalAlignment.Left)
-        lstAvl.Columns.Add(strAreaId, lstAvl.Width / 3, HorizontalAlignment.Left)
-        lstAvl.Columns.Add(strAreaLevel, lstAvl.Width / 3, HorizontalAlignment.Left)
+        lstAvl.Columns.Add(strAreaName, CInt(lstAvl.Width / 3), HorizontalAlignment.Left)
+        lstAvl.Columns.Add(strAreaId, CInt(lstAvl.Width / 3), HorizontalAlignment.Left)
+        lstAvl.Columns.Add(strAreaLevel, CInt(lstAvl.Width / 3), HorizontalAlignment.Left)
 
-        lstSel.Columns.Add(strAreaName, lstSel.Width / 3, HorizontalAlignment.Left)
-        lstSel.Columns.Add(strAreaId, lstSel.Width / 3, HorizontalAlignment.Left)
-        lstSel.Columns.Add(strAreaLevel, lstSel.Width / 3, HorizontalAlignment.Left)
+        lstSel.Columns.Add(strAreaName, CInt(lstSel.Width / 3), HorizontalAlignment.Left)
+        lstSel.Columns.Add(strAreaId, CInt(lstSel.Width / 3), HorizontalAlignment.Left)
+        lstSel.Columns.Add(strAreaLevel, CInt(lstSel.Width / 3), HorizontalAlignment.Left)
 
         'NCR 4528
         If CmbLevel.Text = "-" Then

@@ -50,8 +50,9 @@ Public Class frmImport
                 End If
             Next
         Else
-            ' GetFiles is outside the Try, so this product folder must exist when the form loads.
-            diSource = New DirectoryInfo(Application.StartupPath & "\" & Application.ProductName)
+            ' The folder frmCAPReport saves selections in (named after this assembly). GetFiles is
+            ' outside the Try, so it must exist when the form loads.
+            diSource = New DirectoryInfo(Application.StartupPath & "\" & System.Reflection.Assembly.GetExecutingAssembly.GetName.Name)
             For Each fi In diSource.GetFiles("*.xml")
                 Try
                     ' Overwrite is on here, so a file left in temp from an earlier session is
@@ -334,7 +335,7 @@ Public Class frmImport
 
                         For Each navItem As DataGridViewRow In DirectCast(goFrmMain.MdiChildren(6), frmSource).DataGridView1.Rows
                             'check whether item already exists in the list
-                            Dim ChkIfAdded As String = CStr(navItem.Cells("IUSGID").Value & "#" & navItem.Cells("AREAGID").Value & "#" & navItem.Cells("TIMEPERIOD").Value & "#" & navItem.Cells("IC_NAME").Value)
+                            Dim ChkIfAdded As String = CStr(navItem.Cells("IUSGID").Value & "#" & navItem.Cells("AREAGID").Value & "#" & navItem.Cells("TimePeriod").Value & "#" & navItem.Cells("IC_Name").Value)
                             If ChkIfAdded = dr("IndicatorGid").ToString & "#" & dr("UnitGid").ToString & "#" & dr("SubgroupGid").ToString & "#" & dr("Area").ToString & "#" & dr("TimePeriod").ToString & "#" & dr("Source").ToString Then
                                 Dim myCheck As DataGridViewCheckBoxCell = TryCast(navItem.Cells(0), DataGridViewCheckBoxCell)
                                 ' Matching rows are only checked; rows already checked are never

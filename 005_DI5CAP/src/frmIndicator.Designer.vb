@@ -1,5 +1,5 @@
 Partial Public Class frmIndicator
-    Inherits Galtario.Userinterface.RTLForm
+    Inherits RTLForm
 
     'Form overrides dispose to clean up the component list.
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
@@ -30,39 +30,39 @@ Partial Public Class frmIndicator
         Dim Appearance12 As Infragistics.Win.Appearance
         Dim Appearance13 As Infragistics.Win.Appearance
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmIndicator))
-        Me.pnlBottom = New Galtario.Userinterface.RTLPanel
-        Me.pnlSel = New Galtario.Userinterface.RTLPanel
+        Me.pnlBottom = New RTLPanel
+        Me.pnlSel = New RTLPanel
         Me.Grid_Sel = New Infragistics.Win.UltraWinGrid.UltraGrid
-        Me.pnlSelGrad1 = New Galtario.Userinterface.RTLPanel
-        Me.pnlSelTop = New Galtario.Userinterface.RTLPanel
+        Me.pnlSelGrad1 = New RTLPanel
+        Me.pnlSelTop = New RTLPanel
         Me.lblPanSel = New DI5_LabelPanel.DI5_LabelPanel
         Me.btnClearHighlighted = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
         Me.btnClearAll = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
-        Me.splAvl = New Galtario.Userinterface.RTLSplitter
-        Me.pnlAvl = New Galtario.Userinterface.RTLPanel
-        Me.lstAvl = New Galtario.Userinterface.RTLListView
+        Me.splAvl = New RTLSplitter
+        Me.pnlAvl = New RTLPanel
+        Me.lstAvl = New RTLListView
         Me.AreaName = New System.Windows.Forms.ColumnHeader
         Me.AreaID = New System.Windows.Forms.ColumnHeader
         Me.AreaLevel = New System.Windows.Forms.ColumnHeader
-        Me.pnlAvlTop = New Galtario.Userinterface.RTLPanel
+        Me.pnlAvlTop = New RTLPanel
         Me.lblPanAvl = New DI5_LabelPanel.DI5_LabelPanel
         Me.btnAvlTopSelectHighLighted = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
         Me.btnavltopselectall = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
-        Me.splTrv = New Galtario.Userinterface.RTLSplitter
-        Me.pnlTreeView = New Galtario.Userinterface.RTLPanel
-        Me.pnlTreeGrad2 = New Galtario.Userinterface.RTLPanel
-        Me.pnlTreeGrad1 = New Galtario.Userinterface.RTLPanel
-        Me.trvIndicator = New Galtario.Userinterface.RTLTreeView
-        Me.pnlTreeTop = New Galtario.Userinterface.RTLPanel
+        Me.splTrv = New RTLSplitter
+        Me.pnlTreeView = New RTLPanel
+        Me.pnlTreeGrad2 = New RTLPanel
+        Me.pnlTreeGrad1 = New RTLPanel
+        Me.trvIndicator = New RTLTreeView
+        Me.pnlTreeTop = New RTLPanel
         Me.btnIUS = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
         Me.lblPanTreeHeader = New DI5_LabelPanel.DI5_LabelPanel
         Me.cmdSelectAll = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
         Me.ucDI5NavigationBar = New DI5_NavigationBar.DI5_NavigationBar
-        Me.pnlTopToolbar = New DI5_SelectionList.RTLPanel
+        Me.pnlTopToolbar = New RTLPanel
         Me.ucDI5ToolBar = New DI5_ToolBar.DI5_ToolBar
-        Me.pnlCenter = New DI5_SelectionList.RTLPanel
+        Me.pnlCenter = New RTLPanel
         Me.ImageList1 = New System.Windows.Forms.ImageList(Me.components)
-        Me.trvArea = New Galtario.Userinterface.RTLTreeView
+        Me.trvArea = New RTLTreeView
         Me.pnlBottom.SuspendLayout()
         Me.pnlSel.SuspendLayout()
         CType(Me.Grid_Sel, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -576,35 +576,35 @@ Partial Public Class frmIndicator
     End Sub
 
     Friend WithEvents btnIUS As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
-    Friend WithEvents pnlSelGrad1 As Galtario.Userinterface.RTLPanel
+    Friend WithEvents pnlSelGrad1 As RTLPanel
     Friend WithEvents Grid_Sel As Infragistics.Win.UltraWinGrid.UltraGrid
-    Friend WithEvents pnlTopToolbar As DI5_SelectionList.RTLPanel
+    Friend WithEvents pnlTopToolbar As RTLPanel
     Friend WithEvents ucDI5ToolBar As DI5_ToolBar.DI5_ToolBar
-    Friend WithEvents pnlCenter As DI5_SelectionList.RTLPanel
+    Friend WithEvents pnlCenter As RTLPanel
     Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
-    Friend WithEvents trvArea As Galtario.Userinterface.RTLTreeView
-    Friend WithEvents pnlBottom As Galtario.Userinterface.RTLPanel
-    Friend WithEvents pnlTreeView As Galtario.Userinterface.RTLPanel
-    Friend WithEvents splTrv As Galtario.Userinterface.RTLSplitter
-    Friend WithEvents pnlAvl As Galtario.Userinterface.RTLPanel
-    Friend WithEvents splAvl As Galtario.Userinterface.RTLSplitter
-    Friend WithEvents pnlSel As Galtario.Userinterface.RTLPanel
-    Friend WithEvents trvIndicator As Galtario.Userinterface.RTLTreeView
+    Friend WithEvents trvArea As RTLTreeView
+    Friend WithEvents pnlBottom As RTLPanel
+    Friend WithEvents pnlTreeView As RTLPanel
+    Friend WithEvents splTrv As RTLSplitter
+    Friend WithEvents pnlAvl As RTLPanel
+    Friend WithEvents splAvl As RTLSplitter
+    Friend WithEvents pnlSel As RTLPanel
+    Friend WithEvents trvIndicator As RTLTreeView
     Friend WithEvents cmdSelectAll As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents AreaName As System.Windows.Forms.ColumnHeader
     Friend WithEvents AreaID As System.Windows.Forms.ColumnHeader
-    Friend WithEvents lstAvl As Galtario.Userinterface.RTLListView
+    Friend WithEvents lstAvl As RTLListView
     Friend WithEvents btnAvlTopSelectHighLighted As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents btnClearHighlighted As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents btnClearAll As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents lblPanTreeHeader As DI5_LabelPanel.DI5_LabelPanel
     Friend WithEvents lblPanAvl As DI5_LabelPanel.DI5_LabelPanel
     Friend WithEvents lblPanSel As DI5_LabelPanel.DI5_LabelPanel
-    Friend WithEvents pnlTreeGrad1 As Galtario.Userinterface.RTLPanel
-    Friend WithEvents pnlTreeGrad2 As Galtario.Userinterface.RTLPanel
-    Friend WithEvents pnlTreeTop As Galtario.Userinterface.RTLPanel
-    Friend WithEvents pnlAvlTop As Galtario.Userinterface.RTLPanel
-    Friend WithEvents pnlSelTop As Galtario.Userinterface.RTLPanel
+    Friend WithEvents pnlTreeGrad1 As RTLPanel
+    Friend WithEvents pnlTreeGrad2 As RTLPanel
+    Friend WithEvents pnlTreeTop As RTLPanel
+    Friend WithEvents pnlAvlTop As RTLPanel
+    Friend WithEvents pnlSelTop As RTLPanel
     Friend WithEvents AreaLevel As System.Windows.Forms.ColumnHeader
     Friend WithEvents btnavltopselectall As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents ucDI5NavigationBar As DI5_NavigationBar.DI5_NavigationBar

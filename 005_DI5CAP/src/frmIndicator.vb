@@ -21,7 +21,7 @@ Partial Public Class frmIndicator
 
     Const glDE_ICON As Int32 = 1
 
-    Private m_TvwArray(6) As RTLTreeView
+    Private m_TvwArray(ClassificationType.DataElementGroup) As RTLTreeView
 
     Dim mdts As DataSet
     Dim mbLoadSelections As Boolean = False
@@ -767,8 +767,8 @@ Partial Public Class frmIndicator
             tvw.BringToFront()
             tvw.HideSelection = False
 
-            ' The new tree is stored at the index equal to the enum value, so classification
-            ' values must lie between 0 and 6.
+            ' The new tree is stored at the index equal to the enum value, so the array reaches
+            ' the highest classification value used here (DataElementGroup).
             m_TvwArray(p_Classification) = tvw
             AddHandler trvIndicator.AfterSelect, AddressOf TreeView_AfterSelect
 
@@ -1456,7 +1456,7 @@ Partial Public Class frmIndicator
             Next
             ' Rows are joined without a trailing comma, e.g. NIDs 12 and 15 give "12,15".
             report.capreport.DataHelper.userSelection.Indicators = sSelectedIndicators.TrimEnd(",")
-            CType(report.capreport, DI5_CustomReport.Report).SaveSelectedIndicators()
+            report.capreport.SaveSelectedIndicators()
             ' The XML file keeps the selection for the next run. The report object above receives
             ' it for the current run.
             If IsXMLAvailable() Then

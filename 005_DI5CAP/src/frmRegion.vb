@@ -331,13 +331,13 @@ Public Class frmRegion
         lstSel.MultiSelect = False
 
         'Create column headers
-        lstAvl.Columns.Add(colHeaderString, lstAvl.Width / 3, HorizontalAlignment.Left)
-        lstAvl.Columns.Add(colTowHeaderString, lstAvl.Width / 3, HorizontalAlignment.Left)
-        lstAvl.Columns.Add(colThreeHeaderString, lstAvl.Width / 3, HorizontalAlignment.Left)
+        lstAvl.Columns.Add(colHeaderString, CInt(lstAvl.Width / 3), HorizontalAlignment.Left)
+        lstAvl.Columns.Add(colTowHeaderString, CInt(lstAvl.Width / 3), HorizontalAlignment.Left)
+        lstAvl.Columns.Add(colThreeHeaderString, CInt(lstAvl.Width / 3), HorizontalAlignment.Left)
 
-        lstSel.Columns.Add(colHeaderString, lstSel.Width / 3, HorizontalAlignment.Left)
-        lstSel.Columns.Add(colTowHeaderString, lstSel.Width / 3, HorizontalAlignment.Left)
-        lstSel.Columns.Add(colThreeHeaderString, lstSel.Width / 3, HorizontalAlignment.Left)
+        lstSel.Columns.Add(colHeaderString, CInt(lstSel.Width / 3), HorizontalAlignment.Left)
+        lstSel.Columns.Add(colTowHeaderString, CInt(lstSel.Width / 3), HorizontalAlignment.Left)
+        lstSel.Columns.Add(colThreeHeaderString, CInt(lstSel.Width / 3), HorizontalAlignment.Left)
         Dim hierLevel As Integer
         'check to see if someone left the level blank or used a (-)
         Try

@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmSaveReport
-    Inherits DI5_CAP.RTLForm
+    Inherits RTLForm
 
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -22,20 +22,20 @@ Partial Class frmSaveReport
         Me.ucDI5CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
         Me.pnlTopBarBottom = New System.Windows.Forms.Panel
         Me.ucDI5NavigationBar = New DI5_NavigationBar.DI5_NavigationBar
-        Me.pnlMain = New DI5_CAP.RTLPanel
-        Me.pnlFileDetails = New DI5_CAP.RTLPanel
-        Me.pnlFileBottom = New DI5_CAP.RTLPanel
+        Me.pnlMain = New RTLPanel
+        Me.pnlFileDetails = New RTLPanel
+        Me.pnlFileBottom = New RTLPanel
         Me.lstfiles = New System.Windows.Forms.ListBox
-        Me.pnlFileTop = New DI5_CAP.RTLPanel
+        Me.pnlFileTop = New RTLPanel
         Me.lblPresentationName = New System.Windows.Forms.Label
         Me.txtFileName = New System.Windows.Forms.TextBox
-        Me.PnlSelectPath = New DI5_CAP.RTLPanel
+        Me.PnlSelectPath = New RTLPanel
         Me.txtGalleryLocation = New System.Windows.Forms.TextBox
         Me.lblGalleryLocation = New System.Windows.Forms.Label
         Me.btnBrowse = New System.Windows.Forms.Button
-        Me.pnlTopToolbar = New DI5_CAP.RTLPanel
+        Me.pnlTopToolbar = New RTLPanel
         Me.ucDI5ToolBar = New DI5_ToolBar.DI5_ToolBar
-        Me.pnlCenter = New DI5_CAP.RTLPanel
+        Me.pnlCenter = New RTLPanel
         Me.pnlMain.SuspendLayout()
         Me.pnlFileDetails.SuspendLayout()
         Me.pnlFileBottom.SuspendLayout()
@@ -254,18 +254,18 @@ Partial Class frmSaveReport
     Friend WithEvents ucDI5CaptionBar As DI5_CaptionBar.DI5_CaptionBar
     Friend WithEvents pnlTopBarBottom As System.Windows.Forms.Panel
     Friend WithEvents ucDI5NavigationBar As DI5_NavigationBar.DI5_NavigationBar
-    Friend WithEvents pnlMain As DI5_CAP.RTLPanel
-    Friend WithEvents pnlFileDetails As DI5_CAP.RTLPanel
-    Friend WithEvents PnlSelectPath As DI5_CAP.RTLPanel
+    Friend WithEvents pnlMain As RTLPanel
+    Friend WithEvents pnlFileDetails As RTLPanel
+    Friend WithEvents PnlSelectPath As RTLPanel
     Friend WithEvents lblGalleryLocation As System.Windows.Forms.Label
     Friend WithEvents btnBrowse As System.Windows.Forms.Button
     Friend WithEvents txtFileName As System.Windows.Forms.TextBox
     Friend WithEvents lblPresentationName As System.Windows.Forms.Label
-    Friend WithEvents pnlFileBottom As DI5_CAP.RTLPanel
-    Friend WithEvents pnlFileTop As DI5_CAP.RTLPanel
+    Friend WithEvents pnlFileBottom As RTLPanel
+    Friend WithEvents pnlFileTop As RTLPanel
     Friend WithEvents txtGalleryLocation As System.Windows.Forms.TextBox
     Friend WithEvents lstfiles As System.Windows.Forms.ListBox
-    Friend WithEvents pnlTopToolbar As DI5_CAP.RTLPanel
+    Friend WithEvents pnlTopToolbar As RTLPanel
     Friend WithEvents ucDI5ToolBar As DI5_ToolBar.DI5_ToolBar
-    Friend WithEvents pnlCenter As DI5_CAP.RTLPanel
+    Friend WithEvents pnlCenter As RTLPanel
 End Class

@@ -12,32 +12,32 @@ Partial Class frmSelectDatabase
 	Private components As System.ComponentModel.IContainer
 	Friend WithEvents uc_DI5_NavigationBar1 As DI5_NavigationBar.DI5_NavigationBar
 	Friend WithEvents FolderBrowserDialog As System.Windows.Forms.FolderBrowserDialog
-	Friend WithEvents PnlMain As DI5_CAP.RTLPanel
-	Friend WithEvents PnlSelectPath As DI5_CAP.RTLPanel
+	Friend WithEvents PnlMain As RTLPanel
+	Friend WithEvents PnlSelectPath As RTLPanel
        Friend WithEvents btnopen As System.Windows.Forms.Button
        Friend WithEvents cmbFilePath As System.Windows.Forms.ComboBox
-	Friend WithEvents tabDE As DI5_CAP.RTLTabControl
-	Friend WithEvents tbPgOffline As DI5_CAP.RTLTabPage
-	Friend WithEvents tbPgOnline As DI5_CAP.RTLTabPage
-	Friend WithEvents pnlDEOnline As DI5_CAP.RTLPanel
+	Friend WithEvents tabDE As RTLTabControl
+	Friend WithEvents tbPgOffline As RTLTabPage
+	Friend WithEvents tbPgOnline As RTLTabPage
+	Friend WithEvents pnlDEOnline As RTLPanel
 #End Region
 
 	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
 		Me.uc_DI5_NavigationBar1 = New DI5_NavigationBar.DI5_NavigationBar
 		Me.FolderBrowserDialog = New System.Windows.Forms.FolderBrowserDialog
-		Me.RtlPanel2 = New DI5_SelectionList.RTLPanel
-		Me.RtlPanel1 = New DI5_SelectionList.RTLPanel
+		Me.RtlPanel2 = New RTLPanel
+		Me.RtlPanel1 = New RTLPanel
 		Me.ucDI5ToolBar = New DI5_ToolBar.DI5_ToolBar
-		Me.tabDE = New DI5_CAP.RTLTabControl
-		Me.tbPgOffline = New DI5_CAP.RTLTabPage
-		Me.PnlMain = New DI5_CAP.RTLPanel
-		Me.PnlSelectedFile = New DI5_CAP.RTLPanel
+		Me.tabDE = New RTLTabControl
+		Me.tbPgOffline = New RTLTabPage
+		Me.PnlMain = New RTLPanel
+		Me.PnlSelectedFile = New RTLPanel
 		Me.DI5_SelectionList = New DI5_SelectionList.DI5_SelectionList
-		Me.PnlSelectPath = New DI5_CAP.RTLPanel
+		Me.PnlSelectPath = New RTLPanel
            Me.btnopen = New System.Windows.Forms.Button
            Me.cmbFilePath = New System.Windows.Forms.ComboBox
-           Me.tbPgOnline = New DI5_CAP.RTLTabPage
-		Me.pnlDEOnline = New DI5_CAP.RTLPanel
+           Me.tbPgOnline = New RTLTabPage
+		Me.pnlDEOnline = New RTLPanel
 		Me.DI5_DBConnectOnline1 = New DI5_DBConnectOnline.DI5_DBConnectOnline
 		Me.RtlPanel2.SuspendLayout()
 		Me.RtlPanel1.SuspendLayout()
@@ -235,10 +235,10 @@ Partial Class frmSelectDatabase
 		Me.ResumeLayout(False)
 
 	End Sub
-	Friend WithEvents PnlSelectedFile As DI5_CAP.RTLPanel
+	Friend WithEvents PnlSelectedFile As RTLPanel
 	Friend WithEvents DI5_SelectionList As DI5_SelectionList.DI5_SelectionList
-	Friend WithEvents RtlPanel1 As DI5_SelectionList.RTLPanel
+	Friend WithEvents RtlPanel1 As RTLPanel
 	Friend WithEvents ucDI5ToolBar As DI5_ToolBar.DI5_ToolBar
-	Friend WithEvents RtlPanel2 As DI5_SelectionList.RTLPanel
+	Friend WithEvents RtlPanel2 As RTLPanel
 	Friend WithEvents DI5_DBConnectOnline1 As DI5_DBConnectOnline.DI5_DBConnectOnline
 End Class

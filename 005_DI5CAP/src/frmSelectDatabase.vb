@@ -9,7 +9,7 @@ Imports System.Windows.Forms.DialogResult
 ''' moving to the next step.
 ''' </summary>
 Public Class frmSelectDatabase
-	Inherits DI5_CAP.RTLForm
+	Inherits RTLForm
 
 
 #Region " Private Declarations "

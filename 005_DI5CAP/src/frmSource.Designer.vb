@@ -28,9 +28,9 @@ Partial Class frmSource
         Me.btnAvlSelHighlighted = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
         Me.lblPanAvl = New DI5_LabelPanel.DI5_LabelPanel
         Me.ucDI5NavigationBar = New DI5_NavigationBar.DI5_NavigationBar
-        Me.pnlTopToolbar = New DI5_SelectionList.RTLPanel
+        Me.pnlTopToolbar = New RTLPanel
         Me.ucDI5ToolBar = New DI5_ToolBar.DI5_ToolBar
-        Me.pnlCenter = New DI5_SelectionList.RTLPanel
+        Me.pnlCenter = New RTLPanel
         Me.Splitter2 = New System.Windows.Forms.Splitter
         Me.pnlSelectList.SuspendLayout()
         Me.pnlAvl.SuspendLayout()
@@ -224,9 +224,9 @@ Partial Class frmSource
     Friend WithEvents btnAvlSelHighlighted As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents lblPanAvl As DI5_LabelPanel.DI5_LabelPanel
     Friend WithEvents btnTrSelAll As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
-    Friend WithEvents pnlTopToolbar As DI5_SelectionList.RTLPanel
+    Friend WithEvents pnlTopToolbar As RTLPanel
     Friend WithEvents ucDI5ToolBar As DI5_ToolBar.DI5_ToolBar
-    Friend WithEvents pnlCenter As DI5_SelectionList.RTLPanel
+    Friend WithEvents pnlCenter As RTLPanel
     Friend WithEvents Splitter2 As System.Windows.Forms.Splitter
     Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
 End Class

@@ -135,18 +135,18 @@ Public Class frmSource
         DataGridView1.Columns("checkboxvalue").HeaderText = ""
         DataGridView1.Columns("IC_Name").HeaderText = GetLngStringValue(xml, "SOURCE")
         DataGridView1.Columns("IC_Name").ReadOnly = True
-        DataGridView1.Columns("Data_Value").HeaderText = GetLngStringValue(xml, "DATAVALUE")
-        DataGridView1.Columns("Data_Value").ReadOnly = True
+        DataGridView1.Columns("DATA_VALUE").HeaderText = GetLngStringValue(xml, "DATAVALUE")
+        DataGridView1.Columns("DATA_VALUE").ReadOnly = True
         DataGridView1.Columns("Area_Name").HeaderText = GetLngStringValue(xml, "AREA")
         DataGridView1.Columns("Area_Name").ReadOnly = True
         DataGridView1.Columns("Indicator_Name").HeaderText = GetLngStringValue(xml, "INDICATOR")
         DataGridView1.Columns("Indicator_Name").ReadOnly = True
-        DataGridView1.Columns("UNIT_Name").HeaderText = GetLngStringValue(xml, "UNIT")
-        DataGridView1.Columns("UNIT_Name").ReadOnly = True
-        DataGridView1.Columns("SUBGROUP_VAL").HeaderText = GetLngStringValue(xml, "SUBGROUP")
-        DataGridView1.Columns("SUBGROUP_VAL").ReadOnly = True
-        DataGridView1.Columns("TIMEPERIOD").HeaderText = GetLngStringValue(xml, "TIMEPERIOD")
-        DataGridView1.Columns("TIMEPERIOD").ReadOnly = True
+        DataGridView1.Columns("Unit_Name").HeaderText = GetLngStringValue(xml, "UNIT")
+        DataGridView1.Columns("Unit_Name").ReadOnly = True
+        DataGridView1.Columns("Subgroup_Val").HeaderText = GetLngStringValue(xml, "SUBGROUP")
+        DataGridView1.Columns("Subgroup_Val").ReadOnly = True
+        DataGridView1.Columns("TimePeriod").HeaderText = GetLngStringValue(xml, "TIMEPERIOD")
+        DataGridView1.Columns("TimePeriod").ReadOnly = True
     End Sub
 
     ''' <summary>
@@ -198,18 +198,18 @@ Public Class frmSource
             If row.Cells(0).Value = "True" Then
 
                 sourceName = row.Cells("IC_Name").Value
-                sdatavalue = row.Cells("Data_Value").Value
-                timeperiod = row.Cells("Timeperiod").Value
+                sdatavalue = row.Cells("DATA_VALUE").Value
+                timeperiod = row.Cells("TimePeriod").Value
                 area = row.Cells("Area_Name").Value
                 iusgid = row.Cells("IUSGID").Value
-                areaGid = row.Cells("AreaGid").Value
-                areaId = row.Cells("AreaId").Value
-                ricNid = row.Cells("Data_Nid").Value
+                areaGid = row.Cells("AREAGID").Value
+                areaId = row.Cells("AREAID").Value
+                ricNid = row.Cells("DATA_NID").Value
                 recSource = row.Cells("RECOMMENDEDSOURCE").Value
                 iusnid = row.Cells("IUSNID").Value
                 ' Key example: IUSNID 12, period "T1", area "A" gives "12#T1#A".
-                If Not temp.ContainsKey(row.Cells("IUSNID").Value & "#" & row.Cells("TIMEPERIOD").Value & "#" & row.Cells("AREA_NAME").Value) Then
-                    temp.Add(row.Cells("IUSNID").Value & "#" & row.Cells("TIMEPERIOD").Value & "#" & row.Cells("AREA_NAME").Value, row.Cells("IC_NAME").Value)
+                If Not temp.ContainsKey(row.Cells("IUSNID").Value & "#" & row.Cells("TimePeriod").Value & "#" & row.Cells("Area_Name").Value) Then
+                    temp.Add(row.Cells("IUSNID").Value & "#" & row.Cells("TimePeriod").Value & "#" & row.Cells("Area_Name").Value, row.Cells("IC_Name").Value)
                     report.capreport.Sources.Add(ricNid, New DI5_CustomReport.Source(iusnid, iusgid, area, areaId, areaGid, timeperiod, sourceName, ricNid, sdatavalue, recSource))
                 End If
             End If
@@ -234,7 +234,7 @@ Public Class frmSource
     ''' </summary>
     Public Sub ApplyColorToRecommendedSources()
         For Each dgr As DataGridViewRow In DataGridView1.Rows
-            If dgr.Cells("RecommendedSource").Value.ToString().ToUpper() = "TRUE" Then
+            If dgr.Cells("RECOMMENDEDSOURCE").Value.ToString().ToUpper() = "TRUE" Then
                 DataGridView1.Rows.Item(dgr.Index).DefaultCellStyle.BackColor = goRSourceColor
                 If bIsSavedReport = False Then
                     DataGridView1.Rows(dgr.Index).Cells("checkboxvalue").Value = True
@@ -323,7 +323,7 @@ Public Class frmSource
                     ' matches only when IUSGID itself holds indicator, unit and subgroup joined by
                     ' "#". Example: IUSGID "I#U#S", area "A", period "T", source "X" gives
                     ' "I#U#S#A#T#X".
-                    Dim temp As String = row.Cells("IUSGID").Value & "#" & row.Cells("AREAGID").Value & "#" & row.Cells("TIMEPERIOD").Value & "#" & row.Cells("IC_NAME").Value
+                    Dim temp As String = row.Cells("IUSGID").Value & "#" & row.Cells("AREAGID").Value & "#" & row.Cells("TimePeriod").Value & "#" & row.Cells("IC_Name").Value
                     If (temp = dr.Item("IndicatorGid").ToString() & "#" & dr.Item("UnitGid").ToString() & "#" & dr.Item("SubgroupGid").ToString() & "#" & dr.Item("Area").ToString() & "#" & dr.Item("TimePeriod").ToString() & "#" & dr.Item("Source").ToString()) Then
                         Dim ch As DataGridViewCheckBoxCell = TryCast(row.Cells(0), DataGridViewCheckBoxCell)
                         ch.Value = True
@@ -336,8 +336,8 @@ Public Class frmSource
     Private Sub DisableGridColumns()
         Try
             DataGridView1.Columns("IC_Name").ReadOnly = True
-            DataGridView1.Columns("Data_Value").ReadOnly = True
-            DataGridView1.Columns("Timeperiod").ReadOnly = True
+            DataGridView1.Columns("DATA_VALUE").ReadOnly = True
+            DataGridView1.Columns("TimePeriod").ReadOnly = True
             DataGridView1.Columns("Area_Name").ReadOnly = True
             DataGridView1.Columns("Indicator_Name").ReadOnly = True
             DataGridView1.Columns("Subgroup_Val").ReadOnly = True
@@ -363,7 +363,7 @@ Public Class frmSource
         If xmlDataSet.Tables.Contains("IUSTimeperiodSource") Then
             For Each dr As DataRow In xmlDataSet.Tables("IUSTimeperiodSource").Rows
                 For Each row As DataGridViewRow In DataGridView1.Rows
-                    Dim temp As String = row.Cells("IUSGID").Value & "#" & row.Cells("AREAGID").Value & "#" & row.Cells("TIMEPERIOD").Value
+                    Dim temp As String = row.Cells("IUSGID").Value & "#" & row.Cells("AREAGID").Value & "#" & row.Cells("TimePeriod").Value
                     If (temp = dr.Item("IndicatorGid").ToString() & "#" & dr.Item("UnitGid").ToString() & "#" & dr.Item("SubgroupGid").ToString() & "#" & dr.Item("Area").ToString() & "#" & dr.Item("TimePeriod").ToString()) Then
                         Dim ch As DataGridViewCheckBoxCell = TryCast(row.Cells(0), DataGridViewCheckBoxCell)
                         ch.Value = False

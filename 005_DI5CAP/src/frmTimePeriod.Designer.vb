@@ -20,25 +20,25 @@ Partial Class frmTimePeriod
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmTimePeriod))
-        Me.pnlSelectList = New DI5_CAP.RTLPanel
+        Me.pnlSelectList = New RTLPanel
         Me.Splitter2 = New System.Windows.Forms.Splitter
-        Me.pnlSel = New DI5_CAP.RTLPanel
-        Me.lstSel = New DI5_CAP.RTLListView
-        Me.pnlSelTop = New DI5_CAP.RTLPanel
+        Me.pnlSel = New RTLPanel
+        Me.lstSel = New RTLListView
+        Me.pnlSelTop = New RTLPanel
         Me.btnselremoveall = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
         Me.lblPanSel = New DI5_LabelPanel.DI5_LabelPanel
         Me.btnSelRemoveHighlighted = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
-        Me.pnlAvl = New DI5_CAP.RTLPanel
-        Me.lstAvl = New DI5_CAP.RTLListView
-        Me.pnlAvlTop = New DI5_CAP.RTLPanel
+        Me.pnlAvl = New RTLPanel
+        Me.lstAvl = New RTLListView
+        Me.pnlAvlTop = New RTLPanel
         Me.btnavlautoselect = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
         Me.btnTrSelAll = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
         Me.btnAvlSelHighlighted = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
         Me.lblPanAvl = New DI5_LabelPanel.DI5_LabelPanel
         Me.ucDI5NavigationBar = New DI5_NavigationBar.DI5_NavigationBar
-        Me.pnlTopToolbar = New DI5_SelectionList.RTLPanel
+        Me.pnlTopToolbar = New RTLPanel
         Me.ucDI5ToolBar = New DI5_ToolBar.DI5_ToolBar
-        Me.pnlCenter = New DI5_SelectionList.RTLPanel
+        Me.pnlCenter = New RTLPanel
         Me.pnlSelectList.SuspendLayout()
         Me.pnlSel.SuspendLayout()
         Me.pnlSelTop.SuspendLayout()
@@ -364,7 +364,7 @@ Partial Class frmTimePeriod
     Friend WithEvents btnselremoveall As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents btnTrSelAll As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents btnavlautoselect As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
-    Friend WithEvents pnlTopToolbar As DI5_SelectionList.RTLPanel
+    Friend WithEvents pnlTopToolbar As RTLPanel
     Friend WithEvents ucDI5ToolBar As DI5_ToolBar.DI5_ToolBar
-    Friend WithEvents pnlCenter As DI5_SelectionList.RTLPanel
+    Friend WithEvents pnlCenter As RTLPanel
 End Class

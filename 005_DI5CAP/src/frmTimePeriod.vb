@@ -3,7 +3,7 @@ Imports System.Xml
 Imports DI5_LabelPanel.DI5_LabelPanel
 Imports DI5_SelectionList.DISelectionList
 Public Class frmTimePeriod
-    Inherits DI5_CAP.RTLForm
+    Inherits RTLForm
     Private iLoadingPos As Integer
     Private msLastFilePath As String = ""
     Private msTimeperiods As String = ""
@@ -35,7 +35,7 @@ Public Class frmTimePeriod
         ApplyUserPreferences()
 
         ' The Goto button stays disabled on this step.
-        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Goto_, False)
+        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Goto_) = False
 
         ApplyLanguageSettings()
         LoadToolbar(ucDI5ToolBar, False)

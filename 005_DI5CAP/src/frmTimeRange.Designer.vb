@@ -34,9 +34,9 @@ Partial Class frmTimeRange
         Me.ucDI5CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
         Me.pnlTopBarBottom = New System.Windows.Forms.Panel
         Me.pnlSelectList = New System.Windows.Forms.Panel
-        Me.pnlCenter = New DI5_SelectionList.RTLPanel
+        Me.pnlCenter = New RTLPanel
         Me.UltraGrid1 = New Infragistics.Win.UltraWinGrid.UltraGrid
-        Me.pnlTopToolbar = New DI5_SelectionList.RTLPanel
+        Me.pnlTopToolbar = New RTLPanel
         Me.ucDI5ToolBar = New DI5_ToolBar.DI5_ToolBar
         Me.pnlTop = New System.Windows.Forms.Panel
         Me.ucDI5NavigationBar = New DI5_NavigationBar.DI5_NavigationBar
@@ -224,7 +224,7 @@ Partial Class frmTimeRange
     Friend WithEvents pnlTop As System.Windows.Forms.Panel
     Friend WithEvents ucDI5NavigationBar As DI5_NavigationBar.DI5_NavigationBar
     Friend WithEvents UltraGrid1 As Infragistics.Win.UltraWinGrid.UltraGrid
-    Friend WithEvents pnlCenter As DI5_SelectionList.RTLPanel
-    Friend WithEvents pnlTopToolbar As DI5_SelectionList.RTLPanel
+    Friend WithEvents pnlCenter As RTLPanel
+    Friend WithEvents pnlTopToolbar As RTLPanel
     Friend WithEvents ucDI5ToolBar As DI5_ToolBar.DI5_ToolBar
 End Class

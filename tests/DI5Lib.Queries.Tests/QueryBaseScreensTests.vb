@@ -47,7 +47,8 @@ Public Class QueryBaseScreensTests
         Dim oSelections As UserSelections = QueryBaseTests.SampleSelections()
         Dim oQuery As New QueryBase(oSelections)
         Assert.Equal(5, Execute(oQuery, "Area_GetKeySearch", "UTO00").Count)
-        Assert.Equal(0, Execute(oQuery, "Area_GetMap", 1, Path.GetTempPath()).Count)
+        Dim oMap As DataView = Execute(oQuery, "Area_GetMap", 2, Path.GetTempPath())
+        Assert.True(File.Exists(oMap(0)("SpatialMaps").ToString()))
         Assert.Equal(5, Execute(oQuery, "Area_GetAutoSelect", 1, 1, 2, False, False, False, False, "").Count)
 
         oSelections.ShowIUS = True
