@@ -67,7 +67,7 @@ Module AppGeneral
 
     Public gsCURFRM As String
     '***********************************
-    Public goUserSelection As Galtario.Userinterface.Queries.UserSelections
+    Public goUserSelection As New Galtario.Userinterface.Queries.UserSelections
     Public mxlApp, mxlBook, mxlSheet As Object
 
     Public goRSourceColor As System.Drawing.Color
@@ -402,6 +402,8 @@ Module AppGeneral
         MRU_SPS
         MRU_SPO
         MRU_DX_LANGUAGE
+        ' The database step's folder list is the databases list.
+        DB_OPEN = MRU_DATABASES
     End Enum
 #End Region
 
@@ -760,7 +762,7 @@ Module AppGeneral
                 .Sorting = SortOrder.Ascending
                 colOrder = 3
             End If
-            .ListViewItemSorter = New UtilityComp.ColumnSorter(.Sorting, ColNum)
+            .ListViewItemSorter = New ColumnSorter(.Sorting, ColNum)
             .Sort()
         End With
         Dim hwndHeader As IntPtr

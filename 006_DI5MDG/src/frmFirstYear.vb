@@ -286,7 +286,7 @@ Public Class frmFirstYear
 
         Select Case iButtonLocation
             ' Only SaveReport is handled here; other toolbar buttons are ignored.
-            Case DI5_ToolBar.ButtonLocation.SaveReport
+            Case DI5_ToolBar.DI5_ToolBar.ButtonLocation.SaveReport
                 Dim frmSaved As New frmImport
                 frmSaved.ShowDialog()
 

@@ -36,9 +36,9 @@ Partial Class frmFirstYearRange
         Me.pnlTop = New System.Windows.Forms.Panel
         Me.ucDI5NavigationBar = New DI5_NavigationBar.DI5_NavigationBar
         Me.UltraGrid1 = New Infragistics.Win.UltraWinGrid.UltraGrid
-        Me.pnlSelectList = New DI5_MDG.RTLPanel
-        Me.pnlCenter = New DI5_MDG.RTLPanel
-        Me.pnlTopToolbar = New DI5_MDG.RTLPanel
+        Me.pnlSelectList = New RTLPanel
+        Me.pnlCenter = New RTLPanel
+        Me.pnlTopToolbar = New RTLPanel
         Me.ucDI5ToolBar = New DI5_ToolBar.DI5_ToolBar
         CType(Me.UltraGrid1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.pnlSelectList.SuspendLayout()
@@ -222,8 +222,8 @@ Partial Class frmFirstYearRange
     Friend WithEvents pnlTop As System.Windows.Forms.Panel
     Friend WithEvents ucDI5NavigationBar As DI5_NavigationBar.DI5_NavigationBar
     Friend WithEvents UltraGrid1 As Infragistics.Win.UltraWinGrid.UltraGrid
-    Friend WithEvents pnlSelectList As DI5_MDG.RTLPanel
-    Friend WithEvents pnlCenter As DI5_MDG.RTLPanel
-    Friend WithEvents pnlTopToolbar As DI5_MDG.RTLPanel
+    Friend WithEvents pnlSelectList As RTLPanel
+    Friend WithEvents pnlCenter As RTLPanel
+    Friend WithEvents pnlTopToolbar As RTLPanel
     Friend WithEvents ucDI5ToolBar As DI5_ToolBar.DI5_ToolBar
 End Class

@@ -70,8 +70,8 @@ Partial Public Class frmImport
             Next
 
         Else
-            'For copy all .xml files from Report module
-            rootDir = New DirectoryInfo(Application.StartupPath & "\" & Application.ProductName)
+            'For copy all .xml files from Report module (the folder frmMDGReport saves into)
+            rootDir = New DirectoryInfo(Application.StartupPath & "\" & System.Reflection.Assembly.GetExecutingAssembly.GetName.Name)
             For Each xmlFile In rootDir.GetFiles("*.xml")
                 Try
                     ' The single-module copy overwrites, so files left from an earlier run are

@@ -16,9 +16,9 @@ Partial Class frmIndicator
 
     Friend WithEvents btnIUS As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents pnlSelGrad1 As RTLPanel
-    Friend WithEvents pnlTopToolbar As DI5_SelectionList.RTLPanel
+    Friend WithEvents pnlTopToolbar As RTLPanel
     Friend WithEvents ucDI5ToolBar As DI5_ToolBar.DI5_ToolBar
-    Friend WithEvents pnlCenter As DI5_SelectionList.RTLPanel
+    Friend WithEvents pnlCenter As RTLPanel
     Friend WithEvents lstSel As RTLListView
     Friend WithEvents btnDvdown As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents btnDVUp As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
@@ -83,9 +83,9 @@ Partial Class frmIndicator
         Me.lblPanTreeHeader = New DI5_LabelPanel.DI5_LabelPanel
         Me.cmdSelectAll = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
         Me.ucDI5NavigationBar = New DI5_NavigationBar.DI5_NavigationBar
-        Me.pnlTopToolbar = New DI5_SelectionList.RTLPanel
+        Me.pnlTopToolbar = New RTLPanel
         Me.ucDI5ToolBar = New DI5_ToolBar.DI5_ToolBar
-        Me.pnlCenter = New DI5_SelectionList.RTLPanel
+        Me.pnlCenter = New RTLPanel
         Me.pnlBottom.SuspendLayout()
         Me.pnlSel.SuspendLayout()
         Me.pnlSelTop.SuspendLayout()

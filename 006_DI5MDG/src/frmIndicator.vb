@@ -22,9 +22,9 @@ Public Class frmIndicator
     'Tree can be created yearwise also becouse vary with year changes
     Dim msLastFilePath As String
     ''' <summary>
-    ''' Seven slots, indices 0 to 6, indexed by the integer value of the classification type.
+    ''' One slot for each classification type, indexed by its integer value.
     ''' </summary>
-    Dim m_TvwArray(6) As RTLTreeView
+    Dim m_TvwArray(ClassificationType.DataElementGroup) As RTLTreeView
     Dim mbSearchOn As Boolean
 
     Dim mdts As DataSet
@@ -923,14 +923,14 @@ Public Class frmIndicator
             btnIUS.Image = Image.FromFile(AppGeneral.gsFldrCommonImages + "IUS_down.png")
 
             'Set the Col names according to language.
-            lstAvl.Columns.Add(GetLngStringValue(oLanguageDom, "INDICATOR"), ((pnlAvl.Width * 0.5)), HorizontalAlignment.Left)
-            lstAvl.Columns.Add(GetLngStringValue(oLanguageDom, "UNIT"), ((pnlAvl.Width * 0.24)), HorizontalAlignment.Left)
-            lstAvl.Columns.Add(GetLngStringValue(oLanguageDom, "SUBGROUP"), ((pnlAvl.Width * 0.24)), HorizontalAlignment.Left)
+            lstAvl.Columns.Add(GetLngStringValue(oLanguageDom, "INDICATOR"), CInt((pnlAvl.Width * 0.5)), HorizontalAlignment.Left)
+            lstAvl.Columns.Add(GetLngStringValue(oLanguageDom, "UNIT"), CInt((pnlAvl.Width * 0.24)), HorizontalAlignment.Left)
+            lstAvl.Columns.Add(GetLngStringValue(oLanguageDom, "SUBGROUP"), CInt((pnlAvl.Width * 0.24)), HorizontalAlignment.Left)
 
 
-            lstSel.Columns.Add(GetLngStringValue(oLanguageDom, "INDICATOR"), ((pnlSel.Width * 0.5)), HorizontalAlignment.Left)
-            lstSel.Columns.Add(GetLngStringValue(oLanguageDom, "UNIT"), ((pnlSel.Width * 0.25)), HorizontalAlignment.Left)
-            lstSel.Columns.Add(GetLngStringValue(oLanguageDom, "SUBGROUP"), ((pnlSel.Width * 0.25)), HorizontalAlignment.Left)
+            lstSel.Columns.Add(GetLngStringValue(oLanguageDom, "INDICATOR"), CInt((pnlSel.Width * 0.5)), HorizontalAlignment.Left)
+            lstSel.Columns.Add(GetLngStringValue(oLanguageDom, "UNIT"), CInt((pnlSel.Width * 0.25)), HorizontalAlignment.Left)
+            lstSel.Columns.Add(GetLngStringValue(oLanguageDom, "SUBGROUP"), CInt((pnlSel.Width * 0.25)), HorizontalAlignment.Left)
         Else
             btnIUS.Image = Image.FromFile(AppGeneral.gsFldrCommonImages + "IUS_normal.png")
             lstAvl.Columns.Add(GetLngStringValue(oLanguageDom, "INDICATOR"), (pnlAvl.Width), HorizontalAlignment.Left)
@@ -950,7 +950,7 @@ Public Class frmIndicator
         Dim sTreeName As String = "tvw" & p_Classification.ToString
         Dim i As Integer = 0
         'tree can be created according to  yearwise becouse vary with selection of year chnages
-        For i = 0 To 6
+        For i = 0 To UBound(m_TvwArray)
             If Not IsNothing(m_TvwArray(i)) Then
                 If m_TvwArray(i).Name = sTreeName Then
                     boolFound = True
@@ -971,7 +971,7 @@ Public Class frmIndicator
             oNewTree.Visible = True
             oNewTree.BringToFront()
             oNewTree.HideSelection = False
-            ' The slot index is the classification's enum value, within 0 to 6.
+            ' The slot index is the classification's enum value; the array has a slot for each.
             m_TvwArray(CType(p_Classification, Integer)) = oNewTree
             AddHandler trvArea.AfterSelect, AddressOf Me.TreeView_AfterSelect
 

@@ -36,9 +36,9 @@ Partial Class frmLastYearRange
         Me.pnlTop = New System.Windows.Forms.Panel
         Me.ucDI5NavigationBar = New DI5_NavigationBar.DI5_NavigationBar
         Me.UltraGrid1 = New Infragistics.Win.UltraWinGrid.UltraGrid
-        Me.pnlSelectList = New DI5_MDG.RTLPanel
-        Me.pnlCenter = New DI5_MDG.RTLPanel
-        Me.pnlTopToolbar = New DI5_MDG.RTLPanel
+        Me.pnlSelectList = New RTLPanel
+        Me.pnlCenter = New RTLPanel
+        Me.pnlTopToolbar = New RTLPanel
         Me.ucDI5ToolBar = New DI5_ToolBar.DI5_ToolBar
         CType(Me.UltraGrid1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.pnlSelectList.SuspendLayout()

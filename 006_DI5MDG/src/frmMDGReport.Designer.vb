@@ -22,10 +22,10 @@ Partial Class frmMDGReport
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmMDGReport))
         Me.ucDI5CaptionBar = New DI5_CaptionBar.DI5_CaptionBar()
         Me.pnlTopBarBottom = New System.Windows.Forms.Panel()
-        Me.pnlMainTop = New DI5_XPControls.RTLPanel()
+        Me.pnlMainTop = New RTLPanel()
         Me.fraExcel = New System.Windows.Forms.GroupBox()
         Me.swf_new = New AxShockwaveFlashObjects.AxShockwaveFlash()
-        Me.pnlMainBottom = New DI5_XPControls.RTLPanel()
+        Me.pnlMainBottom = New RTLPanel()
         Me.btnSaveReport = New System.Windows.Forms.Button()
         Me.ucDI5NavigationBar = New DI5_NavigationBar.DI5_NavigationBar()
         Me.pnlMainTop.SuspendLayout()
@@ -146,10 +146,10 @@ Partial Class frmMDGReport
     End Sub
     Friend WithEvents ucDI5CaptionBar As DI5_CaptionBar.DI5_CaptionBar
     Friend WithEvents pnlTopBarBottom As System.Windows.Forms.Panel
-    Friend WithEvents pnlMainBottom As DI5_XPControls.RTLPanel
+    Friend WithEvents pnlMainBottom As RTLPanel
     Friend WithEvents btnSaveReport As System.Windows.Forms.Button
     Friend WithEvents ucDI5NavigationBar As DI5_NavigationBar.DI5_NavigationBar
-    Friend WithEvents pnlMainTop As DI5_XPControls.RTLPanel
+    Friend WithEvents pnlMainTop As RTLPanel
     Friend WithEvents fraExcel As System.Windows.Forms.GroupBox
     Friend WithEvents swf_new As AxShockwaveFlashObjects.AxShockwaveFlash
 End Class

@@ -136,7 +136,7 @@ Partial Public Class frmMDGReport
                 Catch
                 End Try
             End If
-            dsFromxsl.ReadXml(gsDI5Path & "Data\DFID_MDG_FORMULAS.xml")
+            dsFromxsl.ReadXml(gsDI5Path & gsFormulaFilePath)
             fraExcel.Visible = False
             Me.Cursor = Cursors.WaitCursor
             DisableButtons()

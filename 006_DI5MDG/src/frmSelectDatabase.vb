@@ -3,7 +3,7 @@
 ''' from a folder on the offline tab or a server database on the online tab.
 ''' </summary>
 Public Class frmSelectDatabase
-    Inherits DI5_MDG.RTLForm
+    Inherits RTLForm
     Dim mFilePath As String = ""
     Dim tblDatasets As New Hashtable
     Dim SelectedOnlineConn As String = String.Empty
@@ -394,12 +394,12 @@ Public Class frmSelectDatabase
         If eLocation = DBLocation.offline Then
             'load the Survey DB details
             geDBLocation = DBLocation.offline
-            goDE_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.SQLSERVER, gsTempDBFilepath, "YOUR_DB_PASSWORD", "", "")
+            goDE_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, gsTempDBFilepath, "YOUR_DB_PASSWORD", "", "")
             sTempDBFilePath = gsTempDBFilepath
             goUserSelection.DbName = sDBName
             goUserSelection.DBSource = ""
             goUserSelection.UserName = "admin"
-            goUserSelection.ServerType = Galtario.Userinterface.Queries.DBServerType.SQLSERVER
+            goUserSelection.ServerType = Galtario.Userinterface.Queries.DBServerType.ACCESS
             goUserSelection.Password = "YOUR_DB_PASSWORD"
             Dim tblDatabase1 As DataView = Galtario.Userinterface.Queries.QueryBase.GetDataBases(1, goUserSelection.DbName, goUserSelection.Password, goUserSelection.DBSource, goUserSelection.UserName, True)
 

@@ -20,17 +20,17 @@ Partial Class frmSource
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmSource))
-        Me.pnlSelectList = New DI5_SelectionList.RTLPanel
-        Me.pnlAvl = New DI5_SelectionList.RTLPanel
+        Me.pnlSelectList = New RTLPanel
+        Me.pnlAvl = New RTLPanel
         Me.DataGridView1 = New System.Windows.Forms.DataGridView
-        Me.pnlAvlTop = New DI5_SelectionList.RTLPanel
+        Me.pnlAvlTop = New RTLPanel
         Me.btnTrSelAll = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
         Me.btnAvlSelHighlighted = New DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
         Me.lblPanAvl = New DI5_LabelPanel.DI5_LabelPanel
         Me.ucDI5NavigationBar = New DI5_NavigationBar.DI5_NavigationBar
-        Me.pnlTopToolbar = New DI5_SelectionList.RTLPanel
+        Me.pnlTopToolbar = New RTLPanel
         Me.ucDI5ToolBar = New DI5_ToolBar.DI5_ToolBar
-        Me.pnlCenter = New DI5_SelectionList.RTLPanel
+        Me.pnlCenter = New RTLPanel
         Me.Splitter2 = New System.Windows.Forms.Splitter
         Me.pnlSelectList.SuspendLayout()
         Me.pnlAvl.SuspendLayout()
@@ -216,16 +216,16 @@ Partial Class frmSource
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents pnlSelectList As DI5_SelectionList.RTLPanel
+    Friend WithEvents pnlSelectList As RTLPanel
     Friend WithEvents ucDI5NavigationBar As DI5_NavigationBar.DI5_NavigationBar
-    Friend WithEvents pnlAvl As DI5_SelectionList.RTLPanel
-    Friend WithEvents pnlAvlTop As DI5_SelectionList.RTLPanel
+    Friend WithEvents pnlAvl As RTLPanel
+    Friend WithEvents pnlAvlTop As RTLPanel
     Friend WithEvents btnAvlSelHighlighted As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
     Friend WithEvents lblPanAvl As DI5_LabelPanel.DI5_LabelPanel
     Friend WithEvents btnTrSelAll As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton
-    Friend WithEvents pnlTopToolbar As DI5_SelectionList.RTLPanel
+    Friend WithEvents pnlTopToolbar As RTLPanel
     Friend WithEvents ucDI5ToolBar As DI5_ToolBar.DI5_ToolBar
-    Friend WithEvents pnlCenter As DI5_SelectionList.RTLPanel
+    Friend WithEvents pnlCenter As RTLPanel
     Friend WithEvents Splitter2 As System.Windows.Forms.Splitter
     Friend WithEvents DataGridView1 As System.Windows.Forms.DataGridView
 End Class

@@ -154,16 +154,18 @@ Public Class frmSource
 
     End Sub
 
+    ' Columns are named as the source table spells them: DataGridView finds a column by its name
+    ' with case under Mono.
     Private Sub ApplyLanguageHandlingToGridView()
         Dim xDocLanguage As Xml.XmlDocument = AppGeneral.GetLanguageFile("")
         DataGridView1.Columns("checkboxvalue").HeaderText = ""
         DataGridView1.Columns("IC_Name").HeaderText = AppGeneral.GetLngStringValue(xDocLanguage, "SOURCE")
-        DataGridView1.Columns("Data_Value").HeaderText = AppGeneral.GetLngStringValue(xDocLanguage, "DATAVALUE")
+        DataGridView1.Columns("DATA_VALUE").HeaderText = AppGeneral.GetLngStringValue(xDocLanguage, "DATAVALUE")
         DataGridView1.Columns("Area_Name").HeaderText = AppGeneral.GetLngStringValue(xDocLanguage, "AREA")
         DataGridView1.Columns("Indicator_Name").HeaderText = AppGeneral.GetLngStringValue(xDocLanguage, "INDICATOR")
-        DataGridView1.Columns("UNIT_Name").HeaderText = AppGeneral.GetLngStringValue(xDocLanguage, "UNIT")
-        DataGridView1.Columns("SUBGROUP_VAL").HeaderText = AppGeneral.GetLngStringValue(xDocLanguage, "SUBGROUP")
-        DataGridView1.Columns("TIMEPERIOD").HeaderText = AppGeneral.GetLngStringValue(xDocLanguage, "TIMEPERIOD")
+        DataGridView1.Columns("Unit_Name").HeaderText = AppGeneral.GetLngStringValue(xDocLanguage, "UNIT")
+        DataGridView1.Columns("Subgroup_Val").HeaderText = AppGeneral.GetLngStringValue(xDocLanguage, "SUBGROUP")
+        DataGridView1.Columns("TimePeriod").HeaderText = AppGeneral.GetLngStringValue(xDocLanguage, "TIMEPERIOD")
     End Sub
 
     Private Sub ResizeColumnWidths()
@@ -441,8 +443,8 @@ Public Class frmSource
     Private Sub DisableGridColumns()
         Try
             DataGridView1.Columns("IC_Name").ReadOnly = True
-            DataGridView1.Columns("Data_Value").ReadOnly = True
-            DataGridView1.Columns("Timeperiod").ReadOnly = True
+            DataGridView1.Columns("DATA_VALUE").ReadOnly = True
+            DataGridView1.Columns("TimePeriod").ReadOnly = True
             DataGridView1.Columns("Area_Name").ReadOnly = True
             DataGridView1.Columns("Indicator_Name").ReadOnly = True
             DataGridView1.Columns("Subgroup_Val").ReadOnly = True

@@ -34,9 +34,9 @@ Partial Class frmTrafficLights
         Me.ucDI5CaptionBar = New DI5_CaptionBar.DI5_CaptionBar
         Me.pnlTopBarBottom = New System.Windows.Forms.Panel
         Me.pnlSelectList = New System.Windows.Forms.Panel
-        Me.pnlCenter = New DI5_MDG.RTLPanel
+        Me.pnlCenter = New RTLPanel
         Me.UltraGrid1 = New Infragistics.Win.UltraWinGrid.UltraGrid
-        Me.pnlTopToolbar = New DI5_MDG.RTLPanel
+        Me.pnlTopToolbar = New RTLPanel
         Me.ucDI5ToolBar = New DI5_ToolBar.DI5_ToolBar
         Me.pnlTop = New System.Windows.Forms.Panel
         Me.ucDI5NavigationBar = New DI5_NavigationBar.DI5_NavigationBar
@@ -253,8 +253,8 @@ Partial Class frmTrafficLights
     Friend WithEvents pnlSelectedFile As System.Windows.Forms.Panel
     Friend WithEvents UltraGrid1 As Infragistics.Win.UltraWinGrid.UltraGrid
     Friend WithEvents ColorDialog1 As System.Windows.Forms.ColorDialog
-    Friend WithEvents pnlCenter As DI5_MDG.RTLPanel
-    Friend WithEvents pnlTopToolbar As DI5_MDG.RTLPanel
+    Friend WithEvents pnlCenter As RTLPanel
+    Friend WithEvents pnlTopToolbar As RTLPanel
     Friend WithEvents ucDI5ToolBar As DI5_ToolBar.DI5_ToolBar
     Friend WithEvents chkDisplayNumbers As System.Windows.Forms.CheckBox
     Friend WithEvents ColorDialog As System.Windows.Forms.ColorDialog

@@ -817,7 +817,7 @@ Public Class frmUDFormula
             End If
         Next
         If bSucess = False Then
-            ShowMsg(geMessageStrings.INVALID_VALUE, MB_EXCLAMATION, MB_OK, True, Nothing)
+            ShowMsg(geMessageStrings.INVALID_VALUE, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         End If
         Return bSucess
     End Function
