@@ -665,23 +665,16 @@ Public Class frmInformation
                     sWriter = Nothing
 
 
-                    ' The page loads md.xml and md.xsl by relative name, so all three files must
-                    ' stay in the same folder. The transform runs inside the browser through the
-                    ' XMLDOM ActiveX object.
-                    sWriter = New StreamWriter(msFldrTemp & "\md.html")
-
-                    sWriter.WriteLine("<html>")
-                    sWriter.WriteLine("<body><script type=""text/javascript"">")
-                    sWriter.WriteLine("var xml = new ActiveXObject(""Microsoft.XMLDOM"")")
-                    sWriter.WriteLine("xml.async = false")
-                    sWriter.WriteLine("xml.load(""md.xml"")")
-                    sWriter.WriteLine("var xsl = new ActiveXObject(""Microsoft.XMLDOM"")")
-                    sWriter.WriteLine("xsl.async = false")
-                    sWriter.WriteLine("xsl.load(""md.xsl"")")
-                    sWriter.WriteLine("document.write(xml.transformNode(xsl))</script></body>")
-                    sWriter.WriteLine("</html>")
-                    sWriter.Close()
-                    sWriter = Nothing
+                    ' md.html is md.xml transformed by md.xsl (in .NET: the browser here has no
+                    ' XMLDOM object to run it in a script). A failed transform throws here and
+                    ' the raw XML is shown below instead.
+                    Try
+                        Dim oXslt As New Xml.Xsl.XslCompiledTransform
+                        oXslt.Load(msFldrTemp & "\md.xsl")
+                        oXslt.Transform(msFldrTemp & "\md.xml", msFldrTemp & "\md.html")
+                    Catch ex As Exception
+                        File.Copy(msFldrTemp & "\md.xml", msFldrTemp & "\md.html", True)
+                    End Try
 
 
                     ' msFldrTemp is a field, so this change lasts for later calls. Example:

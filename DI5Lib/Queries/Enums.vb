@@ -58,7 +58,8 @@ Namespace Global.Galtario.Userinterface.Queries
 
     ''' <summary>
     ''' Information sheet shown by the information window. IndicatorInfo/Indicator,
-    ''' AreaInfo/Area and SourceInfo/Source are the same sheets.
+    ''' AreaInfo/Area and SourceInfo/Source are the same sheets; the data view's IUSN and
+    ''' Indicator_Clasification (a data row's indicator, area and source) are the MetaDataInfo sheet.
     ''' </summary>
     Public Enum InformationSheets
         IndicatorInfo = 0
@@ -68,8 +69,8 @@ Namespace Global.Galtario.Userinterface.Queries
         SourceInfo = 2
         Source = 2
         MetaDataInfo = 3
-        IUSN = 4
-        Indicator_Clasification = 5
+        IUSN = 3
+        Indicator_Clasification = 3
     End Enum
 
 End Namespace

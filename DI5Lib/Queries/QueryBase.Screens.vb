@@ -346,7 +346,7 @@ Namespace Global.Galtario.Userinterface.Queries
 
         ''' <summary>
         ''' For each IUS of the data view (not paged): Counts, Minimum, Maximum, Average and
-        ''' STDDEV (sample) of its numeric values, with the names and global flags.
+        ''' STDDEV (sample) of its numeric values, with the names and global flags (IG, UG, SG).
         ''' </summary>
         Public Function Data_GetStatistics() As DataView
             Dim dtData As DataTable = DataViewTable(SelectionWhere())
@@ -358,7 +358,7 @@ Namespace Global.Galtario.Userinterface.Queries
             For Each sColumn As String In New String() {"Minimum", "Maximum", "Average", "STDDEV"}
                 dtResult.Columns.Add(sColumn, GetType(Double))
             Next
-            For Each sColumn As String In New String() {"Indicator_Global", "Unit_Global", "Subgroup_Val_Global"}
+            For Each sColumn As String In New String() {"IG", "UG", "SG"}
                 dtResult.Columns.Add(sColumn, GetType(Boolean))
             Next
             Dim oIUS As New ArrayList
@@ -376,9 +376,9 @@ Namespace Global.Galtario.Userinterface.Queries
                 drResult("Indicator") = drFirst("Indicator_Name")
                 drResult("Unit") = drFirst("Unit_Name")
                 drResult("Subgroup") = drFirst("Subgroup_Val")
-                drResult("Indicator_Global") = drFirst("Indicator_Global")
-                drResult("Unit_Global") = drFirst("Unit_Global")
-                drResult("Subgroup_Val_Global") = drFirst("Subgroup_Val_Global")
+                drResult("IG") = drFirst("Indicator_Global")
+                drResult("UG") = drFirst("Unit_Global")
+                drResult("SG") = drFirst("Subgroup_Val_Global")
                 drResult("Counts") = oValues.Count
                 If oValues.Count > 0 Then
                     Dim dSum As Double = 0, dMin As Double = Double.MaxValue, dMax As Double = Double.MinValue
@@ -439,7 +439,7 @@ Namespace Global.Galtario.Userinterface.Queries
             Select Case p_Sheet
                 Case InformationSheets.AreaInfo
                     Return GetDataView("SELECT Area_NId, Area_Name, Area_ID, Area_Level FROM " & TblL("Area") & " WHERE Area_NId = @p0", p_NId)
-                Case InformationSheets.SourceInfo, InformationSheets.Indicator_Clasification
+                Case InformationSheets.SourceInfo
                     Return GetDataView("SELECT IC_NId, IC_Name FROM " & TblL("Indicator_Classifications") & " WHERE IC_NId = @p0", p_NId)
                 Case Else
                     Return GetDataView("SELECT Indicator_NId, Indicator_Name FROM " & TblL("Indicator") & " WHERE Indicator_NId = @p0", _

@@ -38,6 +38,8 @@ Namespace Infragistics.Win.UltraWinGrid
         [Select] = 1
         SortSingle = 2
         SortMulti = 3
+        ' The grid shows the sort and raises AfterSortChange; the caller sorts the data (frmTable1 sets it as 4).
+        ExternalSortMulti = 4
     End Enum
 
     Public Enum ScrollBounds
@@ -196,6 +198,39 @@ Namespace Infragistics.Win.UltraWinGrid
         Private Const GROUP_HEADER_HEIGHT As Integer = 20
         Private Const GROUP_BOX_HEIGHT As Integer = 26
 
+        ''' <summary>
+        ''' Puts a column at a display position. Mono orders columns whose display indexes tie by
+        ''' column index, so the column can land beside its place: a neighbour is stepped past it.
+        ''' </summary>
+        Private Sub MoveColumn(ByVal oColumn As DataGridViewColumn, ByVal iPosition As Integer)
+            oColumn.DisplayIndex = iPosition
+            For iStep As Integer = 1 To Columns.Count
+                Dim iAt As Integer = oColumn.DisplayIndex
+                If iAt = iPosition Then Exit For
+                Dim oNeighbour As DataGridViewColumn = Nothing
+                For Each oOther As DataGridViewColumn In Columns
+                    If oOther.DisplayIndex = iAt + If(iAt > iPosition, -1, 1) Then oNeighbour = oOther
+                Next
+                If iAt > iPosition AndAlso iAt + 1 < Columns.Count Then
+                    oNeighbour.DisplayIndex = iAt + 1
+                ElseIf iAt > iPosition Then
+                    oColumn.DisplayIndex = Math.Max(iAt - 2, 0)
+                ElseIf iAt > 0 Then
+                    oNeighbour.DisplayIndex = iAt - 1
+                Else
+                    oColumn.DisplayIndex = Math.Min(2, Columns.Count - 1)
+                End If
+            Next
+        End Sub
+
+        ''' <summary>The grid column's own name for a key in any case (the grid's keys ignore case; Mono's column lookup does not).</summary>
+        Friend Function ColumnKey(ByVal key As String) As String
+            For Each oColumn As DataGridViewColumn In Columns
+                If String.Equals(oColumn.Name, key, StringComparison.OrdinalIgnoreCase) Then Return oColumn.Name
+            Next
+            Return key
+        End Function
+
         Public Event AfterCellUpdate As EventHandler(Of CellEventArgs)
         Public Event CellChange As EventHandler(Of CellEventArgs)
         Public Event ClickCellButton As EventHandler(Of CellEventArgs)
@@ -294,6 +329,10 @@ Namespace Infragistics.Win.UltraWinGrid
                         For Each oColumn As DataGridViewColumn In Columns
                             oColumn.SortMode = DataGridViewColumnSortMode.Automatic
                         Next
+                    ElseIf .HeaderClickAction = HeaderClickAction.ExternalSortMulti Then
+                        For Each oColumn As DataGridViewColumn In Columns
+                            oColumn.SortMode = DataGridViewColumnSortMode.Programmatic
+                        Next
                     End If
                 End With
                 ' The group-by box stands on top of the column headers.
@@ -351,7 +390,7 @@ Namespace Infragistics.Win.UltraWinGrid
                     If .Hidden.HasValue Then oColumn.Visible = Not .Hidden.Value
                     If .Width.HasValue Then oColumn.Width = Math.Max(oColumn.MinimumWidth, .Width.Value)
                     If .Header.Caption IsNot Nothing Then oColumn.HeaderText = .Header.Caption
-                    If .Header.VisiblePosition.HasValue Then oColumn.DisplayIndex = Math.Min(Columns.Count - 1, .Header.VisiblePosition.Value)
+                    If .Header.VisiblePosition.HasValue Then MoveColumn(oColumn, Math.Min(Columns.Count - 1, .Header.VisiblePosition.Value))
                     oColumn.ReadOnly = .CellActivation <> Activation.AllowEdit
                     oColumn.DefaultCellStyle.ForeColor = If(.CellActivation = Activation.Disabled, SystemColors.GrayText, Color.Empty)
                     .CellAppearance.ApplyTo(oColumn.DefaultCellStyle)
@@ -727,6 +766,16 @@ Namespace Infragistics.Win.UltraWinGrid
         Protected Overrides Sub OnColumnHeaderMouseClick(ByVal e As DataGridViewCellMouseEventArgs)
             If mbSuppressHeaderClick Then Return
             MyBase.OnColumnHeaderMouseClick(e)
+            If e.Button = MouseButtons.Left AndAlso moGroups Is Nothing AndAlso moLayout.Override.HeaderClickAction = HeaderClickAction.ExternalSortMulti Then
+                ' An external sort: the column is marked sorted and the caller sorts in AfterSortChange.
+                Dim oExternal As SortedColumnsCollection = moLayout.Bands(0).SortedColumns
+                Dim oSortColumn As UltraGridColumn = moLayout.Bands(0).Columns(Columns(e.ColumnIndex).Name)
+                Dim bDescending As Boolean = oExternal.IsSortedAscending(oSortColumn)
+                oExternal.SortedBy(oSortColumn.Key, bDescending)
+                Columns(e.ColumnIndex).HeaderCell.SortGlyphDirection = If(bDescending, System.Windows.Forms.SortOrder.Descending, System.Windows.Forms.SortOrder.Ascending)
+                RaiseEvent AfterSortChange(Me, New BandEventArgs(moLayout.Bands(0)))
+                Return
+            End If
             If moGroups Is Nothing OrElse e.Button <> MouseButtons.Left OrElse Columns(e.ColumnIndex).SortMode <> DataGridViewColumnSortMode.Programmatic Then Return
             Dim oSorted As SortedColumnsCollection = moLayout.Bands(0).SortedColumns
             Dim oColumn As UltraGridColumn = moLayout.Bands(0).Columns(Columns(e.ColumnIndex).Name)
@@ -1002,6 +1051,7 @@ Namespace Infragistics.Win.UltraWinGrid
         Default Public ReadOnly Property Item(ByVal key As String) As UltraGridColumn
             Get
                 Dim oColumn As UltraGridColumn = Nothing
+                key = moGrid.ColumnKey(key)
                 If Not moGrid.ColumnSettings.TryGetValue(key, oColumn) Then
                     If Not moGrid.Columns.Contains(key) Then Throw New ArgumentException("Key not found: " & key, NameOf(key))
                     oColumn = New UltraGridColumn(moGrid, moGrid.Columns(key).Name)
@@ -1024,7 +1074,7 @@ Namespace Infragistics.Win.UltraWinGrid
         End Property
 
         Public Function Exists(ByVal key As String) As Boolean
-            Return moGrid.Columns.Contains(key)
+            Return moGrid.Columns.Contains(moGrid.ColumnKey(key))
         End Function
     End Class
 
@@ -1653,6 +1703,7 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Default Public ReadOnly Property Item(ByVal key As String) As UltraGridCell
             Get
+                key = moGrid.ColumnKey(key)
                 If Not moGrid.Columns.Contains(key) Then Throw New ArgumentException("Key not found: " & key, NameOf(key))
                 Dim oCell As UltraGridCell = Nothing
                 If Not moCells.TryGetValue(key, oCell) Then
