@@ -180,6 +180,8 @@ Public Class frmSelectDatabase
                        End If
                    Else
                        bret = ResetOnlineDBObjects()
+                       ' As in Next: the online database name is what gets remembered.
+                       gsLastSelectedFile = gsDBFilepath
                    End If
                End If
                If Not bret Then

@@ -21,7 +21,12 @@ Public Class WizardTests
         oPref.SetIniValue("mru_indicator_selection", "mru1", Path.Combine(msFolder, "Data"))
         oPref.OutputFilename = Path.Combine(msFolder, "pref.xml")
         oPref.Save()
-        ' A fresh wizard: the module keeps its state between the cases.
+        ResetWizard()
+    End Sub
+
+    ''' <summary>A fresh wizard: the module keeps its state between the cases.</summary>
+    Private Shared Sub ResetWizard()
+        If AppGeneral.goFrmMain IsNot Nothing Then AppGeneral.goFrmMain.Hide()
         AppGeneral.report = Nothing
         AppGeneral.goUserSelection = New Galtario.Userinterface.Queries.UserSelections
         AppGeneral.gsLastSelectedFile = ""
@@ -37,6 +42,7 @@ Public Class WizardTests
         If AppGeneral.goFrmMain IsNot Nothing Then AppGeneral.goFrmMain.Hide()
         AppGeneral.Init_DE_Objects()
         Try
+            File.Delete(SavedSelections)
             Directory.Delete(msFolder, True)
         Catch
         End Try
@@ -88,6 +94,88 @@ Public Class WizardTests
         PickStep(oStep.uc_DI5_NavigationBar1, "frmIndicator")
     End Sub
 
+    ''' <summary>Presses a button of a form's navigation bar, as the user does.</summary>
+    Private Shared Sub Press(ByVal oBar As DI5_NavigationBar.DI5_NavigationBar, ByVal sButton As String)
+        DirectCast(oBar.Controls(sButton), Button).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Highlights the list row that shows sText in any column.</summary>
+    Private Shared Sub Highlight(ByVal oList As ListView, ByVal sText As String)
+        For Each oItem As ListViewItem In oList.Items
+            For Each oSub As ListViewItem.ListViewSubItem In oItem.SubItems
+                If oSub.Text = sText Then oItem.Selected = True
+            Next
+        Next
+    End Sub
+
+    ''' <summary>Once the next dialog shows, oAnswer answers it as the user would.</summary>
+    Private Shared Sub AnswerDialog(ByVal oAnswer As Action(Of Form))
+        Dim oTimer As New Timer With {.Interval = 200}
+        AddHandler oTimer.Tick, Sub()
+                                    For Each oForm As Form In Application.OpenForms
+                                        If oForm.Visible AndAlso oForm IsNot AppGeneral.goFrmMain AndAlso oForm.MdiParent Is Nothing Then
+                                            oTimer.Stop()
+                                            oAnswer(oForm)
+                                            Exit For
+                                        End If
+                                    Next
+                                End Sub
+        oTimer.Start()
+    End Sub
+
+    Private Shared Sub ClickButton(ByVal oForm As Form, ByVal sButton As String)
+        DirectCast(oForm.Controls(sButton), Button).PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' The user's path from the database to step iStep: Net enrolment (Total) with round-off 0,
+    ''' the area North, the region Utopia and 2007, each step left with Next.
+    ''' </summary>
+    Private Sub WalkTo(ByVal iStep As Integer)
+        OpenSampleDatabase()
+        Dim oIndicator As frmIndicator = WizardStep(Of frmIndicator)(1)
+        oIndicator.trvIndicator.SelectedNode = oIndicator.trvIndicator.Nodes(0).Nodes(0)
+        Highlight(oIndicator.lstAvl, "Total")
+        oIndicator.Add_Highlighted(Nothing, Nothing)
+        oIndicator.Grid_Sel.Rows(0).Cells("RoundOffTo").Value = "0"
+        If iStep = 1 Then Exit Sub
+        PickStep(oIndicator.ucDI5NavigationBar, "frmArea")
+        Dim oArea As frmArea = WizardStep(Of frmArea)(2)
+        Highlight(oArea.lstAvl, "North")
+        oArea.Add_Highlighted(Nothing, Nothing)
+        Press(oArea.ucDI5NavigationBar, "btnNext")
+        Dim oRegion As frmRegion = WizardStep(Of frmRegion)(3)
+        Highlight(oRegion.lstAvl, "Utopia")
+        oRegion.Add_Highlighted(Nothing, Nothing)
+        Press(oRegion.ucDI5NavigationBar, "btnNext")
+        Dim oTime As frmTimePeriod = WizardStep(Of frmTimePeriod)(4)
+        Highlight(oTime.lstAvl, "2007")
+        oTime.Add_Highlighted(Nothing, Nothing)
+        Press(oTime.ucDI5NavigationBar, "btnNext")
+        For i As Integer = 5 To iStep - 1
+            Press(DirectCast(AppGeneral.goFormsArray(i).Controls.Find("ucDI5NavigationBar", True)(0), DI5_NavigationBar.DI5_NavigationBar), "btnNext")
+        Next
+    End Sub
+
+    ''' <summary>Saves the report's selections with the report step's Save button under this case's name.</summary>
+    Private Sub SaveSelectionsAs()
+        AnswerDialog(Sub(oDialog)
+                         oDialog.Controls.OfType(Of TextBox)().First().Text = msName
+                         oDialog.AcceptButton.PerformClick()
+                     End Sub)
+        WizardStep(Of frmCAPReport)(7).btnSaveReport.PerformClick()
+    End Sub
+
+    Private ReadOnly msName As String = "t" & Guid.NewGuid().ToString("N").Substring(0, 8)
+
+    ''' <summary>Where the report step saves selections (a folder named after the program, beside it).</summary>
+    Private ReadOnly Property SavedSelections() As String
+        Get
+            Return Path.Combine(Application.StartupPath, "DI5CAP", "CAP_" & msName & ".xml")
+        End Get
+    End Property
+
 #End Region
 
     <Fact>
@@ -107,6 +195,123 @@ Public Class WizardTests
         Assert.Equal(Path.Combine(msFolder, "Data") & "\DevInfo.mdb", AppGeneral.gsLastSelectedFile)
         Assert.Equal("UT_", AppGeneral.goUserSelection.DataPrefix)
         Assert.Same(AppGeneral.goFormsArray(1), AppGeneral.goFrmMain.ActiveMdiChild)
+    End Sub
+
+    <Fact>
+    Public Sub C3_OnlineDatabaseOnMariaDBStartsTheReport()
+        StartWizard()
+        Dim oStep As frmSelectDatabase = WizardStep(Of frmSelectDatabase)(0)
+        oStep.tabDE.SelectedIndex = 1
+        oStep.DI5_DBConnectOnline1.CmbOnlineText = "Sample (MariaDB)"
+        PickStep(oStep.uc_DI5_NavigationBar1, "frmIndicator")
+        Assert.Equal(AppGeneral.DBLocation.online, AppGeneral.geDBLocation)
+        Assert.Equal("Utopia Sample Database", AppGeneral.gsLastSelectedFile)
+        Assert.Same(AppGeneral.goFormsArray(1), AppGeneral.goFrmMain.ActiveMdiChild)
+        Assert.Equal(3, WizardStep(Of frmIndicator)(1).trvIndicator.Nodes(0).Nodes.Count)
+    End Sub
+
+    <Fact>
+    Public Sub C4_IndicatorWithRoundOffGoesToTheReport()
+        StartWizard()
+        WalkTo(1)
+        PickStep(WizardStep(Of frmIndicator)(1).ucDI5NavigationBar, "frmArea")
+        Dim oRoundOff As Hashtable = AppGeneral.report.capreport.IndicatorNidWithRoundOff
+        Assert.Equal(1, oRoundOff.Count)
+        Assert.Equal("0", oRoundOff(AppGeneral.report.capreport.DataHelper.userSelection.Indicators))
+        Assert.Same(AppGeneral.goFormsArray(2), AppGeneral.goFrmMain.ActiveMdiChild)
+    End Sub
+
+    <Fact>
+    Public Sub C5_C8_AreaRegionTimePeriodAndRange()
+        StartWizard()
+        WalkTo(5)
+        Assert.Equal(1, AppGeneral.report.capreport.Region.Count)
+        Assert.Equal(1, AppGeneral.report.capreport.Timeperiods.Count)
+        Assert.NotEqual("", AppGeneral.report.capreport.DataHelper.userSelection.Areas)
+        Dim oRange As frmTimeRange = WizardStep(Of frmTimeRange)(5)
+        Assert.Same(oRange, AppGeneral.goFrmMain.ActiveMdiChild)
+        Assert.Equal("2007", oRange.UltraGrid1.Rows(0).Cells(0).Value.ToString())
+    End Sub
+
+    <Fact>
+    Public Sub C9_SourcesTickTheRecommendedOnes()
+        StartWizard()
+        WalkTo(6)
+        Dim oGrid As DataGridView = WizardStep(Of frmSource)(6).DataGridView1
+        Assert.Equal(4, oGrid.Rows.Count)
+        For Each oRow As DataGridViewRow In oGrid.Rows
+            Assert.Equal(oRow.Cells(1).Value.ToString().StartsWith("NSO"), CBool(oRow.Cells(0).Value))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub C10_ReportStepShowsTheWorkbookRoundedOff()
+        StartWizard()
+        WalkTo(7)
+        Assert.Same(AppGeneral.goFormsArray(7), AppGeneral.goFrmMain.ActiveMdiChild)
+        Assert.Equal("80", CStr(AppGeneral.mxlApp.ActiveSheet.Range("B6").Value))
+    End Sub
+
+    <Fact>
+    Public Sub C11_C13_SavedSelectionsImportIntoTheCurrentStep()
+        StartWizard()
+        WalkTo(7)
+        SaveSelectionsAs()
+        Assert.True(File.Exists(SavedSelections))
+        Dim oIndicator As frmIndicator = WizardStep(Of frmIndicator)(1)
+        PickStep(WizardStep(Of frmCAPReport)(7).ucDI5NavigationBar, "frmIndicator")
+        oIndicator.SelClearAll(Nothing, Nothing)
+        Assert.Equal(0, oIndicator.Grid_Sel.Rows.Count)
+        Dim oImport As New frmImport
+        oImport.Show()
+        Application.DoEvents()
+        oImport.DI5_SelectionList1.diprop_SetSelectedItems = Path.GetFileName(SavedSelections)
+        oImport.cmdOK.PerformClick()
+        Assert.Equal(1, oIndicator.Grid_Sel.Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub C12_FinishSavesTheWorkbookToTheGallery()
+        StartWizard()
+        WalkTo(7)
+        PickStep(WizardStep(Of frmCAPReport)(7).ucDI5NavigationBar, "frmSaveReport")
+        Dim oSave As frmSaveReport = WizardStep(Of frmSaveReport)(8)
+        Assert.Same(oSave, AppGeneral.goFrmMain.ActiveMdiChild)
+        oSave.txtFileName.Text = "North"
+        ' Finish then asks whether to exit: No keeps the test host alive.
+        AnswerDialog(Sub(oPrompt) ClickButton(oPrompt, "btn2"))
+        Press(oSave.ucDI5NavigationBar, "btnFinish")
+        Assert.True(File.Exists(Path.Combine(msFolder, "Gallery", "North - CAP Report.xls")))
+    End Sub
+
+    <Fact>
+    Public Sub C14_SlashXOpensASavedReport()
+        StartWizard()
+        WalkTo(7)
+        SaveSelectionsAs()
+        ResetWizard()
+        StartWizard(SavedSelections)
+        Assert.True(AppGeneral.bIsSavedReport)
+        Assert.Same(AppGeneral.goFormsArray(7), AppGeneral.goFrmMain.ActiveMdiChild)
+        Assert.Equal("2007", CStr(AppGeneral.mxlApp.ActiveSheet.Range("B3").Value))
+    End Sub
+
+    <Fact>
+    Public Sub C15_AboutBoxAndExitCleanup()
+        StartWizard()
+        Dim sName As String = ""
+        AnswerDialog(Sub(oAbout)
+                         sName = oAbout.Controls("lblAppName").Text
+                         ClickButton(oAbout, "btnOk")
+                     End Sub)
+        AppGeneral.goFrmMain.mnuAbout.PerformClick()
+        Assert.Equal("CAP Report", sName)
+        WalkTo(7)
+        Assert.NotEmpty(Directory.GetFiles(AppGeneral.gsTempFldrPath))
+        Assert.True(AppGeneral.ClearObjects(False))
+        AppGeneral.ClearTempFolder()
+        Assert.Empty(Directory.GetFiles(AppGeneral.gsTempFldrPath))
+        Assert.Null(AppGeneral.goDE_DB)
     End Sub
 
 End Class
