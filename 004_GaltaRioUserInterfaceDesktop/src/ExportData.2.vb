@@ -63,9 +63,13 @@ Partial Module ExportData
             sMSAccessDBPrefix = dbSource.ExecuteScalar("SELECT AvlDB_Prefix FROM DB_Available_Databases WHERE AvlDB_Default=true") & "_"
 
             If sDbName <> "" Then
-                ' The database name is passed as a parameter, so quotes in it need no escaping.
-                Using cmdDbName As New OleDbCommand("UPDATE DB_Available_Databases SET AvlDB_Name=? WHERE AvlDB_Default=TRUE", dbSource.GetConnection())
-                    cmdDbName.Parameters.AddWithValue("@AvlDB_Name", sDbName)
+                ' The database name is passed as a parameter, so quotes in it need no escaping. The
+                ' command comes from the connection, whichever provider serves the file.
+                Using cmdDbName As Common.DbCommand = dbSource.GetConnection().CreateCommand()
+                    cmdDbName.CommandText = "UPDATE DB_Available_Databases SET AvlDB_Name=? WHERE AvlDB_Default=TRUE"
+                    Dim oDbNameParam As Common.DbParameter = cmdDbName.CreateParameter()
+                    oDbNameParam.Value = sDbName
+                    cmdDbName.Parameters.Add(oDbNameParam)
                     cmdDbName.ExecuteNonQuery()
                 End Using
             End If
@@ -417,7 +421,7 @@ Partial Module ExportData
             ' Walks up the area tree the same way as the classification loop. The area NIds from
             ' _Data are the first level, and each pass queues parents not yet seen.
             While True
-                If sICList.Length > 0 Then
+                If sAreaList.Length > 0 Then
                     sICList = Mid(sAreaList, 2, sAreaList.Length - 2)
                 End If
                 sAreaList_temp = sAreaList_temp & "," & sICList
@@ -573,15 +577,18 @@ Partial Module ExportData
                     sAreaList = ""
 
                     ' get Area_Map_Layer details
-                    Dim cmd As New OleDbCommand
-
-                    cmd.Connection = dbSource.GetConnection
+                    ' The command, adapter and command builder come from the connection's provider.
+                    Dim cmd As Common.DbCommand = dbSource.GetConnection.CreateCommand()
+                    Dim oFactory As Common.DbProviderFactory = Common.DbProviderFactories.GetFactory(dbSource.GetConnection)
 
                     Dim sSql As String = "SELECT Layer_NId, Layer_Size, Layer_Shp, Layer_Shx, Layer_Dbf, Layer_Type, MinX, MinY, MaxX, MaxY, Start_Date, End_Date, Metadata_NId, Update_Timestamp " & _
                                     " FROM " & sMSAccessDBPrefix & "Area_Map_Layer"
 
-                    Dim da As New OleDbDataAdapter(sSql, dbSource.GetConnection)
-                    Dim builder As New OleDbCommandBuilder(da)
+                    cmd.CommandText = sSql
+                    Dim da As Common.DbDataAdapter = oFactory.CreateDataAdapter()
+                    da.SelectCommand = cmd
+                    Dim builder As Common.DbCommandBuilder = oFactory.CreateCommandBuilder()
+                    builder.DataAdapter = da
                     Dim dSet1 As New DataSet(sMSAccessDBPrefix & "Area_Map_Layer")
                     da.Fill(dSet1, sMSAccessDBPrefix & "Area_Map_Layer")
                     ' A failure on one layer is shown and the loop moves to the next layer. The

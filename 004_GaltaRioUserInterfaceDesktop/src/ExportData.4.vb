@@ -192,10 +192,11 @@ Partial Friend Module ExportData
                         Dim oAreaDataView As DataView = CType(ExecuteMethod("Area_GetSelections", goUserSelection.Areas), DataView)
                         If Not (oAreaDataView Is Nothing) Then
                             ' Columns are removed from the highest index down so earlier indexes
-                            ' stay valid; removing 4, 3, 1 and 0 keeps the original columns 2 and
-                            ' 5 onward. This alters the returned view's own table, not the copy.
+                            ' stay valid; removing 4, 2, 1 and 0 keeps the area ID (column 3), which
+                            ' frmImport reads first, and columns 5 onward. This alters the returned
+                            ' view's own table, not the copy.
                             oAreaDataView.Table.Columns.RemoveAt(4)
-                            oAreaDataView.Table.Columns.RemoveAt(3)
+                            oAreaDataView.Table.Columns.RemoveAt(2)
                             oAreaDataView.Table.Columns.RemoveAt(1)
                             oAreaDataView.Table.Columns.RemoveAt(0)
 

@@ -222,7 +222,7 @@ Public Module [Global]
     Public gbShowComments As Boolean
     Public gePresentationMode As PresentationMode
     Public geDefaultTree As ClassificationType = ClassificationType.Sector
-    Public gsVisibleTrees As String = "0,1,2,3,4,5,6"
+    Public gsVisibleTrees As String = "1,1,1,1,1,1,1"
     Public gsDataViewCols As String = ""
     Public gsCLS_SC_GIDs As String = ""
     Public gsCLS_GL_GIDs As String = ""
@@ -272,6 +272,12 @@ Public Module [Global]
     Public goICNId As New Hashtable
     Public icntr As Integer
 
+    'Map (the shapefiles folder, the globe viewer's folder and the recent symbols and images)
+    Public gsFldrMap As String = ""
+    Public gsWorldWindPath As String = ""
+    Public gsMapFontRecent As String = ""
+    Public gsMapPicRecent As String = ""
+
     'Wizards
     Public gbReport As Boolean
     Public giChartType As Integer
@@ -291,15 +297,17 @@ Public Module [Global]
         With oIni
             gsFldrData = gsAppPath & .GetIniValue("locations", "dbfolder")
             gsFldrLng = gsAppPath & "\" & .GetIniValue("locations", "lngfolder")
-            gsFldrCommonImages = gsAppPath & .GetIniValue("locations", "graphics_common")
-            gsFldrAdaptaionImages = gsAppPath & .GetIniValue("locations", "graphics_adaptation")
-            gsFldrMapImages = gsAppPath & .GetIniValue("locations", "graphics_map")
+            ' Image folders take "/": images are opened by GDI+, which under Mono reads no "\".
+            gsFldrCommonImages = gsAppPath & .GetIniValue("locations", "graphics_common").Replace("\", "/")
+            gsFldrAdaptaionImages = gsAppPath & .GetIniValue("locations", "graphics_adaptation").Replace("\", "/")
+            gsFldrMapImages = gsAppPath & .GetIniValue("locations", "graphics_map").Replace("\", "/")
             gsFldrStock = gsAppPath & .GetIniValue("locations", "stockfolder")
             gsFldrContent = gsAppPath & .GetIniValue("locations", "contentfolder")
             gsFldrReports = gsAppPath & .GetIniValue("locations", "reportsfolder")
             gsFldrGall = gsAppPath & .GetIniValue("locations", "galleryfolder")
             gsFldrFileTemplates = gsAppPath & .GetIniValue("locations", "templatesfolder")
             gsFldrSounds = gsFldrStock & "Sounds\"
+            gsFldrMap = gsFldrStock & "Map\"
             gsDataFiles = .GetIniValue("locations", "datafiles")
             gsWebService = .GetIniValue("locations", "web_service")
 
@@ -388,6 +396,9 @@ Public Module [Global]
             goMapColor2 = IniColor(.GetIniValue("mapping", "map_clr2"), goMapColor2)
             goMapColor3 = IniColor(.GetIniValue("mapping", "map_clr3"), goMapColor3)
             goMapColor4 = IniColor(.GetIniValue("mapping", "map_clr4"), goMapColor4)
+            gsWorldWindPath = .GetIniValue("mapping", "worldwind_path")
+            gsMapFontRecent = .GetIniValue("mapping", "map_font_recent")
+            gsMapPicRecent = .GetIniValue("mapping", "map_pic_recent")
 
             'sound
             gsSoundFile = .GetIniValue("sound", "defaultsoundfile")
@@ -444,6 +455,9 @@ Public Module [Global]
             .SetIniValue("indicator", "showIUS", goUserSelection.ShowIUS.ToString)
             .SetIniValue("general", "dock_horizontally", gbDockHorizontally.ToString)
             .SetIniValue("general", "gallery_last_location", gsFldrGall)
+            .SetIniValue("mapping", "worldwind_path", gsWorldWindPath)
+            .SetIniValue("mapping", "map_font_recent", gsMapFontRecent)
+            .SetIniValue("mapping", "map_pic_recent", gsMapPicRecent)
             .OutputFilename = gsAppPath & "\Pref.xml"
             .Save()
         End With
@@ -569,6 +583,8 @@ Public Module [Global]
     Public Sub SetControlGradientEffect(ByVal oControl As Object, ByVal eEffectFor As GRAD_EffectFor, Optional ByVal e As PaintEventArgs = Nothing)
         Dim oCtrl As Control = CType(oControl, Control)
         If e Is Nothing Then
+            ' Once set, the control paints itself; invalidating again from a Paint handler would repaint forever.
+            If TypeOf oCtrl.Tag Is GRAD_EffectFor Then Exit Sub
             oCtrl.Tag = IIf(oCtrl.Tag Is Nothing, eEffectFor, oCtrl.Tag)
             RemoveHandler oCtrl.Paint, AddressOf GradientControl_Paint
             AddHandler oCtrl.Paint, AddressOf GradientControl_Paint
@@ -659,6 +675,71 @@ Public Module [Global]
             .Sort()
         End With
     End Sub
+
+#End Region
+
+#Region " Map symbols "
+
+    ''' <summary>
+    ''' An image (or image file) fitted into iWidth x iHeight, centred and keeping its proportions;
+    ''' Nothing when the file is not an image.
+    ''' </summary>
+    Public Function GetImage(ByVal oImage As Object, ByVal iWidth As Integer, ByVal iHeight As Integer) As Image
+        Dim oSource As Image = TryCast(oImage, Image)
+        Try
+            If oSource Is Nothing Then
+                If oImage Is Nothing OrElse Not File.Exists(CStr(oImage)) Then Return Nothing
+                Using oFile As Image = Image.FromFile(CStr(oImage))
+                    Return GetImage(oFile, iWidth, iHeight)
+                End Using
+            End If
+            Dim dScale As Double = Math.Min(iWidth / oSource.Width, iHeight / oSource.Height)
+            Dim oFitted As New Bitmap(Math.Max(iWidth, 1), Math.Max(iHeight, 1))
+            Using g As Graphics = Graphics.FromImage(oFitted)
+                Dim iW As Integer = CInt(oSource.Width * dScale), iH As Integer = CInt(oSource.Height * dScale)
+                g.DrawImage(oSource, (iWidth - iW) \ 2, (iHeight - iH) \ 2, iW, iH)
+            End Using
+            Return oFitted
+        Catch ex As Exception
+            Return Nothing
+        End Try
+    End Function
+
+    ''' <summary>A symbol: the character(s) in the font and colour, centred on an image of oSize.</summary>
+    Public Function GetSymbolImg(ByVal sSymbol As String, ByVal oFont As Font, ByVal oColor As Color, ByVal oSize As Size) As Image
+        Dim oImage As New Bitmap(oSize.Width, oSize.Height)
+        Using g As Graphics = Graphics.FromImage(oImage)
+            TextRenderer.DrawText(g, sSymbol, oFont, New Rectangle(Point.Empty, oSize), oColor, _
+                TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter Or TextFormatFlags.NoPadding)
+        End Using
+        Return oImage
+    End Function
+
+    ''' <summary>
+    ''' A fill sample: a rectangle of oSize in the fill colour and style (a hatch style 0 to 52,
+    ''' solid or transparent, as the map draws them) with its border colour, dash style and width.
+    ''' </summary>
+    Public Function GetSymbolImg(ByVal oFillColor As Color, ByVal iFillStyle As Integer, ByVal oBorderColor As Color, _
+                                 ByVal iBorderStyle As Integer, ByVal iBorderSize As Integer, ByVal oSize As Size) As Image
+        Dim oImage As New Bitmap(oSize.Width, oSize.Height)
+        Dim oRect As New Rectangle(1, 1, oSize.Width - 3, oSize.Height - 3)
+        Using g As Graphics = Graphics.FromImage(oImage)
+            If iFillStyle >= 0 AndAlso iFillStyle <= 52 Then
+                Using oBrush As New Drawing2D.HatchBrush(CType(iFillStyle, Drawing2D.HatchStyle), oFillColor, Color.Transparent)
+                    g.FillRectangle(oBrush, oRect)
+                End Using
+            ElseIf iFillStyle <> Galtario.Userinterface.Mapping.FillStyle.Transparent Then
+                Using oBrush As New SolidBrush(oFillColor)
+                    g.FillRectangle(oBrush, oRect)
+                End Using
+            End If
+            Using oPen As New Pen(oBorderColor, Math.Max(iBorderSize, 1))
+                oPen.DashStyle = CType(iBorderStyle, Drawing2D.DashStyle)
+                g.DrawRectangle(oPen, oRect)
+            End Using
+        End Using
+        Return oImage
+    End Function
 
 #End Region
 
@@ -833,8 +914,9 @@ Public Module [Global]
             Dim oDV As DataView = oDB.ExtractDataView(oQuery.GetDefaultLanguages(goUserSelection.DataPrefix.TrimEnd("_"c), False))
             Dim sDefault As String = ""
             For Each oRow As DataRowView In oDV
-                If "_" & oRow("Language_Code").ToString = sWanted Then Return sWanted
-                If CBool(oRow("Language_Default")) OrElse sDefault.Length = 0 Then sDefault = "_" & oRow("Language_Code").ToString
+                ' Language_Code holds the suffix itself ("_en").
+                If oRow("Language_Code").ToString = sWanted Then Return sWanted
+                If CBool(oRow("Language_Default")) OrElse sDefault.Length = 0 Then sDefault = oRow("Language_Code").ToString
             Next
             Return sDefault
         End Using
@@ -997,7 +1079,6 @@ Public Module [Global]
         Next
         oForm.Show()
         oForm.Dock = DockStyle.Fill
-        oForm.WindowState = FormWindowState.Maximized
         oForm.BringToFront()
         oForm.Activate()
         Try
@@ -1175,25 +1256,74 @@ Public Module [Global]
 
 #Region " Data view metadata and classifications "
 
-    ' The data view's metadata and classification columns, filled from the database for the
-    ' rows shown. Declared for the data view; their behaviour comes with it ([004-data]).
+    ' The data view's metadata (MD_IND_, MD_AREA_, MD_SRC_ and a field ID) and classification
+    ' (CLS_ and a classification code and tree level) columns, filled from the database for the
+    ' rows shown. An element's metadata is XML whose Field elements hold an ID, a Caption per
+    ' language and a Value; the masks in Templates\Metadata\Mask hold the fields' captions.
 
-    ''' <summary>Keeps the metadata of an indicator ("I"), area ("A") or source ("S") for the data view.</summary>
+    ''' <summary>
+    ''' Keeps the metadata of an indicator ("I"), area ("A") or source ("S"), read by sKey, under
+    ''' sElementNId: a Hashtable of column (alColumns) to the field's value ("" when it has none).
+    ''' </summary>
     Public Sub SetMetadata(ByVal sElementType As String, ByVal sKey As String, ByVal sElementNId As String, ByVal alColumns As ArrayList)
+        Dim oValues As New Hashtable
+        Dim oXml As New XmlDocument
+        Dim oView As DataView = CType(ExecuteMethod("GetMetadataInfo", sElementType, sKey), DataView)
+        If oView IsNot Nothing AndAlso oView.Count > 0 AndAlso oView(0)(0).ToString.Trim.StartsWith("<") Then oXml.LoadXml(oView(0)(0).ToString)
+        For Each sColumn As String In alColumns
+            Dim oValue As XmlNode = oXml.SelectSingleNode("//Field[ID='" & sColumn & "']/Value")
+            oValues(sColumn) = If(oValue Is Nothing, "", oValue.InnerText)
+        Next
+        Select Case sElementType
+            Case "I" : goMDIndicator(sElementNId) = oValues
+            Case "A" : goMDArea(sElementNId) = oValues
+            Case Else : goMDSource(sElementNId) = oValues
+        End Select
     End Sub
 
-    ''' <summary>Keeps the classifications of an IUS for the data view's classification columns.</summary>
+    ''' <summary>
+    ''' Keeps the classifications of an IUS for the classification columns (CLS_SC_1: the sector
+    ''' at tree level 1 of its indicator): goICInfo holds column to name, goICNId column to IC_NId
+    ''' ("" and -1 when the indicator is filed under none).
+    ''' </summary>
     Public Sub SetICInfo(ByVal iIUSNId As Integer, ByVal alColumns As ArrayList)
+        Dim oNames As New Hashtable
+        Dim oNIds As New Hashtable
+        Dim oIUS As DataView = CType(ExecuteMethod("GetIndicatorNIdFromIUSNId", iIUSNId.ToString), DataView)
+        Dim sIndicator As String = If(oIUS.Count > 0, oIUS(0)("Indicator_NId").ToString, "-1")
+        For Each sColumn As String In alColumns
+            Dim asParts() As String = sColumn.Split("_"c)
+            Dim oGroup As DataView = CType(ExecuteMethod("GetICName", sIndicator, CInt(Val(asParts(asParts.Length - 1))), ICTypeOf(sColumn).ToString), DataView)
+            oNames(sColumn) = If(oGroup.Count > 0, oGroup(0)("IC_Name").ToString, "")
+            oNIds(sColumn) = If(oGroup.Count > 0, oGroup(0)("IC_NId").ToString, "-1")
+        Next
+        goICInfo(iIUSNId) = oNames
+        goICNId(iIUSNId) = oNIds
     End Sub
 
-    ''' <summary>The caption of a metadata column.</summary>
+    ''' <summary>The classification tree of a CLS_ column from its code (CLS_SC_1: Sector).</summary>
+    Private Function ICTypeOf(ByVal sKey As String) As ClassificationType
+        Return CType(Array.IndexOf(New String() {"SC", "GL", "CF", "TH", "SR", "IT", "CV"}, sKey.Split("_"c)(1).ToUpper), ClassificationType)
+    End Function
+
+    ''' <summary>The caption of a metadata column: its field's caption in the mask, in the interface language.</summary>
     Public Function FetchMDCaption(ByVal sKey As String) As String
+        Dim sMask As String = "SrcMask.xml"
+        If sKey.ToUpper.StartsWith("MD_IND_") Then sMask = "IndMask.xml"
+        If sKey.ToUpper.StartsWith("MD_AREA_") Then sMask = "MapMask.xml"
+        Try
+            Dim oXml As New XmlDocument
+            oXml.Load(gsFldrFileTemplates & "Metadata\Mask\" & sMask)
+            Dim oCaption As XmlNode = oXml.SelectSingleNode("//*[ID='" & sKey.ToUpper & "']/Caption[@lang='" & gsLngName.Substring(gsLngName.Length - 3, 2) & "']")
+            If oCaption IsNot Nothing Then Return oCaption.InnerText
+        Catch ex As Exception
+        End Try
         Return sKey
     End Function
 
-    ''' <summary>The caption of a classification column.</summary>
+    ''' <summary>The caption of a classification column: the tree's name and the level (Sector 1).</summary>
     Public Function FetchICCaption(ByVal sKey As String) As String
-        Return sKey
+        Return GetLngStringValue(GetLanguageFile(), ICTypeOf(sKey).ToString) & " " & sKey.Substring(sKey.LastIndexOf("_") + 1)
     End Function
 
     ''' <summary>Drops the kept metadata so the data view reads it again.</summary>
@@ -1213,7 +1343,25 @@ Public Module [Global]
 
     ''' <summary>The icon of an element (sElementType "A", "I" or "C") from the database's Icons table.</summary>
     Public Function LoadImage(ByVal iElementNId As Integer, ByVal sElementType As String) As Image
-        Return Nothing
+        Try
+            Using oDB As New DI5_DB.DataBase(CType(CInt(IIf(goUserSelection.ServerType = DBServerType.FILE_SYSTEM, DBServerType.ACCESS, goUserSelection.ServerType)), DI5_DB.DBServerType), _
+                    goUserSelection.DbName, goUserSelection.Password, goUserSelection.DBSource, goUserSelection.UserName)
+                Using oCommand As Common.DbCommand = oDB.GetConnection.CreateCommand()
+                    oCommand.CommandText = "SELECT Element_Icon FROM " & goUserSelection.DataPrefix & "Icons WHERE Element_Type = @p0 AND Element_NId = @p1"
+                    For Each oValue As Object In New Object() {sElementType, iElementNId}
+                        Dim oParameter As Common.DbParameter = oCommand.CreateParameter()
+                        oParameter.ParameterName = "@p" & oCommand.Parameters.Count
+                        oParameter.Value = oValue
+                        oCommand.Parameters.Add(oParameter)
+                    Next
+                    Dim oBytes As Object = oCommand.ExecuteScalar()
+                    If oBytes Is Nothing OrElse IsDBNull(oBytes) Then Return Nothing
+                    Return Image.FromStream(New MemoryStream(CType(oBytes, Byte())))
+                End Using
+            End Using
+        Catch ex As Exception
+            Return Nothing
+        End Try
     End Function
 
 #End Region

@@ -81,7 +81,7 @@ Public Class frmAutoselect
                'Write the modified Database value to the Pref.xml
                Dim oIniObj As DI5_INIFile.DI5_IniFileReader
                oIniObj = New DI5_INIFile.DI5_IniFileReader(gsAppPath & "\Pref.xml")
-               oIniObj.SetIniValue("database", "use_autoselect", gbUseAutoselect.ToString)
+               oIniObj.SetIniValue("general", "use_autoselect", gbUseAutoselect.ToString)
                oIniObj.OutputFilename = gsAppPath & "\Pref.xml"
                oIniObj.Save()
                oIniObj = Nothing

@@ -30,9 +30,9 @@ Partial Public Class frmCalculates
     ''' the current culture.
     ''' </summary>
     Private msTimeStamp As String = Format(Now, "yyyy-MMM-dd H-mm-ss")
-    Private msLogFile As String = gsAppPath & "\bin\templates\Log_Calculate.xls"
+    Private msLogFile As String = gsAppPath & "\Bin\Templates\Log_Calculate.xls"
     Private msTempLogFile As String = ""
-    Private msDEFile As String = gsAppPath & "\bin\templates\DataEntry.xls"
+    Private msDEFile As String = gsAppPath & "\Bin\Templates\DataEntry.xls"
     ''' <summary>
     ''' Field initializers run in declaration order, so msTimeStamp must stay declared above
     ''' this line or the name would get an empty stamp; the stamp has one-second resolution, so

@@ -36,8 +36,8 @@ Partial Public Class frmGraphWizard
             ' Excel automation calls run under en-US. The user's culture is restored in the
             ' Finally block.
             currentThread.CurrentCulture = New System.Globalization.CultureInfo("en-US")
-            If Not System.IO.Directory.Exists(strTempPath) Then
-                System.IO.Directory.CreateDirectory(strTempPath)
+            If Not System.IO.Directory.Exists(strTempPath & "Temp") Then
+                System.IO.Directory.CreateDirectory(strTempPath & "Temp")
             End If
             ' Overwrites any earlier Graph.xls, so every run starts from a fresh copy of the
             ' template.

@@ -579,20 +579,20 @@ Public Class frmHome
         ' A missing mandatory image here stops the rest of the block, including the caption
         ' centering. Only the two bottom banners are optional.
         Try
-            pnlClscCenterMiddle.BackgroundImage = Image.FromFile(gsFldrAdaptaionImages & "ClassicView\prelude.jpg")
-            picLogo.Image = Image.FromFile(gsFldrAdaptaionImages & "ClassicView\bannerleft.gif")
+            pnlClscCenterMiddle.BackgroundImage = Image.FromFile(gsFldrAdaptaionImages & "ClassicView/prelude.jpg")
+            picLogo.Image = Image.FromFile(gsFldrAdaptaionImages & "ClassicView/bannerleft.gif")
             SetImagePositioning()
             If IO.File.Exists(gsFldrAdaptaionImages & "ClassicView\BannerBottom.gif") Then
-                picBottom1.Image = Image.FromFile(gsFldrAdaptaionImages & "ClassicView\BannerBottom.gif")
+                picBottom1.Image = Image.FromFile(gsFldrAdaptaionImages & "ClassicView/BannerBottom.gif")
             End If
             If IO.File.Exists(gsFldrAdaptaionImages & "ClassicView\BannerBottom_Link.gif") Then
-                picBottom2.Image = Image.FromFile(gsFldrAdaptaionImages & "ClassicView\BannerBottom_Link.gif")
+                picBottom2.Image = Image.FromFile(gsFldrAdaptaionImages & "ClassicView/BannerBottom_Link.gif")
             End If
 
-            picIndicator.Image = Image.FromFile(gsFldrAdaptaionImages & "ClassicView\SPLASH_Indicator.gif")
-            picTime.Image = Image.FromFile(gsFldrAdaptaionImages & "ClassicView\SPLASH_Years.gif")
-            picArea.Image = Image.FromFile(gsFldrAdaptaionImages & "ClassicView\SPLASH_Area.gif")
-            picData.Image = Image.FromFile(gsFldrAdaptaionImages & "ClassicView\SPLASH_Data.gif")
+            picIndicator.Image = Image.FromFile(gsFldrAdaptaionImages & "ClassicView/SPLASH_Indicator.gif")
+            picTime.Image = Image.FromFile(gsFldrAdaptaionImages & "ClassicView/SPLASH_Years.gif")
+            picArea.Image = Image.FromFile(gsFldrAdaptaionImages & "ClassicView/SPLASH_Area.gif")
+            picData.Image = Image.FromFile(gsFldrAdaptaionImages & "ClassicView/SPLASH_Data.gif")
 
             ' Centers each caption under its picture, 2 pixels below it. With picIndicator at Left
             ' 483, width 51, and a caption 54 wide, Left = 483 + (51 - 54) / 2 = 481.5, which VB
@@ -636,7 +636,7 @@ Public Class frmHome
             End If
         End If
 
-        picBanner_New.Image = Image.FromFile(gsFldrAdaptaionImages & "logos\bannerleft.gif")
+        picBanner_New.Image = Image.FromFile(gsFldrAdaptaionImages & "logos/bannerleft.gif")
 
         ' top_.png is made from bottom.png and bottom_.png from top.png, so the displayed top and
         ' bottom are swapped. Copies are made only when missing, so replacing top.png or
@@ -649,19 +649,19 @@ Public Class frmHome
             IO.File.Copy(gsFldrAdaptaionImages & "homepage\top.png", gsFldrAdaptaionImages & "homepage\bottom_.png")
         End If
         Try
-            picNewD.Image = Image.FromFile(gsFldrAdaptaionImages & "homepage\top_.png")
-            picNewB.Image = Image.FromFile(gsFldrAdaptaionImages & "homepage\bottom_.png")
+            picNewD.Image = Image.FromFile(gsFldrAdaptaionImages & "homepage/top_.png")
+            picNewB.Image = Image.FromFile(gsFldrAdaptaionImages & "homepage/bottom_.png")
         Catch Ex As Exception
             ShowErrorMessage(Ex)
         End Try
 
         ' Under right-to-left the side images trade places, so the frame mirrors.
         If gbRTL Then
-            picNewA.Image = Image.FromFile(gsFldrAdaptaionImages & "homepage\right.png")
-            picNewC.Image = Image.FromFile(gsFldrAdaptaionImages & "homepage\left.png")
+            picNewA.Image = Image.FromFile(gsFldrAdaptaionImages & "homepage/right.png")
+            picNewC.Image = Image.FromFile(gsFldrAdaptaionImages & "homepage/left.png")
         Else
-            picNewA.Image = Image.FromFile(gsFldrAdaptaionImages & "homepage\left.png")
-            picNewC.Image = Image.FromFile(gsFldrAdaptaionImages & "homepage\right.png")
+            picNewA.Image = Image.FromFile(gsFldrAdaptaionImages & "homepage/left.png")
+            picNewC.Image = Image.FromFile(gsFldrAdaptaionImages & "homepage/right.png")
         End If
         Try
             If gbShowClassicImages Then
@@ -741,7 +741,7 @@ Public Class frmHome
     ''' </summary>
     Private Sub LoadHomeButtons()
         Dim oBtns As DIHomePageButtons
-        Dim sImgPath As String = gsFldrAdaptaionImages & "Buttons\"
+        Dim sImgPath As String = gsFldrAdaptaionImages & "Buttons/"
         Dim sImgName As String = ""
         Dim objGrahics As Drawing.Graphics
         Dim objFont As Drawing.Font

@@ -556,10 +556,10 @@ Public Class frmMain
     ''' each file locked while its image exists, and a missing file throws.
     ''' </summary>
     Private Sub CustomizeScreen()
-        picBanner.Image = System.Drawing.Image.FromFile(gsFldrAdaptaionImages & "logos\Product_banner.png")
-        pnlNavLeftBottom.BackgroundImage = System.Drawing.Image.FromFile(gsFldrAdaptaionImages & "NavigationBar\bottom_bar.gif")
-        pnlNavRightBottom.BackgroundImage = System.Drawing.Image.FromFile(gsFldrAdaptaionImages & "NavigationBar\bottom_bar.gif")
-        pnlNavCenterBottom.BackgroundImage = System.Drawing.Image.FromFile(gsFldrAdaptaionImages & "NavigationBar\bottom_bar.gif")
+        picBanner.Image = System.Drawing.Image.FromFile(gsFldrAdaptaionImages & "logos/Product_banner.png")
+        pnlNavLeftBottom.BackgroundImage = System.Drawing.Image.FromFile(gsFldrAdaptaionImages & "NavigationBar/bottom_bar.gif")
+        pnlNavRightBottom.BackgroundImage = System.Drawing.Image.FromFile(gsFldrAdaptaionImages & "NavigationBar/bottom_bar.gif")
+        pnlNavCenterBottom.BackgroundImage = System.Drawing.Image.FromFile(gsFldrAdaptaionImages & "NavigationBar/bottom_bar.gif")
 
         SetNavigationBarImages(2, picNavIndLeft, pnlNavIndCenter, picNavIndRight)
         SetNavigationBarImages(2, picNavTimeLeft, pnlNavTimeCenter, picNavTimeRight)
@@ -954,21 +954,21 @@ Public Class frmMain
         oRightPic.SuspendLayout()
 
         If iMode = 2 Then
-            oLeftPic.Image = System.Drawing.Image.FromFile(sFolderPath + "\Button_Normal_Item_Left_Bar.gif")
+            oLeftPic.Image = System.Drawing.Image.FromFile(sFolderPath + "/Button_Normal_Item_Left_Bar.gif")
             oLeftPic.Cursor = Cursors.Hand
 
-            oCenterPnl.BackgroundImage = System.Drawing.Image.FromFile(sFolderPath + "\Button_Normal_Item_BG_Bar.gif")
+            oCenterPnl.BackgroundImage = System.Drawing.Image.FromFile(sFolderPath + "/Button_Normal_Item_BG_Bar.gif")
             oCenterPnl.Cursor = Cursors.Hand
 
-            oRightPic.Image = System.Drawing.Image.FromFile(sFolderPath + "\Button_Normal_Item_Right_Bar.gif")
+            oRightPic.Image = System.Drawing.Image.FromFile(sFolderPath + "/Button_Normal_Item_Right_Bar.gif")
         ElseIf iMode = 1 Then
-            oLeftPic.Image = System.Drawing.Image.FromFile(sFolderPath + "\Button_Sel_Item_Left_Bar.gif")
+            oLeftPic.Image = System.Drawing.Image.FromFile(sFolderPath + "/Button_Sel_Item_Left_Bar.gif")
             oLeftPic.Cursor = Cursors.Default
 
-            oCenterPnl.BackgroundImage = System.Drawing.Image.FromFile(sFolderPath + "\Button_Sel_Item_BG_Bar.gif")
+            oCenterPnl.BackgroundImage = System.Drawing.Image.FromFile(sFolderPath + "/Button_Sel_Item_BG_Bar.gif")
             oCenterPnl.Cursor = Cursors.Default
 
-            oRightPic.Image = System.Drawing.Image.FromFile(sFolderPath + "\Button_Sel_Item_Right_Bar.gif")
+            oRightPic.Image = System.Drawing.Image.FromFile(sFolderPath + "/Button_Sel_Item_Right_Bar.gif")
 
             oLeftPic.ResumeLayout()
             oCenterPnl.ResumeLayout()

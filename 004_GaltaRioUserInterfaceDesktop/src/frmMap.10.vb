@@ -67,7 +67,7 @@ Partial Public Class frmMap
 				obtn.Tag = ilayer
 				obtn.Cursor = Cursors.Hand
 				AddHandler obtn.Click, AddressOf xptbsFeatures_Click
-				obtn.BackgroundImage = Image.FromFile([Global].gsFldrMapImages & "Layer\custom_feature.gif")
+				obtn.BackgroundImage = Image.FromFile([Global].gsFldrMapImages & "Layer/custom_feature.gif")
 
 				'layer label
 				Dim olbl As New Label
@@ -132,11 +132,11 @@ Partial Public Class frmMap
 
 			Select Case olayer.LayerType
 				Case ShapeType.Point, ShapeType.MultiPoint, ShapeType.ChartLayer
-					obtn.BackgroundImage = Image.FromFile([Global].gsFldrMapImages & "Layer\Point_Custom.gif")
+					obtn.BackgroundImage = Image.FromFile([Global].gsFldrMapImages & "Layer/Point_Custom.gif")
 				Case ShapeType.Polyline, ShapeType.PolylineZ, ShapeType.Polyline_Vector
-					obtn.BackgroundImage = Image.FromFile([Global].gsFldrMapImages & "Layer\Line_Custom.gif")
+					obtn.BackgroundImage = Image.FromFile([Global].gsFldrMapImages & "Layer/Line_Custom.gif")
 				Case ShapeType.Polygon, ShapeType.Polygon_Vector, ShapeType.SimplePolygon_Vector
-					obtn.BackgroundImage = Image.FromFile([Global].gsFldrMapImages & "Layer\Polygon_Custom.gif")
+					obtn.BackgroundImage = Image.FromFile([Global].gsFldrMapImages & "Layer/Polygon_Custom.gif")
 			End Select
 
 			'layer label

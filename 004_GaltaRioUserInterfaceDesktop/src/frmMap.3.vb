@@ -366,7 +366,7 @@ Partial Public Class frmMap
                     pnlStep1DotDensity.Visible = False
                     pnlStep1ChartSetting.Visible = False
 
-                    lblThemeType.Image = System.Drawing.Image.FromFile(gsFldrMapImages & "Theme\Color.png")
+                    lblThemeType.Image = System.Drawing.Image.FromFile(gsFldrMapImages & "Theme/Color.png")
 
                     lblBorder.Visible = True
                     lblBorderColor.Visible = True
@@ -384,7 +384,7 @@ Partial Public Class frmMap
                     pnlStep1DotDensity.Visible = False
                     pnlStep1ChartSetting.Visible = False
 
-                    lblThemeType.Image = System.Drawing.Image.FromFile(gsFldrMapImages & "Theme\Hatch.png")
+                    lblThemeType.Image = System.Drawing.Image.FromFile(gsFldrMapImages & "Theme/Hatch.png")
 
                     lblBorder.Visible = True
                     lblBorderColor.Visible = True
@@ -404,7 +404,7 @@ Partial Public Class frmMap
                     pnlStep1DotDensity.Visible = False
                     pnlStep1ChartSetting.Visible = False
 
-                    lblThemeType.Image = System.Drawing.Image.FromFile(gsFldrMapImages & "Theme\Symbol.png")
+                    lblThemeType.Image = System.Drawing.Image.FromFile(gsFldrMapImages & "Theme/Symbol.png")
 
                     lblBorder.Visible = False
                     lblBorderColor.Visible = False
@@ -422,7 +422,7 @@ Partial Public Class frmMap
                     pnlStep1DotDensity.Visible = False
                     pnlStep1ChartSetting.Visible = False
 
-                    lblThemeType.Image = System.Drawing.Image.FromFile(gsFldrMapImages & "Theme\Label.png")
+                    lblThemeType.Image = System.Drawing.Image.FromFile(gsFldrMapImages & "Theme/Label.png")
 
                     lblBorder.Visible = False
                     lblBorderColor.Visible = False
@@ -453,7 +453,7 @@ Partial Public Class frmMap
                     pnlStep1DotDensity.Visible = True
                     pnlStep1ChartSetting.Visible = False
 
-                    lblThemeType.Image = System.Drawing.Image.FromFile(gsFldrMapImages & "Theme\DotDensity.png")
+                    lblThemeType.Image = System.Drawing.Image.FromFile(gsFldrMapImages & "Theme/DotDensity.png")
                     btnLoadLegend.Visible = False
                     btnSaveLegend.Visible = False
                     btnResetLegend.Visible = False
@@ -461,7 +461,7 @@ Partial Public Class frmMap
 
                 Case Galtario.Userinterface.Mapping.ThemeType.Chart
                     SetChart(oTheme)
-                    lblThemeType.Image = System.Drawing.Image.FromFile(gsFldrMapImages & "Theme\Chart.png")
+                    lblThemeType.Image = System.Drawing.Image.FromFile(gsFldrMapImages & "Theme/Chart.png")
                     pnlStep1ColorSetting.Visible = False
                     pnlStep1DotDensity.Visible = False
                     pnlStep1ChartSetting.Visible = True

@@ -483,6 +483,8 @@ IgnoreAll:
 
         Dim ptPoint As PointF
 
+        ' The map is built on the first activation; a move before it has nothing to show.
+        If IsNothing(mo_Map) Then Exit Sub
         ' While an inset is selected, mouse moves over the map are ignored.
         If mo_Map.Insets.SelIndex <> -1 Then
             Exit Sub
@@ -523,6 +525,109 @@ IgnoreAll:
             ' shown is the value from the last paint.
             lblCoords.Text = IIf(ptPoint.X > 180, ptPoint.X - 360, ptPoint.X) & " , " & ptPoint.Y & "   " & mi_Distance & " Km"
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Starts what MouseMove and MouseUp finish: the zoom rectangle over a frozen map, the pan
+    ''' drag of the map image, picking up the label or chart under the mouse to nudge, and the
+    ''' custom buffer's points (a right click ends the buffer and adds its layer).
+    ''' </summary>
+    Private Sub picMap_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles picMap.MouseDown
+        Dim arData() As String
+        Dim oTheme As Galtario.Userinterface.Mapping.Theme
+        Dim oLayer As Galtario.Userinterface.Mapping.Layer
+
+        If mo_Map.Insets.SelIndex <> -1 Then
+            Exit Sub
+        End If
+
+        mi_MouseX = eventArgs.X
+        mi_MouseY = eventArgs.Y
+
+        Select Case meMapAction
+            Case MapAction.ZoomToRectangle
+                ' The rectangle grows from the press point over a still picture of the map.
+                mb_Paint = False
+                SetMapImage()
+                lblDrag.Image = Nothing
+                lblDrag.Text = ""
+                lblDrag.AutoSize = False
+                lblDrag.BorderStyle = BorderStyle.FixedSingle
+                lblDrag.SetBounds(eventArgs.X, eventArgs.Y, 0, 0)
+                lblDrag.Visible = True
+                lblDrag.BringToFront()
+
+            Case MapAction.Pan
+                ' The map's picture is dragged on lblDrag while the map itself stays blank.
+                mb_Paint = False
+                SetMapImage()
+                lblDrag.Image = picMap.Image
+                picMap.Image = Nothing
+                lblDrag.Text = ""
+                lblDrag.AutoSize = False
+                lblDrag.BorderStyle = BorderStyle.None
+                lblDrag.SetBounds(picMap.Left, picMap.Top, picMap.Width, picMap.Height)
+                lblDrag.Visible = True
+                lblDrag.BringToFront()
+                picMap.Cursor = New Cursor(gsFldrMapImages & "\Pan_Down.cur")
+
+            Case MapAction.LabelNudging
+                ' GetArea gives the layer id, area id and area name under the mouse.
+                arData = mo_Map.GetArea(eventArgs.X, eventArgs.Y, "")
+                If IsNothing(arData(1)) Then Exit Sub
+                ms_LableLayerId = arData(0)
+                ms_LabelAreaId = arData(1)
+                oLayer = mo_Map.Layers.Item(ms_LableLayerId)
+                oTheme = mo_Map.Themes.GetActiveTheme
+
+                mb_Paint = False
+                SetMapImage()
+                lblDrag.Image = Nothing
+                lblDrag.BorderStyle = BorderStyle.FixedSingle
+                If Not IsNothing(oTheme) AndAlso oTheme.Type = ThemeType.Chart Then
+                    ' A chart is moved by its bottom-center, which MouseMove keeps at the mouse.
+                    ms_ThemeId = oTheme.ID
+                    lblDrag.Text = ""
+                    lblDrag.AutoSize = False
+                    lblDrag.SetBounds(eventArgs.X - oTheme.ChartSize, eventArgs.Y - oTheme.ChartSize * 2, oTheme.ChartSize * 2, oTheme.ChartSize * 2)
+                    mi_ChartLabelBuffer = lblDrag.Height / 2
+                    mb_ChartNudging = True
+                Else
+                    lblDrag.AutoSize = True
+                    If oLayer.ModifiedLabels.ContainsKey(ms_LabelAreaId) Then
+                        lblDrag.Text = CType(oLayer.ModifiedLabels(ms_LabelAreaId), CustomLabel).Caption
+                    Else
+                        lblDrag.Text = mo_Map.GetLabel(oLayer, oLayer.Records(ms_LabelAreaId), oTheme)
+                    End If
+                    lblDrag.Font = oLayer.LabelFont
+                    lblDrag.ForeColor = oLayer.LabelColor
+                    lblDrag.Left = eventArgs.X - lblDrag.Width / 2
+                    lblDrag.Top = eventArgs.Y - lblDrag.Height / 2
+                    mb_LabelNudging = True
+                End If
+                lblDrag.Visible = True
+                lblDrag.BringToFront()
+
+            Case MapAction.Buffer
+                If eventArgs.Button = MouseButtons.Right Then
+                    ' The points clicked so far become the buffer layer.
+                    If Not IsNothing(moBufferPts) Then
+                        CreateBufferLayer()
+                        Call SetLayerLegend()
+                    End If
+                    moBufferPts = Nothing
+                    meMapAction = MapAction.Pointer
+                    Call ResetMapActionButton()
+                Else
+                    If IsNothing(moBufferPts) Then
+                        ReDim moBufferPts(0)
+                    Else
+                        ReDim Preserve moBufferPts(moBufferPts.Length)
+                    End If
+                    moBufferPts(moBufferPts.Length - 1) = New PointF(eventArgs.X, eventArgs.Y)
+                End If
+                picMap.Refresh()
+        End Select
     End Sub
 
     Private Sub picMap_MouseUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles picMap.MouseUp

@@ -153,9 +153,9 @@ Partial Public Class frmMap
                             If oTheme.Type = Galtario.Userinterface.Mapping.ThemeType.Choropleth Then
                                 ' gsFldrMapImages must end with a path separator. Image.FromFile
                                 ' throws FileNotFoundException if the icon file is absent.
-                                oBtnTheme.BackgroundImage = Image.FromFile(gsFldrMapImages & "Theme" & "\Color.png")
+                                oBtnTheme.BackgroundImage = Image.FromFile(gsFldrMapImages & "Theme" & "/Color.png")
                             ElseIf oTheme.Type = Galtario.Userinterface.Mapping.ThemeType.HatchTheme Then
-                                oBtnTheme.BackgroundImage = Image.FromFile(gsFldrMapImages & "Theme" & "\Hatch.png")
+                                oBtnTheme.BackgroundImage = Image.FromFile(gsFldrMapImages & "Theme" & "/Hatch.png")
                             End If
                             ' Places the border row below the last legend row. With 4 legends the
                             ' last swatch sits at 4 * 15 + 2 = 62, ending at 75, and this row
@@ -232,9 +232,9 @@ Partial Public Class frmMap
                             oPnlLeg.Controls.Add(nudBddrSize)
 
                         Case Galtario.Userinterface.Mapping.ThemeType.SymbolTheme
-                            oBtnTheme.BackgroundImage = Image.FromFile(gsFldrMapImages & "Theme" & "\Symbol.png")
+                            oBtnTheme.BackgroundImage = Image.FromFile(gsFldrMapImages & "Theme" & "/Symbol.png")
                         Case Galtario.Userinterface.Mapping.ThemeType.LabelTheme
-                            oBtnTheme.BackgroundImage = Image.FromFile(gsFldrMapImages & "Theme" & "\Label.png")
+                            oBtnTheme.BackgroundImage = Image.FromFile(gsFldrMapImages & "Theme" & "/Label.png")
                     End Select
 
                 Case Galtario.Userinterface.Mapping.ThemeType.DotDensity
@@ -275,7 +275,7 @@ Partial Public Class frmMap
                     oLblLegendName.AutoSize = True
                     oLblLegendName.TextAlign = ContentAlignment.MiddleCenter
                     oPnlLeg.Controls.Add(oLblLegendName)
-                    oBtnTheme.BackgroundImage = Image.FromFile(gsFldrMapImages & "Theme" & "\DotDensity.png")
+                    oBtnTheme.BackgroundImage = Image.FromFile(gsFldrMapImages & "Theme" & "/DotDensity.png")
 
                 Case Galtario.Userinterface.Mapping.ThemeType.ChartTheme
                     iCount = 0
@@ -327,7 +327,7 @@ Partial Public Class frmMap
                             iCount = iCount + 1
                         End If
                     Next
-                    oBtnTheme.BackgroundImage = Image.FromFile(gsFldrMapImages & "Theme" & "\Chart.png")
+                    oBtnTheme.BackgroundImage = Image.FromFile(gsFldrMapImages & "Theme" & "/Chart.png")
 
             End Select
 

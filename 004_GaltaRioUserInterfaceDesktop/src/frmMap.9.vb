@@ -480,17 +480,17 @@ Partial Public Class frmMap
                             ' Image.FromFile throws when an icon file is missing. The legend is
                             ' then left empty, because the cleared task box gets the panel only at
                             ' the end.
-                            oButton.BackgroundImage = System.Drawing.Image.FromFile(gsFldrMapImages & "Layer\Point.gif")
+                            oButton.BackgroundImage = System.Drawing.Image.FromFile(gsFldrMapImages & "Layer/Point.gif")
                         Case Mapping.ShapeType.MIFCustom
-                            oButton.BackgroundImage = System.Drawing.Image.FromFile(gsFldrMapImages & "Layer\Point_custom.gif")
+                            oButton.BackgroundImage = System.Drawing.Image.FromFile(gsFldrMapImages & "Layer/Point_Custom.gif")
                         Case Mapping.ShapeType.shp
-                            oButton.BackgroundImage = System.Drawing.Image.FromFile(gsFldrMapImages & "Layer\Line.gif")
+                            oButton.BackgroundImage = System.Drawing.Image.FromFile(gsFldrMapImages & "Layer/Line.gif")
                         Case Mapping.ShapeType.shpCustom
-                            oButton.BackgroundImage = System.Drawing.Image.FromFile(gsFldrMapImages & "Layer\Line_custom.gif")
+                            oButton.BackgroundImage = System.Drawing.Image.FromFile(gsFldrMapImages & "Layer/Line_Custom.gif")
                         Case Mapping.ShapeType.TAB
-                            oButton.BackgroundImage = System.Drawing.Image.FromFile(gsFldrMapImages & "Layer\Polygon.gif")
+                            oButton.BackgroundImage = System.Drawing.Image.FromFile(gsFldrMapImages & "Layer/Polygon.gif")
                         Case Mapping.ShapeType.TABCustom, Mapping.ShapeType.Image
-                            oButton.BackgroundImage = System.Drawing.Image.FromFile(gsFldrMapImages & "Layer\Polygon_custom.gif")
+                            oButton.BackgroundImage = System.Drawing.Image.FromFile(gsFldrMapImages & "Layer/Polygon_Custom.gif")
                     End Select
 
                     oPanel.Controls.Add(oCheckbox)

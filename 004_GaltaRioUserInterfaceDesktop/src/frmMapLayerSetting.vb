@@ -674,20 +674,20 @@ Public Class frmMapLayerSetting
             Select Case mo_CurrentLayer.LayerType
                 ' Image.FromFile throws if the icon file is missing from gsFldrMapImages.
                 Case ShapeType.Point
-                    lblLayerType.BackgroundImage = Image.FromFile(gsFldrMapImages & "layer\point.gif")
+                    lblLayerType.BackgroundImage = Image.FromFile(gsFldrMapImages & "Layer/Point.gif")
                 Case ShapeType.PointCustom, ShapeType.PointFeature
-                    lblLayerType.BackgroundImage = Image.FromFile(gsFldrMapImages & "layer\point_custom.gif")
+                    lblLayerType.BackgroundImage = Image.FromFile(gsFldrMapImages & "Layer/Point_Custom.gif")
                 Case ShapeType.PolyLine
-                    lblLayerType.BackgroundImage = Image.FromFile(gsFldrMapImages & "layer\line.gif")
+                    lblLayerType.BackgroundImage = Image.FromFile(gsFldrMapImages & "Layer/Line.gif")
                 Case ShapeType.PolyLineCustom, ShapeType.PolyLineFeature
-                    lblLayerType.BackgroundImage = Image.FromFile(gsFldrMapImages & "layer\line_custom.gif")
+                    lblLayerType.BackgroundImage = Image.FromFile(gsFldrMapImages & "Layer/Line_Custom.gif")
                 Case ShapeType.Polygon
-                    lblLayerType.BackgroundImage = Image.FromFile(gsFldrMapImages & "layer\polygon.gif")
+                    lblLayerType.BackgroundImage = Image.FromFile(gsFldrMapImages & "Layer/Polygon.gif")
                 Case ShapeType.PolygonCustom, ShapeType.PolygonFeature, ShapeType.PolygonBuffer
-                    lblLayerType.BackgroundImage = Image.FromFile(gsFldrMapImages & "layer\polygon_custom.gif")
+                    lblLayerType.BackgroundImage = Image.FromFile(gsFldrMapImages & "Layer/Polygon_Custom.gif")
             End Select
         ElseIf mi_Mode = 1 Then
-            lblLayerType.BackgroundImage = Image.FromFile(gsFldrMapImages & "layer\polygon_custom.gif")
+            lblLayerType.BackgroundImage = Image.FromFile(gsFldrMapImages & "Layer/Polygon_Custom.gif")
         End If
 
         lblMarkerStyle.Text = GetLngStringValue(oXmlLang, "MARKERSTYLE")

@@ -163,7 +163,7 @@ Partial Public Class frmTable1
                 moStatusBar.progressBar.Value = 20
 
                 '----- Here Create mxlBook and Excel file look-up
-                mxlBook = mxlApp.Workbooks.Open(sFldrStock & "temp\Table" & msDateTimeStamp & ".xls")
+                mxlBook = mxlApp.Workbooks.Open(sFldrStock & "Temp\Table" & msDateTimeStamp & ".xls")
                 '----- End Creating of mxlBook and Excel file look-up
 
                 moStatusBar.progressBar1.Value = 1

@@ -340,6 +340,57 @@ Partial Public Class frmTable1
 
     End Sub
 
+    ''' <summary>
+    ''' Colours the data cells of sheet iSheetIndex by the indicator ranges of moRangeTable, as
+    ''' the graph wizard does. A data cell belongs to an indicator when one of its row labels
+    ''' (the lstRows columns) or column headers (rows 4 to 3 + lstColumns count) starts with the
+    ''' indicator name. Its value is the part before FOOTNOTES_DELIMITER; both bounds are
+    ''' inclusive and later ranges overwrite earlier overlapping ones.
+    ''' </summary>
+    Private Sub ApplyColors(ByVal iRows As Integer, ByVal iColumns As Integer, ByVal ArrTable(,) As String, ByVal iSheetIndex As Integer)
+        Try
+            Dim dFromValue As Double = 0
+            Dim dTovalue As Double = 0
+            Dim sColor As String = ""
+            Dim sIndName As String = ""
+            Dim sValue As String
+            Dim irowcount As Integer
+            Dim icolcount As Integer
+            Dim iLabel As Integer
+            Dim bIndicator As Boolean
+
+            For Each oDatarow As DataRow In moRangeTable.Rows
+                dFromValue = oDatarow("RangeFrom")
+                dTovalue = oDatarow("RangeTo")
+                sColor = oDatarow("Color")
+                sIndName = oDatarow("IndicatorName")
+
+                ' The array is zero-based: sheet row 5 + lstColumns count (the first data row)
+                ' is array row 4 + lstColumns count.
+                For irowcount = 4 + lstColumns.Items.Count To Math.Min(iRows, ArrTable.GetUpperBound(0) + 1) - 1
+                    For icolcount = lstRows.Items.Count To Math.Min(iColumns, ArrTable.GetUpperBound(1) + 1) - 1
+                        bIndicator = False
+                        For iLabel = 0 To lstRows.Items.Count - 1
+                            If InStr(ArrTable(irowcount, iLabel), sIndName, CompareMethod.Text) = 1 Then bIndicator = True
+                        Next
+                        For iLabel = 3 To 2 + lstColumns.Items.Count
+                            If InStr(ArrTable(iLabel, icolcount), sIndName, CompareMethod.Text) = 1 Then bIndicator = True
+                        Next
+                        If bIndicator AndAlso Not IsNothing(ArrTable(irowcount, icolcount)) Then
+                            sValue = Split(ArrTable(irowcount, icolcount), FOOTNOTES_DELIMITER)(0)
+                            If IsNumeric(sValue) AndAlso CDbl(sValue) >= dFromValue AndAlso CDbl(sValue) <= dTovalue Then
+                                With mxlBook.Sheets(iSheetIndex)
+                                    .Range(.Cells(irowcount + 1, icolcount + 1), .Cells(irowcount + 1, icolcount + 1)).Interior.Color = System.Drawing.ColorTranslator.ToOle(System.Drawing.ColorTranslator.FromHtml(sColor))
+                                End With
+                            End If
+                        End If
+                    Next
+                Next
+            Next
+        Catch excp As Exception
+        End Try
+    End Sub
+
 
 #End Region
 

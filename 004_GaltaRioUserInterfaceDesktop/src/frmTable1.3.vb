@@ -382,7 +382,7 @@ Partial Public Class frmTable1 : Inherits RTLForm
 		' The whole loop sits inside one Try, so the first file that cannot be deleted stops
 		' the rest from being removed.
 		Try
-			Dim TempDI As IO.DirectoryInfo = New IO.DirectoryInfo(gsFldrStock & "temp")
+			Dim TempDI As IO.DirectoryInfo = New IO.DirectoryInfo(gsFldrStock & "Temp")
 			For Each fi In TempDI.GetFiles("table*.xls")
 				fi.Delete()
 			Next

@@ -13,7 +13,7 @@ Namespace Global.DI5_XPControls.Forms.Controls
     ''' Button painted with a vertical gradient: BackColor1 to BackColor2 at rest, HoverColor1 to
     ''' HoverColor2 under the mouse and ClickColor1 to ClickColor2 while pressed. While it has the
     ''' focus it is drawn as selected (SelectedColor and SelectedHoverColor pairs). The border takes
-    ''' BorderNormalColor, BorderHoverColor when BorderHover is on, and BorderSelectedColor when
+    ''' BorderNormalColor (none when BorderNormal is off), BorderHoverColor when BorderHover is on, and BorderSelectedColor when
     ''' BorderSelected is on. Image is drawn at ImageAlign, the caption at TextAlign.
     ''' </summary>
     <System.ComponentModel.DefaultEvent("Click")> _
@@ -42,6 +42,7 @@ Namespace Global.DI5_XPControls.Forms.Controls
         Private moBorderSelectedColor As Color = Color.Navy
         Private moHoverForeColor As Color = Color.Empty
         Private mbBorderHover As Boolean = True
+        Private mbBorderNormal As Boolean = True
         Private mbBorderSelected As Boolean = False
         Private moImage As Image
         Private meImageAlign As ContentAlignment = ContentAlignment.MiddleLeft
@@ -188,6 +189,16 @@ Namespace Global.DI5_XPControls.Forms.Controls
             End Get
             Set(ByVal value As Boolean)
                 mbBorderHover = value : Invalidate()
+            End Set
+        End Property
+
+        ''' <summary>Whether the border is drawn in BorderNormalColor when neither hovered nor selected.</summary>
+        Public Property BorderNormal() As Boolean
+            Get
+                Return mbBorderNormal
+            End Get
+            Set(ByVal value As Boolean)
+                mbBorderNormal = value : Invalidate()
             End Set
         End Property
 
@@ -360,6 +371,8 @@ Namespace Global.DI5_XPControls.Forms.Controls
                 oBorder = moBorderSelectedColor
             ElseIf mbBorderHover AndAlso meState <> ButtonState.Normal Then
                 oBorder = moBorderHoverColor
+            ElseIf Not mbBorderNormal Then
+                Return
             End If
             Using pen As New Pen(oBorder)
                 g.DrawRectangle(pen, 0, 0, rc.Width - 1, rc.Height - 1)

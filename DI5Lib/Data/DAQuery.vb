@@ -23,9 +23,10 @@ Namespace Global.DI5_DAQuery
         ''' <summary>
         ''' The languages of the database whose prefix is sPrefix (without the underscore):
         ''' Language_Name, Language_Code, Language_Default; only the default one when bDefaultOnly.
+        ''' The table name takes no brackets, so that MySQL and PostgreSQL run it too.
         ''' </summary>
         Public Function GetDefaultLanguages(ByVal sPrefix As String, ByVal bDefaultOnly As Boolean) As String
-            Dim sSQL As String = "SELECT Language_Name, Language_Code, Language_Default FROM [" & sPrefix & "_Language]"
+            Dim sSQL As String = "SELECT Language_Name, Language_Code, Language_Default FROM " & sPrefix & "_Language"
             If bDefaultOnly Then sSQL &= " WHERE Language_Default = true"
             Return sSQL
         End Function

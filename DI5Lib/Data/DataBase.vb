@@ -118,11 +118,13 @@ Namespace Global.DI5_DB
         ''' Rewrites the Access-only syntax of the parts' SQL for SQLite:
         ''' SELECT @@IDENTITY -> last_insert_rowid(); SELECT ... INTO t FROM ... -> CREATE TABLE t AS
         ''' SELECT ... FROM ...; #MM/dd/yyyy# date literals -> 'yyyy-MM-dd'; SELECT [DISTINCT] TOP n
-        ''' ... -> SELECT [DISTINCT] ... LIMIT n. Access's Val() is a SQLite function (AccessVal).
+        ''' ... -> SELECT [DISTINCT] ... LIMIT n; DELETE * FROM -> DELETE FROM. Access's Val() is a SQLite
+        ''' function (AccessVal).
         ''' </summary>
         Public Shared Function AccessToSQLite(ByVal sSQL As String) As String
             Dim oMatch As Text.RegularExpressions.Match
             sSQL = Text.RegularExpressions.Regex.Replace(sSQL, "@@IDENTITY", "last_insert_rowid()", Text.RegularExpressions.RegexOptions.IgnoreCase)
+            sSQL = Text.RegularExpressions.Regex.Replace(sSQL, "^(\s*DELETE)\s+\*\s+(FROM\s)", "$1 $2", Text.RegularExpressions.RegexOptions.IgnoreCase)
             sSQL = Text.RegularExpressions.Regex.Replace(sSQL, "#(\d{1,2})/(\d{1,2})/(\d{4})#", _
                 Function(m As Text.RegularExpressions.Match) "'" & m.Groups(3).Value & "-" & m.Groups(1).Value.PadLeft(2, "0"c) & "-" & m.Groups(2).Value.PadLeft(2, "0"c) & "'")
             oMatch = Text.RegularExpressions.Regex.Match(sSQL, "^\s*SELECT\s+(.+?)\s+INTO\s+(\[[^\]]+\]|\S+)\s+(FROM\s.+)$", Text.RegularExpressions.RegexOptions.IgnoreCase Or Text.RegularExpressions.RegexOptions.Singleline)

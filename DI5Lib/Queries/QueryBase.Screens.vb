@@ -16,6 +16,7 @@ Namespace Global.Galtario.Userinterface.Queries
         ''' </summary>
         Private Const DATAVIEW_COLUMNS As String = "D.Data_NId, D.IUSNId, IUS.Indicator_NId, I.Indicator_Name, I.Indicator_GId, I.Indicator_Global, " & _
             "IUS.Unit_NId, U.Unit_Name, U.Unit_GId, U.Unit_Global, IUS.Subgroup_Val_NId, S.Subgroup_Val, S.Subgroup_Val_GId, S.Subgroup_Val_Global, " & _
+            "S.Subgroup_Val_Age, S.Subgroup_Val_Sex, S.Subgroup_Val_Location, S.Subgroup_Val_Others, " & _
             "D.TimePeriod_NId, T.TimePeriod, D.Area_NId, A.Area_ID, A.Area_Name, A.Area_GId, A.Area_Level, A.Area_Global, " & _
             "D.Source_NId, SR.IC_NId, SR.IC_Name, SR.IC_Global, ICI.RecommendedSource, D.Data_Value, D.Data_Denominator, D.FootNote_NId, FN.FootNote, " & _
             "SGA.Subgroup_Name AS Subgroup_Age, SGA.Subgroup_Global AS Subgroup_Age_Global, SGS.Subgroup_Name AS Subgroup_Sex, SGS.Subgroup_Global AS Subgroup_Sex_Global, " & _
@@ -83,14 +84,11 @@ Namespace Global.Galtario.Userinterface.Queries
         End Function
 
         ''' <summary>
-        ''' The conceptual framework diagram (CF_FlowChart, AddFlow XML). The DevInfo schema read by
-        ''' the code holds no table for it, so the view has the column and no rows, and the
-        ''' indicator screen shows no diagram.
+        ''' The conceptual framework diagram: CF_FlowChart, AddFlow XML whose node Urls are the
+        ''' framework's IC_NIds.
         ''' </summary>
         Public Function Get_IC_CF() As DataView
-            Dim dtCF As New DataTable
-            dtCF.Columns.Add("CF_FlowChart", GetType(String))
-            Return dtCF.DefaultView
+            Return GetDataView("SELECT CF_FlowChart FROM " & Tbl("CF_FlowChart"))
         End Function
 
         ''' <summary>

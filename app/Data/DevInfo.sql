@@ -267,3 +267,14 @@ INSERT INTO UT_Area_Map (Area_Map_NId, Area_NId, Feature_Layer, Feature_Type_NId
 INSERT INTO UT_Area_Map (Area_Map_NId, Area_NId, Feature_Layer, Feature_Type_NId, Layer_NId) VALUES (4, 4, FALSE, -1, 2);
 INSERT INTO UT_Area_Map (Area_Map_NId, Area_NId, Feature_Layer, Feature_Type_NId, Layer_NId) VALUES (5, 5, FALSE, -1, 2);
 INSERT INTO UT_Area_Map (Area_Map_NId, Area_NId, Feature_Layer, Feature_Type_NId, Layer_NId) VALUES (6, 6, FALSE, -1, 2);
+-- The conceptual framework (IC_Type CF) and its diagram for the indicator screen: AddFlow XML (the
+-- form stubs/Lassalle/XMLFlow.vb reads) whose node Urls are the framework's IC_NIds.
+CREATE TABLE UT_CF_FlowChart (CF_NId INTEGER PRIMARY KEY AUTOINCREMENT, CF_FlowChart TEXT);
+INSERT INTO UT_Indicator_Classifications_en (IC_NId, IC_Parent_NId, IC_GId, IC_Name, IC_Global, IC_Info, IC_Type) VALUES (14, -1, 'CF_HUMANCAPITAL', 'Human capital', TRUE, '', 'CF');
+INSERT INTO UT_Indicator_Classifications_en (IC_NId, IC_Parent_NId, IC_GId, IC_Name, IC_Global, IC_Info, IC_Type) VALUES (15, -1, 'CF_INCOME', 'Income', TRUE, '', 'CF');
+INSERT INTO UT_Indicator_Classifications_IUS (IC_NId, IUSNId, RecommendedSource) VALUES (14, 2, FALSE);
+INSERT INTO UT_Indicator_Classifications_IUS (IC_NId, IUSNId, RecommendedSource) VALUES (14, 3, FALSE);
+INSERT INTO UT_Indicator_Classifications_IUS (IC_NId, IUSNId, RecommendedSource) VALUES (14, 4, FALSE);
+INSERT INTO UT_Indicator_Classifications_IUS (IC_NId, IUSNId, RecommendedSource) VALUES (14, 5, FALSE);
+INSERT INTO UT_Indicator_Classifications_IUS (IC_NId, IUSNId, RecommendedSource) VALUES (15, 1, FALSE);
+INSERT INTO UT_CF_FlowChart (CF_NId, CF_FlowChart) VALUES (1, '<Flow><Node Id="hc" Left="20" Top="20" Width="180" Height="40" Text="Human capital" Url="14" FillColor="White" DrawColor="Navy"/><Node Id="in" Left="20" Top="110" Width="180" Height="40" Text="Income" Url="15" FillColor="White" DrawColor="Navy"/><Link Org="hc" Dst="in"/></Flow>');

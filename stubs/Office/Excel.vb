@@ -198,9 +198,19 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
+        ''' <summary>The chart of the active chart sheet, else the chart last activated in the active workbook.</summary>
         Public ReadOnly Property ActiveChart() As Chart
             Get
-                Return moActiveChart
+                If ActiveWorkbook Is Nothing Then Return Nothing
+                Dim oChart As Chart = ActiveWorkbook.Charts.OnSheet(ActiveWorkbook.ActiveSheet.Sheet)
+                If oChart Is Nothing AndAlso moActiveChart IsNot Nothing AndAlso moActiveChart.Workbook Is ActiveWorkbook Then oChart = moActiveChart
+                Return oChart
+            End Get
+        End Property
+
+        Public ReadOnly Property Charts() As Charts
+            Get
+                Return ActiveWorkbook.Charts
             End Get
         End Property
 
@@ -362,6 +372,7 @@ Namespace Microsoft.Office.Interop.Excel
             msFullName = fullName
             Sheets = New Sheets(Me)
             Charts = New Charts(Me)
+            Charts.Restore()
         End Sub
 
         Public ReadOnly Property Application() As Application
@@ -415,6 +426,7 @@ Namespace Microsoft.Office.Interop.Excel
             If fileFormat IsNot Nothing AndAlso CInt(fileFormat) = XlFileFormat.xlWebArchive Then
                 WriteWebArchive(filename)
             Else
+                Charts.Store()
                 Xls.Save(filename)
                 msFullName = filename
             End If
@@ -422,6 +434,7 @@ Namespace Microsoft.Office.Interop.Excel
         End Sub
 
         Public Sub Save()
+            Charts.Store()
             Xls.Save(FullName)
             Saved = True
         End Sub
@@ -983,6 +996,40 @@ Namespace Microsoft.Office.Interop.Excel
             If oText.Length > 0 Then Clipboard.SetText(oText.ToString())
         End Sub
 
+        ''' <summary>Fills the destination block from this cell as the fill handle does: a formula's
+        ''' relative references move with each cell it lands in; a value is copied as it is.</summary>
+        Public Sub AutoFill(ByVal Destination As Object, Optional ByVal Type As Object = Nothing)
+            Dim oTo As Range = DirectCast(Destination, Range)
+            Dim sFormula As String = Cells0.Formula
+            For iRow As Integer = oTo.Row To oTo.LastRow
+                For iCol As Integer = oTo.Column To oTo.LastColumn
+                    Dim oCell As New Range(Worksheet, iRow, iCol, iRow, iCol)
+                    If Not sFormula.StartsWith("=") Then
+                        oCell.Cells0.Value = Cells0.Value
+                        Continue For
+                    End If
+                    Dim arrPtgs() As NPOI.SS.Formula.PTG.Ptg = NPOI.HSSF.Model.HSSFFormulaParser.Parse(sFormula.Substring(1), Xls.Book)
+                    For Each oPtg As NPOI.SS.Formula.PTG.Ptg In arrPtgs
+                        If TypeOf oPtg Is NPOI.SS.Formula.PTG.RefPtgBase Then
+                            With DirectCast(oPtg, NPOI.SS.Formula.PTG.RefPtgBase)
+                                If .IsRowRelative Then .Row += iRow - Row
+                                If .IsColRelative Then .Column += iCol - Column
+                            End With
+                        ElseIf TypeOf oPtg Is NPOI.SS.Formula.PTG.AreaPtgBase Then
+                            With DirectCast(oPtg, NPOI.SS.Formula.PTG.AreaPtgBase)
+                                If .IsFirstRowRelative Then .FirstRow += iRow - Row
+                                If .IsLastRowRelative Then .LastRow += iRow - Row
+                                If .IsFirstColRelative Then .FirstColumn += iCol - Column
+                                If .IsLastColRelative Then .LastColumn += iCol - Column
+                            End With
+                        End If
+                    Next
+                    oCell.Cells0.Formula = "=" & NPOI.HSSF.Model.HSSFFormulaParser.ToFormulaString(Xls.Book, arrPtgs)
+                Next
+            Next
+            Worksheet.Application.Refresh()
+        End Sub
+
         Public ReadOnly Property Comment() As Comment
             Get
                 Dim oComment As Comment = Nothing
@@ -1010,6 +1057,11 @@ Namespace Microsoft.Office.Interop.Excel
                 Return New Interior(Me)
             End Get
         End Property
+
+        ''' <summary>Some characters of the first cell's text, counted from 1 (their font).</summary>
+        Public Function Characters(Optional ByVal Start As Object = 1, Optional ByVal Length As Object = Nothing) As Characters
+            Return New Characters(Me, Cells0.GetCharacters(Math.Max(CInt(Start), 1) - 1, If(Length Is Nothing, Integer.MaxValue, CInt(Length))))
+        End Function
 
         Public ReadOnly Property Borders(Optional ByVal index As Object = Nothing) As Border
             Get
@@ -1141,11 +1193,30 @@ Namespace Microsoft.Office.Interop.Excel
 #End Region
     End Class
 
+    Public Class Characters
+        Private ReadOnly moRange As Range
+        Private ReadOnly moCharacters As SpreadsheetGear.ICharacters
+
+        Friend Sub New(ByVal range As Range, ByVal characters As SpreadsheetGear.ICharacters)
+            moRange = range
+            moCharacters = characters
+        End Sub
+
+        Public ReadOnly Property Font() As Font
+            Get
+                Return New Font(moRange, moCharacters)
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>The font of a range, or of some characters of its first cell.</summary>
     Public Class Font
         Private ReadOnly moRange As Range
+        Private ReadOnly moCharacters As SpreadsheetGear.ICharacters
 
-        Friend Sub New(ByVal range As Range)
+        Friend Sub New(ByVal range As Range, Optional ByVal characters As SpreadsheetGear.ICharacters = Nothing)
             moRange = range
+            moCharacters = characters
         End Sub
 
         Private ReadOnly Property Fmt() As SpreadsheetGear.XlsFormat
@@ -1155,7 +1226,7 @@ Namespace Microsoft.Office.Interop.Excel
         End Property
 
         Private Sub Change(ByVal change As Action(Of SpreadsheetGear.XlsFormat))
-            moRange.Cells0.ChangeFormat(change)
+            If moCharacters Is Nothing Then moRange.Cells0.ChangeFormat(change) Else moCharacters.Change(change)
         End Sub
 
         Public Property Name() As Object
@@ -1420,6 +1491,8 @@ Namespace Microsoft.Office.Interop.Excel
         End Sub
 
         Friend ReadOnly Workbook As Workbook
+        ' The chart sheet that shows the chart (Nothing for a chart embedded on a worksheet).
+        Friend Sheet As NPOI.SS.UserModel.ISheet
         Public ReadOnly Property ChartArea() As ChartArea
         Public ReadOnly Property ChartTitle() As New ChartTitle
         Public Property ChartType() As Object
@@ -1482,12 +1555,49 @@ Namespace Microsoft.Office.Interop.Excel
             moBook = book
         End Sub
 
+        ''' <summary>A new chart sheet, before the given sheet (by default before the active one), made active.</summary>
         Public Function Add(Optional ByVal before As Object = Nothing, Optional ByVal after As Object = Nothing, Optional ByVal count As Object = Nothing) As Chart
-            Dim oChart As New Chart(moBook) With {.Name = "Chart" & (moCharts.Count + 1)}
+            Dim oSheet As Worksheet = moBook.Sheets.Add(before, after)
+            Dim oChart As New Chart(moBook) With {.Name = "Chart" & (moCharts.Count + 1), .Sheet = oSheet.Sheet}
+            oSheet.Name = oChart.Name
             moCharts.Add(oChart)
             oChart.Activate()
             Return oChart
         End Function
+
+        Friend Function OnSheet(ByVal sheet As NPOI.SS.UserModel.ISheet) As Chart
+            Return moCharts.Find(Function(c) c.Sheet Is sheet)
+        End Function
+
+        ''' <summary>Keeps each chart sheet's chart (sheet, type, title, source block) in the file's custom
+        ''' properties, as the .xls written here holds no chart records.</summary>
+        Friend Sub Store()
+            Dim oBook As NPOI.HSSF.UserModel.HSSFWorkbook = moBook.Xls.Book
+            If oBook.DocumentSummaryInformation Is Nothing Then oBook.CreateInformationProperties()
+            Dim oProperties As New NPOI.HPSF.CustomProperties()
+            For Each oChart As Chart In moCharts
+                If oChart.Sheet Is Nothing OrElse oBook.GetSheetIndex(oChart.Sheet) < 0 Then Continue For
+                Dim oSource As Range = oChart.SourceData
+                oProperties.Put("Chart" & (oProperties.Count + 1), String.Join(vbTab, oChart.Sheet.SheetName, CInt(If(oChart.ChartType, 0)), _
+                    If(oChart.ChartTitle.Caption, oChart.ChartTitle.Text), If(oSource Is Nothing, "", oSource.Worksheet.Name), If(oSource Is Nothing, "", oSource.Address)))
+            Next
+            oBook.DocumentSummaryInformation.CustomProperties = oProperties
+        End Sub
+
+        ''' <summary>Takes back the charts that Store kept in an opened file.</summary>
+        Friend Sub Restore()
+            Dim oInfo As NPOI.HPSF.DocumentSummaryInformation = moBook.Xls.Book.DocumentSummaryInformation
+            If oInfo Is Nothing OrElse oInfo.CustomProperties Is Nothing Then Return
+            Dim oValue As Object = oInfo.CustomProperties("Chart1")
+            While oValue IsNot Nothing
+                Dim asParts() As String = CStr(oValue).Split(CChar(vbTab))
+                Dim oChart As New Chart(moBook) With {.Name = asParts(0), .Sheet = moBook.Xls.Book.GetSheet(asParts(0)), .ChartType = CInt(asParts(1)), .HasTitle = asParts(2).Length > 0}
+                oChart.ChartTitle.Caption = asParts(2)
+                If asParts(3).Length > 0 Then oChart.SourceData = moBook.Sheets(asParts(3)).Range(asParts(4))
+                moCharts.Add(oChart)
+                oValue = oInfo.CustomProperties("Chart" & (moCharts.Count + 1))
+            End While
+        End Sub
 
         Default Public ReadOnly Property Item(ByVal index As Object) As Chart
             Get

@@ -1,0 +1,46 @@
+' Stand-in: the older iTextSharp names that 004's PDF export (ExportData.3.vb) calls and that the
+' served package iTextSharp.LGPLv2.Core names otherwise. Color is the package's BaseColor, Table's
+' WidthPercentage is the package's Table.Width (a percentage), and PageSize hands on the package's
+' page sizes. All drawing and writing is done by the package.
+
+Namespace iTextSharp.text
+
+    Public Class Color
+        Inherits BaseColor
+
+        Public Shared ReadOnly LIGHT_GRAY As BaseColor = BaseColor.LightGray
+
+        Public Sub New(ByVal red As Integer, ByVal green As Integer, ByVal blue As Integer)
+            MyBase.New(red, green, blue)
+        End Sub
+
+    End Class
+
+End Namespace
+
+Namespace GaltaRio.UserInterface.Desktop
+
+    ' In the callers' own namespace so that it is found before the package's Table and PageSize.
+    Public Class Table
+        Inherits iTextSharp.text.Table
+
+        Public Sub New(ByVal columns As Integer, ByVal rows As Integer)
+            MyBase.New(columns, rows)
+        End Sub
+
+        Public Property WidthPercentage() As Single
+            Get
+                Return Me.Width
+            End Get
+            Set(ByVal value As Single)
+                Me.Width = value
+            End Set
+        End Property
+
+    End Class
+
+    Public Class PageSize
+        Public Shared ReadOnly A3 As iTextSharp.text.Rectangle = iTextSharp.text.PageSize.A3
+    End Class
+
+End Namespace
