@@ -1169,13 +1169,14 @@ Public Module [Global]
 
     ''' <summary>
     ''' The part of sValue before the delimiter (a data value without its footnote), or with
-    ''' bAfter the part after it; the whole value when the delimiter is not in it.
+    ''' bAfter the part after it up to the next delimiter (the footnote, without the notes that
+    ''' may follow); the whole value when the delimiter is not in it.
     ''' </summary>
     Public Function GetValue(ByVal sValue As String, ByVal bAfter As Boolean, ByVal sDelimiter As String) As String
         If sValue Is Nothing Then Return ""
         Dim iPos As Integer = sValue.IndexOf(sDelimiter)
         If iPos < 0 OrElse sDelimiter.Length = 0 Then Return IIf(bAfter, "", sValue)
-        If bAfter Then Return sValue.Substring(iPos + sDelimiter.Length)
+        If bAfter Then Return Split(sValue.Substring(iPos + sDelimiter.Length), sDelimiter)(0)
         Return sValue.Substring(0, iPos)
     End Function
 

@@ -65,7 +65,7 @@ Partial Public Class frmGraphWizard
             ' Open the Excel WorkBook
 
             ' Open a new book based on template
-            mxlBook = mxlApp.Workbooks.Open(strTempPath & "temp\Graph.xls")
+            mxlBook = mxlApp.Workbooks.Open(strTempPath & "Temp\Graph.xls")
             moStatusBar.progressBar.Value = 60
 
 
@@ -199,7 +199,7 @@ Partial Public Class frmGraphWizard
             If Not IsNothing(mxlBook) Then mxlBook.Close(False)
             mxlBook = Nothing
             mxlApp = Nothing
-            System.IO.File.Delete(gsFldrStock + "\temp\Graph.xls")
+            System.IO.File.Delete(gsFldrStock + "Temp\Graph.xls")
 
             moExcel.Close()
         Catch exp As Exception

@@ -91,7 +91,7 @@ Namespace Global.Galtario.Userinterface.Mapping
                 Using bmp As New Bitmap(Math.Max(1, oSize.Width), Math.Max(1, oSize.Height)), g As Graphics = Graphics.FromImage(bmp)
                     g.Clear(Color.White)
                     g.DrawString(Name, f, Brushes.Black, 0, 0)
-                    bmp.Save(Path.Combine(sFolder, sName & "." & sExt), Imaging.ImageFormat.Png)
+                    SavePng(bmp, Path.Combine(sFolder, sName & "." & sExt))
                 End Using
             End Using
         End Sub

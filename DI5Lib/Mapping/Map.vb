@@ -747,7 +747,7 @@ Namespace Global.Galtario.Userinterface.Mapping
         Public Sub GetMapImage(ByVal sFolder As String, ByVal sName As String, ByVal sExt As String, ByVal bCanvas As Boolean)
             Using bmp As New Bitmap(Math.Max(1, Width), Math.Max(1, Height)), g As Graphics = Graphics.FromImage(bmp)
                 MapDraw.Draw(Me, g, "", -1, Nothing, bCanvas)
-                bmp.Save(Path.Combine(sFolder, sName & "." & sExt), Imaging.ImageFormat.Png)
+                SavePng(bmp, Path.Combine(sFolder, sName & "." & sExt))
             End Using
         End Sub
 
@@ -761,7 +761,7 @@ Namespace Global.Galtario.Userinterface.Mapping
                 mdScale *= 1.05
                 Using bmp As New Bitmap(Math.Max(1, iWidth), Math.Max(1, iHeight)), g As Graphics = Graphics.FromImage(bmp)
                     MapDraw.Draw(Me, g, sThemeId, -1, Nothing, True)
-                    bmp.Save(Path.Combine(sFolder, "Inset" & iIndex & "." & sExt), Imaging.ImageFormat.Png)
+                    SavePng(bmp, Path.Combine(sFolder, "Inset" & iIndex & "." & sExt))
                 End Using
             Finally
                 Width = w : Height = h : mdCX = cx : mdCY = cy : mdScale = s

@@ -333,10 +333,17 @@ Namespace Global.Galtario.Userinterface.Mapping
                     g.DrawString(If(aText(i), ""), aFonts(i), Brushes.Black, 0, y)
                     y += g.MeasureString(If(aText(i), ""), aFonts(i)).Height
                 Next
-                bmp.Save(sFile, Imaging.ImageFormat.Png)
+                SavePng(bmp, sFile)
             End Using
             Return oSize
         End Function
+
+        ''' <summary>Writes the image as PNG through a file stream (a path joined with "\" opens under MONO_IOMAP).</summary>
+        Friend Sub SavePng(ByVal bmp As Bitmap, ByVal sFile As String)
+            Using oStream As New FileStream(sFile, FileMode.Create)
+                bmp.Save(oStream, Imaging.ImageFormat.Png)
+            End Using
+        End Sub
     End Module
 
 End Namespace

@@ -363,7 +363,7 @@ Namespace Global.Galtario.Userinterface.Mapping
                     Using b As New SolidBrush(LegendBodyColor) : g.DrawString(oLegend.Title & " (" & oLegend.ShapeCount & ")", LegendBodyFont, b, 30, y + 2) : End Using
                     y += iRow
                 Next
-                bmp.Save(Path.Combine(sFolder, sName & "." & sExt), Imaging.ImageFormat.Png)
+                SavePng(bmp, Path.Combine(sFolder, sName & "." & sExt))
             End Using
             Return oSize
         End Function
