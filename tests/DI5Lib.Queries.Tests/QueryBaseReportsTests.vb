@@ -39,7 +39,7 @@ Public Class QueryBaseReportsTests
 
         Dim oMasters As DataView = Execute(oQuery, "Data_GetMasters", "IC_IUS", "3")
         oMasters.Sort = "IC_NId"
-        Assert.Equal("2,7,11,13", Column(oMasters, "IC_NId"))
+        Assert.Equal("2,7,11,13,14", Column(oMasters, "IC_NId"))
         oMasters = Execute(oQuery, "Data_GetMasters", "IC", "7,2,13,13")
         oMasters.Sort = "IC_NId"
         Assert.Equal("-1,6,12", Column(oMasters, "IC_Parent_NId"))
@@ -88,7 +88,7 @@ Public Class QueryBaseReportsTests
         Assert.Equal(1, oHierarchy.Table.Select("AIC_Nid='6' AND BIC_Nid = " & oGroups(1)(1).ToString).Length)
         Assert.Equal("6", Execute(oQuery, "GetICName", "2", 1, "Goal")(0)(1).ToString())
         Assert.Equal("2", Column(Execute(oQuery, "Table_GetHierarchy", "Sector", 3), "CIC_Nid").Split(","c)(0))
-        Assert.Equal(0, Execute(oQuery, "GetICName", "2", 1, "Conceptual Framework").Count)
+        Assert.Equal("14", Execute(oQuery, "GetICName", "2", 1, "Conceptual Framework")(0)(1).ToString())
 
         oSelections.Areas = "1,2"
         oSelections.Indicators = "2"
