@@ -280,7 +280,8 @@ Public Module [Global]
 
     'Wizards
     Public gbReport As Boolean
-    Public giChartType As Integer
+    ' The graph wizard's chart type (an XlChartType value) until step 2 changes it: clustered column.
+    Public giChartType As Integer = eChartType.Graph_Column
 
     Private moSoundPlayer As Media.SoundPlayer
 

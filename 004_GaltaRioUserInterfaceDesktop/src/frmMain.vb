@@ -125,6 +125,8 @@ Public Class frmMain
     ''' killed and preferences saved. Any other answer cancels the close.
     ''' </summary>
     Private Sub frmMain_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+        ' Application.Exit in ExitApplication closes this window again: that close is not asked twice.
+        If mbExiting Then Exit Sub
         If ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.Icon_Information, _
         frmMessage.Msg_ButtonType.Button_YesNo) = frmMessage.Msg_Buttons.Button_OK Then
             ClearMapFolder()
@@ -189,6 +191,7 @@ Public Class frmMain
         End If
     End Sub
     Private mbMinimized As Boolean = False
+    Private mbExiting As Boolean = False
 
     Private Sub frmMain_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         ' The first activated size becomes the reference width and height for docking. It is
@@ -532,6 +535,7 @@ Public Class frmMain
     ''' file.
     ''' </summary>
     Private Sub ExitApplication()
+        mbExiting = True
         SavePrefrences()
         Dim oXmlVW As DI5_INIFile.DI5_IniFileReader = _
         New DI5_INIFile.DI5_IniFileReader(gsAppPath & "\Pref.xml")
@@ -1496,7 +1500,7 @@ Public Class frmMain
             End If
 
             Dim sDirectory As String = System.Windows.Forms.Application.StartupPath
-            sDirectory = sDirectory + "\DI Assistant.exe"
+            sDirectory = IO.Path.Combine(sDirectory, "DI Assistant.exe")
 
             ' The Process object of an exited assistant is disposed before it is replaced.
             If Not IsNothing(goDXA_Process) Then

@@ -456,8 +456,9 @@ Partial Public Class frmMap
 				' FindRows needs this sort key.
 				loFN.Sort = "FootNote_NId"
 				For liRow = 1 To liaFootnotes.Length - 1
-					' Assumes every collected id returns a row. Data row n is on sheet row n + 3.
-					lsFootNote = loFN.FindRows(liaFootnotes(liRow))(0)("Footnote").ToString
+					' Data without a footnote (-1) finds no row. Data row n is on sheet row n + 3.
+					Dim laFN() As DataRowView = loFN.FindRows(liaFootnotes(liRow))
+					lsFootNote = If(laFN.Length > 0, laFN(0)("Footnote").ToString, "")
 					If lsFootNote <> "" Then
 						.Cells(liRow + 3, 5).AddComment()
 						.Cells(liRow + 3, 5).Comment.Text(Text:=lsFootNote)

@@ -5,7 +5,7 @@ Namespace Global.DI5_ToolBar
     ''' places buttons by type, and diMet_LoadToolBarButtons lays them out in location order. A
     ''' button appears once any diMet_ call names it, unless it is hidden. Clicking a button raises
     ''' DI_ToolBar_Button_Clicked with its location: on the data entry bar the button's type value,
-    ''' on the button bar its place in that bar, on the other bars the fixed slot of its kind (Open 1,
+    ''' on the button bar its place in that bar, on the text bar its place in the naming order, on the other bars the fixed slot of its kind (Open 1,
     ''' Print 2, Import 3, Export 4, information 5, ...) unless diMet_ButtonsLocation gives one.
     ''' Buttons that set a mode (map tools, docking) stay pressed (diprop_Checked) until clicked again.
     ''' A search button comes with a text box whose text is diprop_SearchValue.
@@ -82,7 +82,7 @@ Namespace Global.DI5_ToolBar
 
         Shared Sub New()
             Dim aSlots(,) As Object = { _
-                {clsButton.ButtonTypes.Open, 1}, {clsButton.ButtonTypes.App_OpenDatabase, 1}, {clsButton.ButtonTypes.diOpen, 1}, _
+                {clsButton.ButtonTypes.Open, 1}, {clsButton.ButtonTypes.App_OpenDatabase, 1}, {clsButton.ButtonTypes.diOpen, 1}, {clsButton.ButtonTypes.Classify, 1}, _
                 {clsButton.ButtonTypes.Print, 2}, {clsButton.ButtonTypes.App_PrintResults, 2}, {clsButton.ButtonTypes.Tools_Print, 2}, _
                 {clsButton.ButtonTypes.Import, 3}, {clsButton.ButtonTypes.App_Import, 3}, _
                 {clsButton.ButtonTypes.Export, 4}, {clsButton.ButtonTypes.App_ExportResults, 4}, {clsButton.ButtonTypes.Tools_Export, 4}, _
@@ -111,7 +111,8 @@ Namespace Global.DI5_ToolBar
         End Sub
 
 #Region "Properties"
-        ''' <summary>The kind of bar; choosing another kind forgets the buttons set so far.</summary>
+        ''' <summary>The kind of bar; choosing another kind forgets the buttons set so far. The page bar
+        ''' (gallery) comes with its own buttons: open a folder (Classify, slot 1) and search.</summary>
         Public Property diprop_BarType() As ToolBarType
             Get
                 Return meBarType
@@ -120,6 +121,7 @@ Namespace Global.DI5_ToolBar
                 If value <> meBarType Then
                     moButtons.Clear()
                     moOrder.Clear()
+                    If value = ToolBarType.PAGE_TOOLBAR Then Button(clsButton.ButtonTypes.Classify) : Button(clsButton.ButtonTypes.Search)
                 End If
                 meBarType = value
             End Set
@@ -320,6 +322,9 @@ Namespace Global.DI5_ToolBar
                 Case ToolBarType.ButtonToolbar
                     Dim iSlot As Integer = Array.IndexOf(maButtonBar, oButton.ButtonType)
                     If iSlot >= 0 Then Return iSlot
+                Case ToolBarType.TextOnly
+                    ' The text bar (map tools) reports its place in the naming order, from 1.
+                    Return moOrder.IndexOf(oButton.ButtonType) + 1
                 Case Else
                     If moScreenSlots.ContainsKey(oButton.ButtonType) Then Return moScreenSlots(oButton.ButtonType)
             End Select

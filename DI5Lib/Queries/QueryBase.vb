@@ -106,7 +106,9 @@ Namespace Global.Galtario.Userinterface.Queries
                 " ORDER BY T.TimePeriod")
         End Function
 
+        ''' <summary>The time periods p_NIds ("" for the selection's time periods).</summary>
         Public Function Time_GetSelections(ByVal p_NIds As String) As DataView
+            If p_NIds = "" Then p_NIds = moUserSelections.Time
             Return GetDataView("SELECT TimePeriod_NId, TimePeriod FROM " & Tbl("TimePeriod") & " WHERE " & InList("TimePeriod_NId", p_NIds) & _
                 " ORDER BY TimePeriod")
         End Function

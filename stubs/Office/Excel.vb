@@ -238,6 +238,13 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
+        ''' <summary>The window of the active sheet.</summary>
+        Public ReadOnly Property ActiveWindow() As Global.Microsoft.Office.Interop.Excel.Window
+            Get
+                Return New Global.Microsoft.Office.Interop.Excel.Window(Me)
+            End Get
+        End Property
+
         ''' <summary>Closes every workbook without saving and the window.</summary>
         Public Sub Quit()
             Workbooks.Close()
@@ -256,17 +263,38 @@ Namespace Microsoft.Office.Interop.Excel
         Inherits Application
     End Class
 
+    ''' <summary>The window of the active sheet: its settings are the sheet's own.</summary>
+    Public Class Window
+        Private ReadOnly moApplication As Application
+
+        Friend Sub New(ByVal application As Application)
+            moApplication = application
+        End Sub
+
+        Public Property DisplayGridlines() As Boolean
+            Get
+                Return moApplication.ActiveSheet.Sheet.DisplayGridlines
+            End Get
+            Set(ByVal value As Boolean)
+                moApplication.ActiveSheet.Sheet.DisplayGridlines = value
+            End Set
+        End Property
+    End Class
+
     ''' <summary>The plain window in which the application shows its active sheet.</summary>
     Friend Class ExcelWindow
         Inherits Form
 
         Private ReadOnly moGrid As New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False, .AllowUserToDeleteRows = False, .RowHeadersWidth = 50}
+        ' A chart sheet shows its chart's picture instead of the grid.
+        Private ReadOnly moPicture As New PictureBox With {.Dock = DockStyle.Fill, .SizeMode = PictureBoxSizeMode.Zoom, .BackColor = Color.White, .Visible = False}
 
         Public Sub New(ByVal application As Application)
             Text = application.Caption
             Size = New Size(640, 480)
             ShowInTaskbar = False
             Controls.Add(moGrid)
+            Controls.Add(moPicture)
         End Sub
 
         ''' <summary>Lists the sheet's used block with Excel's row numbers and column letters.</summary>
@@ -275,6 +303,13 @@ Namespace Microsoft.Office.Interop.Excel
             moGrid.Columns.Clear()
             If sheet Is Nothing Then Return
             Text = sheet.Parent.Name & " - " & sheet.Name
+            Dim oChart As Chart = sheet.Parent.Charts.OnSheet(sheet.Sheet)
+            moPicture.Visible = oChart IsNot Nothing
+            moGrid.Visible = oChart Is Nothing
+            If oChart IsNot Nothing Then
+                moPicture.Image = oChart.ToImage(640, 400)
+                Return
+            End If
             Dim oUsed As Range = sheet.UsedRange
             Dim iLastRow As Integer = oUsed.Row + oUsed.Rows.Count - 1
             Dim iLastCol As Integer = oUsed.Column + oUsed.Columns.Count - 1
@@ -614,6 +649,8 @@ Namespace Microsoft.Office.Interop.Excel
         Public ReadOnly Property Rows(Optional ByVal index As Object = Nothing) As Range
             Get
                 If index Is Nothing Then Return Cells.Rows
+                ' "1:3" is rows 1 to 3.
+                If TypeOf index Is String Then Return Range(Cells(CInt(CStr(index).Split(":"c)(0)), 1), Cells(CInt(CStr(index).Split(":"c).Last()), 1)).EntireRow
                 Return Cells(CInt(index), 1).EntireRow
             End Get
         End Property
@@ -649,10 +686,17 @@ Namespace Microsoft.Office.Interop.Excel
             Return oObjects(index)
         End Function
 
-        ''' <summary>The sheet's drawn objects: here its charts.</summary>
+        ''' <summary>The sheet's drawn objects: here its pictures.</summary>
         Public Function Shapes(Optional ByVal index As Object = Nothing) As Object
-            Return ChartObjects(index)
+            If index Is Nothing Then Return Pictures
+            Return Pictures(index)
         End Function
+
+        Public ReadOnly Property Pictures() As Pictures
+            Get
+                Return New Pictures(Me)
+            End Get
+        End Property
     End Class
 #End Region
 
@@ -1457,6 +1501,7 @@ Namespace Microsoft.Office.Interop.Excel
     End Class
 
     Public Class Comment
+        Inherits System.Dynamic.DynamicObject
         Private msText As String
 
         Friend Sub New(ByVal text As String)
@@ -1466,11 +1511,113 @@ Namespace Microsoft.Office.Interop.Excel
         Public ReadOnly Property Shape() As New Shape With {.Width = 96, .Height = 55}
         Public Property Visible() As Boolean
 
-        ''' <summary>Gives the text, or sets it when text is passed.</summary>
-        Public Function Text(Optional ByVal newText As Object = Nothing, Optional ByVal start As Object = Nothing, Optional ByVal overwrite As Object = Nothing) As String
-            If newText IsNot Nothing Then msText = CStr(newText)
-            Return msText
+        ''' <summary>Text() gives the text; Text(Text:=...) sets it. A VB method can't name its parameter
+        ''' as itself, so the late-bound call is taken here.</summary>
+        Public Overrides Function TryInvokeMember(ByVal binder As System.Dynamic.InvokeMemberBinder, ByVal args() As Object, ByRef result As Object) As Boolean
+            If Not String.Equals(binder.Name, "Text", StringComparison.OrdinalIgnoreCase) Then Return False
+            If args.Length > 0 AndAlso args(0) IsNot Nothing Then msText = CStr(args(0))
+            result = msText
+            Return True
         End Function
+    End Class
+
+    ''' <summary>The pictures on a sheet, counted from 1 and named "Picture 1" on, kept in the sheet's
+    ''' NPOI drawing patriarch, so they are saved in the .xls and found again when it is opened.</summary>
+    Public Class Pictures
+        Implements IEnumerable
+
+        Private ReadOnly moSheet As Worksheet
+
+        Friend Sub New(ByVal sheet As Worksheet)
+            moSheet = sheet
+        End Sub
+
+        Private Function List() As List(Of Picture)
+            Dim lstPictures As New List(Of Picture)
+            Dim oPatriarch As NPOI.HSSF.UserModel.HSSFPatriarch = CType(moSheet.Sheet.DrawingPatriarch, NPOI.HSSF.UserModel.HSSFPatriarch)
+            If oPatriarch Is Nothing Then Return lstPictures
+            For Each oShape As NPOI.HSSF.UserModel.HSSFShape In oPatriarch.Children
+                If TypeOf oShape Is NPOI.HSSF.UserModel.HSSFPicture Then lstPictures.Add(New Picture(moSheet, DirectCast(oShape, NPOI.HSSF.UserModel.HSSFPicture), "Picture " & (lstPictures.Count + 1)))
+            Next
+            Return lstPictures
+        End Function
+
+        ''' <summary>Places a picture file (PNG, JPEG or EMF, known by its first bytes) at its own size
+        ''' with its top left corner on the selected cell.</summary>
+        Public Function Insert(ByVal filename As String, Optional ByVal converter As Object = Nothing) As Picture
+            Dim arrData() As Byte = System.IO.File.ReadAllBytes(filename)
+            Dim eType As NPOI.SS.UserModel.PictureType = NPOI.SS.UserModel.PictureType.PNG
+            If arrData.Length > 1 AndAlso arrData(0) = &HFF AndAlso arrData(1) = &HD8 Then eType = NPOI.SS.UserModel.PictureType.JPEG
+            If arrData.Length > 44 AndAlso System.Text.Encoding.ASCII.GetString(arrData, 40, 4) = " EMF" Then eType = NPOI.SS.UserModel.PictureType.EMF
+            Dim iPicture As Integer = moSheet.Book.Xls.Book.AddPicture(arrData, eType)
+            Dim oCell As Range = TryCast(moSheet.Application.Selection, Range)
+            If oCell Is Nothing OrElse oCell.Worksheet.Sheet IsNot moSheet.Sheet Then oCell = moSheet.Cells(1, 1)
+            Dim oPatriarch As NPOI.SS.UserModel.IDrawing = If(moSheet.Sheet.DrawingPatriarch, moSheet.Sheet.CreateDrawingPatriarch())
+            oPatriarch.CreatePicture(New NPOI.HSSF.UserModel.HSSFClientAnchor(0, 0, 0, 0, oCell.Column - 1, oCell.Row - 1, oCell.Column - 1, oCell.Row - 1), iPicture).Resize()
+            Return Item(Count)
+        End Function
+
+        Default Public ReadOnly Property Item(ByVal index As Object) As Picture
+            Get
+                If TypeOf index Is String Then Return List().Find(Function(p) p.Name = CStr(index))
+                Return List()(CInt(index) - 1)
+            End Get
+        End Property
+
+        Public ReadOnly Property Count() As Integer
+            Get
+                Return List().Count
+            End Get
+        End Property
+
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return List().GetEnumerator()
+        End Function
+    End Class
+
+    ''' <summary>A picture on a sheet; its size is in points, read from and set on its anchor.</summary>
+    Public Class Picture
+        Private ReadOnly moSheet As Worksheet
+        Private ReadOnly moShape As NPOI.HSSF.UserModel.HSSFPicture
+
+        Friend Sub New(ByVal sheet As Worksheet, ByVal shape As NPOI.HSSF.UserModel.HSSFPicture, ByVal name As String)
+            moSheet = sheet
+            moShape = shape
+            Me.Name = name
+        End Sub
+
+        Public ReadOnly Property Name() As String
+
+        ''' <summary>Width in points (3/4 of a pixel); a new width scales the picture, keeping its shape.</summary>
+        Public Property Width() As Single
+            Get
+                Dim oAnchor As NPOI.HSSF.UserModel.HSSFClientAnchor = DirectCast(moShape.Anchor, NPOI.HSSF.UserModel.HSSFClientAnchor)
+                Dim dPixels As Double = (oAnchor.Dx2 * moSheet.Sheet.GetColumnWidthInPixels(oAnchor.Col2) - oAnchor.Dx1 * moSheet.Sheet.GetColumnWidthInPixels(oAnchor.Col1)) / 1024
+                For iCol As Integer = oAnchor.Col1 To oAnchor.Col2 - 1
+                    dPixels += moSheet.Sheet.GetColumnWidthInPixels(iCol)
+                Next
+                Return CSng(dPixels * 0.75)
+            End Get
+            Set(ByVal value As Single)
+                Dim iWidth As Integer
+                Using oStream As New System.IO.MemoryStream(moShape.PictureData.Data), oImage As Image = Image.FromStream(oStream)
+                    iWidth = oImage.Width
+                End Using
+                moShape.Resize(value / (iWidth * 0.75))
+            End Set
+        End Property
+
+        Public Sub [Select](Optional ByVal replace As Object = Nothing)
+            moSheet.Application.Selection = Me
+        End Sub
+
+        ''' <summary>Puts the picture on the clipboard.</summary>
+        Public Sub Copy()
+            Using oStream As New System.IO.MemoryStream(moShape.PictureData.Data)
+                ChartArea.Copied = New Bitmap(Image.FromStream(oStream))
+            End Using
+            Clipboard.SetImage(ChartArea.Copied)
+        End Sub
     End Class
 
     Public Class Shape
@@ -1511,6 +1658,72 @@ Namespace Microsoft.Office.Interop.Excel
             Workbook.Application.moActiveChart = Me
         End Sub
 
+        ''' <summary>A plain picture of the chart: its title, and the source block's number columns as
+        ''' series over its rows below the first (named by their texts) as categories, drawn as
+        ''' columns, bars, lines or (the first series) pie slices by the chart type.</summary>
+        Friend Function ToImage(ByVal width As Integer, ByVal height As Integer) As Bitmap
+            Dim oImage As New Bitmap(width, height)
+            Dim arrColors() As Color = {Color.SteelBlue, Color.IndianRed, Color.OliveDrab, Color.MediumPurple, Color.Teal, Color.DarkOrange}
+            Using g As Graphics = Graphics.FromImage(oImage), oFont As New System.Drawing.Font(FontFamily.GenericSansSerif, 9)
+                g.Clear(Color.White)
+                g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+                Dim iTop As Integer = 8
+                If HasTitle Then
+                    g.DrawString(ChartTitle.Caption, oFont, Brushes.Black, New RectangleF(0, iTop, width, 40), New StringFormat With {.Alignment = StringAlignment.Center})
+                    iTop += 44
+                End If
+                If SourceData Is Nothing Then Return oImage
+                Dim lstLabels As New List(Of String), lstSeries As New List(Of Integer), dMax As Double = 0
+                For iRow As Integer = 2 To SourceData.Rows.Count
+                    Dim sLabel As String = ""
+                    For iCol As Integer = 1 To SourceData.Columns.Count
+                        Dim oValue As Object = SourceData(iRow, iCol).Value
+                        If TypeOf oValue Is Double Then
+                            If Not lstSeries.Contains(iCol) Then lstSeries.Add(iCol)
+                            dMax = Math.Max(dMax, CDbl(oValue))
+                        Else
+                            sLabel = (sLabel & " " & CStr(oValue)).Trim()
+                        End If
+                    Next
+                    lstLabels.Add(sLabel)
+                Next
+                If lstLabels.Count = 0 OrElse lstSeries.Count = 0 OrElse dMax <= 0 Then Return oImage
+                Dim oPlot As New Rectangle(40, iTop, width - 60, height - iTop - 20)
+                Dim dStep As Double = If(CInt(ChartType) = XlChartType.xlBarClustered, oPlot.Height, oPlot.Width) / lstLabels.Count
+                Dim dSum As Double = 0, dAngle As Double = -90
+                For iLabel As Integer = 0 To lstLabels.Count - 1
+                    dSum += Math.Max(0, If(TypeOf SourceData(iLabel + 2, lstSeries(0)).Value Is Double, CDbl(SourceData(iLabel + 2, lstSeries(0)).Value), 0))
+                Next
+                For iSeries As Integer = 0 To lstSeries.Count - 1
+                    Dim oPrevious As PointF = PointF.Empty
+                    For iLabel As Integer = 0 To lstLabels.Count - 1
+                        Dim oValue As Object = SourceData(iLabel + 2, lstSeries(iSeries)).Value
+                        If Not TypeOf oValue Is Double Then Continue For
+                        Dim dValue As Double = Math.Max(0, CDbl(oValue)), dWidth As Double = dStep / (lstSeries.Count + 1)
+                        Using oBrush As New SolidBrush(arrColors((If(CInt(ChartType) = XlChartType.xlPie, iLabel, iSeries)) Mod arrColors.Length)), oPen As New Pen(oBrush, 2)
+                            Select Case CInt(ChartType)
+                                Case XlChartType.xlPie
+                                    If iSeries > 0 OrElse dSum = 0 Then Continue For
+                                    Dim iSide As Integer = Math.Min(oPlot.Width, oPlot.Height)
+                                    g.FillPie(oBrush, oPlot.Left + (oPlot.Width - iSide) \ 2, oPlot.Top, iSide, iSide, CSng(dAngle), CSng(dValue / dSum * 360))
+                                    dAngle += dValue / dSum * 360
+                                Case XlChartType.xlBarClustered
+                                    g.FillRectangle(oBrush, oPlot.Left, CSng(oPlot.Top + iLabel * dStep + (iSeries + 0.5) * dWidth), CSng(dValue / dMax * oPlot.Width), CSng(dWidth))
+                                Case XlChartType.xlLine
+                                    Dim oPoint As New PointF(CSng(oPlot.Left + (iLabel + 0.5) * dStep), CSng(oPlot.Bottom - dValue / dMax * oPlot.Height))
+                                    If Not oPrevious.IsEmpty Then g.DrawLine(oPen, oPrevious, oPoint)
+                                    oPrevious = oPoint
+                                Case Else
+                                    g.FillRectangle(oBrush, CSng(oPlot.Left + iLabel * dStep + (iSeries + 0.5) * dWidth), CSng(oPlot.Bottom - dValue / dMax * oPlot.Height), CSng(dWidth), CSng(dValue / dMax * oPlot.Height))
+                            End Select
+                        End Using
+                    Next
+                Next
+                If CInt(ChartType) <> XlChartType.xlPie Then g.DrawLines(Pens.Black, New Point() {New Point(oPlot.Left, oPlot.Top), New Point(oPlot.Left, oPlot.Bottom), New Point(oPlot.Right, oPlot.Bottom)})
+            End Using
+            Return oImage
+        End Function
+
         ''' <summary>Moves the chart onto a sheet as an embedded chart object.</summary>
         Public Function Location(ByVal where As Object, Optional ByVal name As Object = Nothing) As Chart
             If name IsNot Nothing Then
@@ -1539,9 +1752,13 @@ Namespace Microsoft.Office.Interop.Excel
             moChart.Workbook.Application.Selection = Me
         End Sub
 
-        ''' <summary>Puts the chart's source block on the clipboard.</summary>
+        ' The picture last copied, for a paste in this process where the clipboard gives no image back (Mono).
+        Friend Shared Copied As Image
+
+        ''' <summary>Puts the chart's picture on the clipboard.</summary>
         Public Sub Copy()
-            If moChart.SourceData IsNot Nothing Then moChart.SourceData.Copy()
+            Copied = moChart.ToImage(640, 400)
+            Clipboard.SetImage(Copied)
         End Sub
     End Class
 

@@ -312,7 +312,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
             Dim oSlide As Slide = oPresentation.Slides(Math.Max(1, Math.Min(miSlide, oPresentation.Slides.Count)))
             If Clipboard.ContainsImage() Then
                 Using oStream As New System.IO.MemoryStream()
-                    Clipboard.GetImage().Save(oStream, System.Drawing.Imaging.ImageFormat.Png)
+                    CType(If(Clipboard.GetImage(), Microsoft.Office.Interop.Excel.ChartArea.Copied), Image).Save(oStream, System.Drawing.Imaging.ImageFormat.Png)
                     oSlide.Contents.Add(New SlideContent("image", Convert.ToBase64String(oStream.ToArray())))
                 End Using
             ElseIf Clipboard.ContainsText() Then

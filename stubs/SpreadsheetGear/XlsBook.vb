@@ -220,8 +220,9 @@ Namespace SpreadsheetGear
             Dim iRow1 As Integer = -1, iRow2 As Integer = -1, iCol1 As Integer = Integer.MaxValue, iCol2 As Integer = -1
             For Each oRow As NPOI.SS.UserModel.IRow In sheet
                 If oRow.FirstCellNum < 0 Then Continue For
-                If iRow1 < 0 Then iRow1 = oRow.RowNum
-                iRow2 = oRow.RowNum
+                ' The rows come in the order they were made, not by number.
+                If iRow1 < 0 OrElse oRow.RowNum < iRow1 Then iRow1 = oRow.RowNum
+                iRow2 = Math.Max(iRow2, oRow.RowNum)
                 iCol1 = Math.Min(iCol1, oRow.FirstCellNum)
                 iCol2 = Math.Max(iCol2, oRow.LastCellNum - 1)
             Next
