@@ -423,7 +423,7 @@ Partial Module ExportData
                 If IO.File.Exists(System.Environment.GetEnvironmentVariable("Systemroot") & "\Fonts\ARIALUNI.TTF") = True Then
                     bfComic = BaseFont.CreateFont(System.Environment.GetEnvironmentVariable("Systemroot") & "\Fonts\ARIALUNI.TTF", BaseFont.IDENTITY_H, BaseFont.EMBEDDED)
                 Else
-                    bfComic = BaseFont.CreateFont(gsAppFontName, ".notdef", True)
+                    bfComic = BaseFont.CreateFont(gsAppFontName, BaseFont.IDENTITY_H, BaseFont.EMBEDDED)
                 End If
 
 

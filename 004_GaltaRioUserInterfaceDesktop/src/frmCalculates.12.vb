@@ -141,9 +141,9 @@ Partial Public Class frmCalculates
             If oDv.RowFilter = "" Then
                 ' An existing filter on the view is kept and narrowed with AND rather than
                 ' replaced.
-                oDv.RowFilter = "Indicator_NId IN (" & String.Join(",", arlInd.ToArray(GetType(String))) & ") AND Subgroup_Val_NId IN (" & String.Join(",", arlSubGrp.ToArray(GetType(String))) & ")"
+                oDv.RowFilter = "Indicator_NId IN (" & String.Join(",", arlInd.ToArray()) & ") AND Subgroup_Val_NId IN (" & String.Join(",", arlSubGrp.ToArray()) & ")"
             Else
-                oDv.RowFilter = oDv.RowFilter & " AND Indicator_NId IN (" & String.Join(",", arlInd.ToArray(GetType(String))) & ") AND Subgroup_Val_NId IN (" & String.Join(",", arlSubGrp.ToArray(GetType(String))) & ")"
+                oDv.RowFilter = oDv.RowFilter & " AND Indicator_NId IN (" & String.Join(",", arlInd.ToArray()) & ") AND Subgroup_Val_NId IN (" & String.Join(",", arlSubGrp.ToArray()) & ")"
             End If
 
             ' This is saved so the per-cell filters below can restart from it.

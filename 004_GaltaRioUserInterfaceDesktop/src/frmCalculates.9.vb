@@ -486,8 +486,8 @@ Partial Public Class frmCalculates
 					Continue For
 				End If
 
-				If Me.meWizardType = WizardType.HundredMinus Then
-					' In HundredMinus mode the IUS is chosen by where the column 5 text sits
+				If Me.meWizardType = WizardType.HundredMinus Or Me.meWizardType = WizardType.SubTotal Or Me.meWizardType = WizardType.TransformUnit Then
+					' For the wizards that keep each row's subgroup (as FillDESheetData does) the IUS is chosen by where the column 5 text sits
 					' in Subgroup, so that text must exactly match one subgroup entry.
 					' Array.IndexOf returns -1 when there is no match, and indexing with -1
 					' throws. Dates are written month-first inside # with the invariant

@@ -52,7 +52,7 @@ Partial Public Class frmTable1
 
         Dim tTableList As New System.Data.DataTable
         Dim dv As New DataView
-        dv = ExecuteMethod("Table_GetUniqueList", Global.GaltaRio.Lib.DI_LibBAL.Utility.TableDataType.Indicator)
+        dv = ExecuteMethod("Table_GetUniqueList", Global.GaltaRio.Lib.DI_LibBAL.Utility.TableDataType.Source)
         tTableList = dv.Table
         Dim row As Integer
 

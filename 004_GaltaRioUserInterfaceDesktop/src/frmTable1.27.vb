@@ -614,7 +614,7 @@ Partial Public Class frmTable1
                     ' The row for this NID and 'IC' is there because checked NIds were added
                     ' to the Report_GetGIDs request above. One quoted GID per checked item,
                     ' joined with "{#}".
-                    sColValueSet = sColValueSet & "'" & oDt.Select("NID=" & lstClassiVal.Items(k).Tag & " AND Field_Name='IC'")(0)("GID") & "'"
+                    sColValueSet = sColValueSet & "'" & oDt.Select("NID='" & lstClassiVal.Items(k).Tag & "' AND Field_Name='IC'")(0)("GID") & "'"
                 End If
             Next
             oIni.SetIniValue(sAxisFields, "checked_items", sColValueSet)

@@ -232,8 +232,10 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
+        ''' <summary>A block of the active sheet, or between two cells of the sheet they belong to.</summary>
         Public ReadOnly Property Range(ByVal cell1 As Object, Optional ByVal cell2 As Object = Nothing) As Range
             Get
+                If TypeOf cell1 Is Range Then Return DirectCast(cell1, Range).Worksheet.Range(cell1, cell2)
                 Return ActiveSheet.Range(cell1, cell2)
             End Get
         End Property

@@ -60,6 +60,28 @@ Namespace SpreadsheetGear
         Public Const MaxRow As Integer = 65535
         Public Const MaxColumn As Integer = 255
 
+        Shared Sub New()
+            NPOI.SS.Formula.WorkbookEvaluator.RegisterFunction("TYPE", New TypeFunction())
+        End Sub
+
+        ''' <summary>Excel's TYPE, which NPOI's evaluator lacks: 1 number, 2 text, 4 logical, 16 error.</summary>
+        Private Class TypeFunction
+            Implements NPOI.SS.Formula.Functions.Function
+
+            Public Function Evaluate(ByVal args() As NPOI.SS.Formula.Eval.ValueEval, ByVal srcRowIndex As Integer, ByVal srcColumnIndex As Integer) As NPOI.SS.Formula.Eval.ValueEval Implements NPOI.SS.Formula.Functions.Function.Evaluate
+                Dim oValue As NPOI.SS.Formula.Eval.ValueEval
+                Try
+                    oValue = NPOI.SS.Formula.Eval.OperandResolver.GetSingleValue(args(0), srcRowIndex, srcColumnIndex)
+                Catch ex As NPOI.SS.Formula.Eval.EvaluationException
+                    Return New NPOI.SS.Formula.Eval.NumberEval(16)
+                End Try
+                If TypeOf oValue Is NPOI.SS.Formula.Eval.StringEval Then Return New NPOI.SS.Formula.Eval.NumberEval(2)
+                If TypeOf oValue Is NPOI.SS.Formula.Eval.BoolEval Then Return New NPOI.SS.Formula.Eval.NumberEval(4)
+                If TypeOf oValue Is NPOI.SS.Formula.Eval.ErrorEval Then Return New NPOI.SS.Formula.Eval.NumberEval(16)
+                Return New NPOI.SS.Formula.Eval.NumberEval(1)
+            End Function
+        End Class
+
         Private Sub New(ByVal book As NPOI.HSSF.UserModel.HSSFWorkbook)
             Me.Book = book
             moEvaluator = New NPOI.HSSF.UserModel.HSSFFormulaEvaluator(book)

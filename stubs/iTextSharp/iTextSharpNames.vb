@@ -44,3 +44,24 @@ Namespace GaltaRio.UserInterface.Desktop
     End Class
 
 End Namespace
+
+Namespace GaltaRio.UserInterface.Desktop
+
+    ' The package's BaseFont loads a font only from a file; where the export hands it a family name
+    ' (gsAppFontName), this machine's DejaVu Sans file (Debian fonts-dejavu-core) is loaded instead.
+    Public Class BaseFont
+        Public Const IDENTITY_H As String = iTextSharp.text.pdf.BaseFont.IDENTITY_H
+        Public Const EMBEDDED As Boolean = iTextSharp.text.pdf.BaseFont.EMBEDDED
+        Private moFont As iTextSharp.text.pdf.BaseFont
+
+        Public Shared Function CreateFont(ByVal name As String, ByVal encoding As String, ByVal embedded As Boolean) As BaseFont
+            If Not IO.File.Exists(name) Then name = "/usr/share/fonts/truetype/dejavu/DejaVuSans.ttf"
+            Return New BaseFont With {.moFont = iTextSharp.text.pdf.BaseFont.CreateFont(name, encoding, embedded)}
+        End Function
+
+        Public Shared Widening Operator CType(ByVal oFont As BaseFont) As iTextSharp.text.pdf.BaseFont
+            Return oFont.moFont
+        End Operator
+    End Class
+
+End Namespace
