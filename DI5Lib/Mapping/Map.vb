@@ -223,7 +223,7 @@ Namespace Global.Galtario.Userinterface.Mapping
             oTheme.Data = If(moData Is Nothing, New DataTable, moData.Clone())
             For Each r As DataRow In oRows : oTheme.Data.ImportRow(r) : Next
             oTheme.IndicatorNId = New String() {CStr(sIndicatorNId)}
-            oTheme.UnitNId = CStr(sUnitNId)
+            oTheme.UnitNId = CInt(sUnitNId)
             Dim oSubNIds As New List(Of String), oSubNames As New List(Of String)
             For Each r As DataRow In oRows
                 If Not oSubNIds.Contains(CStr(r("Subgroup_Val_NId"))) Then oSubNIds.Add(CStr(r("Subgroup_Val_NId"))) : oSubNames.Add(CStr(r("Subgroup_Val")))

@@ -85,7 +85,7 @@ Namespace Global.Galtario.Userinterface.Mapping
 
         Public IndicatorNId() As String = New String() {""}
         Public IndicatorName() As String = New String() {""}
-        Public UnitNId As String = ""
+        Public UnitNId As Integer
         Public UnitName As String = ""
         Public SubgroupNId() As String = New String() {""}
         Public SubgroupName() As String = New String() {""}

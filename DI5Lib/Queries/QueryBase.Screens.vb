@@ -572,12 +572,12 @@ Namespace Global.Galtario.Userinterface.Queries
         End Function
 
         ''' <summary>
-        ''' The IUS with data in the selection (Indicator_NId, Indicator_Name, IUSNId, unit and
-        ''' subgroup), limited to one IUS, area and time period where these are not -1.
+        ''' The IUS with data in the selection (Indicator_NId, Indicator_Name, IUSNId, Unit_NId, unit,
+        ''' Subgroup_Val_NId and subgroup), limited to one IUS, area and time period where these are not -1.
         ''' </summary>
         Public Function Map_IUS(ByVal p_IUSNId As Integer, ByVal p_AreaNId As Integer, ByVal p_TimePeriodNId As Integer) As DataView
             Dim oValues As New ArrayList
-            Dim sSQL As String = "SELECT DISTINCT IUS.Indicator_NId, I.Indicator_Name, D.IUSNId, U.Unit_Name, S.Subgroup_Val" & DataViewFrom() & SelectionWhere()
+            Dim sSQL As String = "SELECT DISTINCT IUS.Indicator_NId, I.Indicator_Name, D.IUSNId, IUS.Unit_NId, U.Unit_Name, IUS.Subgroup_Val_NId, S.Subgroup_Val" & DataViewFrom() & SelectionWhere()
             If p_IUSNId <> -1 Then sSQL &= " AND D.IUSNId = " & AddValue(oValues, p_IUSNId)
             If p_AreaNId <> -1 Then sSQL &= " AND D.Area_NId = " & AddValue(oValues, p_AreaNId)
             If p_TimePeriodNId <> -1 Then sSQL &= " AND D.TimePeriod_NId = " & AddValue(oValues, p_TimePeriodNId)

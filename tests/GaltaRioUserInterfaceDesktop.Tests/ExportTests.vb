@@ -1,0 +1,190 @@
+''' <summary>
+''' Export and print (job M15) on the sample database: each format picked in the export dialog of a
+''' screen that offers it, as a user picks it, and the file it writes.
+''' </summary>
+Public Class ExportTests
+    Implements IDisposable
+
+    Private ReadOnly moStart As New StartTests
+    Private ReadOnly moTimer As New Timer With {.Interval = 100}
+    Private msFormat As String
+    Private msSaveAs As String = Path.Combine(gsAppPath, "Saved")
+
+    Public Sub New()
+        ' The templates the exports copy (out/Bin) beside the program folder's copy.
+        Dim sBin As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "Bin", "Templates"))
+        Directory.CreateDirectory(Path.Combine(gsAppPath, "Bin", "Templates"))
+        For Each sFile As String In Directory.GetFiles(sBin)
+            File.Copy(sFile, Path.Combine(gsAppPath, "Bin", "Templates", Path.GetFileName(sFile)))
+        Next
+        ' Answers the dialogs as a user: the format in the export dialog, a name in the save
+        ' dialog, and the first button of a message.
+        AddHandler moTimer.Tick, AddressOf AnswerDialogs
+        moTimer.Start()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        moTimer.Stop()
+        moStart.Dispose()
+    End Sub
+
+    Private Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
+        For Each oForm As Form In Application.OpenForms
+            If Not oForm.Visible OrElse Not oForm.Modal Then Continue For
+            If TypeOf oForm Is frmExportOptions Then
+                With CType(oForm, frmExportOptions)
+                    CType(.panelMain.Controls("rad" & msFormat), RadioButton).Checked = True
+                    .cmdOK.PerformClick()
+                End With
+                Return
+            ElseIf TypeOf oForm Is frmGetFileName Then
+                CType(oForm, frmGetFileName).txtFileName.Text = "Selection"
+                CType(oForm, frmGetFileName).btnOk.PerformClick()
+                Return
+            End If
+            ' The name goes in before Save is clicked.
+            For Each oControl As Control In AllControls(oForm).OrderBy(Function(oItem) Not TypeOf oItem Is ComboBox)
+                If TypeOf oControl Is ComboBox AndAlso oForm.Text.StartsWith("Save") Then
+                    oControl.Text = msSaveAs
+                ElseIf TypeOf oControl Is Button AndAlso (oControl.Text = "Save" OrElse oControl.Text = "&Save" _
+                        OrElse (Not oForm.Text.StartsWith("Save") AndAlso oControl.Visible)) Then
+                    CType(oControl, Button).PerformClick()
+                    Return
+                End If
+            Next
+        Next
+    End Sub
+
+    Private Shared Function AllControls(ByVal oParent As Control) As List(Of Control)
+        Dim oList As New List(Of Control)
+        For Each oControl As Control In oParent.Controls
+            oList.Add(oControl)
+            oList.AddRange(AllControls(oControl))
+        Next
+        Return oList
+    End Function
+
+    ''' <summary>The screen with every item of the sample added to its selection, as frmImport adds them.</summary>
+    Private Shared Function SelectAll(ByVal sPage As String) As Form
+        goFrmMain.ShowRequiredPage(sPage)
+        Dim oForm As Object = IsFormLoaded(sPage)
+        Using oDb As New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, goUserSelection.DbName, "", "", "")
+            Select Case sPage
+                Case "frmIndicator"
+                    For Each oRow As DataRowView In oDb.ExtractDataView("SELECT Indicator_NId, Indicator_Name FROM UT_Indicator_en")
+                        oForm.AddToList(True, oRow(0).ToString, oRow(1).ToString, False, "", False, "", False)
+                    Next
+                Case "frmTime"
+                    For Each oRow As DataRowView In oDb.ExtractDataView("SELECT TimePeriod_NId, TimePeriod FROM UT_TimePeriod")
+                        oForm.AddToList(True, oRow(0).ToString, oRow(1).ToString)
+                    Next
+                Case "frmArea"
+                    For Each oRow As DataRowView In oDb.ExtractDataView("SELECT Area_NId, Area_Name, Area_ID, Area_Level FROM UT_Area_en")
+                        oForm.AddToList(True, oRow(0).ToString, oRow(1).ToString, False, oRow(2).ToString, CInt(oRow(3)))
+                    Next
+            End Select
+        End Using
+        Return oForm
+    End Function
+
+    ''' <summary>The data screen of every indicator, time and area of the sample.</summary>
+    Private Shared Function DataScreen() As frmData
+        SelectAll("frmIndicator")
+        SelectAll("frmTime")
+        SelectAll("frmArea")
+        goFrmMain.ShowRequiredPage("frmData")
+        Dim oData As frmData = CType(IsFormLoaded("frmData"), frmData)
+        Assert.True(oData.dgdata.Rows.Count > 0)
+        Return oData
+    End Function
+
+    ''' <summary>Clicks Export on the screen with sFormat picked and returns the file written in Stock\Temp.</summary>
+    Private Function Export(ByVal oScreen As Object, ByVal sFormat As String) As String
+        msFormat = sFormat
+        oScreen.DI5_ToolBar1_DI_ToolBar_Button_Clicked(4)
+        Return NewestExport()
+    End Function
+
+    Private Shared Function NewestExport() As String
+        Dim asFiles As String() = Directory.GetFiles(Path.Combine(gsAppPath, "Stock", "Temp"))
+        Array.Sort(asFiles, Function(a, b) File.GetLastWriteTime(a).CompareTo(File.GetLastWriteTime(b)))
+        Return asFiles(asFiles.Length - 1)
+    End Function
+
+    <Fact>
+    Public Sub Print_FromTheMainMenu_WritesThePdfOfTheSelectedIndicators()
+        SelectAll("frmIndicator")
+        goFrmMain.mnuPrint.PerformClick()
+        Dim oReader As New iTextSharp.text.pdf.PdfReader(NewestExport())
+        Assert.True(oReader.NumberOfPages >= 1)
+        Assert.Equal(gsAppName & " " & gsAppVer, oReader.Info("Title"))
+    End Sub
+
+    <Fact>
+    Public Sub Xml_FromTheAreaScreen_SavesTheSelectionByAreaId()
+        Dim oArea As frmArea = CType(SelectAll("frmArea"), frmArea)
+        msFormat = "XML"
+        oArea.DI5_ToolBar1_DI_ToolBar_Button_Clicked(4)
+        Dim oDs As New DataSet
+        oDs.ReadXml(Path.Combine(gsAppPath, "Data", "Selection.xml"))
+        Assert.Equal(oArea.lstSel.Items.Count, oDs.Tables("AREA").Rows.Count)
+        Assert.Contains(oDs.Tables("AREA").Rows.Cast(Of DataRow)(), Function(oRow) oRow(0).Equals(oArea.lstSel.Items(0).SubItems(1).Text))
+    End Sub
+
+    <Fact>
+    Public Sub Csv_FromTheTimeScreen_HoldsTheSelectedPeriods()
+        Dim oTime As frmTime = CType(SelectAll("frmTime"), frmTime)
+        Dim asLines As String() = File.ReadAllLines(Export(oTime, "CSV"), Text.Encoding.Unicode)
+        Assert.Equal(oTime.lstSel.Items.Count + 1, asLines.Length)
+        Assert.Contains("""" & oTime.lstSel.Items(0).Text & """", asLines(1))
+    End Sub
+
+    <Fact>
+    Public Sub Xls_FromTheDataScreen_HoldsTheGridsRows()
+        Dim oData As frmData = DataScreen()
+        Using oStream As New FileStream(Export(oData, "XLS"), FileMode.Open, FileAccess.Read)
+            Dim oSheet As NPOI.SS.UserModel.ISheet = New NPOI.HSSF.UserModel.HSSFWorkbook(oStream).GetSheetAt(0)
+            ' The data screen exports its complete view, not only the grid's page.
+            Assert.Equal(CType(ExecuteMethod("AvailableDataView", True), DataView).Count, oSheet.LastRowNum)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Html_FromTheDataScreen_HoldsTheGridsRows()
+        Dim oData As frmData = DataScreen()
+        Dim sHtml As String = File.ReadAllText(Export(oData, "HTML"))
+        Assert.Equal(CType(ExecuteMethod("AvailableDataView", True), DataView).Count + 1, Text.RegularExpressions.Regex.Matches(sHtml, "<TR").Count)
+    End Sub
+
+    <Fact>
+    Public Sub Des_FromTheDataScreen_WritesADataEntrySheetPerIndicatorAndUnit()
+        msSaveAs = Path.Combine(gsAppPath, "Data_DevInfo.xls")
+        Dim oData As frmData = DataScreen()
+        msFormat = "DES"
+        oData.DI5_ToolBar1_DI_ToolBar_Button_Clicked(4)
+        Using oStream As New FileStream(msSaveAs, FileMode.Open, FileAccess.Read)
+            Dim oBook As New NPOI.HSSF.UserModel.HSSFWorkbook(oStream)
+            ' As in Excel, each sheet added goes before the active one: Data 1 is found by name.
+            Dim oSheet As NPOI.SS.UserModel.ISheet = oBook.GetSheet("Data 1")
+            Assert.False(String.IsNullOrEmpty(oSheet.GetRow(4).GetCell(1).StringCellValue))
+            Assert.False(String.IsNullOrEmpty(oSheet.GetRow(10).GetCell(0).StringCellValue))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Mdb_FromTheDataScreen_IsANewDatabaseOfTheData()
+        msSaveAs = Path.Combine(gsAppPath, "Exported.mdb")
+        Dim oData As frmData = DataScreen()
+        msFormat = "MDB"
+        oData.DI5_ToolBar1_DI_ToolBar_Button_Clicked(4)
+        Using oDb As New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, msSaveAs, "", "", "")
+            Assert.Equal("Exported", oDb.ExecuteScalar("SELECT AvlDB_Name FROM DB_Available_Databases"))
+            Assert.Equal(CLng(CType(ExecuteMethod("AvailableDataView", True), DataView).Count), oDb.ExecuteScalar("SELECT COUNT(*) FROM UT_Data"))
+            ' Every area of the data and its parents up to the top.
+            Assert.Equal(0L, oDb.ExecuteScalar("SELECT COUNT(*) FROM UT_Area_en A WHERE A.Area_Parent_NId <> -1 AND NOT EXISTS (SELECT * FROM UT_Area_en P WHERE P.Area_NId = A.Area_Parent_NId)"))
+            ' The sample maps area 1 on layer 1 and the other areas on layer 2.
+            Assert.Equal(2L, oDb.ExecuteScalar("SELECT COUNT(*) FROM UT_Area_Map_Layer"))
+        End Using
+    End Sub
+
+End Class

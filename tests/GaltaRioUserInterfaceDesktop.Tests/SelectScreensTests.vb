@@ -1,0 +1,248 @@
+''' <summary>
+''' The selection screens (indicator, area, time), auto-select, frmMain's list menus and the import
+''' of a saved selection, on a copy of the shipped folder (out/) with the sample database.
+''' </summary>
+Public Class SelectScreensTests
+    Implements IDisposable
+
+    Private ReadOnly msFolder As String = Path.Combine(Path.GetTempPath(), "DI004S" & Guid.NewGuid().ToString("N"))
+    Private Shared ReadOnly msOut As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out"))
+
+    Public Sub New()
+        Directory.CreateDirectory(Path.Combine(msFolder, "Bin"))
+        For Each sItem As String In New String() {"DI5UI.xml", "Pref.xml", "Data", "Language", "Images", "Content", Path.Combine("Bin", "Templates")}
+            CopyItem(Path.Combine(msOut, sItem), Path.Combine(msFolder, sItem))
+        Next
+        Dim oPref As New DI5_INIFile.DI5_IniFileReader(Path.Combine(msFolder, "Pref.xml"))
+        For Each asKey As String() In New String()() {New String() {"servertype", "1"}, New String() {"location", "2"}, _
+                New String() {"dbsource", ""}, New String() {"dbname", Path.Combine(msFolder, "Data", "DevInfo.mdb")}, _
+                New String() {"selecteddbname", "DevInfo.mdb"}, New String() {"username", ""}, New String() {"pwd", ""}}
+            oPref.SetIniValue("database", asKey(0), asKey(1))
+        Next
+        oPref.SetIniValue("indicator", "showIUS", "False")
+        oPref.OutputFilename = Path.Combine(msFolder, "Pref.xml")
+        oPref.Save()
+        goUserSelection = New Galtario.Userinterface.Queries.UserSelections
+        goDBConnection = Nothing
+        gsAppPath = msFolder
+        Dim oSplash As New frmSplash
+        oSplash.Show()
+        goFrmMain.Show()
+        goFrmMain.ShowRequiredPage("frmHome")
+        goUserSelection.Indicators = "" : goUserSelection.Areas = "" : goUserSelection.Time = ""
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If goFrmMain IsNot Nothing AndAlso Not goFrmMain.IsDisposed Then goFrmMain.Hide()
+        Try
+            Directory.Delete(msFolder, True)
+        Catch
+        End Try
+    End Sub
+
+    Private Shared Sub CopyItem(ByVal sFrom As String, ByVal sTo As String)
+        If File.Exists(sFrom) Then
+            File.Copy(sFrom, sTo)
+        ElseIf Directory.Exists(sFrom) Then
+            Directory.CreateDirectory(sTo)
+            For Each sEntry As String In Directory.GetFileSystemEntries(sFrom)
+                CopyItem(sEntry, Path.Combine(sTo, Path.GetFileName(sEntry)))
+            Next
+        End If
+    End Sub
+
+    ''' <summary>Calls a form's own (private) member, as its event would.</summary>
+    Private Shared Function Member(ByVal oForm As Object, ByVal sName As String, ByVal ParamArray aArgs() As Object) As Object
+        Const FLAGS As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance
+        Dim oField As Reflection.FieldInfo = oForm.GetType().GetField(sName, FLAGS)
+        If oField IsNot Nothing Then Return oField.GetValue(oForm)
+        Return oForm.GetType().GetMethod(sName, FLAGS).Invoke(oForm, aArgs)
+    End Function
+
+    ''' <summary>A mouse click on a tree node.</summary>
+    Private Shared Sub ClickNode(ByVal oForm As Object, ByVal sHandler As String, ByVal oNode As TreeNode)
+        oNode.TreeView.SelectedNode = oNode
+        Member(oForm, sHandler, oNode.TreeView, New TreeViewEventArgs(oNode, TreeViewAction.ByMouse))
+    End Sub
+
+    ''' <summary>Runs oAction on the next dialog of type T as soon as it shows.</summary>
+    Private Shared Sub AnswerDialog(Of T As Form)(ByVal oAction As Action(Of T))
+        Dim oTimer As New Timer With {.Interval = 100}
+        AddHandler oTimer.Tick, Sub()
+                                    For Each oForm As Form In Application.OpenForms
+                                        If TypeOf oForm Is T AndAlso oForm.Visible Then
+                                            oTimer.Stop()
+                                            oAction(CType(oForm, T))
+                                            Return
+                                        End If
+                                    Next
+                                End Sub
+        oTimer.Start()
+    End Sub
+
+    ''' <summary>Opens frmMain's context menu on a list and clicks its first item with the mouse.</summary>
+    Private Shared Sub ClickFirstMenuItem(ByVal oMenu As ContextMenu, ByVal oList As Control)
+        Dim oPoint As Drawing.Point = oList.PointToScreen(New Drawing.Point(5, 5))
+        Diagnostics.Process.Start("sh", "-c ""sleep 1; xdotool mousemove " & (oPoint.X + 25) & " " & (oPoint.Y + 12) & " sleep 0.3 click 1""")
+        oMenu.Show(oList, New Drawing.Point(5, 5))
+    End Sub
+
+    <Fact>
+    Public Sub Indicators_TreeAddRemoveIUSAutoSelectSearchPagingAndDiagram()
+        goFrmMain.ShowRequiredPage("frmIndicator")
+        Dim oForm As frmIndicator = CType(IsFormLoaded("frmIndicator"), frmIndicator)
+        Dim oSector As TreeView = CType(Member(oForm, "m_TvwArray"), TreeView())(0)
+        Assert.True(oForm.lblGoal.Visible AndAlso oForm.lblCF.Visible)
+        ClickNode(oForm, "tvw_AfterSelect", oSector.Nodes(0).Nodes(0))       ' Education
+        Assert.Equal("Net enrolment ratio in primary education", oForm.lstAvl.Items(0).Text)
+        oForm.lstAvl.Items(0).Selected = True
+        oForm.btnAvlSelHighlighted.PerformClick()
+        ClickNode(oForm, "tvw_AfterSelect", oSector.Nodes(0))                ' the whole tree
+        oForm.btnAvlSelAll.PerformClick()
+        Assert.Equal("2,1,3", goUserSelection.Indicators)
+        oForm.lstSel.Items(0).Selected = True
+        oForm.btnSelRemoveHighlighted.PerformClick()
+        Assert.Equal("1,3", goUserSelection.Indicators)
+
+        oForm.btnIUS.PerformClick()
+        Assert.Equal("", goUserSelection.Indicators)
+        ClickNode(oForm, "tvw_AfterSelect", oSector.Nodes(0).Nodes(0))
+        Assert.Equal(3, oForm.lstAvl.Items.Count)
+        Assert.Equal("Female", oForm.lstAvl.Items(0).SubItems(2).Text)
+        oForm.btnavlautoselect.PerformClick()
+        Assert.Equal("3,4,2", goUserSelection.Indicators)
+        oForm.btnselremoveall.PerformClick()
+        oForm.btnTrAutoselect.PerformClick()
+        Assert.Equal(5, oForm.lstSel.Items.Count)
+
+        oForm.DI5_ToolBar1.diprop_SearchValue = "mortality"
+        oForm.DI5_ToolBar1_DI_ToolBar_Button_Clicked(11)
+        Assert.Equal("5", oForm.lstAvl.Items(0).Tag.ToString)
+
+        goUserSelection.PageSize = 2
+        ClickNode(oForm, "tvw_AfterSelect", oSector.Nodes(0).Nodes(1))
+        ClickNode(oForm, "tvw_AfterSelect", oSector.Nodes(0))
+        Assert.True(oForm.pnlPaging.Visible)
+        Assert.Equal(3, oForm.cmbPages.Items.Count)
+        Member(oForm, "imgLast_Click", Nothing, EventArgs.Empty)
+        Assert.Equal(1, oForm.lstAvl.Items.Count)
+        Assert.StartsWith("Page 3", oForm.lblPagecount.Text)
+
+        ' The framework diagram: a click on a node lists its indicators.
+        oForm.Classification_Click(oForm.lblCF, EventArgs.Empty)
+        Dim oFlow As Lassalle.Flow.AddFlow = CType(Member(oForm, "moAddFlow"), Lassalle.Flow.AddFlow)
+        Assert.Equal(2, oFlow.Nodes.Count)
+        Member(oFlow, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 60, 130, 0))   ' Income
+        Assert.Equal("1", oForm.lstAvl.Items(0).Tag.ToString)
+    End Sub
+
+    <Fact>
+    Public Sub Areas_TreeLevelsAddRemoveAutoSelectSearchAndMapPick()
+        goFrmMain.ShowRequiredPage("frmArea")
+        Dim oForm As frmArea = CType(IsFormLoaded("frmArea"), frmArea)
+        Dim oUtopia As TreeNode = oForm.trvArea.Nodes(0).Nodes(0)
+        ClickNode(oForm, "TreeView_AfterSelect", oUtopia)
+        Assert.Equal(5, oForm.lstAvl.Items.Count)
+        oForm.lstAvl.Items(0).Selected = True
+        oForm.btnAvlTopSelectHighLighted.PerformClick()
+        Assert.Equal("6", goUserSelection.Areas)
+        oForm.btnavltopselectall.PerformClick()
+        Assert.Equal(5, oForm.lstSel.Items.Count)
+        oForm.btnClearAll.PerformClick()
+        Assert.Equal("", goUserSelection.Areas)
+
+        ' Levels: level 1 from the root is the country alone.
+        ClickNode(oForm, "TreeView_AfterSelect", oForm.trvArea.Nodes(0))
+        oForm.CmbLevel.SelectedIndex = oForm.CmbLevel.Items.IndexOf(1)
+        oForm.cmdSelectAll.PerformClick()
+        Assert.Equal("1", goUserSelection.Areas)
+        goUserSelection.Indicators = "3"
+        oForm.CmbLevel.SelectedIndex = 0                                    ' "-": every level
+        oForm.btntrautoselect.PerformClick()
+        Assert.Equal(6, oForm.lstSel.Items.Count)
+
+        oForm.DI5_ToolBar1.diprop_SearchValue = "th"
+        oForm.DI5_ToolBar1_DI_ToolBar_Button_Clicked(11)
+        Assert.Equal(2, oForm.lstAvl.Items.Count)                          ' North, South
+
+        ' The map of a province: a click in its middle picks it.
+        oForm.btnClearAll.PerformClick()
+        ClickNode(oForm, "TreeView_AfterSelect", oUtopia.Nodes(0))
+        Member(oForm, "lblName_Click", oForm.lblMap, EventArgs.Empty)
+        Member(oForm, "DI5_ToolBar2_DI_ToolBar_Button_Clicked", 1)
+        ' The whole map is shown, so its middle (12, 42) lies in Central.
+        Member(oForm, "picMap_MouseUp", oForm.picMap, New MouseEventArgs(MouseButtons.Left, 1, oForm.picMap.Width \ 2, oForm.picMap.Height \ 2, 0))
+        Assert.Equal("Central", oForm.lstSel.Items(0).Text)
+        Assert.Equal("6", goUserSelection.Areas)
+    End Sub
+
+    <Fact>
+    Public Sub Time_AddRemoveAutoSelectAndTheListMenus()
+        goFrmMain.ShowRequiredPage("frmTime")
+        Dim oForm As frmTime = CType(IsFormLoaded("frmTime"), frmTime)
+        oForm.lstAvl.Items(1).Selected = True
+        oForm.btnselecthighlighted.PerformClick()
+        Assert.Equal("2", goUserSelection.Time)
+        oForm.btnselectall.PerformClick()
+        oForm.lstSel.Items(0).Selected = True
+        oForm.btnrmvhighlighted.PerformClick()
+        Assert.Equal(3, oForm.lstSel.Items.Count)
+        oForm.btnRemoveAll.PerformClick()
+
+        ' Auto-select asks which selections limit it; "don't ask again" is kept in Pref.xml.
+        Dim oPref As New DI5_INIFile.DI5_IniFileReader(Path.Combine(msFolder, "Pref.xml"))
+        oPref.SetIniValue("general", "use_autoselect", "True")
+        oPref.OutputFilename = Path.Combine(msFolder, "Pref.xml")
+        oPref.Save()
+        LoadUserPrefrences(False)
+        goUserSelection.Indicators = "3" : goUserSelection.Areas = "6"
+        AnswerDialog(Of frmAutoselect)(Sub(oDialog)
+                                           oDialog.chkAsk.Checked = True
+                                           oDialog.btnOK.PerformClick()
+                                       End Sub)
+        oForm.btnAutoselect.PerformClick()
+        Assert.Equal("1,2,3,4", goUserSelection.Time)
+        Assert.False(gbUseAutoselect)
+        LoadUserPrefrences(False)
+        Assert.False(gbUseAutoselect)
+
+        ' frmMain's list menus: Clear All on the selected list, Select All on the available one.
+        ClickFirstMenuItem(goFrmMain.mnu_CtxSel, oForm.lstSel)
+        Assert.Equal("", goUserSelection.Time)
+        ClickFirstMenuItem(goFrmMain.mnu_CtxAvl, oForm.lstAvl)
+        Assert.Equal(4, oForm.lstSel.Items.Count)
+    End Sub
+
+    <Fact>
+    Public Sub Import_ASavedSelectionFillsTheScreensAndTheDataView()
+        goFrmMain.ShowRequiredPage("frmIndicator")
+        goFrmMain.ShowRequiredPage("frmArea")
+        goFrmMain.ShowRequiredPage("frmTime")
+        Dim oIndicators As frmIndicator = CType(IsFormLoaded("frmIndicator"), frmIndicator)
+        Dim oAreas As frmArea = CType(IsFormLoaded("frmArea"), frmArea)
+        Dim oTime As frmTime = CType(IsFormLoaded("frmTime"), frmTime)
+        goUserSelection.Indicators = "1" : goUserSelection.Areas = "2,3" : goUserSelection.Time = "4"
+        AnswerDialog(Of frmGetFileName)(Sub(oDialog)
+                                            oDialog.txtFileName.Text = "Mine"
+                                            oDialog.btnOk.PerformClick()
+                                        End Sub)
+        ExportData.Export_XML(True, True, True)
+        goUserSelection.Indicators = "" : goUserSelection.Areas = "" : goUserSelection.Time = ""
+
+        AnswerDialog(Of frmImport)(Sub(oDialog)
+                                       oDialog.DI5_SelectionList1.diprop_SetSelectedItems = "Mine.xml"
+                                       Member(oDialog, "DI5_SelectionList1_DoubleClickAVL")
+                                       oDialog.cmdOK.PerformClick()
+                                   End Sub)
+        oTime.DI5_ToolBar1_DI_ToolBar_Button_Clicked(3)
+        Assert.Equal("1", goUserSelection.Indicators)
+        Assert.Equal("North", oAreas.lstSel.Items(0).Text)
+        Assert.Equal("2,3", String.Join(",", goUserSelection.Areas.Split(","c).OrderBy(Function(s) s)))
+        Assert.Equal("2007", oTime.lstSel.Items(0).Text)
+        Assert.Equal("Population below $1 a day", oIndicators.lstSel.Items(0).Text)
+
+        goFrmMain.ShowRequiredPage("frmData")
+        Dim oData As frmData = CType(IsFormLoaded("frmData"), frmData)
+        Assert.Equal(3, oData.dgdata.Rows.Count)                          ' NSO for both, UNICEF for South
+    End Sub
+End Class

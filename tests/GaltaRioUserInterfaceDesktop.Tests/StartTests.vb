@@ -1,0 +1,121 @@
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The main program on a copy of the shipped folder (out/): started the way My.MyApplication
+''' starts it (frmSplash, then the home page), then driven through its own screens.
+''' </summary>
+Public Class StartTests
+    Implements IDisposable
+
+    Private ReadOnly msFolder As String = Path.Combine(Path.GetTempPath(), "DI004" & Guid.NewGuid().ToString("N"))
+    Private Shared ReadOnly msOut As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out"))
+
+    Public Sub New()
+        Directory.CreateDirectory(msFolder)
+        For Each sItem As String In New String() {"DI5UI.xml", "Pref.xml", "Data", "Language", "Images", "Content"}
+            CopyItem(Path.Combine(msOut, sItem), Path.Combine(msFolder, sItem))
+        Next
+        Dim oPref As New DI5_INIFile.DI5_IniFileReader(Path.Combine(msFolder, "Pref.xml"))
+        ' The sample database, offline, whatever the shipped folder's last run left there.
+        For Each asKey As String() In New String()() {New String() {"servertype", "1"}, New String() {"location", "2"}, _
+                New String() {"dbsource", ""}, New String() {"dbname", Path.Combine(msFolder, "Data", "DevInfo.mdb")}, _
+                New String() {"selecteddbname", "DevInfo.mdb"}, New String() {"username", ""}, New String() {"pwd", ""}}
+            oPref.SetIniValue("database", asKey(0), asKey(1))
+        Next
+        oPref.OutputFilename = Path.Combine(msFolder, "Pref.xml")
+        oPref.Save()
+        ' The start as My.MyApplication.OnCreateMainForm makes it, without its message loop.
+        goUserSelection = New Galtario.Userinterface.Queries.UserSelections
+        goDBConnection = Nothing
+        gsAppPath = msFolder
+        Dim oSplash As New frmSplash
+        oSplash.Show()
+        goFrmMain.Show()
+        goFrmMain.ShowRequiredPage("frmHome")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ' Hidden, not closed: closing the main window asks whether to exit.
+        If goFrmMain IsNot Nothing AndAlso Not goFrmMain.IsDisposed Then goFrmMain.Hide()
+        Try
+            Directory.Delete(msFolder, True)
+        Catch
+        End Try
+    End Sub
+
+    Private Shared Sub CopyItem(ByVal sFrom As String, ByVal sTo As String)
+        If File.Exists(sFrom) Then
+            File.Copy(sFrom, sTo)
+        ElseIf Directory.Exists(sFrom) Then
+            Directory.CreateDirectory(sTo)
+            For Each sEntry As String In Directory.GetFileSystemEntries(sFrom)
+                CopyItem(sEntry, Path.Combine(sTo, Path.GetFileName(sEntry)))
+            Next
+        End If
+    End Sub
+
+    <Fact>
+    Public Sub Start_OpensTheSampleDatabaseOnTheHomePage()
+        Assert.Equal("GaltaRio 5.0 - DevInfo.mdb", goFrmMain.Text)
+        Dim oHome As frmHome = CType(IsFormLoaded("frmHome"), frmHome)
+        Assert.True(oHome.Visible)
+        Assert.Contains("DevInfo.mdb", oHome.cboDatabase.Text)
+        Assert.Equal("UT_", goUserSelection.DataPrefix)
+        Assert.NotNull(IsFormLoaded("frmIndicator"))
+        Assert.True(CType(ExecuteMethod("Data_GetFreeTextSearch", "Utopia"), DataView).Count > 0)
+    End Sub
+
+    <Fact>
+    Public Sub OpenDB_OpensAnotherDatabaseFile()
+        File.Copy(Path.Combine(msFolder, "Data", "DevInfo.mdb"), Path.Combine(msFolder, "Data", "Other.mdb"))
+        Dim oOpen As New frmOpenDB
+        oOpen.Show()
+        oOpen.lstOfflineDB.SelectedIndex = oOpen.lstOfflineDB.FindStringExact("localhost://Other.mdb")
+        oOpen.btnOk.PerformClick()
+        Assert.True(oOpen.IsDisposed)
+        Assert.Equal("Other.mdb", goUserSelection.SelectedDbName)
+        Assert.Equal("UT_", goUserSelection.DataPrefix)
+        Assert.Equal("_en", goUserSelection.DefaultLanguage)
+        Assert.Equal("GaltaRio 5.0 - Other.mdb", goFrmMain.Text)
+        Assert.True(LoadSearchResults("mortality"))
+    End Sub
+
+    <Fact>
+    Public Sub SelectDBOnline_SavesTheMariaDBConnectionAndOpenDBConnectsIt()
+        Dim oNew As New frmSelectDBOnline
+        oNew.Show()
+        oNew.cmbServerType.SelectedIndex = 1   ' 3-MySQL (DI5UI.xml db_server_types)
+        oNew.txtConnectionName.Text = "Local MariaDB"
+        oNew.txtServerName.Text = "127.0.0.1"
+        oNew.txtPort.Text = "3306"
+        oNew.txtDBName.Text = "devinfo"
+        oNew.txtUserName.Text = "devinfo"
+        oNew.txtPassword.Text = "devinfo"
+        oNew.btnSave.PerformClick()
+        Assert.False(oNew.mbCanceled)
+        Dim oPref As New DI5_INIFile.DI5_IniFileReader(Path.Combine(msFolder, "Pref.xml"))
+        Assert.Equal("Local MariaDB", oPref.GetIniValue("onlinedb", "db2.connection_name"))
+        Assert.Equal("Utopia Sample Database||UT", oPref.GetIniValue("onlinedataset", "db2"))
+
+        Dim oOpen As New frmOpenDB
+        oOpen.Show()
+        oOpen.tbMain.SelectedTab = oOpen.tbpgOnline
+        oOpen.DI5_DBConnectOnline1.CmbOnlineText = "Local MariaDB"
+        oOpen.btnOk.PerformClick()
+        Assert.Equal(DBLocation.online, geDBLocation)
+        Assert.Equal(Galtario.Userinterface.Queries.DBServerType.MYSQL, goUserSelection.ServerType)
+        Assert.Equal("Utopia Sample Database", goUserSelection.SelectedDbName)
+        Assert.True(LoadSearchResults("mortality"))
+        Assert.Equal("3", goUserSelection.Indicators)
+    End Sub
+
+    <Fact>
+    Public Sub Search_FromHomeSelectsTheDataFound()
+        Assert.True(LoadSearchResults("mortality"))
+        Assert.Equal("3", goUserSelection.Indicators)
+        Assert.Equal("mortality", gsSearchString)
+        Assert.False(LoadSearchResults("no such words"))
+        Assert.Equal("3", goUserSelection.Indicators)
+    End Sub
+
+End Class
