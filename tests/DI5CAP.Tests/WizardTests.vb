@@ -16,6 +16,8 @@ Public Class WizardTests
             CopyItem(Path.Combine(msOut, sItem), Path.Combine(msFolder, sItem))
         Next
         File.Copy(Path.Combine(msFolder, "Pref.xml"), Path.Combine(msFolder, "pref.xml"))
+        ' The indicator step's saved selection of an earlier session, in IUS mode (frmIndicator.SaveSelections writes it).
+        File.WriteAllText(Path.Combine(msFolder, "Data", "TALMENEX_CAP_IND_SELECTIONS.xml"), "<Indicators><Indicator_Gid>IND_NER || UNIT_PERCENT || SG_TOTAL</Indicator_Gid><Decimal /></Indicators>")
         Dim oPref As New DI5_INIFile.DI5_IniFileReader(Path.Combine(msFolder, "pref.xml"))
         oPref.SetIniValue("general", "gallery_last_location", Path.Combine(msFolder, "Gallery"))
         oPref.SetIniValue("mru_indicator_selection", "mru1", Path.Combine(msFolder, "Data"))
