@@ -1,0 +1,182 @@
+''' <summary>
+''' The map screens (frmMap and its dialogs) on the sample data, opened as the data view opens
+''' them after a search from the home page.
+''' </summary>
+Public Class MapScreensTests
+    Implements IDisposable
+
+    Private ReadOnly msFolder As String = Path.Combine(Path.GetTempPath(), "DIMap" & Guid.NewGuid().ToString("N"))
+    Private Shared ReadOnly msOut As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out"))
+    Private moMap As frmMap
+
+    Public Sub New()
+        Directory.CreateDirectory(msFolder)
+        For Each sItem As String In New String() {"DI5UI.xml", "Pref.xml", "Data", "Language", "Images", "Content", "Stock", "Bin"}
+            CopyItem(Path.Combine(msOut, sItem), Path.Combine(msFolder, sItem))
+        Next
+        Dim oPref As New DI5_INIFile.DI5_IniFileReader(Path.Combine(msFolder, "Pref.xml"))
+        oPref.SetIniValue("database", "dbname", Path.Combine(msFolder, "Data", "DevInfo.mdb"))
+        oPref.SetIniValue("database", "servertype", "1")
+        oPref.SetIniValue("database", "location", "2")
+        oPref.OutputFilename = Path.Combine(msFolder, "Pref.xml")
+        oPref.Save()
+        goUserSelection = New Galtario.Userinterface.Queries.UserSelections
+        goDBConnection = Nothing
+        gsAppPath = msFolder
+        Dim oSplash As New frmSplash
+        oSplash.Show()
+        goFrmMain.Show()
+        goFrmMain.ShowRequiredPage("frmHome")
+        CType(IsFormLoaded("frmHome"), frmHome).FreeTextSearch("mortality")
+        moMap = New frmMap
+        moMap.Show()
+        Application.DoEvents()
+        If Not CBool(Field("mb_FormLoad")) Then GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(moMap, New Object() {EventArgs.Empty})
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If moMap IsNot Nothing AndAlso Not moMap.IsDisposed Then moMap.Dispose()
+        If goFrmMain IsNot Nothing AndAlso Not goFrmMain.IsDisposed Then goFrmMain.Hide()
+        Try
+            Directory.Delete(msFolder, True)
+        Catch
+        End Try
+    End Sub
+
+    Private Shared Sub CopyItem(ByVal sFrom As String, ByVal sTo As String)
+        If File.Exists(sFrom) Then
+            File.Copy(sFrom, sTo)
+        ElseIf Directory.Exists(sFrom) Then
+            Directory.CreateDirectory(sTo)
+            For Each sEntry As String In Directory.GetFileSystemEntries(sFrom)
+                CopyItem(sEntry, Path.Combine(sTo, Path.GetFileName(sEntry)))
+            Next
+        End If
+    End Sub
+
+    Private Function Field(ByVal sName As String) As Object
+        Return GetType(frmMap).GetField(sName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(moMap)
+    End Function
+
+    Private ReadOnly Property Map() As Galtario.Userinterface.Mapping.Map
+        Get
+            Return CType(Field("mo_Map"), Galtario.Userinterface.Mapping.Map)
+        End Get
+    End Property
+
+    Private Sub Invoke(ByVal sMethod As String, ByVal ParamArray aArgs() As Object)
+        GetType(frmMap).GetMethod(sMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(moMap, aArgs)
+    End Sub
+
+    ''' <summary>Presses, drags and releases the mouse on the map as a user does.</summary>
+    Private Sub Drag(ByVal x1 As Integer, ByVal y1 As Integer, ByVal x2 As Integer, ByVal y2 As Integer, Optional ByVal eButton As MouseButtons = MouseButtons.Left)
+        Invoke("picMap_MouseDown", moMap.picMap, New MouseEventArgs(eButton, 1, x1, y1, 0))
+        Invoke("picMap_MouseMove", moMap.picMap, New MouseEventArgs(eButton, 0, x2, y2, 0))
+        Invoke("picMap_MouseUp", moMap.picMap, New MouseEventArgs(eButton, 1, x2, y2, 0))
+    End Sub
+
+    ''' <summary>The pixel at the middle of an area of the sample map.</summary>
+    Private Function AreaPixel(ByVal sAreaId As String) As System.Drawing.Point
+        Dim oExtent As System.Drawing.RectangleF = CType(Map.Layers("UTO_Provinces").Records(sAreaId), Galtario.Userinterface.Mapping.Shape).Extent
+        Dim m() As Single = Map.TransMatrix
+        Dim aPoints() As System.Drawing.PointF = {New System.Drawing.PointF(oExtent.X + oExtent.Width / 2, oExtent.Y + oExtent.Height / 2)}
+        Call New System.Drawing.Drawing2D.Matrix(m(0), m(1), m(2), m(3), m(4), m(5)).TransformPoints(aPoints)
+        Return System.Drawing.Point.Round(aPoints(0))
+    End Function
+
+    <Fact>
+    Public Sub Theme_ColourThemeOfTheDataWithBreaksAppliedFromTheScreen()
+        Dim oTheme As Galtario.Userinterface.Mapping.Theme = Map.Themes.GetActiveTheme
+        Assert.Equal(Galtario.Userinterface.Mapping.ThemeType.Color, oTheme.Type)
+        Assert.Equal("Under-five mortality rate", moMap.txtTitle.Text)
+        Assert.Equal(2, Map.Layers.Count)
+        Invoke("DI5_NavBar_DINav_Previous_Clicked")
+        Invoke("DI5_NavBar_DINav_Previous_Clicked")
+        moMap.nudBreakCount.Value = 2
+        moMap.cboBreakMethod.SelectedIndex = 1 ' equal size
+        moMap.btnBreakApply.PerformClick()
+        Assert.Equal(2, oTheme.BreakCount)
+        Assert.Equal(Galtario.Userinterface.Mapping.BreakType.EqualInterval, oTheme.BreakType)
+        Dim iCount As Integer = 0
+        For i As Integer = 0 To oTheme.Legends.Count - 1
+            iCount += oTheme.Legends(i).ShapeCount
+        Next
+        ' Two breaks and the "no data" legend; every area with data falls in one break.
+        Assert.Equal(3, oTheme.Legends.Count)
+        Assert.Equal(oTheme.AreaIndexes.Count, iCount)
+        Assert.True(oTheme.Legends(0).RangeTo < oTheme.Legends(1).RangeFrom)
+    End Sub
+
+    <Fact>
+    Public Sub Theme_EachKindAddedFromTheThemeDialogIsShownAndDrawn()
+        For Each sKind As String In New String() {"rbHatch", "rbDotDensity", "rbChart", "rbSymbol", "rbLabel"}
+            Dim oDialog As New frmMapTheme(-1, Map)
+            GetType(Form).GetMethod("OnLoad", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oDialog, New Object() {EventArgs.Empty})
+            CType(oDialog.Controls.Find(sKind, True)(0), RadioButton).Checked = True
+            GetType(frmMapTheme).GetMethod("btnApply_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oDialog, New Object() {Nothing, EventArgs.Empty})
+            oDialog.Dispose()
+            Invoke("UpdateThemeCombo")
+            moMap.cboTheme.SelectedIndex = moMap.cboTheme.Items.Count - 1
+            Map.GetMapImage(msFolder, sKind, "png", True)
+            Assert.True(New FileInfo(Path.Combine(msFolder, sKind & ".png")).Length > 0)
+        Next
+        Assert.Equal(6, Map.Themes.Count)
+    End Sub
+
+    <Fact>
+    Public Sub Identify_ShowsTheAreaClicked()
+        Invoke("DI5_ToolBar1_DI_ToolBar_Button_Clicked", 7)
+        Dim p As System.Drawing.Point = AreaPixel("UTO001")
+        Drag(p.X, p.Y, p.X, p.Y)
+        Dim oIdentify As frmMapIdentify = CType(Field("mo_frmMapIdentify"), frmMapIdentify)
+        Assert.NotNull(oIdentify)
+        Assert.True(oIdentify.Visible)
+        Assert.Contains("UTO001", Map.Layers("UTO_Provinces").SelectedArea.Cast(Of String)())
+        oIdentify.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Zoom_RectangleDraggedOnTheMapAndPan()
+        Dim oFull As System.Drawing.RectangleF = Map.CurrentExtent
+        Invoke("DI5_ToolBar1_DI_ToolBar_Button_Clicked", 3)
+        Drag(10, 10, moMap.picMap.Width \ 2, moMap.picMap.Height \ 2)
+        Assert.False(moMap.lblDrag.Visible)
+        Assert.True(Map.CurrentExtent.Width < oFull.Width * 0.75)
+        Dim oZoomed As System.Drawing.RectangleF = Map.CurrentExtent
+        Invoke("DI5_ToolBar1_DI_ToolBar_Button_Clicked", 6)
+        Drag(100, 100, 150, 100)
+        Assert.True(Map.CurrentExtent.X < oZoomed.X)
+        Assert.Equal(oZoomed.Width, Map.CurrentExtent.Width, 3)
+    End Sub
+
+    <Fact>
+    Public Sub Buffer_CustomPointsClickedOnTheMapBecomeALayer()
+        For Each aValue As Object() In New Object()() {New Object() {"msBufferName", "Clinics"}, New Object() {"mfBufferRadius", 20.0F}, _
+                New Object() {"meBufferStyle", Galtario.Userinterface.Mapping.BufferStyle.Points}, _
+                New Object() {"meMapAction", 8}}
+            GetType(frmMap).GetField(CStr(aValue(0)), Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(moMap, aValue(1))
+        Next
+        Dim p As System.Drawing.Point = AreaPixel("UTO002")
+        Drag(p.X, p.Y, p.X, p.Y)
+        Drag(p.X + 20, p.Y, p.X + 20, p.Y)
+        Assert.Equal(2, CType(Field("moBufferPts"), System.Drawing.PointF()).Length)
+        Drag(p.X, p.Y, p.X, p.Y, MouseButtons.Right)
+        Dim oLayer As Galtario.Userinterface.Mapping.Layer = Map.Layers("Clinics")
+        Assert.NotNull(oLayer)
+        Assert.Equal(2, oLayer.Records.Count)
+        Assert.Null(Field("moBufferPts"))
+        Assert.True(File.Exists(Path.Combine(gsFldrStock & "Temp", "Clinics.shp")))
+    End Sub
+
+    <Fact>
+    Public Sub Finish_SavesTheMapWorkbookToTheGallery()
+        Invoke("DI5_NavBar_DINav_Next_Clicked")
+        Invoke("DI5_NavBar_DINav_Next_Clicked")
+        moMap.txtGallery.Text = msFolder
+        moMap.txtPresentation.Text = "Mortality"
+        Invoke("DI5_NavBar_DINav_Finish_Clicked")
+        ' The map sheet holds the title, map, legend and disclaimer pictures.
+        Dim oBook As Object = New Microsoft.Office.Interop.Excel.Application().Workbooks.Open(Path.Combine(msFolder, "Mortality - Map.xls"))
+        Assert.Equal(4, CInt(oBook.Sheets(1).Pictures.Count))
+    End Sub
+End Class
