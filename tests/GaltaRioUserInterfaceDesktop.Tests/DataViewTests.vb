@@ -1,0 +1,117 @@
+''' <summary>
+''' The data view and its dialogs (jobs M8 to M13) and the database summary report (M23) on the
+''' sample database, with the data of a search from the home page as the program opens them.
+''' </summary>
+Public Class DataViewTests
+    Implements IDisposable
+
+    Private ReadOnly moStart As New StartTests
+    Private ReadOnly moData As frmData
+
+    Public Sub New()
+        Assert.True(LoadSearchResults("Population"))
+        goFrmMain.ShowRequiredPage("frmData")
+        moData = CType(IsFormLoaded("frmData"), frmData)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        moStart.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Data_ShowsTheSelectionAndItsUnitSubgroupAndSourceViews()
+        Assert.Equal(28, moData.dgdata.Rows.Count)
+        moData.ChangeView(2)
+        ' The one unit of the selection, listed as available and as selected.
+        Assert.Equal(New Integer() {1, 1}, New Integer() {moData.lstUnitSel.Items.Count, moData.lstUnitAvl.Items.Count})
+        moData.ChangeView(1)
+        Assert.True(moData.lstSourceSel.Items.Count + moData.lstSourceAvl.Items.Count >= 2)
+        moData.ChangeView(0)
+        Assert.Equal(28, moData.dgdata.Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub Filters_KeepOnlyTheValuesAboveTheOneGiven()
+        Dim oFilters As New frmDataFilters
+        oFilters.Show()
+        oFilters.cmbFilter.SelectedIndex = 2
+        oFilters.txtFValue.Text = "40"
+        oFilters.btnOk.PerformClick()
+        Assert.True(oFilters.changeRequired)
+        gbChangeDataview = True
+        moData.ChangeView(0, oFilters.ResetData, False)
+        Assert.Equal(2, moData.dgdata.Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub Sort_SavesTheSortChosenAndTheViewFollowsIt()
+        Dim oSort As New frmDataSort
+        oSort.Getsort()
+        oSort.Show()
+        oSort.lstSortAvl.Items(0).Selected = True
+        oSort.btnSortSelect.PerformClick()
+        oSort.btnOk.PerformClick()
+        Assert.True(oSort.ChangeRequired)
+        Assert.NotEqual("", goUserSelection.Sort)
+        gbChangeDataview = True
+        moData.ChangeView(0)
+        Assert.Equal(28, moData.dgdata.Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub Footnotes_ShowTheFootnoteOfTheDataValue()
+        Dim oFootnotes As New frmFootnotes
+        oFootnotes.Data_NId = "5"
+        oFootnotes.Show()
+        Assert.Equal("Preliminary estimate", oFootnotes.lblfootNote.Text)
+        oFootnotes.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Information_ShowsTheIndicatorSheetThroughItsStylesheet()
+        Dim oInfo As New frmInformation
+        oInfo.SetParams(Galtario.Userinterface.Queries.InformationSheets.Indicator, 1, -1, -1, -1, False)
+        oInfo.Show()
+        Assert.Contains("<html>", CStr(oInfo.WBInfo.Document))
+        oInfo.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Notes_ListTheNotesOfARowAndApplyFindsTheRowsWithNotes()
+        Directory.CreateDirectory(gsFldrStock & "Temp")
+        ' The notes panel as the program shows it with the comments option on (Apply is only clickable then).
+        moData.SplitContainer1.Panel2Collapsed = False
+        With moData.UctNotes11
+            .di_prp_TablePrefix = goUserSelection.DataPrefix
+            .di_prp_Language = goUserSelection.DefaultLanguage.Substring(1)
+            .di_prp_Connection = New DI5_DB.DataBase(goUserSelection.ServerType, goUserSelection.DbName, "", "", "")
+            .di_prp_NIds = "1"
+            Assert.Equal("Survey estimate, revised in the 2000 round.", .lvwNotes.Items(0).SubItems(3).Text)
+            .rdoDatabase.Checked = True
+            .chkWithComments.Checked = True
+            .btnApply.PerformClick()
+        End With
+        Assert.Equal(2, moData.dgdata.Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub SummaryReport_WritesTheCountsOfTheDatabaseToXls()
+        Dim oReport As New DI5_DB_SummaryReport.DI5_DB_SummaryReport
+        Dim iLast As Integer = -1
+        AddHandler oReport.DI_ProcessAt, Sub(iAt As Integer) iLast = iAt
+        With oReport
+            .diprop_Database_type = goUserSelection.ServerType
+            .diprop_Database_Name = goUserSelection.DbName
+            .diprop_Database_Language_code = goUserSelection.DefaultLanguage
+            .diprop_Database_Prefix = goUserSelection.DataPrefix
+            .diprop_LanguageFile = gsFldrLng & gsLngName & ".xml"
+            .diprop_FileDestination = Path.Combine(gsAppPath, "Reports", "Summary.xls")
+            .dimet_GetSummaryReport(False)
+        End With
+        Assert.Equal(100, iLast)
+        Dim oBook As Microsoft.Office.Interop.Excel.Workbook = New Microsoft.Office.Interop.Excel.Application().Workbooks.Open(oReport.diprop_FileDestination)
+        Assert.Equal("Data", oBook.Worksheets(1).Cells(17, 1).Text)
+        Assert.Equal("140", oBook.Worksheets(1).Cells(17, 2).Text)
+        Assert.Equal("Population below $1 a day", oBook.Worksheets(2).Cells(5, 1).Text)
+    End Sub
+End Class
