@@ -164,7 +164,9 @@ Public Class frmSaveReport
             End Try
 
             If bToFinish = True Then
-                Application.Exit()
+                ' Closing the main window asks to exit and ends the program there; Mono's
+                ' Application.Exit holds its open-forms lock while that runs, so End deadlocked.
+                goFrmMain.Close()
             End If
         Catch ex As Exception
             ShowErrorMessage(ex)
