@@ -110,7 +110,8 @@ Public Class FrmDI5_Update_Client
             Dim processes() As Process
             Dim KillProcess As Process
             Dim objProcess As New Process
-            processes = Process.GetProcesses
+            ' Only the ClientApp processes: a process that ends while the names are read throws.
+            processes = Process.GetProcessesByName("ClientApp")
             Dim nameprocess As String
             For Each KillProcess In processes
                 nameprocess = KillProcess.ProcessName

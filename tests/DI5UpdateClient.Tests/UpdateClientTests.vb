@@ -138,7 +138,7 @@ Public Class UpdateClientTests
         Assert.True(File.Exists(Path.Combine(msInstall, "status.xml")))
     End Sub
 
-    <Fact(Skip:="Since 17:30 on 2026-12-14 the client dies here with a GDI+ InvalidParameter before its list shows; open on issue 3")>
+    <Fact>
     Public Sub Update_DownloadsBacksUpReplaces_WritesStatus()
         Offer("DI/Same.dll", msOld)
         Offer("DI/Lib.dll", msNew)
