@@ -5,7 +5,7 @@ Namespace Global.DI5_ToolBar
     ''' places buttons by type, and diMet_LoadToolBarButtons lays them out in location order. A
     ''' button appears once any diMet_ call names it, unless it is hidden. Clicking a button raises
     ''' DI_ToolBar_Button_Clicked with its location: on the data entry bar the button's type value,
-    ''' on the button bar its place in that bar, on the text bar its place in the naming order, on the other bars the fixed slot of its kind (Open 1,
+    ''' on the button bar its place in that bar (where a data entry type names the button in its slot), on the text bar its place in the naming order, on the other bars the fixed slot of its kind (Open 1,
     ''' Print 2, Import 3, Export 4, information 5, ...) unless diMet_ButtonsLocation gives one.
     ''' Buttons that set a mode (map tools, docking) stay pressed (diprop_Checked) until clicked again.
     ''' A search button comes with a text box whose text is diprop_SearchValue.
@@ -263,6 +263,9 @@ Namespace Global.DI5_ToolBar
                 If Array.IndexOf(maSearch, oButton.ButtonType) >= 0 Then
                     txtSearch = New ToolStripTextBox("txtSearch")
                     txtSearch.Text = sSearch
+                    ' The usual 100 px of a tool strip text box: Mono lays the item out at its
+                    ' text box's preferred width (0 when empty), which only a minimum widens.
+                    txtSearch.TextBox.MinimumSize = New Size(100, 0)
                     txtSearch.Margin = New Padding(miHorizontalSpacing, 0, miHorizontalSpacing, 0)
                     tsBar.Items.Add(txtSearch)
                 End If
@@ -287,6 +290,7 @@ Namespace Global.DI5_ToolBar
         ''' <summary>The state of a button, created (and placed at the end of the naming order) on first mention.</summary>
         Private Function Button(ByVal eButtonType As clsButton.ButtonTypes) As clsButton
             Dim oButton As clsButton = Nothing
+            eButtonType = KindOf(eButtonType)
             If Not moButtons.TryGetValue(eButtonType, oButton) Then
                 oButton = New clsButton(eButtonType)
                 moButtons(eButtonType) = oButton
@@ -295,7 +299,18 @@ Namespace Global.DI5_ToolBar
             Return oButton
         End Function
 
+        ''' <summary>
+        ''' The button a type names on this bar. The button bar's slots stand where the data entry
+        ''' bar's buttons do, so a data entry type names the button in its slot there (Sort the
+        ''' sort criteria button, Import the import button).
+        ''' </summary>
+        Private Function KindOf(ByVal eButtonType As clsButton.ButtonTypes) As clsButton.ButtonTypes
+            If meBarType = ToolBarType.ButtonToolbar AndAlso eButtonType <= clsButton.ButtonTypes.DeleteRow Then Return maButtonBar(eButtonType)
+            Return eButtonType
+        End Function
+
         Private Function ItemOf(ByVal eButtonType As clsButton.ButtonTypes) As ToolStripButton
+            eButtonType = KindOf(eButtonType)
             For Each oItem As ToolStripItem In tsBar.Items
                 If TypeOf oItem Is ToolStripButton AndAlso CType(oItem.Tag, clsButton).ButtonType = eButtonType Then
                     Return CType(oItem, ToolStripButton)

@@ -247,6 +247,22 @@ Public Class WizardTests
     End Sub
 
     <Fact>
+    Public Sub C9_SortButtonSortsTheSourcesAsChosen()
+        StartWizard()
+        WalkTo(6)
+        Dim oSource As frmSource = WizardStep(Of frmSource)(6)
+        ' In the sort dialog only Source stays ticked.
+        AnswerDialog(Sub(oDialog)
+                         For Each oItem As ListViewItem In oDialog.Controls.OfType(Of ListView)().Single().Items
+                             oItem.Checked = (oItem.Tag.ToString = "IC_Name")
+                         Next
+                         oDialog.AcceptButton.PerformClick()
+                     End Sub)
+        oSource.ucDI5ToolBar.Controls.OfType(Of ToolStrip)().Single().Items("Sort").PerformClick()
+        Assert.Equal("IC_Name ASC", CType(oSource.DataGridView1.DataSource, DataView).Sort)
+    End Sub
+
+    <Fact>
     Public Sub C10_ReportStepShowsTheWorkbookRoundedOff()
         StartWizard()
         WalkTo(7)

@@ -335,6 +335,29 @@ Public Class WizardTests
     End Sub
 
     <Fact>
+    Public Sub G11_SortButton_SortsTheSourcesAsChosen()
+        Start()
+        OpenSampleDatabase()
+        PickAreas()
+        PickIndicators()
+        PickYears()
+        GoTo_("frmTrafficLights")
+        GoTo_("frmSource")
+        Dim oClick As Reflection.MethodInfo = GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        ' In the sort dialog: remove all, add Source, OK.
+        Answer(Of frmDataSort)(Sub(f)
+                                   oClick.Invoke(f.btnSortRemoveAll, New Object() {EventArgs.Empty})
+                                   f.lstSortAvl.Items.Cast(Of ListViewItem)().Single(Function(o) o.Tag.ToString = "IC_Name").Selected = True
+                                   oClick.Invoke(f.btnSortSelect, New Object() {EventArgs.Empty})
+                                   f.btnOk.PerformClick()
+                               End Sub)
+        Dim oSource As frmSource = CType(goFormsArray(9), frmSource)
+        oSource.ucDI5ToolBar.Controls.OfType(Of ToolStrip)().Single().Items.Cast(Of ToolStripItem)().Single(Function(o) o.Name.StartsWith("Sort")).PerformClick()
+
+        Assert.Equal("IC_Name ASC", CType(oSource.DataGridView1.DataSource, DataView).Sort)
+    End Sub
+
+    <Fact>
     Public Sub G12_Report_ShowsTheMdgWorkbook()
         RunToReport()
 
