@@ -22,6 +22,8 @@ Public Class StartTests
                 New String() {"selecteddbname", "DevInfo.mdb"}, New String() {"username", ""}, New String() {"pwd", ""}}
             oPref.SetIniValue("database", asKey(0), asKey(1))
         Next
+        ' The gallery of the copy (DI5UI.xml galleryfolder), not the one a run of out/ last used.
+        oPref.SetIniValue("general", "gallery_last_location", "")
         oPref.OutputFilename = Path.Combine(msFolder, "Pref.xml")
         oPref.Save()
         ' The start as My.MyApplication.OnCreateMainForm makes it, without its message loop.
