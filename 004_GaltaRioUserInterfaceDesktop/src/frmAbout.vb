@@ -36,8 +36,9 @@ Public Class frmAbout
         Me.Text = GetLngStringValue(oXmlLng, "ABOUT") & " " & gsAppName
         btnOk.Text = GetLngStringValue(oXmlLng, "OK")
         lblAppName.Text = gsAppName & " " & gsAppVer
-        ' The build date is the executable's last write time, as on the splash.
-        lblRelease.Text = Application.ProductVersion & " - " & IO.File.GetLastWriteTime(Application.ExecutablePath).ToString("yyyy-MM-dd")
+        ' The build date is the executable's last write time, as on the splash; the version is
+        ' shown without the source revision the build appends after "+".
+        lblRelease.Text = Application.ProductVersion.Split("+"c)(0) & " - " & IO.File.GetLastWriteTime(Application.ExecutablePath).ToString("yyyy-MM-dd")
         If Not goUserSelection.SelectedDbName Is Nothing AndAlso goUserSelection.SelectedDbName.Length > 0 Then
             lblDatabase.Text = GetLngStringValue(oXmlLng, "DATABASENAME") & ": " & goUserSelection.SelectedDbName
         End If

@@ -64,7 +64,7 @@ Partial Public Class frmProperties
 
 		cmbFontName.Text = gsAppFontName
 		cmbFontSize1.Value = CDec(giAppFontSize.ToString)
-		cmbFontStyle.SelectedValue = giAppFontStyle
+		cmbFontStyle.SelectedValue = CStr(CInt(giAppFontStyle))
 
 		Me.FillDBLanguages()
 
@@ -289,7 +289,7 @@ Partial Public Class frmProperties
 		Catch ex As Exception
 			ShowMsg(MessageStrings.Invalid_selections, frmMessage.Msg_IconType.mICritical, frmMessage.Msg_ButtonType.mOK, True, Nothing)
 			cmbFontName.Text = gsAppFontName
-			cmbFontStyle.SelectedValue = giAppFontStyle
+			cmbFontStyle.SelectedValue = CStr(CInt(giAppFontStyle))
 			cmbFontSize1.Value = giAppFontSize
 			Exit Sub
 		End Try

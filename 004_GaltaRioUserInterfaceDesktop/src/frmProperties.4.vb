@@ -141,6 +141,8 @@ Partial Public Class frmProperties
         oStyleTable = New DataTable
         oStyleTable.Columns.Add("StyleName")
         oStyleTable.Columns.Add("StyleID")
+        ' StyleID is a text column ("0", "1" ...): the style is selected by its number as text,
+        ' since a FontStyle value never equals the text and leaves no style to save.
 
         Dim oFamily As FontFamily
         ' The FontFamily constructor throws ArgumentException when gsAppFontName is not an
@@ -176,7 +178,7 @@ Partial Public Class frmProperties
         cmbFontSize1.Maximum = 30
 
         cmbFontName.Text = gsAppFontName
-        cmbFontStyle.SelectedValue = giAppFontStyle
+        cmbFontStyle.SelectedValue = CStr(CInt(giAppFontStyle))
 
         cmbFontSize1.Value = giAppFontSize
 

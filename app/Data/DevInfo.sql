@@ -31,7 +31,7 @@ CREATE TABLE UT_Assistant_Topic_en (Topic_NId INTEGER PRIMARY KEY AUTOINCREMENT,
 CREATE TABLE UT_Assistant_eBook_en (EBook_NId INTEGER PRIMARY KEY AUTOINCREMENT, EBook BLOB);
 
 INSERT INTO DB_Available_Databases (AvlDB_Name, AvlDB_Prefix, AvlDB_Default) VALUES ('Utopia Sample Database', 'UT', TRUE);
-INSERT INTO UT_Language (Language_Name, Language_Code, Language_Default) VALUES ('English [en]', '_en', TRUE);
+INSERT INTO UT_Language (Language_Name, Language_Code, Language_Default) VALUES ('DI_English [en]', '_en', TRUE);
 INSERT INTO UT_Indicator_en (Indicator_NId, Indicator_Name, Indicator_GId, Indicator_Info, Indicator_Global) VALUES (1, 'Population below $1 a day', 'IND_POV1USD', '<Metadata><Field><ID>MD_IND_1</ID><Caption lang="en">Definition</Caption><Value>Proportion of the population living on less than $1 (PPP) a day.</Value></Field><Field><ID>MD_IND_2</ID><Caption lang="en">Method of computation</Caption><Value>Population below $1 a day divided by total population.</Value></Field></Metadata>', TRUE);
 INSERT INTO UT_Indicator_en (Indicator_NId, Indicator_Name, Indicator_GId, Indicator_Info, Indicator_Global) VALUES (2, 'Net enrolment ratio in primary education', 'IND_NER', 'Children of official primary school age enrolled in primary school, as a share of that age group.', TRUE);
 INSERT INTO UT_Indicator_en (Indicator_NId, Indicator_Name, Indicator_GId, Indicator_Info, Indicator_Global) VALUES (3, 'Under-five mortality rate', 'IND_U5MR', 'Probability of dying between birth and exactly five years of age.', TRUE);

@@ -1,0 +1,125 @@
+''' <summary>
+''' Properties (M22) and the Help menu (M24), through frmMain's menu items on the start of
+''' StartTests. The modal dialogs they open are answered from a timer, as a user clicks them; each
+''' answer runs after the timer's tick, so a dialog it opens gets its own. (General Topics starts
+''' the assistant from Application.StartupPath, here the test host's folder: run by hand.)
+''' </summary>
+Public Class PropertiesHelpTests
+    Implements IDisposable
+
+    Private ReadOnly moStart As New StartTests
+    Private WithEvents moTimer As New Timer With {.Interval = 200}
+    Private ReadOnly moAnswers As New Dictionary(Of Type, Action(Of Form))
+    Private ReadOnly moAnswered As New List(Of Form)
+    Private msMessages As String = ""
+
+    Public Sub New()
+        ' The metadata masks the data-field dialog lists (Bin\Templates).
+        FileIO.FileSystem.CopyDirectory(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "Bin"), Path.Combine(gsAppPath, "Bin"))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        moTimer.Dispose()
+        moStart.Dispose()
+    End Sub
+
+    ''' <summary>Runs the menu item with the timer answering the dialogs it opens.</summary>
+    Private Sub Run(ByVal oItem As MenuItem)
+        moTimer.Start()
+        oItem.PerformClick()
+        moTimer.Stop()
+        Assert.Empty(Application.OpenForms.Cast(Of Form).Where(Function(oForm) oForm.Modal AndAlso oForm.Visible))
+    End Sub
+
+    Private Sub moTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles moTimer.Tick
+        For Each oForm As Form In Application.OpenForms
+            If Not oForm.Visible OrElse Not oForm.Modal OrElse moAnswered.Contains(oForm) Then Continue For
+            moAnswered.Add(oForm)
+            Dim oAnswer As Action(Of Form) = Nothing
+            If Not moAnswers.TryGetValue(oForm.GetType, oAnswer) Then
+                ' A message box: noted, then its first button (OK, Yes).
+                oAnswer = Sub(oBox)
+                              msMessages &= String.Join("", oBox.Controls.Find("lblMessage", True).Select(Function(c) c.Text)) & ";"
+                              CObj(oBox.Controls.Find("btn1", True)(0)).PerformClick()
+                          End Sub
+            End If
+            oForm.BeginInvoke(oAnswer, oForm)
+            Return
+        Next
+    End Sub
+
+    Private Shared Sub CallPrivate(ByVal oForm As Form, ByVal sName As String, ByVal ParamArray aoArgs As Object())
+        oForm.GetType.GetMethod(sName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oForm, aoArgs)
+    End Sub
+
+    <Fact>
+    Public Sub Properties_OkSavesEveryTabToPrefAndAppliesIt()
+        Dim bGlobalColor As Boolean = Not gbShowGlobalColor
+        moAnswers(GetType(frmProperties)) = Sub(oForm)
+                                                With CType(oForm, frmProperties)
+                                                    .chkGlobalColor.Checked = bGlobalColor
+                                                    .Tabs.SelectedTab = .tbDataView
+                                                    ' Indicator metadata into the columns, then its fields
+                                                    ' chosen in the data-field dialog (icon of the item).
+                                                    For Each oItem As ListViewItem In .lstDVAvl.Items
+                                                        oItem.Selected = (oItem.Tag.ToString = "MD_IND")
+                                                    Next
+                                                    CallPrivate(oForm, "lstAvl_AddItems", Nothing, EventArgs.Empty)
+                                                    .lstDVSel.Items(.lstDVSel.Items.Count - 1).Selected = True
+                                                    CallPrivate(oForm, "lstDVSel_MouseUp", .lstDVSel, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+                                                    .btnOk.PerformClick()
+                                                End With
+                                            End Sub
+        moAnswers(GetType(frmPropertiesDataField)) = Sub(oForm)
+                                                         With CType(oForm, frmPropertiesDataField)
+                                                             .tvFields.Nodes(0).Nodes(0).Checked = True
+                                                             .btnOk.PerformClick()
+                                                         End With
+                                                     End Sub
+        Run(goFrmMain.mnuProperties)
+
+        Assert.Empty(Application.OpenForms.OfType(Of frmProperties))
+        ' No error and no restart: the data language kept is the database's own.
+        Assert.Equal("", msMessages)
+        Dim oPref As New DI5_INIFile.DI5_IniFileReader(Path.Combine(gsAppPath, "Pref.xml"))
+        Assert.Matches("^timeperiod,.*,source_name,MD_IND_\w+$", oPref.GetIniValue("dataview", "dataview_cols"))
+        Assert.Equal(bGlobalColor.ToString, oPref.GetIniValue("general", "show_global_color"))
+        Assert.Equal("0", oPref.GetIniValue("language", "fontstyle"))
+        Assert.Equal("DI_English [en]", oPref.GetIniValue("language", "dblanguagename"))
+        ' Applied: the preferences are read back into the program.
+        Assert.Equal(oPref.GetIniValue("dataview", "dataview_cols"), gsDataViewCols)
+        Assert.Equal(bGlobalColor, gbShowGlobalColor)
+    End Sub
+
+    <Fact>
+    Public Sub About_ShowsTheProgramAndItsDatabase()
+        Dim sShown As String = ""
+        moAnswers(GetType(frmAbout)) = Sub(oForm)
+                                           With CType(oForm, frmAbout)
+                                               sShown = .lblAppName.Text & "|" & .lblDatabase.Text
+                                               .btnOk.PerformClick()
+                                           End With
+                                       End Sub
+        Run(goFrmMain.mnuAbout)
+        Assert.Equal(gsAppName & " " & gsAppVer & "|Database Name: DevInfo.mdb", sShown)
+    End Sub
+
+    <Fact>
+    Public Sub ReadEBook_WritesTheDatabasesEBookToAFile()
+        Dim abBook As Byte() = Text.Encoding.ASCII.GetBytes("%PDF-1.4 eBook")
+        Using oDB As New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, goUserSelection.DbName, "", "", "")
+            Using oCommand As Common.DbCommand = oDB.GetConnection.CreateCommand
+                oCommand.CommandText = "INSERT INTO UT_Assistant_eBook_en (EBook) VALUES (@book)"
+                Dim oParam As Common.DbParameter = oCommand.CreateParameter
+                oParam.ParameterName = "@book"
+                oParam.Value = abBook
+                oCommand.Parameters.Add(oParam)
+                oCommand.ExecuteNonQuery()
+            End Using
+        End Using
+        Directory.CreateDirectory(Path.Combine(gsAppPath, "Stock", "Temp"))
+        Run(goFrmMain.mnuReadEBook)
+        Assert.Equal(abBook, File.ReadAllBytes(Path.Combine(gsAppPath, "Stock", "Temp", "EBook.pdf")))
+    End Sub
+
+End Class
