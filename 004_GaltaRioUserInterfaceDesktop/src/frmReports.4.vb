@@ -262,6 +262,14 @@ Handles Me.Activated
 
     End Sub
 
+    ''' <summary>
+    ''' Called by ShowThisChildForm each time the screen comes in front: the lists are reloaded
+    ''' as on activation (Mono does not activate a child screen shown again after the data view).
+    ''' </summary>
+    Public Sub ActivateForm(Optional ByVal bChangeData As Boolean = True)
+        frmReports_Activated(Me, EventArgs.Empty)
+    End Sub
+
     Private Sub rbDatabase_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
 Handles rbDatabase.CheckedChanged
         ' The level combo is only enabled in database mode, and btnOk_Click reads it only when
@@ -361,11 +369,13 @@ Handles rbDatabase.CheckedChanged
                 CAPproc = New Process()
                 ' Both report types start the executable named after the selected tree node
                 ' with the same arguments. For example, an app path of C:\App and sArg r.xml
-                ' give "/a C:\App\ /x r.xml".
-                Process.Start(gsFldrReports & "Custom Reports\" & trvReports.SelectedNode.Text & ".exe", "/a " & [Global].gsAppPath & "\ " & "/x " & sArg)
+                ' give "/a C:/App/ /x r.xml": Mono reads the arguments as a shell command line,
+                ' where "\" escapes the next character, and takes the program's folder from its
+                ' path, so both are given with "/".
+                Process.Start((gsFldrReports & "Custom Reports\" & trvReports.SelectedNode.Text & ".exe").Replace("\", "/"), ("/a " & [Global].gsAppPath & "\ " & "/x " & sArg).Replace("\", "/"))
             Case "MDG"
                 MDGproc = New Process()
-                Process.Start(gsFldrReports & "Custom Reports\" & trvReports.SelectedNode.Text & ".exe", "/a " & [Global].gsAppPath & "\ " & "/x " & sArg)
+                Process.Start((gsFldrReports & "Custom Reports\" & trvReports.SelectedNode.Text & ".exe").Replace("\", "/"), ("/a " & [Global].gsAppPath & "\ " & "/x " & sArg).Replace("\", "/"))
             Case Else
                 [Global].ShowMsg([Global].MessageStrings.Invalid_file_format)
         End Select

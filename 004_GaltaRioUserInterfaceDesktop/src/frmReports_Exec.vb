@@ -237,10 +237,11 @@ Nxtgid:
             dsTypeInfo = New DataSet
             For Each lvItem As ListViewItem In lstAvl.SelectedItems
                 ' Any tag containing ".exe" is started as an external program and given the
-                ' application path, with a trailing backslash, after " /a ".
+                ' application path, with a trailing separator, after " /a ".
                 If lvItem.Tag.ToString.Contains(".exe") Then
                     Dim prcss As New Process
-                    Process.Start(lvItem.Tag, " /a " & [Global].gsAppPath & "\")
+                    ' Mono reads the arguments as a shell command line, where "\" escapes.
+                    Process.Start(lvItem.Tag, (" /a " & [Global].gsAppPath & "\").Replace("\", "/"))
                 Else
                     dsTypeInfo.ReadXml(lvItem.Tag)
                     sType = dsTypeInfo.Tables("TypeInfo").Rows(0)("Type").ToString()

@@ -97,6 +97,9 @@ Partial Public Class frmTable1
                             tArr = "subgroup_val_location"
                         Case "others"
                             tArr = "subgroup_val_others"
+                        Case "areaname", "areaid"
+                            ' Area GIds for the column arrangement below.
+                            tArr = "area_nid"
 
                             'Classification case
                         Case Else

@@ -166,9 +166,9 @@ Partial Public Class frmTable1
             If chkColArrang.Checked = True Then
                 ReDim aValue((Split(sAvlCols, ",").Length - 1))
                 aValue = Split(IniFile.GetIniValue(sectName, "combinations"), "{[#]}")
-                ' Only sex, age, location and others add a column to aIUSGID. Its values come
-                ' from position iCtr of every saved combination, so combination parts follow
-                ' the order of sAvlCols. With cols "sex,timeperiod" and combinations
+                ' Only sex, age, location, others and the areas add a column to aIUSGID. Its
+                ' values come from position iCtr of every saved combination, so combination
+                ' parts follow the order of sAvlCols. With cols "sex,timeperiod" and combinations
                 ' "M{#}2000{[#]}F{#}2001", subgroup_val_sex becomes "'M','F'".
                 For iCtr = 0 To Split(sAvlCols, ",").Length - 1
                     node = Split(sAvlCols, ",")(iCtr).ToString.ToLower
@@ -195,6 +195,11 @@ Partial Public Class frmTable1
                             ReDim Preserve aIUSGID(0 To 1, 0 To aIUSGID.GetUpperBound(1) + 1)
                         End If
                         aIUSGID(0, aIUSGID.GetUpperBound(1)) = "subgroup_val_others"
+                    ElseIf node = "areaname" Or node = "areaid" Then
+                        If Not IsNothing(aIUSGID(0, aIUSGID.GetUpperBound(1))) Then
+                            ReDim Preserve aIUSGID(0 To 1, 0 To aIUSGID.GetUpperBound(1) + 1)
+                        End If
+                        aIUSGID(0, aIUSGID.GetUpperBound(1)) = "area_gid"
                     Else
                         ' Other columns contribute no values. The flag is cleared again after
                         ' each column.
@@ -561,7 +566,7 @@ Partial Public Class frmTable1
                                 Else
                                     aColGID(jCtr) = ""
                                 End If
-                            Case "area_name", "area_id"
+                            Case "areaname", "areaid"
                                 If dtIUS.Select("Field_Name='Area' AND NID=" & aColGID(jCtr)).Length > 0 Then
                                     aColGID(jCtr) = dtIUS.Select("Field_Name='Area' AND NID=" & aColGID(jCtr))(0)("GID")
                                 Else

@@ -3,7 +3,7 @@ Namespace Global.DI5_ToolBar
     ''' <summary>
     ''' Tool bar of a screen. The caller picks the bar type, then enables, shows, captions and
     ''' places buttons by type, and diMet_LoadToolBarButtons lays them out in location order. A
-    ''' button appears once any diMet_ call names it, unless it is hidden. Clicking a button raises
+    ''' button appears once any diMet_ call names it, unless it is hidden (on the reports bar, once it is shown). Clicking a button raises
     ''' DI_ToolBar_Button_Clicked with its location: on the data entry bar the button's type value,
     ''' on the button bar its place in that bar (where a data entry type names the button in its slot), on the text bar its place in the naming order, on the other bars the fixed slot of its kind (Open 1,
     ''' Print 2, Import 3, Export 4, information 5, ...) unless diMet_ButtonsLocation gives one.
@@ -76,6 +76,11 @@ Namespace Global.DI5_ToolBar
             clsButton.ButtonTypes.App_RubberZoom, clsButton.ButtonTypes.App_ZoomIn, clsButton.ButtonTypes.App_ZoomOut, clsButton.ButtonTypes.App_Pan, _
             clsButton.ButtonTypes.Options_ShowLabels, clsButton.ButtonTypes.App_DockHorizontal, clsButton.ButtonTypes.Tools_Standard_Report_Preview, _
             clsButton.ButtonTypes.App_Info, clsButton.ButtonTypes.App_Ratio_Calc}
+
+        ''' <summary>The reports bar's buttons under the other names its screen gives them.</summary>
+        Private Shared ReadOnly moReportsBar As New System.Collections.Generic.Dictionary(Of clsButton.ButtonTypes, clsButton.ButtonTypes) From { _
+            {clsButton.ButtonTypes.INIFileProperty, clsButton.ButtonTypes.diImportButton}, {clsButton.ButtonTypes.Export, clsButton.ButtonTypes.diExportButton}, _
+            {clsButton.ButtonTypes.Delete, clsButton.ButtonTypes.diDeleteButton}, {clsButton.ButtonTypes.Indicator, clsButton.ButtonTypes.diInformationButton}}
 
         ''' <summary>Buttons that search for the text in the search box.</summary>
         Private Shared ReadOnly maSearch() As clsButton.ButtonTypes = New clsButton.ButtonTypes() {clsButton.ButtonTypes.Search, clsButton.ButtonTypes.App_Search, clsButton.ButtonTypes.Tools_Search}
@@ -293,6 +298,8 @@ Namespace Global.DI5_ToolBar
             eButtonType = KindOf(eButtonType)
             If Not moButtons.TryGetValue(eButtonType, oButton) Then
                 oButton = New clsButton(eButtonType)
+                ' The reports bar holds only the buttons its screen shows.
+                If meBarType = ToolBarType.diToolBarReports Then oButton.Visible = False
                 moButtons(eButtonType) = oButton
                 moOrder.Add(eButtonType)
             End If
@@ -302,10 +309,12 @@ Namespace Global.DI5_ToolBar
         ''' <summary>
         ''' The button a type names on this bar. The button bar's slots stand where the data entry
         ''' bar's buttons do, so a data entry type names the button in its slot there (Sort the
-        ''' sort criteria button, Import the import button).
+        ''' sort criteria button, Import the import button); on the reports bar INIFileProperty,
+        ''' Export, Delete and Indicator name its import, export, delete and information buttons.
         ''' </summary>
         Private Function KindOf(ByVal eButtonType As clsButton.ButtonTypes) As clsButton.ButtonTypes
             If meBarType = ToolBarType.ButtonToolbar AndAlso eButtonType <= clsButton.ButtonTypes.DeleteRow Then Return maButtonBar(eButtonType)
+            If meBarType = ToolBarType.diToolBarReports AndAlso moReportsBar.ContainsKey(eButtonType) Then Return moReportsBar(eButtonType)
             Return eButtonType
         End Function
 

@@ -279,7 +279,8 @@ Namespace Global.Galtario.Userinterface.Queries
         ''' holds the field names, "{[(#~#)]}", then the NId list of each field ("5,7"), fields
         ''' separated by "{[#~#]}". IUSNId gives IUS rows (NId, GID and Name the indicator's,
         ''' unit's and subgroup's joined by "_{#}_"), IC_NID gives IC rows, and
-        ''' subgroup_val_sex/age/location/others give Sex, Age, Location and Others rows (subgroups).
+        ''' subgroup_val_sex/age/location/others give Sex, Age, Location and Others rows (subgroups),
+        ''' area_nid gives Area rows.
         ''' </summary>
         Public Function Report_GetGIDs(ByVal p_Fields As String) As DataView
             Dim dtResult As DataTable = ReportTable(GetType(String))
@@ -299,6 +300,8 @@ Namespace Global.Galtario.Userinterface.Queries
                 ElseIf Array.IndexOf(msSubgroupFields, sField) >= 0 Then
                     AddReportRows(dtResult, msSubgroupFields(Array.IndexOf(msSubgroupFields, sField) + 1), _
                         GetDataTable("SELECT Subgroup_NId, Subgroup_GId, Subgroup_Name FROM " & TblL("Subgroup") & " WHERE " & InList("Subgroup_NId", sLists(iField))))
+                ElseIf sField = "area_nid" Then
+                    AddReportRows(dtResult, "Area", GetDataTable("SELECT Area_NId, Area_GId, Area_Name FROM " & TblL("Area") & " WHERE " & InList("Area_NId", sLists(iField))))
                 End If
             Next
             Return dtResult.DefaultView
@@ -310,7 +313,8 @@ Namespace Global.Galtario.Userinterface.Queries
         ''' "{[#~#]}". IUSGId takes the report's ius_gids ('I_{#}_U_{#}_S' entries joined by
         ''' "{[#]}") and gives IUS rows with the IUSNId as NId; ICNIDs takes the checked
         ''' classifications ('GId' entries joined by "{#}") and gives IC rows;
-        ''' subgroup_val_sex/age/location/others take quoted subgroup GIds joined by commas.
+        ''' subgroup_val_sex/age/location/others take quoted subgroup GIds joined by commas, and
+        ''' area_gid quoted area GIds (Area rows).
         ''' GIds the database doesn't hold give no row.
         ''' </summary>
         Public Function Report_GetNIDs(ByVal p_Fields As String) As DataView
@@ -332,6 +336,9 @@ Namespace Global.Galtario.Userinterface.Queries
                     AddReportRows(dtResult, msSubgroupFields(Array.IndexOf(msSubgroupFields, sField) + 1), _
                         GetDataTable("SELECT Subgroup_NId, Subgroup_GId, Subgroup_Name FROM " & TblL("Subgroup") & " WHERE " & _
                         ParamInList("Subgroup_GId", QuotedItems(sLists(iField), ","), oValues), oValues.ToArray()))
+                ElseIf sField = "area_gid" Then
+                    AddReportRows(dtResult, "Area", GetDataTable("SELECT Area_NId, Area_GId, Area_Name FROM " & TblL("Area") & _
+                        " WHERE " & ParamInList("Area_GId", QuotedItems(sLists(iField), ","), oValues), oValues.ToArray()))
                 End If
             Next
             Return dtResult.DefaultView

@@ -14,13 +14,15 @@ Public Class TableReportsTests
         Next
         For Each sFrom As String In Directory.GetFiles(sOut, "*", SearchOption.AllDirectories)
             Dim sTo As String = msFolder & sFrom.Substring(sOut.Length)
-            If Not sTo.EndsWith(".dll") Then File.Copy(sFrom, sTo)
+            ' The gallery starts empty, as the build lays it out.
+            If Not sTo.EndsWith(".dll") AndAlso Not sFrom.StartsWith(Path.Combine(sOut, "Gallery")) Then File.Copy(sFrom, sTo)
         Next
         Dim oPref As New DI5_INIFile.DI5_IniFileReader(Path.Combine(msFolder, "Pref.xml"))
         oPref.SetIniValue("database", "servertype", "1")
         oPref.SetIniValue("database", "location", "2")
         oPref.SetIniValue("database", "dbname", Path.Combine(msFolder, "Data", "DevInfo.mdb"))
         oPref.SetIniValue("database", "selecteddbname", "DevInfo.mdb")
+        oPref.SetIniValue("general", "gallery_last_location", Path.Combine(msFolder, "Gallery"))
         oPref.Save()
         goUserSelection = New Galtario.Userinterface.Queries.UserSelections
         goDBConnection = Nothing
@@ -39,8 +41,8 @@ Public Class TableReportsTests
         End Try
     End Sub
 
-    ''' <summary>Answers the next modal dialog: types sText into its text box (if any) and clicks OK.</summary>
-    Private Shared Sub AnswerNextDialog(ByVal sText As String)
+    ''' <summary>Answers the next modal dialog: types sText into its text box (if any) and clicks sButton.</summary>
+    Private Shared Sub AnswerNextDialog(ByVal sText As String, Optional ByVal sButton As String = "btnOk")
         Dim oTimer As New Timer With {.Interval = 200}
         AddHandler oTimer.Tick, Sub()
                                     For Each oForm As Form In Application.OpenForms
@@ -49,14 +51,14 @@ Public Class TableReportsTests
                                         For Each oText As TextBox In oForm.Controls.Find("txtFileName", True).OfType(Of TextBox)()
                                             oText.Text = sText
                                         Next
-                                        CType(oForm.Controls.Find("btnOk", True)(0), Button).PerformClick()
+                                        CType(oForm.Controls.Find(sButton, True)(0), Button).PerformClick()
                                         Return
                                     Next
                                 End Sub
         oTimer.Start()
     End Sub
 
-    <Fact(Skip:="Finish writes the gallery workbook, then does not return yet (issue 16)")>
+    <Fact>
     Public Sub TableWizard_SavesTheWorkbookToTheGalleryAndTheReport()
         Dim oTable As New frmTable1
         oTable.Show()
@@ -74,8 +76,38 @@ Public Class TableReportsTests
         oTable.txtGalleryLocation.Text = gsFldrGall
         oTable.txtFileName.Text = "Mortality"
         oTable.DI5_NavigationBar1_DINav_Finish_Clicked()
-        Assert.True(File.Exists(gsFldrGall & "Mortality - Table.xls"))
+        Assert.True(File.Exists(Path.Combine(gsFldrGall, "Mortality - Table.xls")))
         Assert.True(oTable.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub TableWizard_ReportKeepsTheAreasOfTheColumnArrangement()
+        Dim oTable As New frmTable1
+        oTable.Show()
+        oTable.NvBar.diprop_SelectedItem = 1
+        Dim oArea As ListViewItem = oTable.lstRows.Items.Cast(Of ListViewItem)().First(Function(i) i.Tag.ToString.ToLower = "areaname")
+        oTable.lstRows.Items.Remove(oArea)
+        oTable.lstColumns.Items.Add(oArea)
+        For iStep As Integer = 2 To 6
+            oTable.NvBar.diprop_SelectedItem = iStep
+            Application.DoEvents()
+        Next
+        oTable.chkColArrang.Checked = True
+        ' The last area column moved to the front.
+        Dim oLast As ListViewItem = oTable.lstColVal.Items(oTable.lstColVal.Items.Count - 1)
+        oTable.lstColVal.Items.Remove(oLast)
+        oTable.lstColVal.Items.Insert(0, oLast)
+        AnswerNextDialog("Areas")
+        oTable.btnSaveReport.PerformClick()
+        oTable.Close()
+        Dim sCombinations As String = New DI5_INIFile.DI5_IniFileReader(gsFldrReports & "Areas.xml").GetIniValue("column_arrangement", "combinations")
+        Assert.Contains("UTO005", sCombinations.Split(New String() {"{[#]}"}, StringSplitOptions.None))
+        ' Opened again as a report, the area columns come in the saved order.
+        gbReport = True
+        Dim oReport As New frmTable1 With {.ReportName = "Areas"}
+        oReport.Show()
+        Assert.Equal(oLast.Text, oReport.lstColVal.Items(0).Text)
+        oReport.Close()
     End Sub
 
     <Fact>
@@ -94,6 +126,25 @@ Public Class TableReportsTests
         Assert.True(Report.SetUserSelectonFromReports(gsFldrReports & "Mortality.xml", goUserSelection, False))
         Assert.Equal(sTime, goUserSelection.Time)
         Assert.NotEqual("", goUserSelection.Indicators)
+        ' Delete (tool bar location 3), confirmed with Yes.
+        oReports.lstReports.SelectedItem = "Mortality"
+        AnswerNextDialog("", "btn1")
+        oReports.TLBRReports.Controls.OfType(Of ToolStrip)().First().Items.Find("diDeleteButton", False)(0).PerformClick()
+        Assert.False(File.Exists(gsFldrReports & "Mortality.xml"))
+        Assert.Empty(oReports.lstReports.Items)
+        ' The bar keeps its four buttons; with the list empty, delete is off.
+        Dim oItems As ToolStripItemCollection = oReports.TLBRReports.Controls.OfType(Of ToolStrip)().First().Items
+        Assert.Equal(4, oItems.Count)
+        Assert.False(oItems("diDeleteButton").Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub Reports_CustomReportsTabListsTheReportWizardsOfTheBuild()
+        ShowReports()
+        Dim oReports As frmReports = CType(IsFormLoaded("frmReports"), frmReports)
+        Assert.Contains(oReports.TPSR, oReports.RtlTCReports.TabPages.Cast(Of TabPage)())
+        Dim oWizards = oReports.trvReports.Nodes(0).Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).OrderBy(Function(s) s)
+        Assert.Equal({"DI5CAP", "DI5MDG"}, oWizards)
     End Sub
 
 End Class
