@@ -390,7 +390,7 @@ Partial Public Class frmMap
 			Else
 				mb_Paint = False
 				picMap.SizeMode = PictureBoxSizeMode.StretchImage
-				picMap.Image = Image.FromFile([Global].gsFldrStock & "Temp\Inset" & CInt(orb.Tag) & ".emf")
+				picMap.Image = Image.FromFile(([Global].gsFldrStock & "Temp\Inset" & CInt(orb.Tag) & ".emf").Replace("\", "/"))
 				DI5_ToolBar1.Enabled = False
 			End If
 

@@ -553,6 +553,9 @@ Public Class frmMapSymbol
     End Sub
 
     Private Sub dgSymbol_CellEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgSymbol.CellEnter
+        ' The entered cell is selected before the preview reads the selection, which under Mono
+        ' moves only after this event.
+        If mbFormLoad Then dgSymbol.ClearSelection() : dgSymbol.Rows(e.RowIndex).Cells(e.ColumnIndex).Selected = True
         SetSymbolPreview()
     End Sub
 

@@ -145,6 +145,8 @@ Partial Public Class frmMap
                 Me.Close()
             Else
                 mb_Paint = True
+                ' The picture box may have been painted blank while the map was built.
+                picMap.Refresh()
             End If
 
         End If

@@ -34,7 +34,7 @@ Namespace Global.Galtario.Userinterface.Mapping
         Public MarkerFont As New Font("Arial", 10)
         Public MarkerChar As Char = "A"c
         Public LabelVisible As Boolean
-        ''' <summary>The .dbf columns shown as label: column indexes separated by commas ("1" = name).</summary>
+        ''' <summary>The fields shown as label, as Map.LabelText reads them ("1" = area name).</summary>
         Public LabelField As String = "1"
         Public LabelFont As New Font("Arial", 8)
         Public LabelColor As Color = Color.Black
@@ -53,27 +53,6 @@ Namespace Global.Galtario.Userinterface.Mapping
             Extent = If(mbFirst, oShape.Extent, RectangleF.Union(Extent, oShape.Extent))
             mbFirst = False
         End Sub
-
-        ''' <summary>The label text of a shape from the LabelField columns.</summary>
-        Friend Function GetLabelText(ByVal oShape As Shape) As String
-            Dim sb As New System.Text.StringBuilder
-            For Each sField As String In LabelField.Split(","c)
-                Dim iCol As Integer
-                Dim sVal As String
-                If Integer.TryParse(sField.Trim, iCol) Then
-                    If iCol < 0 OrElse iCol >= oShape.Attributes.Length Then Continue For
-                    sVal = oShape.Attributes(iCol)
-                ElseIf Fields.IndexOf(sField.Trim) >= 0 AndAlso Fields.IndexOf(sField.Trim) < oShape.Attributes.Length Then
-                    sVal = oShape.Attributes(Fields.IndexOf(sField.Trim))
-                Else
-                    Continue For
-                End If
-                If sb.Length > 0 Then sb.Append(If(LabelMultirow, vbCrLf & If(LabelIndented, "  ", ""), " "))
-                sb.Append(sVal)
-            Next
-            If sb.Length = 0 Then Return oShape.AreaName
-            Return sb.ToString
-        End Function
     End Class
 
     ''' <summary>The layers of a map, bottom (0) to top.</summary>

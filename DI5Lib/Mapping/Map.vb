@@ -306,7 +306,7 @@ Namespace Global.Galtario.Userinterface.Mapping
             Dim iMissing As Integer = 0
             Dim oSeen As New Hashtable
             For Each oLayer As Layer In Layers
-                If ShapeFileReader.BaseKind(oLayer.LayerType) = ShapeType.PolyLine Then Continue For
+                If oLayer.LayerType <> ShapeType.Point AndAlso oLayer.LayerType <> ShapeType.Polygon Then Continue For
                 For Each sArea As String In oLayer.Records.Keys
                     Dim sId As String = CType(oLayer.Records(sArea), Shape).AreaId
                     If Not oSeen.ContainsKey(sId) AndAlso Not oTheme.AreaIndexes.ContainsKey(sId) Then iMissing += 1
@@ -733,14 +733,31 @@ Namespace Global.Galtario.Userinterface.Mapping
         End Sub
 
         ''' <summary>
-        ''' The label of a shape: its layer's label columns, and with a theme the area's value.
+        ''' The label of a shape from its layer's label fields (values from oTheme or the active theme).
         ''' </summary>
         Public Function GetLabel(ByVal oLayer As Layer, ByVal oShape As Shape, ByVal oTheme As Theme, Optional ByVal oFont As Object = Nothing, Optional ByVal oFormat As Object = Nothing) As String
-            Dim sLabel As String = oLayer.GetLabelText(oShape)
-            If oTheme IsNot Nothing AndAlso oTheme.AreaIndexes.ContainsKey(oShape.AreaId) Then
-                sLabel &= If(oLayer.LabelMultirow, vbCrLf, " ") & FormatNumber(CType(oTheme.AreaIndexes(oShape.AreaId), AreaInfo).DataValue, oTheme.Decimals)
-            End If
-            Return sLabel
+            Return LabelText(oLayer.LabelField, oLayer.LabelMultirow, oLayer.LabelIndented, oShape, oTheme)
+        End Function
+
+        ''' <summary>
+        ''' A label from the label dialog's field codes (commas ignored): 0 area id, 1 area name,
+        ''' 2 data value, 3 unit, 4 subgroup, 5 time period; the last four are the area's value in
+        ''' the theme (or the active theme). The fields go on one row or, with bMultiRow, on rows.
+        ''' </summary>
+        Friend Function LabelText(ByVal sFields As String, ByVal bMultiRow As Boolean, ByVal bIndent As Boolean, ByVal oShape As Shape, ByVal oTheme As Theme) As String
+            If oTheme Is Nothing Then oTheme = Themes.GetActiveTheme
+            Dim oInfo As AreaInfo = If(oTheme Is Nothing, Nothing, CType(oTheme.AreaIndexes(oShape.AreaId), AreaInfo))
+            Dim oParts As New List(Of String)
+            For Each c As Char In sFields.Replace(",", "")
+                If c = "0"c Then oParts.Add(oShape.AreaId)
+                If c = "1"c Then oParts.Add(oShape.AreaName)
+                If oInfo Is Nothing Then Continue For
+                If c = "2"c Then oParts.Add(FormatNumber(oInfo.DataValue, oTheme.Decimals))
+                If c = "3"c Then oParts.Add(oTheme.UnitName)
+                If c = "4"c Then oParts.Add(oTheme.SubgroupName(0))
+                If c = "5"c Then oParts.Add(oInfo.Time)
+            Next
+            Return String.Join(If(bMultiRow, vbCrLf & If(bIndent, "  ", ""), " "), oParts.ToArray)
         End Function
 
         ''' <summary>Saves the map as folder\name.ext (PNG data whatever the extension); bCanvas fills the background.</summary>

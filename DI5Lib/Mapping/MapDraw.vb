@@ -92,7 +92,9 @@ Namespace Global.Galtario.Userinterface.Mapping
             If oMap.Scale Then DrawScale(oMap, g)
         End Sub
 
+        ''' <summary>Themes are drawn on the base layers (point, line, polygon) the theme shows, not on added or buffer layers.</summary>
         Private Function OnLayer(ByVal oTheme As Theme, ByVal oLayer As Layer) As Boolean
+            If oLayer.LayerType > ShapeType.Polygon Then Return False
             Return Not oTheme.LayerVisibility.ContainsKey(oLayer.ID) OrElse CBool(oTheme.LayerVisibility(oLayer.ID))
         End Function
 
@@ -114,7 +116,14 @@ Namespace Global.Galtario.Userinterface.Mapping
             p = New PointF(p.X + oTheme.X_Offset, p.Y + oTheme.Y_Offset)
             Select Case oTheme.Type
                 Case ThemeType.Symbol
-                    If oLegend IsNot Nothing Then DrawMarker(g, oLegend.MarkerType, oLegend.Color, oLegend.MarkerSize, p, oLegend.MarkerFont, oLegend.MarkerChar)
+                    If oLegend Is Nothing Then Exit Sub
+                    Dim oImage As Image = SymbolPicture(oLegend.SymbolImage)
+                    If oImage IsNot Nothing Then
+                        Dim iSize As Integer = Math.Max(16, oLegend.MarkerSize)
+                        g.DrawImage(oImage, p.X - iSize / 2.0F, p.Y - iSize / 2.0F, iSize, iSize)
+                    Else
+                        DrawMarker(g, oLegend.MarkerType, oLegend.Color, oLegend.MarkerSize, p, oLegend.MarkerFont, oLegend.MarkerChar)
+                    End If
                 Case ThemeType.Label
                     If oLegend IsNot Nothing Then
                         Dim s As String = FormatNumber(oInfo.DataValue, oTheme.Decimals)
@@ -212,8 +221,7 @@ Namespace Global.Galtario.Userinterface.Mapping
                             End If
                             Dim p As PointF = oMap.ToPixel(oShape.Centroid)
                             If oFeature.SymbolSet Then
-                                Dim oImage As Image = TryCast(oFeature.SymbolImage, Image)
-                                If oImage Is Nothing AndAlso TypeOf oFeature.SymbolImage Is String AndAlso File.Exists(CStr(oFeature.SymbolImage)) Then oImage = Image.FromFile(CStr(oFeature.SymbolImage))
+                                Dim oImage As Image = SymbolPicture(oFeature.SymbolImage)
                                 If oImage IsNot Nothing Then
                                     g.DrawImage(oImage, p.X - oFeature.SymbolSize / 2.0F, p.Y - oFeature.SymbolSize / 2.0F, oFeature.SymbolSize, oFeature.SymbolSize)
                                 Else
@@ -228,6 +236,13 @@ Namespace Global.Galtario.Userinterface.Mapping
                 Next
             Next
         End Sub
+
+        ''' <summary>A symbol picture: an Image or the path of an image file (read through a stream, as "\" paths open only there); else Nothing.</summary>
+        Private Function SymbolPicture(ByVal oSymbol As Object) As Image
+            If TypeOf oSymbol Is Image Then Return CType(oSymbol, Image)
+            If TypeOf oSymbol Is String AndAlso File.Exists(CStr(oSymbol)) Then Return Image.FromStream(New MemoryStream(File.ReadAllBytes(CStr(oSymbol))))
+            Return Nothing
+        End Function
 
         Private Function FeatureKey(ByVal oCFL As CustomFeature, ByVal r As DataRow) As String
             Dim sColumn As String
@@ -262,11 +277,11 @@ Namespace Global.Galtario.Userinterface.Mapping
                                 g.DrawLine(oPen, p, q)
                             End Using
                         End If
-                        DrawCentred(g, oCustom.Caption, oCustom.LabelFont, oCustom.ForeColor, q)
+                        DrawCentred(g, If(oCustom.LabelField = "", oCustom.Caption, oMap.LabelText(oCustom.LabelField, oCustom.MultiRow, oCustom.Indent, oShape, oTheme)), oCustom.LabelFont, oCustom.ForeColor, q)
                     ElseIf oLayer.LabelVisible Then
-                        DrawCentred(g, oMap.GetLabel(oLayer, oShape, If(bThemeLabels, oTheme, Nothing)), oLayer.LabelFont, oLayer.LabelColor, p)
+                        DrawCentred(g, oMap.GetLabel(oLayer, oShape, oTheme), oLayer.LabelFont, oLayer.LabelColor, p)
                     ElseIf bThemeLabels Then
-                        DrawCentred(g, oMap.GetLabel(oLayer, oShape, oTheme), oTheme.LabelFont, oTheme.LabelColor, p)
+                        DrawCentred(g, oMap.LabelText(oTheme.LabelField, oTheme.LabelMultirow, oTheme.LabelIndented, oShape, oTheme), oTheme.LabelFont, oTheme.LabelColor, p)
                     End If
                 Next
             Next

@@ -306,14 +306,14 @@ Namespace Global.Galtario.Userinterface.Mapping
             Dim oDoc As New XmlDocument
             oDoc.Load(sFile)
             Dim oNodes As XmlNodeList = oDoc.DocumentElement.SelectNodes("Legend")
-            If bRanges Then
+            If bRanges AndAlso oNodes.Count > 1 AndAlso Legends.Count > 0 Then
                 BreakType = BreakType.CustomBreak
+                ' The file's ranges, then this theme's "no data" legend, which stays last.
                 Dim oNew As New Legends
-                For i As Integer = 0 To oNodes.Count - 1
-                    Dim oLegend As Legend = If(i < Legends.Count, Legends(i), New Legend)
-                    oNew.Add(oLegend)
+                For i As Integer = 0 To oNodes.Count - 2
+                    oNew.Add(If(i < Legends.Count - 1, Legends(i), New Legend))
                 Next
-                If oNew.Count = 0 Then oNew = Legends
+                oNew.Add(Legends(Legends.Count - 1))
                 Legends = oNew
                 BreakCount = Legends.Count - 1
             End If

@@ -117,4 +117,32 @@ Public Class MapTests
         Assert.Equal(5, oRead.Records.Count)
         Assert.Equal(ShapeType.Polygon, ShapeFileReader.GetShapeInfoEx(sFolder, "Buffer").ShapeType)
     End Sub
+
+    <Fact>
+    Public Sub Labels_TakeTheFieldCodesOfTheLabelDialog()
+        Dim oMap As Map = SampleMap()
+        Dim oLayer As Layer = oMap.Layers("UTO_Provinces")
+        Dim oShape As Shape = CType(oLayer.Records("UTO002"), Shape)
+        oLayer.LabelField = "0,1"
+        Assert.Equal("UTO002 South", oMap.GetLabel(oLayer, oShape, Nothing))
+        ' Value, unit and subgroup come from the theme, one per row.
+        oLayer.LabelField = "234" : oLayer.LabelMultirow = True
+        Assert.Equal("80.6" & vbCrLf & "Percent" & vbCrLf & "Female", oMap.GetLabel(oLayer, oShape, Nothing))
+    End Sub
+
+    <Fact>
+    Public Sub LegendFile_RangesReplaceTheThemesAndNoDataStaysLast()
+        Dim oMap As Map = SampleMap()
+        Dim oTheme As Theme = oMap.Themes(0)
+        Dim sFile As String = Path.Combine(Path.GetTempPath(), "maptests", "two.plf")
+        oTheme.BreakCount = 2 : oMap.setThemeRange(0)
+        oTheme.Legends(0).Color = Color.Blue
+        oTheme.Save(sFile)
+        oTheme.BreakCount = 4 : oMap.setThemeRange(0)
+        Dim oNoData As Legend = oTheme.Legends(4)
+        oMap.GetTheme(sFile, 0, True, True, False)
+        Assert.Equal(3, oTheme.Legends.Count)
+        Assert.Same(oNoData, oTheme.Legends(2))
+        Assert.Equal(Color.Blue.ToArgb, oTheme.Legends(0).Color.ToArgb)
+    End Sub
 End Class

@@ -84,6 +84,40 @@ Public Class MapScreensTests
         Return System.Drawing.Point.Round(aPoints(0))
     End Function
 
+    ''' <summary>Acts once on the program's next shown form of the type named (its dialogs are modal).</summary>
+    Private Shared Sub WhenShown(ByVal sType As String, ByVal aAction As Action(Of Form))
+        Dim h As EventHandler = Nothing
+        h = Sub(s, e)
+                For Each f As Form In Application.OpenForms
+                    If f.GetType.Name = sType AndAlso f.Visible Then
+                        RemoveHandler Application.Idle, h
+                        aAction(f)
+                        Exit Sub
+                    End If
+                Next
+            End Sub
+        AddHandler Application.Idle, h
+    End Sub
+
+    Private Shared Function Ctl(ByVal oParent As Control, ByVal sName As String) As Control
+        Return oParent.Controls.Find(sName, True)(0)
+    End Function
+
+    ''' <summary>Adds a shapefile (a copy of the provinces' named Districts) through the add-layer dialog's Browse.</summary>
+    Private Sub AddDistricts()
+        For Each sExt As String In New String() {".shp", ".shx", ".dbf"}
+            File.Copy(Path.Combine(Map.SpatialMapFolder, "UTO_Provinces" & sExt), Path.Combine(msFolder, "Districts" & sExt))
+        Next
+        WhenShown("frmMapAddLayer", Sub(f)
+                                        Dim oAdd As frmMapAddLayer = CType(f, frmMapAddLayer)
+                                        oAdd.FileDlg.FileName = Path.Combine(msFolder, "Districts.shp")
+                                        WhenShown("DialogForm", Sub(d) d.AcceptButton.PerformClick())
+                                        oAdd.btnBrowse.PerformClick()
+                                        oAdd.btnOk.PerformClick()
+                                    End Sub)
+        Invoke("DI5_ToolBar1_DI_ToolBar_Button_Clicked", 16)
+    End Sub
+
     <Fact>
     Public Sub Theme_ColourThemeOfTheDataWithBreaksAppliedFromTheScreen()
         Dim oTheme As Galtario.Userinterface.Mapping.Theme = Map.Themes.GetActiveTheme
@@ -178,5 +212,132 @@ Public Class MapScreensTests
         ' The map sheet holds the title, map, legend and disclaimer pictures.
         Dim oBook As Object = New Microsoft.Office.Interop.Excel.Application().Workbooks.Open(Path.Combine(msFolder, "Mortality - Map.xls"))
         Assert.Equal(4, CInt(oBook.Sheets(1).Pictures.Count))
+    End Sub
+
+    <Fact>
+    Public Sub Legend_SavedAndLoadedBackAsCustomRanges()
+        Invoke("DI5_NavBar_DINav_Previous_Clicked")
+        Invoke("DI5_NavBar_DINav_Previous_Clicked")
+        Dim oTheme As Galtario.Userinterface.Mapping.Theme = Map.Themes.GetActiveTheme
+        Dim dTo As Double = oTheme.Legends(0).RangeTo
+        moMap.SaveDlg.FileName = Path.Combine(msFolder, "Four.plf")
+        WhenShown("DialogForm", Sub(d) d.AcceptButton.PerformClick())
+        moMap.btnSaveLegend.PerformClick()
+        moMap.nudBreakCount.Value = 2
+        moMap.btnBreakApply.PerformClick()
+        WhenShown("frmMapLoadLegend", Sub(f)
+                                          With CType(f, frmMapLoadLegend)
+                                              .BrowsedFolder = msFolder
+                                              .lstLegend.SelectedIndex = 0
+                                              .chkRange.Checked = True
+                                              .btnApply.PerformClick()
+                                          End With
+                                      End Sub)
+        moMap.btnLoadLegend.PerformClick()
+        ' The four saved ranges come back; the "no data" legend stays last.
+        Assert.Equal(Galtario.Userinterface.Mapping.BreakType.CustomBreak, oTheme.BreakType)
+        Assert.Equal(5, oTheme.Legends.Count)
+        Assert.Equal(dTo, oTheme.Legends(0).RangeTo)
+        Assert.Equal(Map.MissingValue, oTheme.Legends(4).Title)
+    End Sub
+
+    <Fact>
+    Public Sub AddLayer_BrowsedShapeFileIsDrawnInItsOwnStyle()
+        AddDistricts()
+        Dim oLayer As Galtario.Userinterface.Mapping.Layer = Map.Layers(Map.Layers.Count - 1)
+        Assert.Equal("Districts", oLayer.ID)
+        Assert.Equal(Galtario.Userinterface.Mapping.ShapeType.lImagePolygonLayer, oLayer.LayerType)
+        Assert.NotEmpty(moMap.xptbsLayers.Controls.Find("lblLayer2", True))
+        ' The theme colours the provinces, not the layer added over them.
+        Using bmp As New System.Drawing.Bitmap(Map.Width, Map.Height), g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(bmp)
+            Map.DrawMap("", g)
+            Dim p As System.Drawing.Point = AreaPixel("UTO002")
+            Assert.Equal(oLayer.FillColor.ToArgb, bmp.GetPixel(p.X, p.Y).ToArgb)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LayerSettings_FillStyleOfAnAddedLayer()
+        AddDistricts()
+        WhenShown("frmMapLayerSetting", Sub(f)
+                                            CType(f, frmMapLayerSetting).cboPolyFillStyle.SelectedIndex = 5
+                                            CType(f, frmMapLayerSetting).btnOk.PerformClick()
+                                        End Sub)
+        Invoke("xptbsLayers_Click", Ctl(moMap.xptbsLayers, "btnLayer2"), EventArgs.Empty)
+        Assert.Equal(3, CInt(Map.Layers("Districts").FillStyle))
+    End Sub
+
+    <Fact>
+    Public Sub Labels_FieldsChosenForTheActiveLayer()
+        Invoke("xptbsLayers_Click", Ctl(moMap.xptbsLayers, "lblLayer1"), EventArgs.Empty)
+        WhenShown("frmMapLabel", Sub(f)
+                                     With CType(f, frmMapLabel)
+                                         .chkLabel.Checked = True
+                                         .chkDataValue.Checked = True
+                                         .chkTimePeriod.Checked = True
+                                         .btnOk.PerformClick()
+                                     End With
+                                 End Sub)
+        Invoke("DI5_ToolBar1_DI_ToolBar_Button_Clicked", 13)
+        Dim oLayer As Galtario.Userinterface.Mapping.Layer = Map.Layers("UTO_Provinces")
+        Assert.True(oLayer.LabelVisible)
+        Assert.Equal("South 104.3 2007", Map.GetLabel(oLayer, CType(oLayer.Records("UTO002"), Galtario.Userinterface.Mapping.Shape), Nothing))
+    End Sub
+
+    <Fact>
+    Public Sub Insets_ViewSavedAndShownInsteadOfTheMap()
+        WhenShown("frmGetFileName", Sub(f) CType(f, frmGetFileName).btnOk.PerformClick())
+        Invoke("DI5_ToolBar1_DI_ToolBar_Button_Clicked", 19)
+        Assert.Equal(1, Map.Insets.Count)
+        Invoke("xptbsInsets_Click", Ctl(moMap.xptbsInsets, "rbInset0"), EventArgs.Empty)
+        Assert.NotNull(moMap.picMap.Image)
+        Assert.False(moMap.DI5_ToolBar1.Enabled)
+        Invoke("xptbsInsets_Click", Ctl(moMap.xptbsInsets, "rbInset-1"), EventArgs.Empty)
+        Assert.True(moMap.DI5_ToolBar1.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub CustomFeatureLayer_LabelOfOneAreaSavedAndShown()
+        WhenShown("frmMapCFL", Sub(f)
+                                   Dim oCFL As frmMapCFL = CType(f, frmMapCFL)
+                                   Dim iRow As Integer = 0
+                                   While CStr(oCFL.dgvCFL.Rows(iRow).Cells(0).Value) <> "UTO003" : iRow += 1 : End While
+                                   WhenShown("frmMapLabel", Sub(l) CType(l, frmMapLabel).btnOk.PerformClick())
+                                   GetType(frmMapCFL).GetMethod("dgvCFL_CellMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oCFL, _
+                                       New Object() {oCFL.dgvCFL, New DataGridViewCellMouseEventArgs(3, iRow, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))})
+                                   oCFL.cboCFL.Text = "Regions"
+                                   oCFL.btnSave.PerformClick()
+                               End Sub)
+        Invoke("tbLayers_ButtonClick", moMap.tbFeatures, New ToolBarButtonClickEventArgs(moMap.tbbCFL))
+        Assert.True(File.Exists(Path.Combine(gsFldrStock & "Map\Custom Feature Layers", "Regions.dif")))
+        Assert.True(CType(CType(Map.CFL(0), Galtario.Userinterface.Mapping.CustomFeature).FeatureCol("uto003"), Galtario.Userinterface.Mapping.FeatureInfo).LabelSet)
+        Assert.NotEmpty(moMap.xptbsFeatures.Controls.Find("chkCFL0", True))
+    End Sub
+
+    <Fact>
+    Public Sub Symbol_ChosenForARangeOfASymbolTheme()
+        Dim oDialog As New frmMapTheme(-1, Map)
+        GetType(Form).GetMethod("OnLoad", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oDialog, New Object() {EventArgs.Empty})
+        CType(oDialog.Controls.Find("rbSymbol", True)(0), RadioButton).Checked = True
+        GetType(frmMapTheme).GetMethod("btnApply_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oDialog, New Object() {Nothing, EventArgs.Empty})
+        oDialog.Dispose()
+        Invoke("DI5_NavBar_DINav_Previous_Clicked")
+        Invoke("DI5_NavBar_DINav_Previous_Clicked")
+        moMap.cboTheme.SelectedIndex = moMap.cboTheme.Items.Count - 1
+        WhenShown("frmMapSymbol", Sub(f)
+                                      With CType(f, frmMapSymbol)
+                                          ' A click on "#", the fourth character of the grid.
+                                          Dim r As System.Drawing.Rectangle = .dgSymbol.GetCellDisplayRectangle(3, 0, False)
+                                          For Each sEvent As String In New String() {"OnMouseDown", "OnMouseUp"}
+                                              GetType(DataGridView).GetMethod(sEvent, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(.dgSymbol, _
+                                                  New Object() {New MouseEventArgs(MouseButtons.Left, 1, r.X + 2, r.Y + 2, 0)})
+                                          Next
+                                          .btnOk.PerformClick()
+                                      End With
+                                  End Sub)
+        Invoke("dgvColorLegend_CellMouseUp", moMap.dgvColorLegend, New DataGridViewCellMouseEventArgs(moMap.dgvColorLegend.Columns("Color").Index, 0, 1, 1, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)))
+        Dim oLegend As Galtario.Userinterface.Mapping.Legend = Map.Themes(Map.Themes.Count - 1).Legends(0)
+        Assert.Equal(Galtario.Userinterface.Mapping.MarkerStyle.CharMarker, oLegend.MarkerType)
+        Assert.Equal("#"c, oLegend.MarkerChar)
     End Sub
 End Class
