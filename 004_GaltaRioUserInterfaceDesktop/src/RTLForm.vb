@@ -62,6 +62,18 @@ Public Class RTLForm
         End Get
     End Property
 
+    ''' <summary>
+    ''' Mono: a form without a control box and still without a caption text is sized without a
+    ''' title bar; when the designer then sets Text, Mono keeps that window size, so the title bar
+    ''' takes its height from the client area and cuts off the buttons at the bottom. Keep the
+    ''' client size the designer set, as .NET does.
+    ''' </summary>
+    Protected Overrides Sub OnTextChanged(ByVal e As System.EventArgs)
+        Dim oClientSize As System.Drawing.Size = Me.ClientSize
+        MyBase.OnTextChanged(e)
+        If Not Me.IsHandleCreated Then Me.ClientSize = oClientSize
+    End Sub
+
     Protected Overrides Sub OnControlAdded(ByVal e As System.Windows.Forms.ControlEventArgs)
 
         MyBase.OnControlAdded(e)
