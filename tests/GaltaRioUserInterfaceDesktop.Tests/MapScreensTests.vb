@@ -6,13 +6,12 @@ Public Class MapScreensTests
     Implements IDisposable
 
     Private ReadOnly msFolder As String = Path.Combine(Path.GetTempPath(), "DIMap" & Guid.NewGuid().ToString("N"))
-    Private Shared ReadOnly msOut As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out"))
     Private moMap As frmMap
 
     Public Sub New()
         Directory.CreateDirectory(msFolder)
         For Each sItem As String In New String() {"DI5UI.xml", "Pref.xml", "Data", "Language", "Images", "Content", "Stock", "Bin"}
-            CopyItem(Path.Combine(msOut, sItem), Path.Combine(msFolder, sItem))
+            StartTests.CopyItem(Path.Combine(StartTests.msOut, sItem), Path.Combine(msFolder, sItem))
         Next
         Dim oPref As New DI5_INIFile.DI5_IniFileReader(Path.Combine(msFolder, "Pref.xml"))
         oPref.SetIniValue("database", "dbname", Path.Combine(msFolder, "Data", "DevInfo.mdb"))
@@ -41,17 +40,6 @@ Public Class MapScreensTests
             Directory.Delete(msFolder, True)
         Catch
         End Try
-    End Sub
-
-    Private Shared Sub CopyItem(ByVal sFrom As String, ByVal sTo As String)
-        If File.Exists(sFrom) Then
-            File.Copy(sFrom, sTo)
-        ElseIf Directory.Exists(sFrom) Then
-            Directory.CreateDirectory(sTo)
-            For Each sEntry As String In Directory.GetFileSystemEntries(sFrom)
-                CopyItem(sEntry, Path.Combine(sTo, Path.GetFileName(sEntry)))
-            Next
-        End If
     End Sub
 
     Private Function Field(ByVal sName As String) As Object

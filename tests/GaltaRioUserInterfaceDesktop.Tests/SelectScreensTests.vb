@@ -6,12 +6,11 @@ Public Class SelectScreensTests
     Implements IDisposable
 
     Private ReadOnly msFolder As String = Path.Combine(Path.GetTempPath(), "DI004S" & Guid.NewGuid().ToString("N"))
-    Private Shared ReadOnly msOut As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out"))
 
     Public Sub New()
         Directory.CreateDirectory(Path.Combine(msFolder, "Bin"))
         For Each sItem As String In New String() {"DI5UI.xml", "Pref.xml", "Data", "Language", "Images", "Content", Path.Combine("Bin", "Templates")}
-            CopyItem(Path.Combine(msOut, sItem), Path.Combine(msFolder, sItem))
+            StartTests.CopyItem(Path.Combine(StartTests.msOut, sItem), Path.Combine(msFolder, sItem))
         Next
         Dim oPref As New DI5_INIFile.DI5_IniFileReader(Path.Combine(msFolder, "Pref.xml"))
         For Each asKey As String() In New String()() {New String() {"servertype", "1"}, New String() {"location", "2"}, _
@@ -38,17 +37,6 @@ Public Class SelectScreensTests
             Directory.Delete(msFolder, True)
         Catch
         End Try
-    End Sub
-
-    Private Shared Sub CopyItem(ByVal sFrom As String, ByVal sTo As String)
-        If File.Exists(sFrom) Then
-            File.Copy(sFrom, sTo)
-        ElseIf Directory.Exists(sFrom) Then
-            Directory.CreateDirectory(sTo)
-            For Each sEntry As String In Directory.GetFileSystemEntries(sFrom)
-                CopyItem(sEntry, Path.Combine(sTo, Path.GetFileName(sEntry)))
-            Next
-        End If
     End Sub
 
     ''' <summary>Calls a form's own (private) member, as its event would.</summary>

@@ -8,7 +8,7 @@ Public Class StartTests
     Implements IDisposable
 
     Private ReadOnly msFolder As String = Path.Combine(Path.GetTempPath(), "DI004" & Guid.NewGuid().ToString("N"))
-    Private Shared ReadOnly msOut As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out"))
+    Friend Shared ReadOnly msOut As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out"))
 
     Public Sub New()
         Directory.CreateDirectory(msFolder)
@@ -45,7 +45,8 @@ Public Class StartTests
         End Try
     End Sub
 
-    Private Shared Sub CopyItem(ByVal sFrom As String, ByVal sTo As String)
+    ''' <summary>Copies a file or a folder with all it holds (the other screens' tests copy out/ with it too).</summary>
+    Friend Shared Sub CopyItem(ByVal sFrom As String, ByVal sTo As String)
         If File.Exists(sFrom) Then
             File.Copy(sFrom, sTo)
         ElseIf Directory.Exists(sFrom) Then
