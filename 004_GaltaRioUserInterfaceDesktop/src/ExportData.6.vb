@@ -482,7 +482,7 @@ Partial Module ExportData
                 ' Starting a directory path opens it in the shell's default folder viewer.
                 Dim psi As New System.Diagnostics.ProcessStartInfo(System.IO.Path.GetDirectoryName(sDestPath))
                 psi.WindowStyle = ProcessWindowStyle.Normal
-                p = System.Diagnostics.Process.Start(psi)
+                p = UtilityComp.GaltaRio.StartShell(psi)
                 bPathSelected = False
             Catch ex As Exception
                 [Global].ShowErrorMessage(ex)

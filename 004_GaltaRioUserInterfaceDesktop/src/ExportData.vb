@@ -119,7 +119,7 @@ Partial Friend Module ExportData
                 Try
                     Dim oStartInfo As New Diagnostics.ProcessStartInfo(sFileName)
                     oStartInfo.WindowStyle = ProcessWindowStyle.Normal
-                    Dim oP As Diagnostics.Process = Diagnostics.Process.Start(oStartInfo)
+                    Dim oP As Diagnostics.Process = UtilityComp.GaltaRio.StartShell(oStartInfo)
                 Catch ex As Exception
                     ' If opening the file fails, an empty string is returned even though the
                     ' export has already been written.

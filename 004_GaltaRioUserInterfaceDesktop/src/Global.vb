@@ -1134,7 +1134,7 @@ Public Module [Global]
         Try
             Dim oStart As New ProcessStartInfo(sTarget)
             oStart.UseShellExecute = True
-            Process.Start(oStart)
+            UtilityComp.GaltaRio.StartShell(oStart)
         Catch ex As Exception
             ShowMsg(MessageStrings.Invalid_file_format, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK)
         End Try

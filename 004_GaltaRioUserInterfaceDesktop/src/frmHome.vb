@@ -183,7 +183,7 @@ Public Class frmHome
             Dim procStart As System.Diagnostics.Process
             ProcessStartInfo.WindowStyle = ProcessWindowStyle.Normal
             Try
-                procStart = System.Diagnostics.Process.Start(ProcessStartInfo)
+                procStart = UtilityComp.GaltaRio.StartShell(ProcessStartInfo)
             Catch Ex As Exception
                 ShowMsg(MessageStrings.Invalid_file_format, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
             End Try
@@ -199,7 +199,7 @@ Public Class frmHome
             Dim ProcessStartInfo As New System.Diagnostics.ProcessStartInfo(sFileName)
             Dim procStart As System.Diagnostics.Process
             ProcessStartInfo.WindowStyle = ProcessWindowStyle.Normal
-            procStart = System.Diagnostics.Process.Start(ProcessStartInfo)
+            procStart = UtilityComp.GaltaRio.StartShell(ProcessStartInfo)
         End If
     End Sub
     Private Sub picBottom2_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles picBottom2.MouseHover
@@ -334,7 +334,7 @@ Public Class frmHome
             ProcessStartInfo = New System.Diagnostics.ProcessStartInfo(sFileName)
             ProcessStartInfo.WindowStyle = ProcessWindowStyle.Normal
             Try
-                procStart = System.Diagnostics.Process.Start(ProcessStartInfo)
+                procStart = UtilityComp.GaltaRio.StartShell(ProcessStartInfo)
             Catch Ex As Exception
                 ShowMsg(MessageStrings.Invalid_file_format, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
             End Try

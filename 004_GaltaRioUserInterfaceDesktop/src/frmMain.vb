@@ -1201,7 +1201,7 @@ Public Class frmMain
             Dim oStart As New System.Diagnostics.ProcessStartInfo(sFilePath)
             oStart.WindowStyle = ProcessWindowStyle.Normal
             Try
-                Dim oProcess As Process = Process.Start(oStart)
+                Dim oProcess As Process = UtilityComp.GaltaRio.StartShell(oStart)
             Catch ex As Exception
                 ShowMsg(MessageStrings.Invalid_file_format, frmMessage.Msg_IconType.Icon_Error, _
                         frmMessage.Msg_ButtonType.Button_Ok)
@@ -1220,7 +1220,7 @@ Public Class frmMain
         If sFilePath.Length > 0 Then
             Dim oStart As New System.Diagnostics.ProcessStartInfo(sFilePath)
             oStart.WindowStyle = ProcessWindowStyle.Normal
-            Dim oProcess As Process = Process.Start(oStart)
+            Dim oProcess As Process = UtilityComp.GaltaRio.StartShell(oStart)
             Return
         End If
     End Sub
@@ -1464,7 +1464,7 @@ Public Class frmMain
 
                 oProcess.StartInfo.FileName = sPdfFile
                 oProcess.StartInfo.WindowStyle = ProcessWindowStyle.Maximized
-                oProcess.Start()
+                UtilityComp.GaltaRio.StartShell(oProcess.StartInfo)
             Else
                 ShowMsg(MessageStrings.No_records_found, frmMessage.Msg_IconType.Icon_Error, frmMessage.Msg_ButtonType.Button_YesNo)
             End If

@@ -22,6 +22,16 @@ Public Class frmAbout
 
 #End Region
 
+    ''' <summary>
+    ''' Mono: the caption set after ControlBox = False would take the title bar's height from the
+    ''' client area and cut off the buttons; the designer's client size is kept, as .NET does.
+    ''' </summary>
+    Protected Overrides Sub OnTextChanged(ByVal e As System.EventArgs)
+        Dim oClientSize As System.Drawing.Size = Me.ClientSize
+        MyBase.OnTextChanged(e)
+        If Not Me.IsHandleCreated Then Me.ClientSize = oClientSize
+    End Sub
+
 
     Private Sub frmAbout_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
@@ -58,7 +68,7 @@ Public Class frmAbout
         ' The configured value goes through the shell, so a URL opens in the default browser.
         Dim oProcessInfo As New ProcessStartInfo(wS)
         oProcessInfo.WindowStyle = ProcessWindowStyle.Normal
-        Dim ExternalProcess As Process = Process.Start(oProcessInfo)
+        Dim ExternalProcess As Process = UtilityComp.GaltaRio.StartShell(oProcessInfo)
     End Sub
     ''' <summary>
     ''' Reads a string from HKLM into sKeyVal and returns True only when it is non-empty; a missing

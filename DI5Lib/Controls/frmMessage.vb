@@ -275,8 +275,8 @@ Namespace Global.DI5_MessageBox
         ''' <summary>Opens the mail program with the message as the body, for reporting an application error.</summary>
         Private Sub Email_Click(ByVal sender As Object, ByVal e As EventArgs)
             Try
-                System.Diagnostics.Process.Start("mailto:?subject=" & Uri.EscapeDataString(msTitle) & "&body=" & _
-                    Uri.EscapeDataString(CStr(CType(sender, Button).Tag)))
+                UtilityComp.GaltaRio.StartShell(New Diagnostics.ProcessStartInfo("mailto:?subject=" & Uri.EscapeDataString(msTitle) & "&body=" & _
+                    Uri.EscapeDataString(CStr(CType(sender, Button).Tag))))
             Catch ex As Exception
             End Try
         End Sub

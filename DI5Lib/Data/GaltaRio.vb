@@ -1,9 +1,9 @@
 Namespace Global.UtilityComp
 
     ''' <summary>
-    ''' Where the GaltaRio programs are. The user interface folder is the one holding DI5UI.xml,
-    ''' looked for from the running program's folder upwards (the report wizards run from
-    ''' "Custom Reports" under it); the Data Admin folder is the one holding da.xml.
+    ''' Where the GaltaRio programs are, and how they open a document. The user interface folder is
+    ''' the one holding DI5UI.xml, looked for from the running program's folder upwards (the report
+    ''' wizards run from "Custom Reports" under it); the Data Admin folder is the one holding da.xml.
     ''' </summary>
     Public Class GaltaRio
 
@@ -23,6 +23,19 @@ Namespace Global.UtilityComp
 
         Public Shared Function GetGaltaRioDataAdminPath() As String
             Return FindFolderWith("da.xml")
+        End Function
+
+        ''' <summary>
+        ''' Process.Start through the shell. Mono 6.8 stops before its own xdg-open handler when the
+        ''' target is a document or web address (w32process-unix.c keeps the first attempt's failure), so
+        ''' there the target is handed to xdg-open itself.
+        ''' </summary>
+        Public Shared Function StartShell(ByVal oStart As Diagnostics.ProcessStartInfo) As Diagnostics.Process
+            Try
+                Return Diagnostics.Process.Start(oStart)
+            Catch ex As System.ComponentModel.Win32Exception When oStart.UseShellExecute AndAlso Environment.OSVersion.Platform = PlatformID.Unix
+                Return Diagnostics.Process.Start("xdg-open", """" & oStart.FileName.Replace("\", "/") & """")
+            End Try
         End Function
 
         Private Shared Function FindFolderWith(ByVal sFile As String) As String

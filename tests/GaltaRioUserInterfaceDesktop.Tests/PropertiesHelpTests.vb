@@ -12,16 +12,32 @@ Public Class PropertiesHelpTests
     Private ReadOnly moAnswers As New Dictionary(Of Type, Action(Of Form))
     Private ReadOnly moAnswered As New List(Of Form)
     Private msMessages As String = ""
+    Private ReadOnly msPath As String = Environment.GetEnvironmentVariable("PATH")
 
     Public Sub New()
         ' The metadata masks the data-field dialog lists (Bin\Templates).
         FileIO.FileSystem.CopyDirectory(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "Bin"), Path.Combine(gsAppPath, "Bin"))
+        ' The system's opener (xdg-open) first in PATH notes what it is given.
+        File.WriteAllText(Path.Combine(gsAppPath, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$@"" >> """ & Path.Combine(gsAppPath, "opened.txt") & """" & vbLf)
+        Process.Start("chmod", "+x """ & Path.Combine(gsAppPath, "xdg-open") & """").WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", gsAppPath & ":" & msPath)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        Environment.SetEnvironmentVariable("PATH", msPath)
         moTimer.Dispose()
         moStart.Dispose()
     End Sub
+
+    ''' <summary>What the system's opener was given, once it has run.</summary>
+    Private Function Opened() As String
+        Dim sFile As String = Path.Combine(gsAppPath, "opened.txt")
+        For i As Integer = 1 To 50
+            If File.Exists(sFile) Then Return File.ReadAllText(sFile).Trim
+            Threading.Thread.Sleep(100)
+        Next
+        Return ""
+    End Function
 
     ''' <summary>Runs the menu item with the timer answering the dialogs it opens.</summary>
     Private Sub Run(ByVal oItem As MenuItem)
@@ -120,6 +136,14 @@ Public Class PropertiesHelpTests
         Directory.CreateDirectory(Path.Combine(gsAppPath, "Stock", "Temp"))
         Run(goFrmMain.mnuReadEBook)
         Assert.Equal(abBook, File.ReadAllBytes(Path.Combine(gsAppPath, "Stock", "Temp", "EBook.pdf")))
+        Assert.Equal(Path.Combine(gsAppPath, "Stock", "Temp", "EBook.pdf"), Path.GetFullPath(Opened))
+    End Sub
+
+    <Fact>
+    Public Sub Contents_OpensTheHelpFileWithTheSystemsOpener()
+        Run(goFrmMain.mnuContent)
+        Assert.Equal("", msMessages)
+        Assert.Equal(Path.Combine(gsAppPath, "Content", "Help", "help.html"), Opened)
     End Sub
 
 End Class
