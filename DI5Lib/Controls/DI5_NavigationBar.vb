@@ -1,8 +1,8 @@
 Namespace Global.DI5_NavigationBar
 
     ''' <summary>
-    ''' Wizard navigation bar: a combo of the wizard's steps with a Goto button at the start, and
-    ''' Cancel, Back, Next and Finish at the end. diprop_SetForms takes the steps as a two-column
+    ''' Wizard navigation bar: a combo of the wizard's steps with a Goto button, then Cancel, Back,
+    ''' Next and Finish, at the end. diprop_SetForms takes the steps as a two-column
     ''' array (column 0 the step's key, such as a form name or step number; column 1 its caption).
     ''' diprop_SelectedItem selects a step by its key. Every change of the selected step, by the user
     ''' or by code, raises DINav_FormSelection_Changed with the step's key; Goto raises it again for
@@ -249,8 +249,8 @@ Namespace Global.DI5_NavigationBar
         End Sub
 
         ''' <summary>
-        ''' Sizes the buttons to their captions and places them: step combo and Goto at the start,
-        ''' Cancel, Back, Next and Finish at the end (mirrored with diprop_RTL).
+        ''' Sizes the buttons to their captions and places them at the end: step combo, Goto, Cancel,
+        ''' Back, Next and Finish (mirrored with diprop_RTL).
         ''' </summary>
         Private Sub ArrangeButtons()
             If btnFinish Is Nothing Then Exit Sub
@@ -266,14 +266,12 @@ Namespace Global.DI5_NavigationBar
             cmbForms.Width = Math.Max(120, Math.Min(260, Me.ClientSize.Width \ 3))
             cmbForms.Top = iTop + (iHeight - cmbForms.Height) \ 2
 
-            ' Positions from the start edge; mirrored for right to left.
-            Dim iStart As Integer = GAP
-            Place(cmbForms, iStart) : iStart += cmbForms.Width + GAP
-            Place(btnGoto, iStart)
+            ' Positions from the end edge, mirrored for right to left; the start is left to the
+            ' wizards' own buttons (Save Report).
             Dim iEnd As Integer = Me.ClientSize.Width - GAP
-            For Each btn As Button In New Button() {btnFinish, btnNext, btnBack, btnCancel}
-                iEnd -= btn.Width
-                Place(btn, iEnd)
+            For Each ctl As Control In New Control() {btnFinish, btnNext, btnBack, btnCancel, btnGoto, cmbForms}
+                iEnd -= ctl.Width
+                Place(ctl, iEnd)
                 iEnd -= GAP
             Next
         End Sub
