@@ -11,11 +11,7 @@ Public Class CalculatesTests
     Private moWizard As frmCalculates
 
     Public Sub New()
-        Directory.CreateDirectory(Path.Combine(gsAppPath, "Bin", "Templates"))
-        Dim sBin As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "Bin", "Templates"))
-        For Each sFile As String In New String() {"Log_Calculate.xls", "DataEntry.xls", "GaltaRio_v5.mdb"}
-            File.Copy(Path.Combine(sBin, sFile), Path.Combine(gsAppPath, "Bin", "Templates", sFile))
-        Next
+        StartTests.CopyItem(Path.Combine(StartTests.msOut, "Bin", "Templates"), Path.Combine(gsAppPath, "Bin", "Templates"))
         Assert.True(LoadSearchResults("enrolment"))
         goFrmMain.ShowRequiredPage("frmData")
         ' Answers the save dialog of Finish with the new database's name.

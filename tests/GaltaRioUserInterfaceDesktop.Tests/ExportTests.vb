@@ -12,11 +12,7 @@ Public Class ExportTests
 
     Public Sub New()
         ' The templates the exports copy (out/Bin) beside the program folder's copy.
-        Dim sBin As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "Bin", "Templates"))
-        Directory.CreateDirectory(Path.Combine(gsAppPath, "Bin", "Templates"))
-        For Each sFile As String In Directory.GetFiles(sBin)
-            File.Copy(sFile, Path.Combine(gsAppPath, "Bin", "Templates", Path.GetFileName(sFile)))
-        Next
+        StartTests.CopyItem(Path.Combine(StartTests.msOut, "Bin", "Templates"), Path.Combine(gsAppPath, "Bin", "Templates"))
         ' Answers the dialogs as a user: the format in the export dialog, a name in the save
         ' dialog, and the first button of a message.
         AddHandler moTimer.Tick, AddressOf AnswerDialogs

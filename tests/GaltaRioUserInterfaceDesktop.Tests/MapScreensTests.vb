@@ -5,27 +5,14 @@
 Public Class MapScreensTests
     Implements IDisposable
 
-    Private ReadOnly msFolder As String = Path.Combine(Path.GetTempPath(), "DIMap" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly moStart As New StartTests
+    Private ReadOnly msFolder As String = gsAppPath
     Private moMap As frmMap
 
     Public Sub New()
-        Directory.CreateDirectory(msFolder)
-        For Each sItem As String In New String() {"DI5UI.xml", "Pref.xml", "Data", "Language", "Images", "Content", "Stock", "Bin"}
+        For Each sItem As String In New String() {"Stock", "Bin", "Gallery"}
             StartTests.CopyItem(Path.Combine(StartTests.msOut, sItem), Path.Combine(msFolder, sItem))
         Next
-        Dim oPref As New DI5_INIFile.DI5_IniFileReader(Path.Combine(msFolder, "Pref.xml"))
-        oPref.SetIniValue("database", "dbname", Path.Combine(msFolder, "Data", "DevInfo.mdb"))
-        oPref.SetIniValue("database", "servertype", "1")
-        oPref.SetIniValue("database", "location", "2")
-        oPref.OutputFilename = Path.Combine(msFolder, "Pref.xml")
-        oPref.Save()
-        goUserSelection = New Galtario.Userinterface.Queries.UserSelections
-        goDBConnection = Nothing
-        gsAppPath = msFolder
-        Dim oSplash As New frmSplash
-        oSplash.Show()
-        goFrmMain.Show()
-        goFrmMain.ShowRequiredPage("frmHome")
         CType(IsFormLoaded("frmHome"), frmHome).FreeTextSearch("mortality")
         moMap = New frmMap
         moMap.Show()
@@ -35,11 +22,7 @@ Public Class MapScreensTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If moMap IsNot Nothing AndAlso Not moMap.IsDisposed Then moMap.Dispose()
-        If goFrmMain IsNot Nothing AndAlso Not goFrmMain.IsDisposed Then goFrmMain.Hide()
-        Try
-            Directory.Delete(msFolder, True)
-        Catch
-        End Try
+        moStart.Dispose()
     End Sub
 
     Private Function Field(ByVal sName As String) As Object

@@ -16,7 +16,7 @@ Public Class PropertiesHelpTests
 
     Public Sub New()
         ' The metadata masks the data-field dialog lists (Bin\Templates).
-        FileIO.FileSystem.CopyDirectory(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out", "Bin"), Path.Combine(gsAppPath, "Bin"))
+        StartTests.CopyItem(Path.Combine(StartTests.msOut, "Bin"), Path.Combine(gsAppPath, "Bin"))
         ' The system's opener (xdg-open) first in PATH notes what it is given.
         File.WriteAllText(Path.Combine(gsAppPath, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$@"" >> """ & Path.Combine(gsAppPath, "opened.txt") & """" & vbLf)
         Process.Start("chmod", "+x """ & Path.Combine(gsAppPath, "xdg-open") & """").WaitForExit()

@@ -5,38 +5,17 @@
 Public Class SelectScreensTests
     Implements IDisposable
 
-    Private ReadOnly msFolder As String = Path.Combine(Path.GetTempPath(), "DI004S" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly moStart As New StartTests
+    Private ReadOnly msFolder As String = gsAppPath
 
     Public Sub New()
-        Directory.CreateDirectory(Path.Combine(msFolder, "Bin"))
-        For Each sItem As String In New String() {"DI5UI.xml", "Pref.xml", "Data", "Language", "Images", "Content", Path.Combine("Bin", "Templates")}
-            StartTests.CopyItem(Path.Combine(StartTests.msOut, sItem), Path.Combine(msFolder, sItem))
-        Next
-        Dim oPref As New DI5_INIFile.DI5_IniFileReader(Path.Combine(msFolder, "Pref.xml"))
-        For Each asKey As String() In New String()() {New String() {"servertype", "1"}, New String() {"location", "2"}, _
-                New String() {"dbsource", ""}, New String() {"dbname", Path.Combine(msFolder, "Data", "DevInfo.mdb")}, _
-                New String() {"selecteddbname", "DevInfo.mdb"}, New String() {"username", ""}, New String() {"pwd", ""}}
-            oPref.SetIniValue("database", asKey(0), asKey(1))
-        Next
-        oPref.SetIniValue("indicator", "showIUS", "False")
-        oPref.OutputFilename = Path.Combine(msFolder, "Pref.xml")
-        oPref.Save()
-        goUserSelection = New Galtario.Userinterface.Queries.UserSelections
-        goDBConnection = Nothing
-        gsAppPath = msFolder
-        Dim oSplash As New frmSplash
-        oSplash.Show()
-        goFrmMain.Show()
-        goFrmMain.ShowRequiredPage("frmHome")
+        StartTests.CopyItem(Path.Combine(StartTests.msOut, "Bin", "Templates"), Path.Combine(msFolder, "Bin", "Templates"))
+        goUserSelection.ShowIUS = False
         goUserSelection.Indicators = "" : goUserSelection.Areas = "" : goUserSelection.Time = ""
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If goFrmMain IsNot Nothing AndAlso Not goFrmMain.IsDisposed Then goFrmMain.Hide()
-        Try
-            Directory.Delete(msFolder, True)
-        Catch
-        End Try
+        moStart.Dispose()
     End Sub
 
     ''' <summary>Calls a form's own (private) member, as its event would.</summary>

@@ -5,40 +5,26 @@
 Public Class TableReportsTests
     Implements IDisposable
 
-    Private ReadOnly msFolder As String = Path.Combine(Path.GetTempPath(), "DI004T" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly moStart As New StartTests
+    Private ReadOnly msFolder As String = gsAppPath
 
     Public Sub New()
-        Dim sOut As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "out"))
+        ' The rest of out/ beside the start's copy.
+        Dim sOut As String = StartTests.msOut
         For Each sDir As String In Directory.GetDirectories(sOut, "*", SearchOption.AllDirectories)
             Directory.CreateDirectory(msFolder & sDir.Substring(sOut.Length))
         Next
         For Each sFrom As String In Directory.GetFiles(sOut, "*", SearchOption.AllDirectories)
             Dim sTo As String = msFolder & sFrom.Substring(sOut.Length)
             ' The gallery starts empty, as the build lays it out.
-            If Not sTo.EndsWith(".dll") AndAlso Not sFrom.StartsWith(Path.Combine(sOut, "Gallery")) Then File.Copy(sFrom, sTo)
+            If Not sTo.EndsWith(".dll") AndAlso Not sFrom.StartsWith(Path.Combine(sOut, "Gallery")) AndAlso Not File.Exists(sTo) Then File.Copy(sFrom, sTo)
         Next
-        Dim oPref As New DI5_INIFile.DI5_IniFileReader(Path.Combine(msFolder, "Pref.xml"))
-        oPref.SetIniValue("database", "servertype", "1")
-        oPref.SetIniValue("database", "location", "2")
-        oPref.SetIniValue("database", "dbname", Path.Combine(msFolder, "Data", "DevInfo.mdb"))
-        oPref.SetIniValue("database", "selecteddbname", "DevInfo.mdb")
-        oPref.SetIniValue("general", "gallery_last_location", Path.Combine(msFolder, "Gallery"))
-        oPref.Save()
-        goUserSelection = New Galtario.Userinterface.Queries.UserSelections
-        goDBConnection = Nothing
-        gsAppPath = msFolder
-        Call New frmSplash().Show()
-        goFrmMain.Show()
         Assert.True(LoadSearchResults("mortality"))
         goFrmMain.ShowRequiredPage("frmData")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If goFrmMain IsNot Nothing AndAlso Not goFrmMain.IsDisposed Then goFrmMain.Hide()
-        Try
-            Directory.Delete(msFolder, True)
-        Catch
-        End Try
+        moStart.Dispose()
     End Sub
 
     ''' <summary>Answers the next modal dialog: types sText into its text box (if any) and clicks sButton.</summary>
