@@ -1,3 +1,5 @@
+Imports System.Xml.Linq
+
 ''' <summary>
 ''' Export and print (job M15) on the sample database: each format picked in the export dialog of a
 ''' screen that offers it, as a user picks it, and the file it writes.
@@ -29,8 +31,10 @@ Public Class ExportTests
             If Not oForm.Visible OrElse Not oForm.Modal Then Continue For
             If TypeOf oForm Is frmExportOptions Then
                 With CType(oForm, frmExportOptions)
-                    CType(.panelMain.Controls("rad" & msFormat), RadioButton).Checked = True
-                    .cmdOK.PerformClick()
+                    ' A format the dialog doesn't show is cancelled, as a user can't pick it.
+                    Dim oFormat As RadioButton = CType(.panelMain.Controls("rad" & msFormat), RadioButton)
+                    oFormat.Checked = oFormat.Visible
+                    If oFormat.Visible Then .cmdOK.PerformClick() Else .cmdCancel.PerformClick()
                 End With
                 Return
             ElseIf TypeOf oForm Is frmGetFileName Then
@@ -181,6 +185,49 @@ Public Class ExportTests
             ' The sample maps area 1 on layer 1 and the other areas on layer 2.
             Assert.Equal(2L, oDb.ExecuteScalar("SELECT COUNT(*) FROM UT_Area_Map_Layer"))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Sdmx_FromTheIndicatorScreen_WritesTheObservationsOfTheSelectedIndicators()
+        ' SDMX turned on in the copy's DI5UI.xml, which the start reads.
+        Dim oIni As New DI5_INIFile.DI5_IniFileReader(Path.Combine(gsAppPath, "DI5UI.xml"))
+        oIni.SetIniValue("application", "sdmx", "True")
+        oIni.OutputFilename = Path.Combine(gsAppPath, "DI5UI.xml")
+        oIni.Save()
+        LoadSystemSettings()
+        goFrmMain.ShowRequiredPage("frmIndicator")
+        Dim oIndicator As frmIndicator = CType(IsFormLoaded("frmIndicator"), frmIndicator)
+        Dim asSelected As String() = {"2", "3"}
+        Dim asExpected As New List(Of String)
+        Using oDb As New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, goUserSelection.DbName, "", "", "")
+            For Each oRow As DataRowView In oDb.ExtractDataView("SELECT Indicator_NId, Indicator_Name FROM UT_Indicator_en")
+                If asSelected.Contains(oRow(0).ToString) Then oIndicator.AddToList(True, oRow(0).ToString, oRow(1).ToString, False, "", False, "", False)
+            Next
+            For Each oRow As DataRowView In oDb.ExtractDataView("SELECT IUS.Indicator_NId, I.Indicator_GId, U.Unit_GId, S.Subgroup_Val_GId, A.Area_ID, T.TimePeriod, D.Data_Value, IC.IC_Name, FN.FootNote " & _
+                    "FROM UT_Data D INNER JOIN UT_Indicator_Unit_Subgroup IUS ON IUS.IUSNId = D.IUSNId INNER JOIN UT_Indicator_en I ON I.Indicator_NId = IUS.Indicator_NId " & _
+                    "INNER JOIN UT_Unit_en U ON U.Unit_NId = IUS.Unit_NId INNER JOIN UT_Subgroup_Vals_en S ON S.Subgroup_Val_NId = IUS.Subgroup_Val_NId " & _
+                    "INNER JOIN UT_Area_en A ON A.Area_NId = D.Area_NId INNER JOIN UT_TimePeriod T ON T.TimePeriod_NId = D.TimePeriod_NId " & _
+                    "INNER JOIN UT_Indicator_Classifications_en IC ON IC.IC_NId = D.Source_NId LEFT JOIN UT_FootNote_en FN ON FN.FootNote_NId = D.FootNote_NId")
+                If asSelected.Contains(oRow(0).ToString) Then asExpected.Add(String.Join("|", oRow.Row.ItemArray.Skip(1)))
+            Next
+        End Using
+
+        Dim oFile As XDocument = XDocument.Load(Export(oIndicator, "SDMX"))
+        Dim oGeneric As XNamespace = "http://www.SDMX.org/resources/SDMXML/schemas/v2_0/generic"
+        Dim asWritten As New List(Of String)
+        For Each oSeries As XElement In oFile.Descendants(oGeneric + "Series")
+            Dim sKey As String = String.Join("|", oSeries.Element(oGeneric + "SeriesKey").Elements().Select(Function(oValue) oValue.@concept & "=" & oValue.@value))
+            Assert.StartsWith("INDICATOR=", sKey)
+            For Each oObs As XElement In oSeries.Elements(oGeneric + "Obs")
+                Dim oAttributes = oObs.Descendants(oGeneric + "Value").ToDictionary(Function(oValue) oValue.@concept, Function(oValue) oValue.@value)
+                asWritten.Add(String.Join("|", sKey.Split("|"c).Select(Function(sPart) sPart.Split("="c)(1))) & "|" & oObs.Element(oGeneric + "Time").Value & "|" & _
+                    oObs.Element(oGeneric + "ObsValue").@value & "|" & oAttributes("SOURCE") & "|" & If(oAttributes.ContainsKey("FOOTNOTE"), oAttributes("FOOTNOTE"), ""))
+            Next
+        Next
+        asExpected.Sort()
+        asWritten.Sort()
+        Assert.True(asExpected.Count > 0)
+        Assert.Equal(asExpected, asWritten)
     End Sub
 
 End Class
