@@ -1181,11 +1181,14 @@ Public Module [Global]
         Return sValue.Substring(0, iPos)
     End Function
 
-    ''' <summary>A data value as a number when it is one, otherwise the text unchanged.</summary>
-    Public Function GetProperNumberValue(ByVal sValue As Object) As Object
+    ''' <summary>
+    ''' A data value as the text of its number when it is one (so that its length counts the
+    ''' number's digits), otherwise the text unchanged.
+    ''' </summary>
+    Public Function GetProperNumberValue(ByVal sValue As String) As String
         Dim dValue As Double
-        If Double.TryParse(CStr(sValue), Globalization.NumberStyles.Any, Globalization.CultureInfo.CurrentCulture, dValue) Then Return dValue
-        If Double.TryParse(CStr(sValue), Globalization.NumberStyles.Any, Globalization.CultureInfo.InvariantCulture, dValue) Then Return dValue
+        If Double.TryParse(sValue, Globalization.NumberStyles.Any, Globalization.CultureInfo.CurrentCulture, dValue) Then Return CStr(dValue)
+        If Double.TryParse(sValue, Globalization.NumberStyles.Any, Globalization.CultureInfo.InvariantCulture, dValue) Then Return CStr(dValue)
         Return sValue
     End Function
 

@@ -53,9 +53,13 @@ Partial Public Class frmCalculates
             Dim moSummarySheet As Object
             Dim BeforeArrHash As Hashtable
             Dim BeforeArrAreaListID As ArrayList
-            Dim iAreaid_Parent As Integer
+            Dim iAreaid_Parent As Object
             Dim iRowNo_Before As Integer
             Dim iTotalCount_Detail_Before As Integer
+            Dim alPeriods As ArrayList
+            Dim sPeriod As String
+            Dim sKey As String
+            Dim iParents As Integer
 
             Dim lRowNoInsert As Integer
 
@@ -124,6 +128,15 @@ Partial Public Class frmCalculates
                 sRowFilter = mTSDataview.RowFilter & " AND "
             End If
 
+            ' Each period of the data gets its own subtotal rows: the values are kept by subgroup
+            ' and period ("NId|period").
+            alPeriods = New ArrayList
+            mTSDataview.RowFilter = sRowFilter & "Indicator_NId = " & lv4_1_Selected.Items(0).Tag
+            mTSDataview.Sort = " TimePeriod DESC"
+            For Each oAreaDataview In mTSDataview
+                If Not alPeriods.Contains(oAreaDataview("TimePeriod")) Then alPeriods.Add(oAreaDataview("TimePeriod"))
+            Next
+
             mTSDataview.RowFilter = sRowFilter _
                                     & "Indicator_NId = " & lv4_1_Selected.Items(0).Tag & " AND Area_Level=" & miLastAreaLevel
             mTSDataview.Sort = " TimePeriod DESC"
@@ -143,19 +156,19 @@ Partial Public Class frmCalculates
                     arrSubgroupNid(iAreaid_Parent) = New Hashtable()
 
                     For iSubgroupCnt = 0 To arrSubgroupNid_Sort.Count - 1
-                        CType(arrSubgroupNid(iAreaid_Parent), Hashtable).Add(arrSubgroupNid_Sort.Item(iSubgroupCnt), 0)
+                        For Each sPeriod In alPeriods
+                            CType(arrSubgroupNid(iAreaid_Parent), Hashtable).Add(arrSubgroupNid_Sort.Item(iSubgroupCnt) & "|" & sPeriod, 0)
+                        Next
                     Next
 
                 End If
 
                 ' Add value for subgroup val for lowest area level
-                CType(arrSubgroupNid(iAreaid_Parent), Hashtable).Item(CStr(oAreaDataview("Subgroup_Val_NId"))) = CInt(CType(arrSubgroupNid(iAreaid_Parent), Hashtable).Item(CStr(oAreaDataview("Subgroup_Val_NId")))) + CInt(oAreaDataview("Data_Value"))
+                sKey = oAreaDataview("Subgroup_Val_NId") & "|" & oAreaDataview("TimePeriod")
+                CType(arrSubgroupNid(iAreaid_Parent), Hashtable).Item(sKey) = CInt(CType(arrSubgroupNid(iAreaid_Parent), Hashtable).Item(sKey)) + CInt(oAreaDataview("Data_Value"))
                 'end add value for subgroup val for lowest area level
 
                 sIndicatorName = oAreaDataview("IC_Name")
-                ' After the loop these hold the last row read, which under TimePeriod DESC is the
-                ' earliest period. That single period is stamped on every detail row.
-                sTimeperiod = oAreaDataview("TimePeriod")
 
             Next
 
@@ -164,7 +177,7 @@ Partial Public Class frmCalculates
             mTSDataview.RowFilter = sRowFilter _
                                     & "Indicator_NId = " & lv4_1_Selected.Items(0).Tag & " AND Area_Level=" & miLastAreaLevel - 1
             mTSDataview.Sort = " TimePeriod DESC"
-
+            iParents = alAreaIds.Count
 
             For Each oAreaDataview In mTSDataview
 
@@ -175,13 +188,18 @@ Partial Public Class frmCalculates
                     arrSubgroupNid(oAreaDataview("Area_NId")) = New Hashtable()
 
                     For iSubgroupCnt = 0 To arrSubgroupNid_Sort.Count - 1
-                        CType(arrSubgroupNid(oAreaDataview("Area_NId")), Hashtable).Add(arrSubgroupNid_Sort.Item(iSubgroupCnt), 0)
+                        For Each sPeriod In alPeriods
+                            CType(arrSubgroupNid(oAreaDataview("Area_NId")), Hashtable).Add(arrSubgroupNid_Sort.Item(iSubgroupCnt) & "|" & sPeriod, 0)
+                        Next
                     Next
 
                 End If
 
-                ' Add value for subgroup val for lowest AreaLevel subsequent area level
-                CType(arrSubgroupNid(oAreaDataview("Area_NId")), Hashtable).Item(CStr(oAreaDataview("Subgroup_Val_NId"))) = CType(oAreaDataview("Data_Value"), Integer)
+                ' Add value for subgroup val for lowest AreaLevel subsequent area level; an area
+                ' reached as a parent above keeps the sum of its children.
+                If alAreaIds.IndexOf(oAreaDataview("Area_NId")) >= iParents Then
+                    CType(arrSubgroupNid(oAreaDataview("Area_NId")), Hashtable).Item(oAreaDataview("Subgroup_Val_NId") & "|" & oAreaDataview("TimePeriod")) = CType(oAreaDataview("Data_Value"), Integer)
+                End If
                 '... end subgroup val for lowest AreaLevel subsequent
 
             Next
@@ -221,11 +239,11 @@ Partial Public Class frmCalculates
                     ' item 0.
                     If lv4_2_Level.Items(iAreaLevel - 1).Checked = True Then
                         For iSubgroupCnt = 0 To arrSubgroupNid_Sort.Count - 1
-                            ' There is one detail row per subgroup, so lTotalCount grows by the
-                            ' subgroup count for each area on a checked level.
-                            lTotalCount = lTotalCount + 1
+                            ' There is one detail row per subgroup and period, and one summary
+                            ' row per period, for each area on a checked level.
+                            lTotalCount = lTotalCount + alPeriods.Count
                         Next
-                        lRowNo = lRowNo + 1
+                        lRowNo = lRowNo + alPeriods.Count
                     End If
                 Next
 
@@ -243,7 +261,9 @@ Partial Public Class frmCalculates
                         BeforeArrHash(oAreaDataview("Area_NId")) = New Hashtable
 
                         For iSubgroupCnt = 0 To arrSubgroupNid_Sort.Count - 1
-                            CType(BeforeArrHash(oAreaDataview("Area_NId")), Hashtable).Add(arrSubgroupNid_Sort.Item(iSubgroupCnt), 0)
+                            For Each sPeriod In alPeriods
+                                CType(BeforeArrHash(oAreaDataview("Area_NId")), Hashtable).Add(arrSubgroupNid_Sort.Item(iSubgroupCnt) & "|" & sPeriod, 0)
+                            Next
                         Next
 
                     End If
@@ -261,17 +281,18 @@ Partial Public Class frmCalculates
             ' Classify Area_Id,Area_Name and Subgroup_Val wise Data_Value to 2d summary array
             '=====================================================================================
 
-            ReDim arrData(lRowNo - 1 + 2, 1 + arrSubgroupNid_Sort.Count)
+            ReDim arrData(lRowNo - 1 + 2, 2 + arrSubgroupNid_Sort.Count)
             ReDim arrExcelDataDetail(lTotalCount - 1, 5)
 
             arrData(0, 0) = msLangugeString.AREAID
             arrData(0, 1) = msLangugeString.AREANAME
+            arrData(0, 2) = msLangugeString.TIME
 
             ' Assign Selected Subgroup names to the summary header
             For iSubgroupCnt = 0 To arrSubgroupNid_Sort.Count - 1
                 ' Each NId was taken from this view, so row 0 exists under this filter.
                 mTSDataviewFilter.RowFilter = "Subgroup_Val_NId=" & arrSubgroupNid_Sort.Item(iSubgroupCnt)
-                arrData(0, 2 + iSubgroupCnt) = mTSDataviewFilter(0).Item("Subgroup_Val")
+                arrData(0, 3 + iSubgroupCnt) = mTSDataviewFilter(0).Item("Subgroup_Val")
             Next
 
             ' Data fill for AreaLevel 1 i.e. Parent Country
@@ -288,12 +309,6 @@ Partial Public Class frmCalculates
                     arrHstSubgroup = arrSubgroupNid(alAreaIds(iAreaid))
                     mAreaDataview = Nothing
                     mAreaDataview = ExecuteMethod("Data_GetMasters", "AREA", CStr(alAreaIds(iAreaid)))
-
-                    If lv4_2_Level.Items(iAreaLevel - 1).Checked = True Then
-                        arrData(lRowNo, 0) = mAreaDataview(0).Item("Area_ID")
-                        arrData(lRowNo, 1) = mAreaDataview(0).Item("Area_Name")
-                    End If
-
                     iAreaid_Parent = mAreaDataview(0).Item("Area_Parent_NId")
 
                     If BeforeArrHash.ContainsKey(iAreaid_Parent) = False Then
@@ -301,32 +316,37 @@ Partial Public Class frmCalculates
                         BeforeArrHash.Add(iAreaid_Parent, 0)
                         BeforeArrHash(iAreaid_Parent) = New Hashtable
                         For iSubgroupCnt = 0 To arrSubgroupNid_Sort.Count - 1
-                            CType(BeforeArrHash(iAreaid_Parent), Hashtable).Add(arrSubgroupNid_Sort.Item(iSubgroupCnt), 0)
+                            For Each sPeriod In alPeriods
+                                CType(BeforeArrHash(iAreaid_Parent), Hashtable).Add(arrSubgroupNid_Sort.Item(iSubgroupCnt) & "|" & sPeriod, 0)
+                            Next
                         Next
 
                     End If
 
                     If lv4_2_Level.Items(iAreaLevel - 1).Checked = True Then
-                        ' Write Data for Subgroup_Val wise Data_Value for Lowest AreaLevel
-                        For iSubgroupCnt = 0 To arrSubgroupNid_Sort.Count - 1
-                            arrData(lRowNo, iSubgroupCnt + 2) = CType(arrSubgroupNid(alAreaIds(iAreaid)), Hashtable).Item(arrSubgroupNid_Sort.Item(iSubgroupCnt))
-                            ' Fill data to master array for detail sheet
-                            arrExcelDataDetail(lTotalCount, 0) = sTimeperiod
-                            arrExcelDataDetail(lTotalCount, 1) = mAreaDataview(0).Item("Area_ID")
-                            arrExcelDataDetail(lTotalCount, 2) = mAreaDataview(0).Item("Area_Name")
-                            arrExcelDataDetail(lTotalCount, 3) = arrData(lRowNo, iSubgroupCnt + 2)
-                            arrExcelDataDetail(lTotalCount, 4) = arrSubgroup_Name.Item(iSubgroupCnt)
-                            arrExcelDataDetail(lTotalCount, 5) = sIndicatorName
-                            lTotalCount = lTotalCount + 1
+                        ' One summary row for each period
+                        For Each sTimeperiod In alPeriods
+                            arrData(lRowNo, 0) = mAreaDataview(0).Item("Area_ID")
+                            arrData(lRowNo, 1) = mAreaDataview(0).Item("Area_Name")
+                            arrData(lRowNo, 2) = sTimeperiod
+                            ' Write Data for Subgroup_Val wise Data_Value for Lowest AreaLevel
+                            For iSubgroupCnt = 0 To arrSubgroupNid_Sort.Count - 1
+                                sKey = arrSubgroupNid_Sort.Item(iSubgroupCnt) & "|" & sTimeperiod
+                                arrData(lRowNo, iSubgroupCnt + 3) = CType(arrSubgroupNid(alAreaIds(iAreaid)), Hashtable).Item(sKey)
+                                ' Fill data to master array for detail sheet
+                                arrExcelDataDetail(lTotalCount, 0) = sTimeperiod
+                                arrExcelDataDetail(lTotalCount, 1) = mAreaDataview(0).Item("Area_ID")
+                                arrExcelDataDetail(lTotalCount, 2) = mAreaDataview(0).Item("Area_Name")
+                                arrExcelDataDetail(lTotalCount, 3) = arrData(lRowNo, iSubgroupCnt + 3)
+                                arrExcelDataDetail(lTotalCount, 4) = arrSubgroup_Name.Item(iSubgroupCnt)
+                                arrExcelDataDetail(lTotalCount, 5) = sIndicatorName
+                                lTotalCount = lTotalCount + 1
 
-                            ' add values
-                            CType(BeforeArrHash(iAreaid_Parent), Hashtable).Item(arrSubgroupNid_Sort.Item(iSubgroupCnt)) += CType(arrSubgroupNid(alAreaIds(iAreaid)), Hashtable).Item(arrSubgroupNid_Sort.Item(iSubgroupCnt))
-
-
+                                ' add values
+                                CType(BeforeArrHash(iAreaid_Parent), Hashtable).Item(sKey) += CType(arrSubgroupNid(alAreaIds(iAreaid)), Hashtable).Item(sKey)
+                            Next
+                            lRowNo = lRowNo + 1
                         Next
-
-
-                        lRowNo = lRowNo + 1
                     End If
                 Next
 
@@ -336,6 +356,7 @@ Partial Public Class frmCalculates
                 mTSDataview.RowFilter = sRowFilter _
                                       & "Indicator_NId = " & lv4_1_Selected.Items(0).Tag & " AND Area_Level=" & iAreaLevel - 1
                 mTSDataview.Sort = " TimePeriod DESC"
+                iParents = BeforeArrAreaListID.Count
 
                 For Each oAreaDataview In mTSDataview
 
@@ -347,13 +368,18 @@ Partial Public Class frmCalculates
 
 
                         For iSubgroupCnt = 0 To arrSubgroupNid_Sort.Count - 1
-                            CType(BeforeArrHash(oAreaDataview("Area_NId")), Hashtable).Add(arrSubgroupNid_Sort.Item(iSubgroupCnt), 0)
+                            For Each sPeriod In alPeriods
+                                CType(BeforeArrHash(oAreaDataview("Area_NId")), Hashtable).Add(arrSubgroupNid_Sort.Item(iSubgroupCnt) & "|" & sPeriod, 0)
+                            Next
                         Next
 
                     End If
 
-                    ' Add value for subgroup val for lowest AreaLevel subsequent area level
-                    CType(BeforeArrHash(oAreaDataview("Area_NId")), Hashtable).Item(CStr(oAreaDataview("Subgroup_Val_NId"))) = CType(oAreaDataview("Data_Value"), Integer)
+                    ' Add value for subgroup val for lowest AreaLevel subsequent area level; an
+                    ' area reached as a parent above keeps the sum of its children.
+                    If BeforeArrAreaListID.IndexOf(oAreaDataview("Area_NId")) >= iParents Then
+                        CType(BeforeArrHash(oAreaDataview("Area_NId")), Hashtable).Item(oAreaDataview("Subgroup_Val_NId") & "|" & oAreaDataview("TimePeriod")) = CType(oAreaDataview("Data_Value"), Integer)
+                    End If
                     '... end subgroup val for lowest AreaLevel subsequent
 
                 Next
@@ -450,7 +476,7 @@ Partial Public Class frmCalculates
                 ' Assign data to the summary sheet
                 moStatusBar.progressBar.Value = 25
 
-                iColumnCount = 2 + (arrSubgroupNid_Sort.Count)
+                iColumnCount = 3 + (arrSubgroupNid_Sort.Count)
                 lRowNoInsert = 10
                 ' The range is sized to arrData exactly. For example, seven rows written from row
                 ' 10 fill rows 10 to 16, and iColumnCount equals the array's column count.

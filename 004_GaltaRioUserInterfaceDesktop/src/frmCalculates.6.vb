@@ -234,13 +234,14 @@ Partial Public Class frmCalculates
                     'col with "Value" header 
                     ' nCol, e.g. "Value : Youth", "Value : Overall"
 
-                    nCol = 3
+                    nCol = 4
 
-                    ' One value column per subgroup, starting at column 3, from row 12. No
-                    ' decimals setting is read for this wizard.
+                    ' One value column per subgroup, starting at column 4 (after the area and the
+                    ' period), from row 12; each summary row holds the next detail rows, one per
+                    ' subgroup. No decimals setting is read for this wizard.
                     For iRow = 0 To (msDataArray.GetLength(0) / moDESheetInfo.SubgroupGUID.Length) - 1
                         For iCol = 0 To moDESheetInfo.SubgroupGUID.Length - 1
-                            msDataArray(iRow + iCol, 3) = oSheet.Cells((iRow + 12), (nCol + iCol)).value()
+                            msDataArray(iRow * moDESheetInfo.SubgroupGUID.Length + iCol, 3) = oSheet.Cells((iRow + 12), (nCol + iCol)).value()
                         Next
                     Next
 

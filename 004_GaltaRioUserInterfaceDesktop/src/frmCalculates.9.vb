@@ -221,10 +221,12 @@ Partial Public Class frmCalculates
 				Next
 			Else
 
-				' Only the first subgroup's IUSNId is resolved here.
-				sError = "SELECT IUSNId FROM " & sPrefix & "Indicator_Unit_Subgroup WHERE Indicator_NId=" & iIndNId & " AND Unit_NId=" & iUnitNId & " AND Subgroup_Val_NId=" & iSubgroupValNId(0)
+				' Each subgroup's IUSNId is resolved here (the rows of each subgroup go to its own).
+				For i = 0 To iSubgroupValNId.Length - 1
+					sError = "SELECT IUSNId FROM " & sPrefix & "Indicator_Unit_Subgroup WHERE Indicator_NId=" & iIndNId & " AND Unit_NId=" & iUnitNId & " AND Subgroup_Val_NId=" & iSubgroupValNId(i)
 
-				iIUSNId(0) = oDestDB.ExecuteScalar(sError)
+					iIUSNId(i) = oDestDB.ExecuteScalar(sError)
+				Next
 
 			End If
 		End If

@@ -30,7 +30,7 @@ Partial Public Class frmTable1
 
 		Try
 			' The name is used as given, and ".xml" is appended here.
-			xmldocTemplate.Load(gsFldrStock & "\table\Step2\" & sFilename & ".xml")
+			xmldocTemplate.Load(gsFldrStock & "\Table\Step2\" & sFilename & ".xml")
 
 			'Row Header
 			Dim RowHeaderFontName As String = xmldocTemplate.GetElementsByTagName("RowHeaderFontName").Item(0).InnerText
@@ -203,7 +203,7 @@ Partial Public Class frmTable1
 			Return
 		End If
 
-		sFilename = gsFldrStock & "table\Step2\" & cmbTemplate.Text & ".xml"
+		sFilename = gsFldrStock & "Table\Step2\" & cmbTemplate.Text & ".xml"
 
 		If System.IO.File.Exists(sFilename) Then
 			System.IO.File.Delete(sFilename)
@@ -218,14 +218,14 @@ Partial Public Class frmTable1
 		Try
 			If cmbTemplate.SelectedIndex = 0 Then
 				' Entry 0 always maps to None.xml, whatever its displayed (localized) text is.
-				If System.IO.File.Exists(gsFldrStock & "\table\Step2\None.xml") Then
+				If System.IO.File.Exists(gsFldrStock & "\Table\Step2\None.xml") Then
 					Me.LoadTemplateFile("None")
 				End If
 				Return
 			End If
 
 			' A missing file leaves the current settings in place without any message.
-			If System.IO.File.Exists(gsFldrStock & "\table\Step2\" & cmbTemplate.Text & ".xml") Then
+			If System.IO.File.Exists(gsFldrStock & "\Table\Step2\" & cmbTemplate.Text & ".xml") Then
 				Me.LoadTemplateFile(cmbTemplate.Text)
 			End If
 		Catch ex As Exception
@@ -249,7 +249,7 @@ Partial Public Class frmTable1
 		' An empty name from the dialog means nothing is saved.
 		If msNewTemplate.Length > 0 Then
 
-			SaveTemplateFile(gsFldrStock & "table\Step2\" & msNewTemplate & ".xml")
+			SaveTemplateFile(gsFldrStock & "Table\Step2\" & msNewTemplate & ".xml")
 
 			FillTemplateList()
 
@@ -268,13 +268,13 @@ Partial Public Class frmTable1
 
 			'If template name is the current language's 'NONE' then set the filename to none
 			If cmbTemplate.Text = GetLngStringValue(GetLanguageFile(), "NONE") Then
-				sFileName = gsFldrStock & "table\Step2\None.xml"
+				sFileName = gsFldrStock & "Table\Step2\None.xml"
 				SaveTemplateFile(sFileName)
 				' The None entry already exists in the list, so no refill or reselect is
 				' needed.
 				Return
 			Else
-				sFileName = gsFldrStock & "table\Step2\" & cmbTemplate.Text & ".xml"
+				sFileName = gsFldrStock & "Table\Step2\" & cmbTemplate.Text & ".xml"
 			End If
 
 			SaveTemplateFile(sFileName)

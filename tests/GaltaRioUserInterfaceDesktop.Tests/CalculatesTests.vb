@@ -133,16 +133,18 @@ Public Class CalculatesTests
 
     <Fact>
     Public Sub SubTotal_SavesTheSumOfTheAreasBelowForTheLevelChecked()
-        ' The subtotal adds up the selection's values, so one period is selected.
-        goUserSelection.Time = "1"
-        goUserSelection.ResetData()
         Open(frmCalculates.WizardType.SubTotal)
         Pick(moWizard.lv4_1_Available, "Net enrolment")
         Click("btnNext")
         Click("btnNext")
         Click("btnNext")
-        ' Utopia 1990, Female: 52 + 54 + 62 + 60 + 64 from its five regions
-        Assert.Contains(292.0, Finish("Net enrolment ratio in primary education")("UTO 1990 Female"))
+        ' One new row for each subgroup and period of Utopia, after its own values: the sum of its
+        ' five regions' values (1990 Female 52 + 54 + 62 + 60 + 64; 2007 Total 80 + 82 + 77 + 82 +
+        ' 81 + 84, North with two sources).
+        Dim oValues As Dictionary(Of String, List(Of Double)) = Finish("Net enrolment ratio in primary education")
+        Assert.Equal(New Double() {55.6, 292.0}, oValues("UTO 1990 Female"))
+        Assert.Equal(New Double() {56.7, 325.0}, oValues("UTO 1990 Male"))
+        Assert.Equal(New Double() {75.1, 77.0, 486.0}, oValues("UTO 2007 Total"))
     End Sub
 
     <Fact>

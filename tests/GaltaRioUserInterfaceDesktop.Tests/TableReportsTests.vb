@@ -48,11 +48,19 @@ Public Class TableReportsTests
     Public Sub TableWizard_SavesTheWorkbookToTheGalleryAndTheReport()
         Dim oTable As New frmTable1
         oTable.Show()
-        ' Steps 1 to 6 (the preview workbook), where the table can be saved as a report.
+        ' Steps 1 to 6 (the preview workbook), where the table can be saved as a report; on the
+        ' way, a new template on the templates step.
         For iStep As Integer = 1 To 6
             oTable.NvBar.diprop_SelectedItem = iStep
             Application.DoEvents()
+            If iStep = 5 Then
+                AnswerNextDialog("MPfmt")
+                oTable.btnTemplateNew.PerformClick()
+            End If
         Next
+        ' Saved in the folder that the templates step lists.
+        Assert.Equal("MPfmt", oTable.cmbTemplate.Text)
+        Assert.True(File.Exists(Path.Combine(msFolder, "Stock", "Table", "Step2", "MPfmt.xml")))
         AnswerNextDialog("Mortality")
         oTable.btnSaveReport.PerformClick()
         Dim oReport As New DI5_INIFile.DI5_IniFileReader(gsFldrReports & "Mortality.xml")
@@ -64,6 +72,18 @@ Public Class TableReportsTests
         oTable.DI5_NavigationBar1_DINav_Finish_Clicked()
         Assert.True(File.Exists(Path.Combine(gsFldrGall, "Mortality - Table.xls")))
         Assert.True(oTable.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub TableWizard_ApplyColourMakesRangesOfTheIndicatorValues()
+        Dim oTable As New frmTable1
+        oTable.Show()
+        oTable.NvBar.diprop_SelectedItem = 2
+        oTable.chkApplyColor.Checked = True
+        ' Four ranges (the default), at the one decimal place of the values (149.7, 154.0 ...).
+        Assert.Equal(4, CType(oTable.dgrange.DataSource, DataTable).Rows.Count)
+        Assert.Equal(1, oTable.nudDecimal.Value)
+        oTable.Close()
     End Sub
 
     <Fact>
