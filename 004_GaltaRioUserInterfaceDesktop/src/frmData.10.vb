@@ -25,7 +25,7 @@ Partial Public Class frmData
     End Sub
     Private Sub lstsubgrpSel_RemoveAll(ByVal sender As Object, ByVal e As EventArgs) Handles btnsubgrpremoveall.Click
         Dim lli As ListViewItem
-        For Each lli In lstSubgrpSel.Items
+        For Each lli In New ArrayList(lstSubgrpSel.Items)
             If (goUserSelection.SubgroupDeleted.Length > 0) Then
                 goUserSelection.SubgroupDeleted = goUserSelection.SubgroupDeleted & ","
             End If

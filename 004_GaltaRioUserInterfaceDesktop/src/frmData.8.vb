@@ -220,7 +220,7 @@ Partial Public Class frmData
     End Sub
     Private Sub lstSourceSel_RemoveAll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSrcRmvAll.Click
         Dim l_lstItem As ListViewItem
-        For Each l_lstItem In lstSourceSel.Items
+        For Each l_lstItem In New ArrayList(lstSourceSel.Items)
             If goUserSelection.SourceDeleted.Length > 0 Then
                 goUserSelection.SourceDeleted += ","
             End If

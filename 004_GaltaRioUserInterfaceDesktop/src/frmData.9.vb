@@ -235,7 +235,7 @@ Partial Public Class frmData
     Private Sub lstUnitSel_RemoveAll(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnUnitRemoveAll.Click
         Dim lvwItem As ListViewItem
 
-        For Each lvwItem In lstUnitSel.Items
+        For Each lvwItem In New ArrayList(lstUnitSel.Items)
             If goUserSelection.UnitDeleted.Length > 0 Then
                 goUserSelection.UnitDeleted = goUserSelection.UnitDeleted & ","
             End If

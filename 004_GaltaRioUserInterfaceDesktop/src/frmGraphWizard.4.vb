@@ -298,7 +298,7 @@ Partial Public Class frmGraphWizard
     Private Sub btnRowRemoveAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRowRemoveAll.Click
         Dim item As ListViewItem
 
-        For Each item In lstRows.Items
+        For Each item In New ArrayList(lstRows.Items)
             lstAvl.Items.Add(item.Text).Tag = item.Tag
             lstRows.Items.Remove(item)
         Next
@@ -325,7 +325,7 @@ Partial Public Class frmGraphWizard
     End Sub
     Private Sub btnColRemoveAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnColRemoveAll.Click
         Dim item As ListViewItem
-        For Each item In lstColumns.Items
+        For Each item In New ArrayList(lstColumns.Items)
             lstAvl.Items.Add(item.Text).Tag = item.Tag
             lstColumns.Items.Remove(item)
         Next

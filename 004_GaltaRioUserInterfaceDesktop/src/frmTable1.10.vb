@@ -505,7 +505,7 @@ Partial Public Class frmTable1
         bRemove = True
         ' Selected sort fields whose tag no longer appears among the available fields are
         ' dropped.
-        For Each itmSel In lstRowsSortSel.Items
+        For Each itmSel In New ArrayList(lstRowsSortSel.Items)
             For Each itmAvl In lstRowsSortAvl.Items
                 If itmAvl.Tag = itmSel.Tag Then
                     bRemove = False

@@ -265,7 +265,7 @@ Partial Public Class frmTable1
 
     'Handles the Remove all rows in the Row list
     Private Sub btnRowRemoveAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRowRemoveAll.Click
-        For Each ll As ListViewItem In Me.lstRows.Items
+        For Each ll As ListViewItem In New ArrayList(Me.lstRows.Items)
             Me.lstAvl.Items.Add(ll.Text).Tag = ll.Tag
             Me.lstRows.Items.Remove(ll)
         Next
@@ -296,7 +296,7 @@ Partial Public Class frmTable1
 
     'Handles the Remove All button from Column
     Private Sub btnColRemoveAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnColRemoveAll.Click
-        For Each ll As ListViewItem In Me.lstColumns.Items
+        For Each ll As ListViewItem In New ArrayList(Me.lstColumns.Items)
             Me.lstAvl.Items.Add(ll.Text).Tag = ll.Tag
             Me.lstColumns.Items.Remove(ll)
         Next

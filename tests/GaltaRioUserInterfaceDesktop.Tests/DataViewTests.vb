@@ -31,6 +31,15 @@ Public Class DataViewTests
     End Sub
 
     <Fact>
+    Public Sub Sources_RemoveAllFromTheListMenuLeavesNoSourceSelected()
+        ' The Source label of the view bar, clicked.
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(moData.lblSource, New Object() {EventArgs.Empty})
+        Assert.Equal(2, moData.lstSourceSel.Items.Count)
+        SelectScreensTests.ClickFirstMenuItem(goFrmMain.mnu_CtxSel, moData.lstSourceSel)
+        Assert.Equal(0, moData.lstSourceSel.Items.Count)
+    End Sub
+
+    <Fact>
     Public Sub Filters_KeepOnlyTheValuesAboveTheOneGiven()
         Dim oFilters As New frmDataFilters
         oFilters.Show()

@@ -48,7 +48,7 @@ Public Class SelectScreensTests
     End Sub
 
     ''' <summary>Opens frmMain's context menu on a list and clicks its first item with the mouse.</summary>
-    Private Shared Sub ClickFirstMenuItem(ByVal oMenu As ContextMenu, ByVal oList As Control)
+    Friend Shared Sub ClickFirstMenuItem(ByVal oMenu As ContextMenu, ByVal oList As Control)
         Dim oPoint As Drawing.Point = oList.PointToScreen(New Drawing.Point(5, 5))
         Diagnostics.Process.Start("sh", "-c ""sleep 1; xdotool mousemove " & (oPoint.X + 25) & " " & (oPoint.Y + 12) & " sleep 0.3 click 1""")
         oMenu.Show(oList, New Drawing.Point(5, 5))
@@ -152,8 +152,9 @@ Public Class SelectScreensTests
         Assert.Equal("2", goUserSelection.Time)
         oForm.btnselectall.PerformClick()
         oForm.lstSel.Items(0).Selected = True
+        oForm.lstSel.Items(1).Selected = True
         oForm.btnrmvhighlighted.PerformClick()
-        Assert.Equal(3, oForm.lstSel.Items.Count)
+        Assert.Equal(2, oForm.lstSel.Items.Count)
         oForm.btnRemoveAll.PerformClick()
 
         ' Auto-select asks which selections limit it; "don't ask again" is kept in Pref.xml.
