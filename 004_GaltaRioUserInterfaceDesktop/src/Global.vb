@@ -875,6 +875,8 @@ Public Module [Global]
             If Not goFrmMain Is Nothing Then
                 goFrmMain.Text = gsAppName & " " & gsAppVer & " - " & goUserSelection.SelectedDbName
             End If
+            ' The home page's combo is filled again (data folder, saved connections) with the open database chosen.
+            If IsFormLoaded("frmHome") IsNot Nothing Then CType(IsFormLoaded("frmHome"), frmHome).FillDatabaseCombo()
         Catch ex As Exception
             ShowErrorMessage(ex)
         End Try

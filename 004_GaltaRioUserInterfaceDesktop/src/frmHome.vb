@@ -1067,10 +1067,12 @@ Public Class frmHome
             End If
         ElseIf aTemp(0) = "2" Then
             'Offline DB
-            If goUserSelection.DbName.ToLower = gsFldrData.ToLower & sDB.ToLower Then
+            ' The full path, as the combo and the Open dialog name the file.
+            sDB = IO.Path.GetFullPath(gsFldrData & sDB)
+            If goUserSelection.DbName.ToLower = sDB.ToLower Then
                 Exit Sub
             Else
-                ChangeDatabase(DBLocation.offline, gsFldrData & sDB, "", "")
+                ChangeDatabase(DBLocation.offline, sDB, "", "")
             End If
         End If
 

@@ -29,9 +29,11 @@ Partial Class frmOpenDB
     'Do not modify it using the code editor.
     Friend WithEvents btnCancel As System.Windows.Forms.Button
     Friend WithEvents btnOk As System.Windows.Forms.Button
+    Friend WithEvents btnNew As System.Windows.Forms.Button
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.btnCancel = New System.Windows.Forms.Button
         Me.btnOk = New System.Windows.Forms.Button
+        Me.btnNew = New System.Windows.Forms.Button
         Me.tbpgOnline = New GaltaRio.UserInterface.Desktop.RTLTabPage
         Me.DI5_DBConnectOnline1 = New DI5_DBConnectOnline.DI5_DBConnectOnline
         Me.tbpgOffline = New GaltaRio.UserInterface.Desktop.RTLTabPage
@@ -66,6 +68,16 @@ Partial Class frmOpenDB
         Me.btnOk.Size = New System.Drawing.Size(73, 21)
         Me.btnOk.TabIndex = 3
         Me.btnOk.Text = "&OK"
+        '
+        'btnNew
+        '
+        Me.btnNew.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.btnNew.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.btnNew.Location = New System.Drawing.Point(10, 388)
+        Me.btnNew.Name = "btnNew"
+        Me.btnNew.Size = New System.Drawing.Size(110, 21)
+        Me.btnNew.TabIndex = 5
+        Me.btnNew.Text = "New Connection"
         '
         'tbpgOnline
         '
@@ -154,6 +166,7 @@ Partial Class frmOpenDB
         Me.Controls.Add(Me.tbMain)
         Me.Controls.Add(Me.btnOk)
         Me.Controls.Add(Me.btnCancel)
+        Me.Controls.Add(Me.btnNew)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
         Me.Name = "frmOpenDB"
         Me.ShowInTaskbar = False

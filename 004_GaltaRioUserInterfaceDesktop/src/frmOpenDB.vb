@@ -124,6 +124,19 @@ Public Class frmOpenDB
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A connection tested and saved to Pref.xml in the New Connection dialog is listed on the
+    ''' online tab and chosen, so OK opens it.
+    ''' </summary>
+    Private Sub btnNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNew.Click
+        Dim oFrmNew As New frmSelectDBOnline
+        oFrmNew.ShowDialog()
+        If oFrmNew.mbCanceled Then Exit Sub
+        tbMain.SelectedTab = tbpgOnline
+        DI5_DBConnectOnline1.ApplicationPath = gsAppPath
+        DI5_DBConnectOnline1.CmbOnlineText = oFrmNew.txtConnectionName.Text
+    End Sub
+
 #Region "User Defined Functions"
 
     Private Sub ApplyLanguageSettings()
@@ -145,6 +158,7 @@ Public Class frmOpenDB
         oTTip.SetToolTip(btnOk, GetLngStringValue(oXmlDoc, "OK"))
 
         oTTip.SetToolTip(bntOfflineBrowse, GetLngStringValue(oXmlDoc, "BROWSE"))
+        btnNew.Text = GetLngStringValue(oXmlDoc, "NEWCONNECTION")
 
         Me.Text = GetLngStringValue(oXmlDoc, "OPEN")
 

@@ -43,9 +43,9 @@ Partial Public Class frmProperties
            'page option
            chkPaging.Checked = Not gbSupressPaging
 
-		' The classic view box is shown only when classic view is available and the HomePage
+		' The classic view box is shown only when classic view is available and the homepage
 		' folder exists. gsFldrAdaptaionImages must end with a path separator.
-		If gbClassicView_Available And System.IO.Directory.Exists(gsFldrAdaptaionImages & "HomePage") Then
+		If gbClassicView_Available And System.IO.Directory.Exists(gsFldrAdaptaionImages & "homepage") Then
 			chkClassicView.Checked = gbClassicView
 		Else
 			chkClassicView.Visible = False

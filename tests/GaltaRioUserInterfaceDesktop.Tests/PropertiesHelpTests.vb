@@ -108,6 +108,23 @@ Public Class PropertiesHelpTests
     End Sub
 
     <Fact>
+    Public Sub Properties_ShowsTheClassicViewBoxWhereTheAdaptationOffersIt()
+        Dim oUI As New DI5_INIFile.DI5_IniFileReader(Path.Combine(gsAppPath, "DI5UI.xml"))
+        oUI.SetIniValue("application", "classic_view_available", "True")
+        oUI.Save()
+        LoadSystemSettings()
+        Dim bShown As Boolean
+        moAnswers(GetType(frmProperties)) = Sub(oForm)
+                                                With CType(oForm, frmProperties)
+                                                    bShown = .chkClassicView.Visible
+                                                    .btnCancel.PerformClick()
+                                                End With
+                                            End Sub
+        Run(goFrmMain.mnuProperties)
+        Assert.True(bShown)
+    End Sub
+
+    <Fact>
     Public Sub About_ShowsTheProgramAndItsDatabase()
         Dim sShown As String = ""
         moAnswers(GetType(frmAbout)) = Sub(oForm)

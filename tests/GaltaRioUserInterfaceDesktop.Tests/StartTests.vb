@@ -68,46 +68,64 @@ Public Class StartTests
         Assert.True(CType(ExecuteMethod("Data_GetFreeTextSearch", "Utopia"), DataView).Count > 0)
     End Sub
 
+    ''' <summary>Answers the dialog of type T once File > Open or a button shows it, as a user clicks it.</summary>
+    Private Shared Sub Answer(Of T As Form)(ByVal oAnswer As Action(Of T))
+        goFrmMain.BeginInvoke(Sub() oAnswer(Application.OpenForms.OfType(Of T).Single))
+    End Sub
+
     <Fact>
     Public Sub OpenDB_OpensAnotherDatabaseFile()
         File.Copy(Path.Combine(msFolder, "Data", "DevInfo.mdb"), Path.Combine(msFolder, "Data", "Other.mdb"))
-        Dim oOpen As New frmOpenDB
-        oOpen.Show()
-        oOpen.lstOfflineDB.SelectedIndex = oOpen.lstOfflineDB.FindStringExact("localhost://Other.mdb")
-        oOpen.btnOk.PerformClick()
-        Assert.True(oOpen.IsDisposed)
+        Answer(Of frmOpenDB)(Sub(oOpen)
+                                 oOpen.lstOfflineDB.SelectedIndex = oOpen.lstOfflineDB.FindStringExact("localhost://Other.mdb")
+                                 oOpen.btnOk.PerformClick()
+                             End Sub)
+        goFrmMain.mnuOpen.PerformClick()
+        Assert.Empty(Application.OpenForms.OfType(Of frmOpenDB))
         Assert.Equal("Other.mdb", goUserSelection.SelectedDbName)
         Assert.Equal("UT_", goUserSelection.DataPrefix)
         Assert.Equal("_en", goUserSelection.DefaultLanguage)
         Assert.Equal("GaltaRio 5.0 - Other.mdb", goFrmMain.Text)
-        Assert.True(LoadSearchResults("mortality"))
+        ' The home page shows the open file, and its search searches it without opening it again.
+        Dim oHome As frmHome = CType(IsFormLoaded("frmHome"), frmHome)
+        Assert.Contains("Other.mdb", oHome.cboDatabase.Text)
+        Dim oIndicator As Form = IsFormLoaded("frmIndicator")
+        Assert.True(oHome.FreeTextSearch("mortality"))
+        Assert.Equal("GaltaRio 5.0 - Other.mdb", goFrmMain.Text)
+        Assert.Same(oIndicator, IsFormLoaded("frmIndicator"))
     End Sub
 
     <Fact>
     Public Sub SelectDBOnline_SavesTheMariaDBConnectionAndOpenDBConnectsIt()
-        Dim oNew As New frmSelectDBOnline
-        oNew.Show()
-        oNew.cmbServerType.SelectedIndex = 1   ' 3-MySQL (DI5UI.xml db_server_types)
-        oNew.txtConnectionName.Text = "Local MariaDB"
-        oNew.txtServerName.Text = "127.0.0.1"
-        oNew.txtPort.Text = "3306"
-        oNew.txtDBName.Text = "devinfo"
-        oNew.txtUserName.Text = "devinfo"
-        oNew.txtPassword.Text = "devinfo"
-        oNew.btnSave.PerformClick()
-        Assert.False(oNew.mbCanceled)
+        ' File > Open, New Connection: typed, tested and saved, then chosen on the online tab and opened.
+        Dim sChosen As String = ""
+        Answer(Of frmOpenDB)(Sub(oOpen)
+                                 Answer(Of frmSelectDBOnline)(Sub(oNew)
+                                                                  oNew.cmbServerType.SelectedIndex = 1   ' 3-MySQL (DI5UI.xml db_server_types)
+                                                                  oNew.txtConnectionName.Text = "Local MariaDB"
+                                                                  oNew.txtServerName.Text = "127.0.0.1"
+                                                                  oNew.txtPort.Text = "3306"
+                                                                  oNew.txtDBName.Text = "devinfo"
+                                                                  oNew.txtUserName.Text = "devinfo"
+                                                                  oNew.txtPassword.Text = "devinfo"
+                                                                  oNew.btnSave.PerformClick()
+                                                              End Sub)
+                                 oOpen.btnNew.PerformClick()
+                                 sChosen = oOpen.DI5_DBConnectOnline1.CmbOnlineText
+                                 oOpen.btnOk.PerformClick()
+                             End Sub)
+        goFrmMain.mnuOpen.PerformClick()
+        Assert.Equal("Local MariaDB", sChosen)
         Dim oPref As New DI5_INIFile.DI5_IniFileReader(Path.Combine(msFolder, "Pref.xml"))
         Assert.Equal("Local MariaDB", oPref.GetIniValue("onlinedb", "db2.connection_name"))
         Assert.Equal("Utopia Sample Database||UT", oPref.GetIniValue("onlinedataset", "db2"))
-
-        Dim oOpen As New frmOpenDB
-        oOpen.Show()
-        oOpen.tbMain.SelectedTab = oOpen.tbpgOnline
-        oOpen.DI5_DBConnectOnline1.CmbOnlineText = "Local MariaDB"
-        oOpen.btnOk.PerformClick()
         Assert.Equal(DBLocation.online, geDBLocation)
         Assert.Equal(Galtario.Userinterface.Queries.DBServerType.MYSQL, goUserSelection.ServerType)
         Assert.Equal("Utopia Sample Database", goUserSelection.SelectedDbName)
+        ' The home page lists the new connection with its data set chosen.
+        Dim oHome As frmHome = CType(IsFormLoaded("frmHome"), frmHome)
+        Assert.Contains("Local MariaDB", oHome.cboDatabase.Items.Cast(Of Object).Select(Function(o) o.ToString))
+        Assert.Contains("Utopia Sample Database", oHome.cboDatabase.Text)
         Assert.True(LoadSearchResults("mortality"))
         Assert.Equal("3", goUserSelection.Indicators)
     End Sub
