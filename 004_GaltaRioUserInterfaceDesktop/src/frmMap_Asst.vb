@@ -40,7 +40,6 @@ Partial Public Class frmMap
         ApplyLanguageSettings()
         PageFormatting()
         ClearTempFolder()
-        Set_TimePeriod_AreaLevel()
         SetSplitters(Me)
         tbLayers.Visible = False
     End Sub
@@ -89,6 +88,8 @@ Partial Public Class frmMap
             Catch ex As Exception
             End Try
             moStatusBar.progressBar.Value = 60
+            ' The time period and area level tabs come from the map's data and layers.
+            Set_TimePeriod_AreaLevel()
             ' Custom feature layer captions are set only when gbSP2 is on.
             If gbSP2 Then
                 Dim i As Integer

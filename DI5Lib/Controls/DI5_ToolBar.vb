@@ -75,7 +75,8 @@ Namespace Global.DI5_ToolBar
         Private Shared ReadOnly maToggles() As clsButton.ButtonTypes = New clsButton.ButtonTypes() {clsButton.ButtonTypes.HighLight_Highlight_Pointer, _
             clsButton.ButtonTypes.App_RubberZoom, clsButton.ButtonTypes.App_ZoomIn, clsButton.ButtonTypes.App_ZoomOut, clsButton.ButtonTypes.App_Pan, _
             clsButton.ButtonTypes.Options_ShowLabels, clsButton.ButtonTypes.App_DockHorizontal, clsButton.ButtonTypes.Tools_Standard_Report_Preview, _
-            clsButton.ButtonTypes.App_Info, clsButton.ButtonTypes.App_Ratio_Calc}
+            clsButton.ButtonTypes.App_Info, clsButton.ButtonTypes.App_Ratio_Calc, _
+            clsButton.ButtonTypes.LABELS, clsButton.ButtonTypes.SHOWBYTIME, clsButton.ButtonTypes.SHOWBYAREA, clsButton.ButtonTypes.FULLSCREEN}
 
         ''' <summary>The reports bar's buttons under the other names its screen gives them.</summary>
         Private Shared ReadOnly moReportsBar As New System.Collections.Generic.Dictionary(Of clsButton.ButtonTypes, clsButton.ButtonTypes) From { _

@@ -56,6 +56,9 @@ Namespace Global.Galtario.Userinterface.Mapping
         Private moData As DataTable
         Private mdCX As Double, mdCY As Double, mdScale As Double
         Private moFullExtent As RectangleF
+        ''' <summary>The area level and the time period text of the map last drawn for a period (-1, Nothing: all, none).</summary>
+        Private miAreaLevel As Integer = -1
+        Private msTimeText As String
 #End Region
 
 #Region " Data "
@@ -251,9 +254,12 @@ Namespace Global.Galtario.Userinterface.Mapping
                 If Not IsNumeric(sValue) Then Continue For
                 If sValue.Contains(".") Then oTheme.Decimals = Math.Min(3, Math.Max(oTheme.Decimals, sValue.Length - sValue.IndexOf(".") - 1))
             Next
-            For Each oInfo As AreaInfo In oTheme.AreaIndexes.Values
-                If bFirst OrElse oInfo.DataValue < oTheme.Minimum Then oTheme.Minimum = oInfo.DataValue
-                If bFirst OrElse oInfo.DataValue > oTheme.Maximum Then oTheme.Maximum = oInfo.DataValue
+            ' The ranges span the values of every time period, so that the map of each period is drawn in them.
+            For Each r As DataRow In oRows
+                If CStr(r("Subgroup_Val_NId")) <> oTheme.SubgroupNId(0) OrElse Not IsNumeric(r("Data_Value")) Then Continue For
+                Dim dValue As Double = Val(CStr(r("Data_Value")))
+                If bFirst OrElse dValue < oTheme.Minimum Then oTheme.Minimum = dValue
+                If bFirst OrElse dValue > oTheme.Maximum Then oTheme.Maximum = dValue
                 bFirst = False
             Next
             For Each oLayer As Layer In Layers
@@ -698,38 +704,30 @@ Namespace Global.Galtario.Userinterface.Mapping
 #End Region
 
 #Region " Drawing "
-        ''' <summary>Draws the map with every visible theme (or only sThemeId) and the values shown.</summary>
+        ''' <summary>Draws the map with every visible theme (or only sThemeId) and the values shown (of the period and level last drawn).</summary>
         Public Sub DrawMap(Optional ByVal sThemeId As String = "", Optional ByVal g As Graphics = Nothing)
             If g Is Nothing Then Exit Sub
-            MapDraw.Draw(Me, g, sThemeId, -1, Nothing, True)
+            MapDraw.Draw(Me, g, sThemeId, miAreaLevel, msTimeText, True)
         End Sub
 
         ''' <summary>
         ''' Draws the map for one time period (NId; -1 most recent) and one area level (-1 all),
-        ''' writing the time period on the map when bShowTime is set.
+        ''' writing the time period on the map when bShowTime is set. The map stays at that period
+        ''' and level: later draws and images show them.
         ''' </summary>
         Public Sub DrawMap(ByVal oTimeNId As Object, Optional ByVal oAreaLevel As Object = -1, Optional ByVal sThemeId As String = "", Optional ByVal g As Graphics = Nothing, Optional ByVal bShowTime As Boolean = False)
             If g Is Nothing Then Exit Sub
             Dim sTime As String = CStr(oTimeNId)
-            Dim iLevel As Integer = CInt(oAreaLevel)
-            Dim oSaved As New Hashtable
+            miAreaLevel = CInt(oAreaLevel)
             For Each oTheme As Theme In Themes
-                oSaved(oTheme) = oTheme.AreaIndexes
-                oTheme.AreaIndexes = New Hashtable
-                SetAreaValues(oTheme, sTime, iLevel)
+                SetAreaValues(oTheme, sTime, miAreaLevel)
             Next
-            Try
-                Dim sTimeText As String = Nothing
-                If bShowTime AndAlso sTime <> "-1" AndAlso moData IsNot Nothing Then
-                    Dim oFound() As DataRow = moData.Select("TimePeriod_NId = " & CInt(sTime))
-                    If oFound.Length > 0 Then sTimeText = CStr(oFound(0)("TimePeriod"))
-                End If
-                MapDraw.Draw(Me, g, sThemeId, iLevel, sTimeText, True)
-            Finally
-                For Each oTheme As Theme In Themes
-                    oTheme.AreaIndexes = CType(oSaved(oTheme), Hashtable)
-                Next
-            End Try
+            msTimeText = Nothing
+            If bShowTime AndAlso sTime <> "-1" AndAlso moData IsNot Nothing Then
+                Dim oFound() As DataRow = moData.Select("TimePeriod_NId = " & CInt(sTime))
+                If oFound.Length > 0 Then msTimeText = CStr(oFound(0)("TimePeriod"))
+            End If
+            MapDraw.Draw(Me, g, sThemeId, miAreaLevel, msTimeText, True)
         End Sub
 
         ''' <summary>
@@ -763,7 +761,7 @@ Namespace Global.Galtario.Userinterface.Mapping
         ''' <summary>Saves the map as folder\name.ext (PNG data whatever the extension); bCanvas fills the background.</summary>
         Public Sub GetMapImage(ByVal sFolder As String, ByVal sName As String, ByVal sExt As String, ByVal bCanvas As Boolean)
             Using bmp As New Bitmap(Math.Max(1, Width), Math.Max(1, Height)), g As Graphics = Graphics.FromImage(bmp)
-                MapDraw.Draw(Me, g, "", -1, Nothing, bCanvas)
+                MapDraw.Draw(Me, g, "", miAreaLevel, msTimeText, bCanvas)
                 SavePng(bmp, Path.Combine(sFolder, sName & "." & sExt))
             End Using
         End Sub

@@ -540,25 +540,28 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        ''' <summary>A new sheet, before or after the given one (by default before the active one), made active.</summary>
+        ''' <summary>New sheets (count, by default one), before or after the given one (by default before the active one), the last made active.</summary>
         Public Function Add(Optional ByVal before As Object = Nothing, Optional ByVal after As Object = Nothing, Optional ByVal count As Object = Nothing, Optional ByVal type As Object = Nothing) As Worksheet
             Dim oBook As NPOI.HSSF.UserModel.HSSFWorkbook = moBook.Xls.Book
-            Dim iNumber As Integer = oBook.NumberOfSheets + 1
-            While oBook.GetSheet("Sheet" & iNumber) IsNot Nothing
-                iNumber += 1
-            End While
-            Dim oSheet As NPOI.SS.UserModel.ISheet = oBook.CreateSheet("Sheet" & iNumber)
-            Dim iPosition As Integer
-            If after IsNot Nothing Then
-                iPosition = oBook.GetSheetIndex(DirectCast(after, Worksheet).Sheet) + 1
-            ElseIf before IsNot Nothing Then
-                iPosition = oBook.GetSheetIndex(DirectCast(before, Worksheet).Sheet)
-            Else
-                iPosition = oBook.ActiveSheetIndex
-            End If
-            oBook.SetSheetOrder(oSheet.SheetName, iPosition)
-            Dim oNew As New Worksheet(moBook, oSheet)
-            oNew.Activate()
+            Dim oNew As Worksheet = Nothing
+            For i As Integer = 1 To If(count Is Nothing, 1, CInt(count))
+                Dim iNumber As Integer = oBook.NumberOfSheets + 1
+                While oBook.GetSheet("Sheet" & iNumber) IsNot Nothing
+                    iNumber += 1
+                End While
+                Dim oSheet As NPOI.SS.UserModel.ISheet = oBook.CreateSheet("Sheet" & iNumber)
+                Dim iPosition As Integer
+                If after IsNot Nothing Then
+                    iPosition = oBook.GetSheetIndex(DirectCast(after, Worksheet).Sheet) + 1
+                ElseIf before IsNot Nothing Then
+                    iPosition = oBook.GetSheetIndex(DirectCast(before, Worksheet).Sheet)
+                Else
+                    iPosition = oBook.ActiveSheetIndex
+                End If
+                oBook.SetSheetOrder(oSheet.SheetName, iPosition)
+                oNew = New Worksheet(moBook, oSheet)
+                oNew.Activate()
+            Next
             Return oNew
         End Function
 

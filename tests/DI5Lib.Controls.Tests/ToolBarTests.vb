@@ -61,4 +61,24 @@ Public Class ToolBarTests
         Assert.Equal(-1, Click(oBar, clsButton.ButtonTypes.App_Pan))
     End Sub
 
+    <Fact>
+    Public Sub MapBarButtonsAreReadUnderTheMapScreensOtherNamesAndItsShowButtonsStayPressed()
+        Dim oBar As New DI5_ToolBar.DI5_ToolBar
+        oBar.diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.TextOnly
+        For Each eButton In New clsButton.ButtonTypes() {clsButton.ButtonTypes.Select, clsButton.ButtonTypes.SHOWBYAREA, clsButton.ButtonTypes.FULLSCREEN}
+            oBar.diMet_ButtonsText(eButton, eButton.ToString)
+        Next
+        oBar.diMet_LoadToolBarButtons()
+        Assert.Equal(2, Click(oBar, clsButton.ButtonTypes.SHOWBYAREA))
+        Assert.True(oBar.diprop_Checked(clsButton.ButtonTypes.Panel_AreaLevel))
+        Assert.True(oBar.Checked(clsButton.ButtonTypes.MapLabels))
+        For Each bPressed As Boolean In New Boolean() {True, False}
+            Click(oBar, clsButton.ButtonTypes.FULLSCREEN)
+            Assert.Equal(bPressed, oBar.diprop_Checked(clsButton.ButtonTypes.Window_Maximize))
+        Next
+        ' The map screen presses its pointer button as Pointer.
+        oBar.Checked(clsButton.ButtonTypes.Pointer) = True
+        Assert.True(CType(oBar.tsBar.Items(0), ToolStripButton).Checked)
+    End Sub
+
 End Class

@@ -74,6 +74,19 @@ Public Class MapScreensTests
         Return oParent.Controls.Find(sName, True)(0)
     End Function
 
+    ''' <summary>The colour of a pixel of the map's image as it is saved.</summary>
+    Private Function MapPixel(ByVal p As System.Drawing.Point) As Integer
+        Map.GetMapImage(msFolder, "Pixel", "png", True)
+        Using oImage As New System.Drawing.Bitmap(New MemoryStream(File.ReadAllBytes(Path.Combine(msFolder, "Pixel.png"))))
+            Return oImage.GetPixel(p.X, p.Y).ToArgb
+        End Using
+    End Function
+
+    ''' <summary>Clicks a button of the map's tool bar.</summary>
+    Private Sub ClickTool(ByVal eButton As DI5_ToolBar.clsButton.ButtonTypes)
+        CType(moMap.DI5_ToolBar1.Controls(0), ToolStrip).Items(eButton.ToString).PerformClick()
+    End Sub
+
     ''' <summary>Adds a shapefile (a copy of the provinces' named Districts) through the add-layer dialog's Browse.</summary>
     Private Sub AddDistricts()
         For Each sExt As String In New String() {".shp", ".shx", ".dbf"}
@@ -283,6 +296,80 @@ Public Class MapScreensTests
         Assert.True(File.Exists(Path.Combine(gsFldrStock & "Map\Custom Feature Layers", "Regions.dif")))
         Assert.True(CType(CType(Map.CFL(0), Galtario.Userinterface.Mapping.CustomFeature).FeatureCol("uto003"), Galtario.Userinterface.Mapping.FeatureInfo).LabelSet)
         Assert.NotEmpty(moMap.xptbsFeatures.Controls.Find("chkCFL0", True))
+    End Sub
+
+    <Fact>
+    Public Sub Toolbar_LabelsShownThenHiddenAgain()
+        For Each bShown As Boolean In New Boolean() {True, False}
+            ClickTool(DI5_ToolBar.clsButton.ButtonTypes.LABELS)
+            Assert.Equal(bShown, moMap.DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.LABELS))
+            Assert.Equal(bShown, Map.Themes.GetActiveTheme.LabelVisible)
+            Assert.Equal(bShown, Map.Layers("UTO_Provinces").LabelVisible)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ShowByTime_ATabPerPeriodAndTheOtherPeriodMappedAndSaved()
+        Dim oTheme As Galtario.Userinterface.Mapping.Theme = Map.Themes.GetActiveTheme
+        Dim p As System.Drawing.Point = AreaPixel("UTO002")
+        Dim iRecent As Integer = MapPixel(p)
+        For Each bShown As Boolean In New Boolean() {True, False, True}
+            ClickTool(DI5_ToolBar.clsButton.ButtonTypes.SHOWBYTIME)
+            Assert.Equal(bShown, moMap.tcTimePeriod.Visible)
+        Next
+        ' Most recent, auto cycle, then 1990, 2000, 2005 and 2007.
+        Assert.Equal(6, moMap.tcTimePeriod.TabCount)
+        Assert.Equal("1990", moMap.tcTimePeriod.TabPages(2).Text)
+        ' A click on the 1990 tab: the map, on screen and as saved, shows the 1990 values.
+        moMap.tcTimePeriod.SelectedIndex = 2
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(moMap.tcTimePeriod, New Object() {EventArgs.Empty})
+        Dim oSouth As Galtario.Userinterface.Mapping.AreaInfo = CType(oTheme.AreaIndexes("UTO002"), Galtario.Userinterface.Mapping.AreaInfo)
+        Assert.Equal("1990", oSouth.Time)
+        Assert.Equal(154, oSouth.DataValue)
+        Assert.NotEqual(iRecent, MapPixel(p))
+        ' Finish saves a map sheet for each period after the summary's.
+        Invoke("DI5_NavBar_DINav_Next_Clicked")
+        Invoke("DI5_NavBar_DINav_Next_Clicked")
+        moMap.txtGallery.Text = msFolder
+        moMap.txtPresentation.Text = "Periods"
+        Invoke("DI5_NavBar_DINav_Finish_Clicked")
+        Dim oBook As Object = New Microsoft.Office.Interop.Excel.Application().Workbooks.Open(Path.Combine(msFolder, "Periods - Map.xls"))
+        Dim asPeriods() As String = {"1990", "2000", "2005", "2007"}
+        For i As Integer = 0 To 3
+            Assert.Equal(asPeriods(i), CStr(oBook.Sheets(i + 2).Name))
+            Assert.Equal(4, CInt(oBook.Sheets(i + 2).Pictures.Count))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub WorldWind_MapAndLayerSetWrittenForTheViewerItStarts()
+        Dim sViewer As String = Path.Combine(msFolder, "WorldWind")
+        StartTests.CopyItem(Path.Combine(StartTests.msOut, "WorldWind"), sViewer)
+        gsWorldWindPath = sViewer
+        ClickTool(DI5_ToolBar.clsButton.ButtonTypes.WORLDWIND)
+        Assert.True(New FileInfo(Path.Combine(sViewer, "Add-ons", "Earth", "DI5", "di5.png")).Length > 0)
+        Dim oDoc As New System.Xml.XmlDocument
+        oDoc.Load(Path.Combine(sViewer, "Config", "Earth", "World.xml"))
+        Assert.Equal("Under-five mortality rate", oDoc.SelectSingleNode("//ImageLayer/Name").InnerText)
+        Dim oExtent As System.Drawing.RectangleF = Map.CurrentExtent
+        For Each aBound As Object() In New Object()() {New Object() {"North", oExtent.Bottom}, New Object() {"South", oExtent.Top}, _
+                New Object() {"West", oExtent.Left}, New Object() {"East", oExtent.Right}}
+            Assert.Equal(CSng(aBound(1)), Single.Parse(oDoc.SelectSingleNode("//BoundingBox/" & CStr(aBound(0)) & "/Value").InnerText, Globalization.CultureInfo.InvariantCulture), 3)
+        Next
+        ' The viewer runs from its folder; this test ends it.
+        Dim iViewer As Integer = -1
+        For i As Integer = 1 To 50
+            For Each sProcess As String In Directory.GetDirectories("/proc")
+                Try
+                    If IsNumeric(Path.GetFileName(sProcess)) AndAlso File.ReadAllText(Path.Combine(sProcess, "cmdline")).Contains(sViewer) Then iViewer = CInt(Path.GetFileName(sProcess))
+                Catch ex As IOException
+                End Try
+            Next
+            If iViewer <> -1 Then Exit For
+            Threading.Thread.Sleep(200)
+        Next
+        Assert.NotEqual(-1, iViewer)
+        Process.GetProcessById(iViewer).Kill()
     End Sub
 
     <Fact>
