@@ -75,6 +75,7 @@ Public Class WizardTests
         AppGeneral.LoadSystemFile()
         AppGeneral.LoadPrefrences()
         GetType(frmMain).Assembly.GetType("DI5_CAP.AppGeneral").GetMethod("LoadForms", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing)
+        Directory.CreateDirectory(AppGeneral.gsTempFldrPath)
         AppGeneral.goFrmMain.Show()
         Application.DoEvents()
     End Sub
