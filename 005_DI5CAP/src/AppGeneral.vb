@@ -994,7 +994,7 @@ Module AppGeneral
         End Select
         'if intended form is already open, show it
         goFormsArray(giCurrentFormIndex).Show()
-        goFormsArray(giCurrentFormIndex).BringToFront()
+        goFormsArray(giCurrentFormIndex).Activate()
     End Sub
 
     ''' <summary>

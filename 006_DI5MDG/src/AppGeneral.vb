@@ -1283,7 +1283,7 @@ Module AppGeneral
 
         End Select
         goFormsArray(giCurrentFormIndex).Show()
-        goFormsArray(giCurrentFormIndex).BringToFront()
+        goFormsArray(giCurrentFormIndex).Activate()
     End Sub
 
 #End Region 'SUB MAIN

@@ -131,6 +131,25 @@ Public Class WizardTests
         DirectCast(oForm.Controls(sButton), Button).PerformClick()
     End Sub
 
+    ''' <summary>Clicks a point of a control with the mouse (xdotool, on the display the tests run on).</summary>
+    Private Shared Sub Click(ByVal oControl As Control, ByVal oAt As Drawing.Point)
+        Dim oPoint As Drawing.Point = oControl.PointToScreen(oAt)
+        Process.Start("xdotool", "mousemove " & oPoint.X & " " & oPoint.Y & " click 1").WaitForExit()
+        Dim dUntil As Date = Now.AddSeconds(1)
+        Do While Now < dUntil
+            Application.DoEvents()
+        Loop
+    End Sub
+
+    ''' <summary>Clicks a check box cell until it shows bTicked, as the user does.</summary>
+    Private Shared Sub Tick(ByVal oCell As DataGridViewCell, ByVal bTicked As Boolean)
+        Dim rCell As Drawing.Rectangle = oCell.DataGridView.GetCellDisplayRectangle(oCell.ColumnIndex, oCell.RowIndex, False)
+        For i As Integer = 1 To 3
+            If CBool(oCell.EditedFormattedValue) = bTicked Then Exit For
+            Click(oCell.DataGridView, New Drawing.Point(rCell.X + rCell.Width \ 2, rCell.Y + rCell.Height \ 2))
+        Next
+    End Sub
+
     ''' <summary>
     ''' The user's path from the database to step iStep: Net enrolment (Total) with round-off 0,
     ''' the area North, the region Utopia and 2007, each step left with Next.
@@ -290,9 +309,21 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub C12_FinishSavesTheWorkbookToTheGallery()
+    Public Sub C12_FinishSavesTheWorkbookToTheGallery_RebuiltAfterASourceChange()
         StartWizard()
         WalkTo(7)
+        ' Back to the sources after the report: North's 2007 value from UNICEF (81.7) instead
+        ' of NSO (79.9), both ticks clicked.
+        PickStep(WizardStep(Of frmCAPReport)(7).ucDI5NavigationBar, "frmSource")
+        Dim oSource As frmSource = WizardStep(Of frmSource)(6)
+        Assert.Same(oSource, AppGeneral.goFrmMain.ActiveMdiChild)
+        For Each oRow As DataGridViewRow In oSource.DataGridView1.Rows
+            If CStr(oRow.Cells("Area_Name").Value) = "North" Then Tick(oRow.Cells(0), CStr(oRow.Cells("IC_Name").Value).StartsWith("UNICEF"))
+        Next
+        ' Next with the mouse: taking the focus, it ends the grid's edit of the last tick.
+        Click(oSource.ucDI5NavigationBar.Controls("btnNext"), New Drawing.Point(5, 5))
+        Assert.Same(AppGeneral.goFormsArray(7), AppGeneral.goFrmMain.ActiveMdiChild)
+        Assert.Equal("82", CStr(AppGeneral.mxlApp.ActiveSheet.Range("B6").Value))
         PickStep(WizardStep(Of frmCAPReport)(7).ucDI5NavigationBar, "frmSaveReport")
         Dim oSave As frmSaveReport = WizardStep(Of frmSaveReport)(8)
         Assert.Same(oSave, AppGeneral.goFrmMain.ActiveMdiChild)

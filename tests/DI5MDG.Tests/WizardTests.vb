@@ -66,28 +66,8 @@ Public Class WizardTests
         ' button, so the test fails on its checks instead of waiting.
         Answer(Of Form)(Sub(f) f.Controls.OfType(Of Button)().Single().PerformClick(), _
                         Function(f) f.Controls.ContainsKey("lblMessage") AndAlso f.Controls.OfType(Of Button)().Count = 1, True)
-        Shown(Sub() goFrmMain.Show())
-    End Sub
-
-    ''' <summary>
-    ''' Runs the action that shows a step. Without a window manager the step shown may not get
-    ''' activated by itself; it then gets the activation a user's window would give it.
-    ''' </summary>
-    Private Sub Shown(ByVal oAction As Action)
-        Dim lActivated As New List(Of Object)
-        Dim oHandler As EventHandler = Sub(s, e) lActivated.Add(s)
-        For Each oForm As Form In goFormsArray
-            AddHandler oForm.Activated, oHandler
-        Next
-        oAction()
+        goFrmMain.Show()
         Application.DoEvents()
-        For Each oForm As Form In goFormsArray
-            RemoveHandler oForm.Activated, oHandler
-        Next
-        If Not lActivated.Contains(StepShown) Then
-            GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(StepShown, New Object() {EventArgs.Empty})
-            Application.DoEvents()
-        End If
     End Sub
 
     Private ReadOnly Property StepShown() As Form
@@ -107,7 +87,8 @@ Public Class WizardTests
 
     ''' <summary>Chooses a step in the navigation bar's step list.</summary>
     Private Sub GoTo_(ByVal sForm As String)
-        Shown(Sub() NavBar(StepShown).diprop_SelectedItem = sForm)
+        NavBar(StepShown).diprop_SelectedItem = sForm
+        Application.DoEvents()
     End Sub
 
     ''' <summary>Clicks the navigation bar button with the caption of the language key.</summary>
@@ -382,9 +363,17 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub G14_Finish_SavesTheWorkbookToTheGallery()
+    Public Sub G14_Finish_SavesTheWorkbookToTheGallery_RebuiltAfterAnEarlierStepChanged()
         RunToReport()
+        Assert.False(String.IsNullOrEmpty(CStr(mxlBook.Worksheets(1).Range("B3").Value)))
+        ' Back to the traffic lights after the report: the matrix no longer shows the numbers.
+        GoTo_("frmTrafficLights")
+        CType(goFormsArray(8), frmTrafficLights).chkDisplayNumbers.Checked = False
+        GoTo_("frmMDGReport")
+        Assert.Equal("frmMDGReport", NavBar(goFormsArray(10)).diprop_SelectedItem)
+        Assert.True(String.IsNullOrEmpty(CStr(mxlBook.Worksheets(1).Range("B3").Value)))
         GoTo_("frmSaveReport")
+        Assert.Equal(11, giCurrentFormIndex)
         Dim f As frmSaveReport = CType(goFormsArray(11), frmSaveReport)
         Dim sGallery As String = Path.Combine(msFolder, "Gallery")
         Directory.CreateDirectory(sGallery)
