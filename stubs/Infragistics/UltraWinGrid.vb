@@ -184,6 +184,11 @@ Namespace Infragistics.Win.UltraWinGrid
         Friend ReadOnly ColumnSettings As New Dictionary(Of String, UltraGridColumn)(StringComparer.OrdinalIgnoreCase)
         Private mbApplying As Boolean
         Private moEditingControl As Control
+        ' The bound list and table; while code changes the table, until the grid has read it again,
+        ' a value the grid writes is no edit of its own (and mbCommitting while it writes one).
+        Private moData As CurrencyManager
+        Private moTable As DataTable
+        Private mbDataChanged, mbCommitting As Boolean
         ' Group-by rows: the top level, the groups whose header stands above a data row, and each
         ' data row's innermost group. No groups when the band groups by no column.
         Private moGroups As List(Of UltraGridRow)
@@ -415,6 +420,8 @@ Namespace Infragistics.Win.UltraWinGrid
                 If oValue Is Nothing OrElse TypeOf oValue Is DBNull Then Continue For
                 If Not arrItems.Exists(Function(i) Object.Equals(CStr(i.DataValue), CStr(oValue))) Then arrItems.Add(New ValueListItem(oValue, CStr(oValue)))
             Next
+            ' A drop-down being edited loses its choice while its list is refilled: the edit ends first.
+            If IsCurrentCellInEditMode AndAlso CurrentCell.OwningColumn Is column Then EndEdit()
             column.Items.Clear()
             For Each oItem As ValueListItem In arrItems
                 column.Items.Add(CStr(oItem.DataValue))
@@ -434,12 +441,80 @@ Namespace Infragistics.Win.UltraWinGrid
             ' A grid not yet on a form binds at once, as its callers read the rows straight away.
             If BindingContext Is Nothing Then BindingContext = New BindingContext()
             MyBase.OnDataSourceChanged(e)
+            WatchData()
+        End Sub
+
+        Protected Overrides Sub OnBindingContextChanged(ByVal e As EventArgs)
+            MyBase.OnBindingContextChanged(e)
+            WatchData()
+        End Sub
+
+        ''' <summary>Follows the bound table, to tell the values that code writes to it from the
+        ''' grid's own edits.</summary>
+        Private Sub WatchData()
+            If moData IsNot Nothing Then RemoveHandler moData.ListChanged, AddressOf DataRead
+            If moTable IsNot Nothing Then
+                RemoveHandler moTable.ColumnChanging, AddressOf DataChanging
+                RemoveHandler moTable.RowChanging, AddressOf DataChanging
+            End If
+            moData = If(DataSource Is Nothing OrElse BindingContext Is Nothing, Nothing, TryCast(BindingContext(DataSource, DataMember), CurrencyManager))
+            moTable = If(moData Is Nothing OrElse Not TypeOf moData.List Is DataView, Nothing, DirectCast(moData.List, DataView).Table)
+            If moData IsNot Nothing Then AddHandler moData.ListChanged, AddressOf DataRead
+            If moTable IsNot Nothing Then
+                AddHandler moTable.ColumnChanging, AddressOf DataChanging
+                AddHandler moTable.RowChanging, AddressOf DataChanging
+            End If
+        End Sub
+
+        Private Sub DataChanging(ByVal sender As Object, ByVal e As EventArgs)
+            If Not mbCommitting Then mbDataChanged = True
+        End Sub
+
+        Private Sub DataRead(ByVal sender As Object, ByVal e As System.ComponentModel.ListChangedEventArgs)
+            If Not mbCommitting Then mbDataChanged = False
+        End Sub
+
+        ''' <summary>Code's value for a cell, written as an edit in the grid.</summary>
+        Friend Sub WriteCell(ByVal cell As DataGridViewCell, ByVal value As Object)
+            mbCommitting = True
+            Try
+                cell.Value = value
+            Finally
+                mbCommitting = False
+            End Try
+        End Sub
+
+        ''' <summary>Puts the columns in the order of the data's fields: bound again, the grid adds the
+        ''' columns it generates after the drop-down and button columns it kept from the last binding.</summary>
+        Private Sub OrderColumns()
+            If DataSource Is Nothing OrElse BindingContext Is Nothing Then Return
+            Dim iAt As Integer = 0
+            For Each oField As System.ComponentModel.PropertyDescriptor In BindingContext(DataSource, DataMember).GetItemProperties()
+                For Each oColumn As DataGridViewColumn In Columns
+                    If oColumn.DataPropertyName <> oField.Name Then Continue For
+                    If oColumn.Index <> iAt Then
+                        Columns.Remove(oColumn)
+                        Columns.Insert(iAt, oColumn)
+                    End If
+                    oColumn.DisplayIndex = iAt
+                    iAt += 1
+                    Exit For
+                Next
+            Next
         End Sub
 
         Protected Overrides Sub OnDataBindingComplete(ByVal e As DataGridViewBindingCompleteEventArgs)
             MyBase.OnDataBindingComplete(e)
             If mbApplying Then Return
-            If e.ListChangedType = System.ComponentModel.ListChangedType.Reset Then moCellImages.Clear()
+            If e.ListChangedType = System.ComponentModel.ListChangedType.Reset Then
+                moCellImages.Clear()
+                mbApplying = True
+                Try
+                    OrderColumns()
+                Finally
+                    mbApplying = False
+                End Try
+            End If
             ApplyAll()
             If e.ListChangedType = System.ComponentModel.ListChangedType.Reset Then
                 For Each oRow As DataGridViewRow In MyBase.Rows
@@ -459,12 +534,19 @@ Namespace Infragistics.Win.UltraWinGrid
             MyBase.OnCellValueChanged(e)
             If e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Return
             Dim oRow As UltraGridRow = RowFor(MyBase.Rows(e.RowIndex))
-            RaiseEvent AfterCellUpdate(Me, New CellEventArgs(oRow.Cells(e.ColumnIndex)))
+            ' An edit left open that the grid writes back as it reads changed data is no update of the user's.
+            If Not mbDataChanged Then RaiseEvent AfterCellUpdate(Me, New CellEventArgs(oRow.Cells(e.ColumnIndex)))
             RaiseEvent InitializeRow(Me, New InitializeRowEventArgs(oRow, True))
+        End Sub
+
+        Protected Overrides Sub OnCellEndEdit(ByVal e As DataGridViewCellEventArgs)
+            MyBase.OnCellEndEdit(e)
+            mbCommitting = False
         End Sub
 
         Protected Overrides Sub OnCellValidating(ByVal e As DataGridViewCellValidatingEventArgs)
             MyBase.OnCellValidating(e)
+            mbCommitting = Not e.Cancel AndAlso IsCurrentCellInEditMode
             If e.Cancel OrElse e.RowIndex < 0 OrElse Not IsCurrentCellDirty Then Return
             Dim oArgs As New BeforeCellUpdateEventArgs(RowFor(MyBase.Rows(e.RowIndex)).Cells(e.ColumnIndex), e.FormattedValue)
             RaiseEvent BeforeCellUpdate(Me, oArgs)
@@ -652,16 +734,18 @@ Namespace Infragistics.Win.UltraWinGrid
             If iTop = 0 AndAlso oImage Is Nothing Then Return
             e.Paint(e.ClipBounds, DataGridViewPaintParts.All And Not DataGridViewPaintParts.ContentForeground)
             Dim rContent As New Rectangle(e.CellBounds.Left, e.CellBounds.Top + iTop, e.CellBounds.Width, e.CellBounds.Height - iTop)
-            Dim iShift As Integer = 0
             If oImage IsNot Nothing Then
+                ' The content takes the room beside the image.
                 Dim bRight As Boolean = oAppearance.ImageHAlign = HAlign.Right
                 Dim iLeft As Integer = If(bRight, rContent.Right - oImage.Width - 2, rContent.Left + 2)
                 e.Graphics.DrawImage(oImage, iLeft, rContent.Top + (rContent.Height - oImage.Height) \ 2, oImage.Width, oImage.Height)
-                iShift = If(bRight, -(oImage.Width + 2), oImage.Width + 2)
+                Dim oPadding As Padding = e.CellStyle.Padding
+                If bRight Then oPadding.Right += oImage.Width + 2 Else oPadding.Left += oImage.Width + 2
+                e.CellStyle.Padding = oPadding
             End If
             Dim oState As Drawing2D.GraphicsState = e.Graphics.Save()
-            e.Graphics.SetClip(If(oImage Is Nothing, rContent, New Rectangle(rContent.Left + Math.Max(0, iShift), rContent.Top, rContent.Width - Math.Abs(iShift), rContent.Height)))
-            e.Graphics.TranslateTransform(iShift, iTop \ 2)
+            e.Graphics.SetClip(rContent)
+            e.Graphics.TranslateTransform(0, iTop \ 2)
             e.Paint(e.CellBounds, DataGridViewPaintParts.ContentForeground)
             e.Graphics.Restore(oState)
             e.Handled = True
@@ -1537,7 +1621,11 @@ Namespace Infragistics.Win.UltraWinGrid
             If displayPrompt AndAlso MessageBox.Show("You have selected 1 row for deletion." & ControlChars.CrLf & "Choose Yes to delete the row or No to exit.", "Delete Rows", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) <> DialogResult.Yes Then
                 Return False
             End If
-            moGrid.BaseRows().Remove(Row)
+            If Row.DataBoundItem Is Nothing Then
+                moGrid.BaseRows().Remove(Row)
+            Else
+                moGrid.BindingContext(moGrid.DataSource, moGrid.DataMember).RemoveAt(Row.Index)
+            End If
             Return True
         End Function
     End Class
@@ -1761,7 +1849,7 @@ Namespace Infragistics.Win.UltraWinGrid
                 Return Cell.Value
             End Get
             Set(ByVal value As Object)
-                Cell.Value = value
+                moGrid.WriteCell(Cell, value)
             End Set
         End Property
 

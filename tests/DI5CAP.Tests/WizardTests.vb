@@ -131,10 +131,10 @@ Public Class WizardTests
         DirectCast(oForm.Controls(sButton), Button).PerformClick()
     End Sub
 
-    ''' <summary>Clicks a point of a control with the mouse (xdotool, on the display the tests run on).</summary>
-    Private Shared Sub Click(ByVal oControl As Control, ByVal oAt As Drawing.Point)
+    ''' <summary>Clicks (iTimes times) a point of a control with the mouse (xdotool, on the display the tests run on).</summary>
+    Private Shared Sub Click(ByVal oControl As Control, ByVal oAt As Drawing.Point, Optional ByVal iTimes As Integer = 1)
         Dim oPoint As Drawing.Point = oControl.PointToScreen(oAt)
-        Process.Start("xdotool", "mousemove " & oPoint.X & " " & oPoint.Y & " click 1").WaitForExit()
+        Process.Start("xdotool", "mousemove " & oPoint.X & " " & oPoint.Y & " click --repeat " & iTimes & " 1").WaitForExit()
         Dim dUntil As Date = Now.AddSeconds(1)
         Do While Now < dUntil
             Application.DoEvents()
@@ -187,6 +187,15 @@ Public Class WizardTests
                          oDialog.AcceptButton.PerformClick()
                      End Sub)
         WizardStep(Of frmCAPReport)(7).btnSaveReport.PerformClick()
+    End Sub
+
+    ''' <summary>The step's Import button; in its dialog the saved selections of this case, then OK.</summary>
+    Private Sub ImportSavedSelections(ByVal oToolBar As Control)
+        AnswerDialog(Sub(oDialog)
+                         DirectCast(oDialog, frmImport).DI5_SelectionList1.diprop_SetSelectedItems = Path.GetFileName(SavedSelections)
+                         DirectCast(oDialog, frmImport).cmdOK.PerformClick()
+                     End Sub)
+        oToolBar.Controls.OfType(Of ToolStrip)().Single().Items("Import").PerformClick()
     End Sub
 
     Private ReadOnly msName As String = "t" & Guid.NewGuid().ToString("N").Substring(0, 8)
@@ -298,14 +307,37 @@ Public Class WizardTests
         Assert.True(File.Exists(SavedSelections))
         Dim oIndicator As frmIndicator = WizardStep(Of frmIndicator)(1)
         PickStep(WizardStep(Of frmCAPReport)(7).ucDI5NavigationBar, "frmIndicator")
-        oIndicator.SelClearAll(Nothing, Nothing)
+        Dim sIndicator As String = AppGeneral.report.capreport.DataHelper.userSelection.Indicators
+        ' The selected indicator removed with a double click, then imported again.
+        Dim rCell As Drawing.Rectangle = oIndicator.Grid_Sel.GetCellDisplayRectangle(0, 0, False)
+        Click(oIndicator.Grid_Sel, New Drawing.Point(rCell.X + 5, rCell.Y + 5), 2)
         Assert.Equal(0, oIndicator.Grid_Sel.Rows.Count)
-        Dim oImport As New frmImport
-        oImport.Show()
-        Application.DoEvents()
-        oImport.DI5_SelectionList1.diprop_SetSelectedItems = Path.GetFileName(SavedSelections)
-        oImport.cmdOK.PerformClick()
+        ImportSavedSelections(oIndicator.ucDI5ToolBar)
         Assert.Equal(1, oIndicator.Grid_Sel.Rows.Count)
+        Assert.Equal(sIndicator, AppGeneral.report.capreport.DataHelper.userSelection.Indicators.TrimEnd(","c))
+    End Sub
+
+    <Fact>
+    Public Sub C13_C8_SavedRangeImportsOverAPickInTheRangeStep()
+        StartWizard()
+        WalkTo(5)
+        Dim oRange As frmTimeRange = WizardStep(Of frmTimeRange)(5)
+        oRange.UltraGrid1.Rows(0).Cells("From").Value = "2005"
+        Press(oRange.ucDI5NavigationBar, "btnNext")
+        Press(WizardStep(Of frmSource)(6).ucDI5NavigationBar, "btnNext")
+        SaveSelectionsAs()
+        PickStep(WizardStep(Of frmCAPReport)(7).ucDI5NavigationBar, "frmTimeRange")
+        ' 2006 picked in From's drop-down, then the saved selections (2005-2007) imported.
+        Dim oGrid As DataGridView = oRange.UltraGrid1
+        oGrid.CurrentCell = oGrid.Rows(0).Cells("From")
+        oGrid.BeginEdit(True)
+        DirectCast(oGrid.EditingControl, ComboBox).SelectedItem = "2006"
+        ImportSavedSelections(oRange.ucDI5ToolBar)
+        Assert.Equal("2005", oRange.UltraGrid1.Rows(0).Cells("From").Text)
+        Assert.Equal(0, oGrid.Columns("Year").DisplayIndex)
+        Press(oRange.ucDI5NavigationBar, "btnNext")
+        Assert.Same(AppGeneral.goFormsArray(6), AppGeneral.goFrmMain.ActiveMdiChild)
+        Assert.Equal("2005,2007", AppGeneral.gHTTimeRange("2007"))
     End Sub
 
     <Fact>

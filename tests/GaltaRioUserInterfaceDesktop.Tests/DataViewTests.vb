@@ -114,4 +114,31 @@ Public Class DataViewTests
         Assert.Equal("140", oBook.Worksheets(1).Cells(17, 2).Text)
         Assert.Equal("Population below $1 a day", oBook.Worksheets(2).Cells(5, 1).Text)
     End Sub
+
+    <Fact>
+    Public Sub Data_ShowsTheWholeValueBesideItsFootnoteImage()
+        ' The first two values (38, 30.6) carry a footnote image: drawn as the grid shows them, the
+        ' text right of the image is as wide as the whole value.
+        Dim oGrid As Infragistics.Win.UltraWinGrid.UltraGrid = moData.dgdata
+        Dim oBitmap As New Drawing.Bitmap(oGrid.Width, oGrid.Height)
+        oGrid.DrawToBitmap(oBitmap, New Drawing.Rectangle(0, 0, oGrid.Width, oGrid.Height))
+        For iRow As Integer = 0 To 1
+            Dim oCell As Infragistics.Win.UltraWinGrid.UltraGridCell = oGrid.Rows(iRow).Cells("data_value")
+            Dim oImage As Drawing.Image = CType(oCell.Appearance.Image, Drawing.Image)
+            Dim oCells As DataGridViewCellCollection = CType(oGrid, DataGridView).Rows(iRow).Cells
+            Dim iColumn As Integer = oCells.Cast(Of DataGridViewCell)().First(Function(c) c.OwningColumn.Name.ToLower = "data_value").ColumnIndex
+            Dim rCell As Drawing.Rectangle = oGrid.GetCellDisplayRectangle(iColumn, iRow, False)
+            Dim iLeft As Integer = rCell.Right, iRight As Integer = 0
+            For x As Integer = rCell.Left + oImage.Width + 4 To rCell.Right - 2
+                For y As Integer = rCell.Top + 1 To rCell.Bottom - 2
+                    If oBitmap.GetPixel(x, y).GetBrightness() < 0.5 Then
+                        iLeft = Math.Min(iLeft, x)
+                        iRight = Math.Max(iRight, x)
+                    End If
+                Next
+            Next
+            Dim iWidth As Integer = TextRenderer.MeasureText(oCell.Text, oCells(iColumn).InheritedStyle.Font, Drawing.Size.Empty, TextFormatFlags.NoPadding).Width
+            Assert.InRange(iRight - iLeft + 1, iWidth - 3, iWidth + 3)
+        Next
+    End Sub
 End Class
