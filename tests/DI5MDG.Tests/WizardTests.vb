@@ -142,8 +142,7 @@ Public Class WizardTests
     Private Sub OpenSampleDatabase()
         Dim f As frmSelectDatabase = CType(goFormsArray(0), frmSelectDatabase)
         ' The folder as the browse button leaves it: listed and chosen in the folder list.
-        f.cmbFilePath.Items.Add(msFolder & "\Data")
-        f.cmbFilePath.SelectedIndex = 0
+        f.cmbFilePath.SelectedIndex = f.cmbFilePath.Items.Add(msFolder & "\Data")
         f.DI5_SelectionList.diprop_SetSelectedItems = "DevInfo.mdb"
         GoTo_("FrmDE_Area")
     End Sub
