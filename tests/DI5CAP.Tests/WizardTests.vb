@@ -75,6 +75,7 @@ Public Class WizardTests
         AppGeneral.LoadSystemFile()
         AppGeneral.LoadPrefrences()
         GetType(frmMain).Assembly.GetType("DI5_CAP.AppGeneral").GetMethod("LoadForms", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing)
+        Directory.CreateDirectory(AppGeneral.gsTempFldrPath)
         AppGeneral.goFrmMain.Show()
         Application.DoEvents()
     End Sub
@@ -130,6 +131,25 @@ Public Class WizardTests
         DirectCast(oForm.Controls(sButton), Button).PerformClick()
     End Sub
 
+    ''' <summary>Clicks (iTimes times) a point of a control with the mouse (xdotool, on the display the tests run on).</summary>
+    Private Shared Sub Click(ByVal oControl As Control, ByVal oAt As Drawing.Point, Optional ByVal iTimes As Integer = 1)
+        Dim oPoint As Drawing.Point = oControl.PointToScreen(oAt)
+        Process.Start("xdotool", "mousemove " & oPoint.X & " " & oPoint.Y & " click --repeat " & iTimes & " 1").WaitForExit()
+        Dim dUntil As Date = Now.AddSeconds(1)
+        Do While Now < dUntil
+            Application.DoEvents()
+        Loop
+    End Sub
+
+    ''' <summary>Clicks a check box cell until it shows bTicked, as the user does.</summary>
+    Private Shared Sub Tick(ByVal oCell As DataGridViewCell, ByVal bTicked As Boolean)
+        Dim rCell As Drawing.Rectangle = oCell.DataGridView.GetCellDisplayRectangle(oCell.ColumnIndex, oCell.RowIndex, False)
+        For i As Integer = 1 To 3
+            If CBool(oCell.EditedFormattedValue) = bTicked Then Exit For
+            Click(oCell.DataGridView, New Drawing.Point(rCell.X + rCell.Width \ 2, rCell.Y + rCell.Height \ 2))
+        Next
+    End Sub
+
     ''' <summary>
     ''' The user's path from the database to step iStep: Net enrolment (Total) with round-off 0,
     ''' the area North, the region Utopia and 2007, each step left with Next.
@@ -167,6 +187,15 @@ Public Class WizardTests
                          oDialog.AcceptButton.PerformClick()
                      End Sub)
         WizardStep(Of frmCAPReport)(7).btnSaveReport.PerformClick()
+    End Sub
+
+    ''' <summary>The step's Import button; in its dialog the saved selections of this case, then OK.</summary>
+    Private Sub ImportSavedSelections(ByVal oToolBar As Control)
+        AnswerDialog(Sub(oDialog)
+                         DirectCast(oDialog, frmImport).DI5_SelectionList1.diprop_SetSelectedItems = Path.GetFileName(SavedSelections)
+                         DirectCast(oDialog, frmImport).cmdOK.PerformClick()
+                     End Sub)
+        oToolBar.Controls.OfType(Of ToolStrip)().Single().Items("Import").PerformClick()
     End Sub
 
     Private ReadOnly msName As String = "t" & Guid.NewGuid().ToString("N").Substring(0, 8)
@@ -278,20 +307,55 @@ Public Class WizardTests
         Assert.True(File.Exists(SavedSelections))
         Dim oIndicator As frmIndicator = WizardStep(Of frmIndicator)(1)
         PickStep(WizardStep(Of frmCAPReport)(7).ucDI5NavigationBar, "frmIndicator")
-        oIndicator.SelClearAll(Nothing, Nothing)
+        Dim sIndicator As String = AppGeneral.report.capreport.DataHelper.userSelection.Indicators
+        ' The selected indicator removed with a double click, then imported again.
+        Dim rCell As Drawing.Rectangle = oIndicator.Grid_Sel.GetCellDisplayRectangle(0, 0, False)
+        Click(oIndicator.Grid_Sel, New Drawing.Point(rCell.X + 5, rCell.Y + 5), 2)
         Assert.Equal(0, oIndicator.Grid_Sel.Rows.Count)
-        Dim oImport As New frmImport
-        oImport.Show()
-        Application.DoEvents()
-        oImport.DI5_SelectionList1.diprop_SetSelectedItems = Path.GetFileName(SavedSelections)
-        oImport.cmdOK.PerformClick()
+        ImportSavedSelections(oIndicator.ucDI5ToolBar)
         Assert.Equal(1, oIndicator.Grid_Sel.Rows.Count)
+        Assert.Equal(sIndicator, AppGeneral.report.capreport.DataHelper.userSelection.Indicators.TrimEnd(","c))
     End Sub
 
     <Fact>
-    Public Sub C12_FinishSavesTheWorkbookToTheGallery()
+    Public Sub C13_C8_SavedRangeImportsOverAPickInTheRangeStep()
+        StartWizard()
+        WalkTo(5)
+        Dim oRange As frmTimeRange = WizardStep(Of frmTimeRange)(5)
+        oRange.UltraGrid1.Rows(0).Cells("From").Value = "2005"
+        Press(oRange.ucDI5NavigationBar, "btnNext")
+        Press(WizardStep(Of frmSource)(6).ucDI5NavigationBar, "btnNext")
+        SaveSelectionsAs()
+        PickStep(WizardStep(Of frmCAPReport)(7).ucDI5NavigationBar, "frmTimeRange")
+        ' 2006 picked in From's drop-down, then the saved selections (2005-2007) imported.
+        Dim oGrid As DataGridView = oRange.UltraGrid1
+        oGrid.CurrentCell = oGrid.Rows(0).Cells("From")
+        oGrid.BeginEdit(True)
+        DirectCast(oGrid.EditingControl, ComboBox).SelectedItem = "2006"
+        ImportSavedSelections(oRange.ucDI5ToolBar)
+        Assert.Equal("2005", oRange.UltraGrid1.Rows(0).Cells("From").Text)
+        Assert.Equal(0, oGrid.Columns("Year").DisplayIndex)
+        Press(oRange.ucDI5NavigationBar, "btnNext")
+        Assert.Same(AppGeneral.goFormsArray(6), AppGeneral.goFrmMain.ActiveMdiChild)
+        Assert.Equal("2005,2007", AppGeneral.gHTTimeRange("2007"))
+    End Sub
+
+    <Fact>
+    Public Sub C12_FinishSavesTheWorkbookToTheGallery_RebuiltAfterASourceChange()
         StartWizard()
         WalkTo(7)
+        ' Back to the sources after the report: North's 2007 value from UNICEF (81.7) instead
+        ' of NSO (79.9), both ticks clicked.
+        PickStep(WizardStep(Of frmCAPReport)(7).ucDI5NavigationBar, "frmSource")
+        Dim oSource As frmSource = WizardStep(Of frmSource)(6)
+        Assert.Same(oSource, AppGeneral.goFrmMain.ActiveMdiChild)
+        For Each oRow As DataGridViewRow In oSource.DataGridView1.Rows
+            If CStr(oRow.Cells("Area_Name").Value) = "North" Then Tick(oRow.Cells(0), CStr(oRow.Cells("IC_Name").Value).StartsWith("UNICEF"))
+        Next
+        ' Next with the mouse: taking the focus, it ends the grid's edit of the last tick.
+        Click(oSource.ucDI5NavigationBar.Controls("btnNext"), New Drawing.Point(5, 5))
+        Assert.Same(AppGeneral.goFormsArray(7), AppGeneral.goFrmMain.ActiveMdiChild)
+        Assert.Equal("82", CStr(AppGeneral.mxlApp.ActiveSheet.Range("B6").Value))
         PickStep(WizardStep(Of frmCAPReport)(7).ucDI5NavigationBar, "frmSaveReport")
         Dim oSave As frmSaveReport = WizardStep(Of frmSaveReport)(8)
         Assert.Same(oSave, AppGeneral.goFrmMain.ActiveMdiChild)
