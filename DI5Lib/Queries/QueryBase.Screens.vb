@@ -49,9 +49,9 @@ Namespace Global.Galtario.Userinterface.Queries
         ''' p_SearchValue. Paged unless p_SupressPaging.
         ''' </summary>
         Public Function Indicator_GetKeySearch(ByVal p_SearchValue As String, ByVal p_SupressPaging As Boolean) As DataView
-            Dim sLike As String = "I.Indicator_Name LIKE @p0"
-            If moUserSelections.ShowIUS Then sLike = "(" & sLike & " OR U.Unit_Name LIKE @p0 OR S.Subgroup_Val LIKE @p0)"
-            Return Page(IndicatorList(sLike, "%" & p_SearchValue.Trim & "%"), p_SupressPaging)
+            Dim sLike As String = LikeCondition("I.Indicator_Name", 0)
+            If moUserSelections.ShowIUS Then sLike = "(" & sLike & " OR " & LikeCondition("U.Unit_Name", 0) & " OR " & LikeCondition("S.Subgroup_Val", 0) & ")"
+            Return Page(IndicatorList(sLike, ContainsValue(p_SearchValue.Trim)), p_SupressPaging)
         End Function
 
         ''' <summary>
@@ -118,8 +118,8 @@ Namespace Global.Galtario.Userinterface.Queries
 #Region "Area screen"
         ''' <summary>Areas whose name or ID contains p_SearchValue.</summary>
         Public Function Area_GetKeySearch(ByVal p_SearchValue As String) As DataView
-            Return GetDataView("SELECT " & AREA_COLUMNS & " FROM " & TblL("Area") & " A WHERE A.Area_Name LIKE @p0 OR A.Area_ID LIKE @p0" & AreaOrder(), _
-                "%" & p_SearchValue.Trim & "%")
+            Return GetDataView("SELECT " & AREA_COLUMNS & " FROM " & TblL("Area") & " A WHERE " & LikeCondition("A.Area_Name", 0) & " OR " & LikeCondition("A.Area_ID", 0) & AreaOrder(), _
+                ContainsValue(p_SearchValue.Trim))
         End Function
 
         ''' <summary>
@@ -537,19 +537,19 @@ Namespace Global.Galtario.Userinterface.Queries
 
         ''' <summary>Indicators whose name contains p_NameLike (all when blank), by name when p_Sorted.</summary>
         Public Function Indicator_GetDistinct(ByVal p_NameLike As String, ByVal p_Sorted As Boolean) As DataView
-            Return GetDataView("SELECT " & INDICATOR_COLUMNS & " FROM " & TblL("Indicator") & " I WHERE I.Indicator_Name LIKE @p0" & _
-                IIf(p_Sorted, " ORDER BY I.Indicator_Name", "").ToString, "%" & p_NameLike & "%")
+            Return GetDataView("SELECT " & INDICATOR_COLUMNS & " FROM " & TblL("Indicator") & " I WHERE " & LikeCondition("I.Indicator_Name", 0) & _
+                IIf(p_Sorted, " ORDER BY I.Indicator_Name", "").ToString, ContainsValue(p_NameLike))
         End Function
 
         ''' <summary>Units whose name contains p_NameLike (all when blank).</summary>
         Public Function Unit_Get(ByVal p_NameLike As String) As DataView
-            Return GetDataView("SELECT Unit_NId, Unit_Name, Unit_GId, Unit_Global FROM " & TblL("Unit") & " WHERE Unit_Name LIKE @p0 ORDER BY Unit_Name", "%" & p_NameLike & "%")
+            Return GetDataView("SELECT Unit_NId, Unit_Name, Unit_GId, Unit_Global FROM " & TblL("Unit") & " WHERE " & LikeCondition("Unit_Name", 0) & " ORDER BY Unit_Name", ContainsValue(p_NameLike))
         End Function
 
         ''' <summary>Subgroups whose name contains p_NameLike (all when blank).</summary>
         Public Function SG_Get(ByVal p_NameLike As String) As DataView
             Return GetDataView("SELECT Subgroup_Val_NId, Subgroup_Val, Subgroup_Val_GId, Subgroup_Val_Global FROM " & TblL("Subgroup_Vals") & _
-                " WHERE Subgroup_Val LIKE @p0 ORDER BY Subgroup_Val", "%" & p_NameLike & "%")
+                " WHERE " & LikeCondition("Subgroup_Val", 0) & " ORDER BY Subgroup_Val", ContainsValue(p_NameLike))
         End Function
 
         ''' <summary>Every source (the classifications of the source tree below its publishers).</summary>
@@ -653,7 +653,7 @@ Namespace Global.Galtario.Userinterface.Queries
             If p_UseArea Then sData &= InFilter("D.Area_NId", moUserSelections.Areas)
             Dim sCondition As String = p_IUSCondition & " AND IUS.IUSNId IN (" & sData & ")"
             If p_SearchValue.Trim.Length > 0 Then
-                Return IndicatorList(sCondition & " AND I.Indicator_Name LIKE @p0", "%" & p_SearchValue.Trim & "%").DefaultView
+                Return IndicatorList(sCondition & " AND " & LikeCondition("I.Indicator_Name", 0), ContainsValue(p_SearchValue.Trim)).DefaultView
             End If
             Return IndicatorList(sCondition).DefaultView
         End Function

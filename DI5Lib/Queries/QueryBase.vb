@@ -322,8 +322,8 @@ Namespace Global.Galtario.Userinterface.Queries
                 sSQL &= " AND A.Area_Level = @p" & (oValues.Count - 1).ToString
             End If
             If p_AreaLike.Trim.Length > 0 Then
-                oValues.Add("%" & p_AreaLike & "%")
-                sSQL &= " AND A.Area_Name LIKE @p" & (oValues.Count - 1).ToString
+                oValues.Add(ContainsValue(p_AreaLike))
+                sSQL &= " AND " & LikeCondition("A.Area_Name", oValues.Count - 1)
             End If
             If p_AutoSelect Then
                 sSQL &= " AND A.Area_NId IN (SELECT D.Area_NId FROM " & Tbl("Data") & " D WHERE 1 = 1"
@@ -532,6 +532,19 @@ Namespace Global.Galtario.Userinterface.Queries
             If sGIds.StartsWith("'") Then Return InFilter(p_Column, sGIds)
             p_Values.Add(sGIds)
             Return " AND " & p_Column & " = @p" & (p_Values.Count - 1).ToString
+        End Function
+
+        ''' <summary>
+        ''' "LOWER(column) LIKE @pN", with ContainsValue's value: the searches ignore case on every
+        ''' server type, as LIKE alone does on Access, SQL Server and MySQL but not on PostgreSQL.
+        ''' </summary>
+        Private Shared Function LikeCondition(ByVal p_Column As String, ByVal p_Parameter As Integer) As String
+            Return "LOWER(" & p_Column & ") LIKE @p" & p_Parameter.ToString
+        End Function
+
+        ''' <summary>"%text%" in lower case, the value of a LikeCondition.</summary>
+        Private Shared Function ContainsValue(ByVal p_Text As String) As String
+            Return "%" & p_Text.ToLower & "%"
         End Function
 
         ''' <summary>" AND column IN (list)", or nothing for a blank list.</summary>

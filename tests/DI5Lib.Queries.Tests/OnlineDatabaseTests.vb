@@ -1,11 +1,11 @@
 Imports Galtario.Userinterface.Queries
 
 ''' <summary>
-''' The same QueryBase calls on the sample data loaded into MariaDB (as .ci/run does, at
-''' 127.0.0.1:3306, or DI5_MARIADB=host:port) give the rows they give on the database file.
-''' Nothing is compared when no MariaDB answers.
+''' QueryBase on the sample data loaded into MariaDB and PostgreSQL (as .ci/run does, at
+''' 127.0.0.1:3306 and 127.0.0.1:5432, or DI5_MARIADB / DI5_POSTGRES=host:port), database, user and
+''' password devinfo. Nothing is compared when the server does not answer.
 ''' </summary>
-Public Class MariaDBTests
+Public Class OnlineDatabaseTests
 
     Private Shared Function Rows(ByVal p_View As DataView) As List(Of String)
         Dim oRows As New List(Of String)
@@ -20,12 +20,12 @@ Public Class MariaDBTests
         Return oRows
     End Function
 
-    <Fact>
-    Public Sub QueriesGiveTheSameRowsOnMariaDB()
-        Dim sServer As String = Environment.GetEnvironmentVariable("DI5_MARIADB")
-        If String.IsNullOrEmpty(sServer) Then sServer = "127.0.0.1:3306"
+    ''' <summary>The online sample's selections (prefix and language as on the file), or Nothing when no server answers.</summary>
+    Private Shared Function Online(ByVal p_ServerType As DBServerType, ByVal p_Variable As String, ByVal p_Server As String) As UserSelections
+        Dim sServer As String = Environment.GetEnvironmentVariable(p_Variable)
+        If String.IsNullOrEmpty(sServer) Then sServer = p_Server
         Dim oOnline As New UserSelections()
-        oOnline.ServerType = DBServerType.MySQL
+        oOnline.ServerType = p_ServerType
         oOnline.DbName = "devinfo"
         oOnline.DBSource = sServer
         oOnline.UserName = "devinfo"
@@ -33,11 +33,21 @@ Public Class MariaDBTests
         Try
             QueryBase.GetDataBases(oOnline.ServerType, oOnline.DbName, oOnline.Password, oOnline.DBSource, oOnline.UserName, True)
         Catch ex As Exception
-            Return
+            Return Nothing
         End Try
         Dim oOffline As UserSelections = QueryBaseTests.SampleSelections()
         oOnline.DataPrefix = oOffline.DataPrefix
         oOnline.DefaultLanguage = oOffline.DefaultLanguage
+        Return oOnline
+    End Function
+
+    <Theory>
+    <InlineData(DBServerType.MYSQL, "DI5_MARIADB", "127.0.0.1:3306")>
+    <InlineData(DBServerType.POSTGRES, "DI5_POSTGRES", "127.0.0.1:5432")>
+    Public Sub QueriesGiveTheSameRowsOnMariaDBAndPostgreSQL(ByVal p_ServerType As DBServerType, ByVal p_Variable As String, ByVal p_Server As String)
+        Dim oOnline As UserSelections = Online(p_ServerType, p_Variable, p_Server)
+        If oOnline Is Nothing Then Return
+        Dim oOffline As UserSelections = QueryBaseTests.SampleSelections()
         For Each oSelections As UserSelections In New UserSelections() {oOnline, oOffline}
             oSelections.ShowIUS = True
             oSelections.Indicators = "1,2,4"
@@ -66,6 +76,27 @@ Public Class MariaDBTests
             Assert.NotEmpty(oExpected)
             Assert.Equal(oExpected, Rows(oCalls(iCall)(New QueryBase(oOnline))))
         Next
+    End Sub
+
+    ' The indicator and area screens' searches find names typed in lower case, as on the database
+    ' file (LIKE alone minds case on PostgreSQL).
+    <Theory>
+    <InlineData(DBServerType.MYSQL, "DI5_MARIADB", "127.0.0.1:3306")>
+    <InlineData(DBServerType.POSTGRES, "DI5_POSTGRES", "127.0.0.1:5432")>
+    Public Sub IndicatorAndAreaSearchesIgnoreCaseOnline(ByVal p_ServerType As DBServerType, ByVal p_Variable As String, ByVal p_Server As String)
+        Dim oOnline As UserSelections = Online(p_ServerType, p_Variable, p_Server)
+        If oOnline Is Nothing Then Return
+        Dim oQuery As New QueryBase(oOnline)
+        Dim oFound As DataView = oQuery.Indicator_GetKeySearch("under", True)
+        Assert.Equal(1, oFound.Count)
+        Assert.Equal("Under-five mortality rate", oFound(0)("Indicator_Name"))
+        oOnline.ShowIUS = True
+        oFound = oQuery.Indicator_GetKeySearch("female", True)
+        Assert.Equal(1, oFound.Count)
+        Assert.Equal(3, CInt(oFound(0)("IUSNId")))
+        oFound = oQuery.Area_GetKeySearch("north")
+        Assert.Equal(1, oFound.Count)
+        Assert.Equal("North", oFound(0)("Area_Name"))
     End Sub
 
 End Class
