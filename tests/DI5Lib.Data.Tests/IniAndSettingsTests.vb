@@ -11,15 +11,15 @@ Public Class IniAndSettingsTests
         Dim oIni As New DI5_IniFileReader(sFile)
         Assert.Equal("", oIni.GetIniValue("onlinedb", "db9.name"))
         Assert.Equal("", oIni.GetIniValue("nosection", "x"))
-        oIni.SetIniValue("onlinedb", "db2.data_type", "4")
+        oIni.SetIniValue("onlinedb", "db3.data_type", "4")
         oIni.SetIniValue("newsection", "db2", "A||B")
         oIni.SetIniSection("newsection", "onlinedataset2")
         oIni.OutputFilename = sFile
         oIni.Save()
 
         oIni = New DI5_IniFileReader(sFile)
-        Assert.Equal("4", oIni.GetIniValue("onlinedb", "db2.data_type"))
-        Assert.Equal(8, oIni.AllKeysInSection("onlinedb").Count)
+        Assert.Equal("4", oIni.GetIniValue("onlinedb", "db3.data_type"))
+        Assert.Equal(15, oIni.AllKeysInSection("onlinedb").Count)
         Assert.Equal("db2=A||B", oIni.AllItemsInSection("onlinedataset2")(0))
         Assert.Equal(0, oIni.AllItemsInSection("newsection").Count)
     End Sub
