@@ -344,7 +344,8 @@ Partial Public Class frmTable1
     ''' Colours the data cells of sheet iSheetIndex by the indicator ranges of moRangeTable, as
     ''' the graph wizard does. A data cell belongs to an indicator when one of its row labels
     ''' (the lstRows columns) or column headers (rows 4 to 3 + lstColumns count) starts with the
-    ''' indicator name. Its value is the part before FOOTNOTES_DELIMITER; both bounds are
+    ''' indicator name, or always when the table holds one indicator (named in its title, on no
+    ''' axis). Its value is the part before FOOTNOTES_DELIMITER; both bounds are
     ''' inclusive and later ranges overwrite earlier overlapping ones.
     ''' </summary>
     Private Sub ApplyColors(ByVal iRows As Integer, ByVal iColumns As Integer, ByVal ArrTable(,) As String, ByVal iSheetIndex As Integer)
@@ -369,7 +370,7 @@ Partial Public Class frmTable1
                 ' is array row 4 + lstColumns count.
                 For irowcount = 4 + lstColumns.Items.Count To Math.Min(iRows, ArrTable.GetUpperBound(0) + 1) - 1
                     For icolcount = lstRows.Items.Count To Math.Min(iColumns, ArrTable.GetUpperBound(1) + 1) - 1
-                        bIndicator = False
+                        bIndicator = cmbIndicator.Items.Count = 1
                         For iLabel = 0 To lstRows.Items.Count - 1
                             If InStr(ArrTable(irowcount, iLabel), sIndName, CompareMethod.Text) = 1 Then bIndicator = True
                         Next

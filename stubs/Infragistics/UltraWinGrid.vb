@@ -546,12 +546,25 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Protected Overrides Sub OnCellValidating(ByVal e As DataGridViewCellValidatingEventArgs)
             MyBase.OnCellValidating(e)
+            ' The grid writes a changed value, once: an edit that changed nothing, or one that code ends
+            ' again while its value is written (the data reloaded as it changes), ends with no write.
+            If Not e.Cancel AndAlso IsCurrentCellInEditMode AndAlso (mbCommitting OrElse Object.Equals(CurrentCell.EditedFormattedValue, CurrentCell.FormattedValue)) Then
+                CancelEdit()
+                e.Cancel = True
+                Return
+            End If
             mbCommitting = Not e.Cancel AndAlso IsCurrentCellInEditMode
             If e.Cancel OrElse e.RowIndex < 0 OrElse Not IsCurrentCellDirty Then Return
             Dim oArgs As New BeforeCellUpdateEventArgs(RowFor(MyBase.Rows(e.RowIndex)).Cells(e.ColumnIndex), e.FormattedValue)
             RaiseEvent BeforeCellUpdate(Me, oArgs)
             If oArgs.Cancel Then CancelEdit()
         End Sub
+
+        ''' <summary>The current cell moves on once its edit is over, also when the edit ends with no write.</summary>
+        Protected Overrides Function SetCurrentCellAddressCore(ByVal columnIndex As Integer, ByVal rowIndex As Integer, ByVal setAnchorCellAddress As Boolean, ByVal validateCurrentCell As Boolean, ByVal throughMouseClick As Boolean) As Boolean
+            If CurrentCellAddress <> New Point(columnIndex, rowIndex) Then EndEdit()
+            Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
+        End Function
 
         Protected Overrides Sub OnEditingControlShowing(ByVal e As DataGridViewEditingControlShowingEventArgs)
             MyBase.OnEditingControlShowing(e)
@@ -578,6 +591,8 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Protected Overrides Sub OnDataError(ByVal displayErrorDialogIfNoHandler As Boolean, ByVal e As DataGridViewDataErrorEventArgs)
             e.ThrowException = False
+            ' A value the grid failed to write is written no more.
+            If e.Context = DataGridViewDataErrorContexts.Commit Then mbCommitting = False
             Dim oArgs As New CellDataErrorEventArgs()
             RaiseEvent CellDataError(Me, oArgs)
             If oArgs.RestoreOriginalValue Then CancelEdit()
@@ -818,6 +833,8 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
             miDragColumn = -1
+            ' An edit that ends with no write (OnCellValidating) keeps no click from landing.
+            EndEdit()
             If Not InGroupByBox(e.Location) AndAlso e.Button = MouseButtons.Left Then
                 Dim oHit As HitTestInfo = HitTest(e.X, e.Y)
                 If oHit.Type = DataGridViewHitTestType.ColumnHeader Then miDragColumn = oHit.ColumnIndex

@@ -74,6 +74,16 @@ Public Class TableReportsTests
         Assert.True(oTable.IsDisposed)
     End Sub
 
+    ''' <summary>Clicks a point of a control with the mouse, then sends sThen (keys, text), with xdotool on the display the tests run on.</summary>
+    Private Shared Sub Click(ByVal oControl As Control, ByVal oAt As Drawing.Point, Optional ByVal sThen As String = "")
+        Dim oPoint As Drawing.Point = oControl.PointToScreen(oAt)
+        Diagnostics.Process.Start("xdotool", "mousemove " & oPoint.X & " " & oPoint.Y & " click 1 " & sThen).WaitForExit()
+        Dim dUntil As Date = Now.AddSeconds(1)
+        Do While Now < dUntil
+            Application.DoEvents()
+        Loop
+    End Sub
+
     <Fact>
     Public Sub TableWizard_ApplyColourMakesRangesOfTheIndicatorValues()
         Dim oTable As New frmTable1
@@ -83,7 +93,45 @@ Public Class TableReportsTests
         ' Four ranges (the default), at the one decimal place of the values (149.7, 154.0 ...).
         Assert.Equal(4, CType(oTable.dgrange.DataSource, DataTable).Rows.Count)
         Assert.Equal(1, oTable.nudDecimal.Value)
-        oTable.Close()
+        ' The third range's label typed (a click on the second, a key down), then an upper bound
+        ' clicked and left as it was, which changes no range. Next with the mouse from each step: the
+        ' label is kept as the grid is left (the table code then reloads the grid).
+        Dim oGrid As DataGridView = oTable.dgrange
+        Dim oLabel As Drawing.Rectangle = oGrid.GetCellDisplayRectangle(oGrid.Columns("Range").Index, 1, False)
+        Click(oGrid, New Drawing.Point(oLabel.X + 10, oLabel.Y + 10), "key Down ctrl+a type High")
+        Dim oTo As Drawing.Rectangle = oGrid.GetCellDisplayRectangle(oGrid.Columns("RangeTo").Index, 0, False)
+        Click(oGrid, New Drawing.Point(oTo.X + 10, oTo.Y + 10))
+        Dim oNext As Button = CType(oTable.NvBar.Controls.Find("btnNext", True)(0), Button)
+        For iStep As Integer = 3 To 7
+            Click(oNext, New Drawing.Point(10, 10))
+        Next
+        Assert.Equal("7", oTable.NvBar.diprop_SelectedItem)
+        Dim oRanges As DataTable = CType(oTable.dgrange.DataSource, DataTable)
+        Assert.Equal("High", oRanges.Rows(2)("Range"))
+        Assert.Equal({"7", "7", "7", "7"}, oRanges.Rows.Cast(Of DataRow)().Select(Function(r) r("Count").ToString()))
+        oTable.txtGalleryLocation.Text = gsFldrGall
+        oTable.txtFileName.Text = "Colours"
+        CType(oTable.NvBar.Controls.Find("btnFinish", True)(0), Button).PerformClick()
+        ' In the workbook each value (column D) has the colour of its range; the legend names the ranges.
+        Using oStream As New FileStream(Path.Combine(gsFldrGall, "Colours - Table.xls"), FileMode.Open, FileAccess.Read)
+            Dim oSheet As NPOI.SS.UserModel.ISheet = New NPOI.HSSF.UserModel.HSSFWorkbook(oStream).GetSheetAt(0)
+            Dim Fill = Function(oCell As NPOI.SS.UserModel.ICell) CType(oCell.CellStyle.FillForegroundColorColor, NPOI.HSSF.Util.HSSFColor).GetTriplet()
+            Dim Html = Function(sColor As Object) New Byte() {Drawing.ColorTranslator.FromHtml(sColor).R, Drawing.ColorTranslator.FromHtml(sColor).G, Drawing.ColorTranslator.FromHtml(sColor).B}
+            Dim iValues As Integer = 0
+            Dim arrLegend() As Byte = Nothing
+            For iRow As Integer = 0 To oSheet.LastRowNum
+                Dim oRow As NPOI.SS.UserModel.IRow = oSheet.GetRow(iRow)
+                If oRow Is Nothing Then Continue For
+                If oRow.GetCell(1)?.ToString() = "High" Then arrLegend = Fill(oRow.GetCell(0))
+                Dim sValue As String = If(oRow.GetCell(3)?.ToString().Split(" "c)(0), "")
+                If Not IsNumeric(sValue) Then Continue For
+                Dim oRange As DataRow = oRanges.Select("Convert(RangeFrom, 'System.Double') <= " & sValue & " AND Convert(RangeTo, 'System.Double') >= " & sValue)(0)
+                Assert.Equal(Html(oRange("Color")), Fill(oRow.GetCell(3)))
+                iValues += 1
+            Next
+            Assert.Equal(28, iValues)
+            Assert.Equal(Html(oRanges.Rows(2)("Color")), arrLegend)
+        End Using
     End Sub
 
     <Fact>
