@@ -74,16 +74,6 @@ Public Class TableReportsTests
         Assert.True(oTable.IsDisposed)
     End Sub
 
-    ''' <summary>Clicks a point of a control with the mouse, then sends sThen (keys, text), with xdotool on the display the tests run on.</summary>
-    Private Shared Sub Click(ByVal oControl As Control, ByVal oAt As Drawing.Point, Optional ByVal sThen As String = "")
-        Dim oPoint As Drawing.Point = oControl.PointToScreen(oAt)
-        Diagnostics.Process.Start("xdotool", "mousemove " & oPoint.X & " " & oPoint.Y & " click 1 " & sThen).WaitForExit()
-        Dim dUntil As Date = Now.AddSeconds(1)
-        Do While Now < dUntil
-            Application.DoEvents()
-        Loop
-    End Sub
-
     <Fact>
     Public Sub TableWizard_ApplyColourMakesRangesOfTheIndicatorValues()
         Dim oTable As New frmTable1
