@@ -14,4 +14,14 @@ Friend Module UserInput
         Loop
     End Sub
 
+    ''' <summary>Presses a mouse button (1 left, 3 right) at a point of a control, moves to another and releases it there.</summary>
+    Friend Sub Drag(ByVal oControl As Control, ByVal oFrom As Drawing.Point, ByVal oTo As Drawing.Point, Optional ByVal iButton As Integer = 1)
+        Dim p1 As Drawing.Point = oControl.PointToScreen(oFrom), p2 As Drawing.Point = oControl.PointToScreen(oTo)
+        Diagnostics.Process.Start("xdotool", "mousemove " & p1.X & " " & p1.Y & " mousedown " & iButton & " mousemove " & p2.X & " " & p2.Y & " mouseup " & iButton).WaitForExit()
+        Dim dUntil As Date = Now.AddSeconds(1)
+        Do While Now < dUntil
+            Application.DoEvents()
+        Loop
+    End Sub
+
 End Module
