@@ -27,20 +27,9 @@ Public Class CalculatesTests
     Private Sub AnswerSaveDialog(ByVal sender As Object, ByVal e As EventArgs)
         For Each oForm As Form In Application.OpenForms
             If oForm.Visible AndAlso oForm.Modal AndAlso oForm.Text.StartsWith("Save") Then
-                Dim oSave As Button = Nothing
-                FindControls(oForm, oSave)
-                oSave.PerformClick()
+                SaveAs(oForm, msNewDB)
                 Return
             End If
-        Next
-    End Sub
-
-    ''' <summary>Types the new database's name in the dialog's name boxes and finds its Save button.</summary>
-    Private Sub FindControls(ByVal oParent As Control, ByRef oSave As Button)
-        For Each oControl As Control In oParent.Controls
-            If TypeOf oControl Is ComboBox Then oControl.Text = msNewDB
-            If TypeOf oControl Is Button AndAlso oControl.Text.Replace("&", "") = "Save" Then oSave = CType(oControl, Button)
-            FindControls(oControl, oSave)
         Next
     End Sub
 
@@ -59,9 +48,9 @@ Public Class CalculatesTests
     ''' <summary>Double-clicks the available items whose text and subgroup are given.</summary>
     Private Shared Sub Pick(ByVal oList As ListView, ByVal sText As String, Optional ByVal sSubgroup As String = Nothing)
         For Each oItem As ListViewItem In oList.Items
-            oItem.Selected = oItem.Text.StartsWith(sText) AndAlso (sSubgroup Is Nothing OrElse oItem.SubItems(1).Text = sSubgroup)
+            If Not oItem.Text.StartsWith(sText) OrElse (sSubgroup IsNot Nothing AndAlso oItem.SubItems(1).Text <> sSubgroup) Then Continue For
+            ClickItem(oItem, 2)
         Next
-        GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oList, New Object() {EventArgs.Empty})
     End Sub
 
     ''' <summary>Picks the first classification under the tree's root and names the new indicator.</summary>

@@ -33,7 +33,7 @@ Public Class DataViewTests
     <Fact>
     Public Sub Sources_RemoveAllFromTheListMenuLeavesNoSourceSelected()
         ' The Source label of the view bar, clicked.
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(moData.lblSource, New Object() {EventArgs.Empty})
+        Click(moData.lblSource, New Drawing.Point(5, 5))
         Assert.Equal(2, moData.lstSourceSel.Items.Count)
         SelectScreensTests.ClickFirstMenuItem(goFrmMain.mnu_CtxSel, moData.lstSourceSel)
         Assert.Equal(0, moData.lstSourceSel.Items.Count)

@@ -99,9 +99,9 @@ Public Class ExportTests
     End Function
 
     ''' <summary>Clicks Export on the screen with sFormat picked and returns the file written in Stock\Temp.</summary>
-    Private Function Export(ByVal oScreen As Object, ByVal sFormat As String) As String
+    Private Function Export(ByVal oScreen As Form, ByVal sFormat As String) As String
         msFormat = sFormat
-        oScreen.DI5_ToolBar1_DI_ToolBar_Button_Clicked(4)
+        ClickToolBar(oScreen.Controls.Find("DI5_ToolBar1", True)(0), "Export")
         Return NewestExport()
     End Function
 
@@ -124,7 +124,7 @@ Public Class ExportTests
     Public Sub Xml_FromTheAreaScreen_SavesTheSelectionByAreaId()
         Dim oArea As frmArea = CType(SelectAll("frmArea"), frmArea)
         msFormat = "XML"
-        oArea.DI5_ToolBar1_DI_ToolBar_Button_Clicked(4)
+        ClickToolBar(oArea.DI5_ToolBar1, "Export")
         Dim oDs As New DataSet
         oDs.ReadXml(Path.Combine(gsAppPath, "Data", "Selection.xml"))
         Assert.Equal(oArea.lstSel.Items.Count, oDs.Tables("AREA").Rows.Count)
@@ -161,7 +161,7 @@ Public Class ExportTests
         msSaveAs = Path.Combine(gsAppPath, "Data_DevInfo.xls")
         Dim oData As frmData = DataScreen()
         msFormat = "DES"
-        oData.DI5_ToolBar1_DI_ToolBar_Button_Clicked(4)
+        ClickToolBar(oData.DI5_ToolBar1, "Export")
         Using oStream As New FileStream(msSaveAs, FileMode.Open, FileAccess.Read)
             Dim oBook As New NPOI.HSSF.UserModel.HSSFWorkbook(oStream)
             ' As in Excel, each sheet added goes before the active one: Data 1 is found by name.
@@ -176,7 +176,7 @@ Public Class ExportTests
         msSaveAs = Path.Combine(gsAppPath, "Exported.mdb")
         Dim oData As frmData = DataScreen()
         msFormat = "MDB"
-        oData.DI5_ToolBar1_DI_ToolBar_Button_Clicked(4)
+        ClickToolBar(oData.DI5_ToolBar1, "Export")
         Using oDb As New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, msSaveAs, "", "", "")
             Assert.Equal("Exported", oDb.ExecuteScalar("SELECT AvlDB_Name FROM DB_Available_Databases"))
             Assert.Equal(CLng(CType(ExecuteMethod("AvailableDataView", True), DataView).Count), oDb.ExecuteScalar("SELECT COUNT(*) FROM UT_Data"))

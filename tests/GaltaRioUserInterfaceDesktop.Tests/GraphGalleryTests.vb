@@ -8,6 +8,7 @@ Public Class GraphGalleryTests
     Private ReadOnly moStart As StartTests
     Private ReadOnly moTimer As New Timer With {.Interval = 100}
     Private msPPT As String
+    Private ReadOnly moAnswered As New List(Of Form)
 
     Public Sub New()
         ' Dialogs are answered from the start on, so that one shown while the program starts fails
@@ -55,14 +56,18 @@ Public Class GraphGalleryTests
         Return oGallery
     End Function
 
-    ''' <summary>As a user: names a new slide show in the PowerPoint option dialog, says Yes (or OK) to a message.</summary>
+    ''' <summary>As a user: a new slide show in the PowerPoint option dialog, named in the save dialog
+    ''' that it opens, Yes (or OK) to a message.</summary>
     Private Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
         For Each oForm As Form In Application.OpenForms
             If Not oForm.Visible OrElse Not oForm.Modal Then Continue For
             If TypeOf oForm Is frmGalleryPPTOption Then
-                CType(oForm, frmGalleryPPTOption).txtPPTName.Text = msPPT
-                CType(oForm, frmGalleryPPTOption).rbNew.Checked = True
-                oForm.GetType().GetMethod("btnOk_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oForm, New Object() {Nothing, Nothing})
+                ' Clicked once, after the tick, so that the timer answers the save dialog.
+                If Not moAnswered.Contains(oForm) Then oForm.BeginInvoke(New Action(AddressOf CType(oForm, frmGalleryPPTOption).butNew.PerformClick))
+                moAnswered.Add(oForm)
+                Continue For
+            ElseIf oForm.Text.StartsWith("Save") Then
+                SaveAs(oForm, msPPT)
                 Return
             End If
             For Each oControl As Control In oForm.Controls

@@ -64,10 +64,6 @@ Public Class PropertiesHelpTests
         Next
     End Sub
 
-    Private Shared Sub CallPrivate(ByVal oForm As Form, ByVal sName As String, ByVal ParamArray aoArgs As Object())
-        oForm.GetType.GetMethod(sName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oForm, aoArgs)
-    End Sub
-
     <Fact>
     Public Sub Properties_OkSavesEveryTabToPrefAndAppliesIt()
         Dim bGlobalColor As Boolean = Not gbShowGlobalColor
@@ -75,14 +71,11 @@ Public Class PropertiesHelpTests
                                                 With CType(oForm, frmProperties)
                                                     .chkGlobalColor.Checked = bGlobalColor
                                                     .Tabs.SelectedTab = .tbDataView
-                                                    ' Indicator metadata into the columns, then its fields
-                                                    ' chosen in the data-field dialog (icon of the item).
-                                                    For Each oItem As ListViewItem In .lstDVAvl.Items
-                                                        oItem.Selected = (oItem.Tag.ToString = "MD_IND")
-                                                    Next
-                                                    CallPrivate(oForm, "lstAvl_AddItems", Nothing, EventArgs.Empty)
-                                                    .lstDVSel.Items(.lstDVSel.Items.Count - 1).Selected = True
-                                                    CallPrivate(oForm, "lstDVSel_MouseUp", .lstDVSel, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+                                                    ' Indicator metadata double-clicked into the columns, then
+                                                    ' its fields chosen in the data-field dialog (a click on
+                                                    ' the item's icon).
+                                                    ClickItem(.lstDVAvl.Items.Cast(Of ListViewItem).First(Function(oItem) oItem.Tag.ToString = "MD_IND"), 2)
+                                                    ClickItem(.lstDVSel.Items(.lstDVSel.Items.Count - 1), 1)
                                                     .btnOk.PerformClick()
                                                 End With
                                             End Sub

@@ -18,18 +18,14 @@ Public Class SelectScreensTests
         moStart.Dispose()
     End Sub
 
-    ''' <summary>Calls a form's own (private) member, as its event would.</summary>
-    Private Shared Function Member(ByVal oForm As Object, ByVal sName As String, ByVal ParamArray aArgs() As Object) As Object
-        Const FLAGS As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance
-        Dim oField As Reflection.FieldInfo = oForm.GetType().GetField(sName, FLAGS)
-        If oField IsNot Nothing Then Return oField.GetValue(oForm)
-        Return oForm.GetType().GetMethod(sName, FLAGS).Invoke(oForm, aArgs)
+    ''' <summary>A form's own (private) field.</summary>
+    Private Shared Function Field(ByVal oForm As Object, ByVal sName As String) As Object
+        Return oForm.GetType().GetField(sName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(oForm)
     End Function
 
     ''' <summary>A mouse click on a tree node.</summary>
-    Private Shared Sub ClickNode(ByVal oForm As Object, ByVal sHandler As String, ByVal oNode As TreeNode)
-        oNode.TreeView.SelectedNode = oNode
-        Member(oForm, sHandler, oNode.TreeView, New TreeViewEventArgs(oNode, TreeViewAction.ByMouse))
+    Private Shared Sub ClickNode(ByVal oNode As TreeNode)
+        Click(oNode.TreeView, New Drawing.Point(oNode.Bounds.X + 5, oNode.Bounds.Y + oNode.Bounds.Height \ 2))
     End Sub
 
     ''' <summary>Runs oAction on the next dialog of type T as soon as it shows.</summary>
@@ -58,13 +54,13 @@ Public Class SelectScreensTests
     Public Sub Indicators_TreeAddRemoveIUSAutoSelectSearchPagingAndDiagram()
         goFrmMain.ShowRequiredPage("frmIndicator")
         Dim oForm As frmIndicator = CType(IsFormLoaded("frmIndicator"), frmIndicator)
-        Dim oSector As TreeView = CType(Member(oForm, "m_TvwArray"), TreeView())(0)
+        Dim oSector As TreeView = CType(Field(oForm, "m_TvwArray"), TreeView())(0)
         Assert.True(oForm.lblGoal.Visible AndAlso oForm.lblCF.Visible)
-        ClickNode(oForm, "tvw_AfterSelect", oSector.Nodes(0).Nodes(0))       ' Education
+        ClickNode(oSector.Nodes(0).Nodes(0))       ' Education
         Assert.Equal("Net enrolment ratio in primary education", oForm.lstAvl.Items(0).Text)
         oForm.lstAvl.Items(0).Selected = True
         oForm.btnAvlSelHighlighted.PerformClick()
-        ClickNode(oForm, "tvw_AfterSelect", oSector.Nodes(0))                ' the whole tree
+        ClickNode(oSector.Nodes(0))                ' the whole tree
         oForm.btnAvlSelAll.PerformClick()
         Assert.Equal("2,1,3", goUserSelection.Indicators)
         oForm.lstSel.Items(0).Selected = True
@@ -73,7 +69,7 @@ Public Class SelectScreensTests
 
         oForm.btnIUS.PerformClick()
         Assert.Equal("", goUserSelection.Indicators)
-        ClickNode(oForm, "tvw_AfterSelect", oSector.Nodes(0).Nodes(0))
+        ClickNode(oSector.Nodes(0).Nodes(0))
         Assert.Equal(3, oForm.lstAvl.Items.Count)
         Assert.Equal("Female", oForm.lstAvl.Items(0).SubItems(2).Text)
         oForm.btnavlautoselect.PerformClick()
@@ -83,23 +79,23 @@ Public Class SelectScreensTests
         Assert.Equal(5, oForm.lstSel.Items.Count)
 
         oForm.DI5_ToolBar1.diprop_SearchValue = "mortality"
-        oForm.DI5_ToolBar1_DI_ToolBar_Button_Clicked(11)
+        ClickToolBar(oForm.DI5_ToolBar1, "Search")
         Assert.Equal("5", oForm.lstAvl.Items(0).Tag.ToString)
 
         goUserSelection.PageSize = 2
-        ClickNode(oForm, "tvw_AfterSelect", oSector.Nodes(0).Nodes(1))
-        ClickNode(oForm, "tvw_AfterSelect", oSector.Nodes(0))
+        ClickNode(oSector.Nodes(0).Nodes(1))
+        ClickNode(oSector.Nodes(0))
         Assert.True(oForm.pnlPaging.Visible)
         Assert.Equal(3, oForm.cmbPages.Items.Count)
-        Member(oForm, "imgLast_Click", Nothing, EventArgs.Empty)
+        Click(oForm.imgLast, New Drawing.Point(10, 10))
         Assert.Equal(1, oForm.lstAvl.Items.Count)
         Assert.StartsWith("Page 3", oForm.lblPagecount.Text)
 
         ' The framework diagram: a click on a node lists its indicators.
-        oForm.Classification_Click(oForm.lblCF, EventArgs.Empty)
-        Dim oFlow As Lassalle.Flow.AddFlow = CType(Member(oForm, "moAddFlow"), Lassalle.Flow.AddFlow)
+        Click(oForm.lblCF, New Drawing.Point(5, 5))
+        Dim oFlow As Lassalle.Flow.AddFlow = CType(Field(oForm, "moAddFlow"), Lassalle.Flow.AddFlow)
         Assert.Equal(2, oFlow.Nodes.Count)
-        Member(oFlow, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 60, 130, 0))   ' Income
+        Click(oFlow, New Drawing.Point(60, 130))                            ' Income
         Assert.Equal("1", oForm.lstAvl.Items(0).Tag.ToString)
     End Sub
 
@@ -108,7 +104,7 @@ Public Class SelectScreensTests
         goFrmMain.ShowRequiredPage("frmArea")
         Dim oForm As frmArea = CType(IsFormLoaded("frmArea"), frmArea)
         Dim oUtopia As TreeNode = oForm.trvArea.Nodes(0).Nodes(0)
-        ClickNode(oForm, "TreeView_AfterSelect", oUtopia)
+        ClickNode(oUtopia)
         Assert.Equal(5, oForm.lstAvl.Items.Count)
         oForm.lstAvl.Items(0).Selected = True
         oForm.btnAvlTopSelectHighLighted.PerformClick()
@@ -119,7 +115,7 @@ Public Class SelectScreensTests
         Assert.Equal("", goUserSelection.Areas)
 
         ' Levels: level 1 from the root is the country alone.
-        ClickNode(oForm, "TreeView_AfterSelect", oForm.trvArea.Nodes(0))
+        ClickNode(oForm.trvArea.Nodes(0))
         oForm.CmbLevel.SelectedIndex = oForm.CmbLevel.Items.IndexOf(1)
         oForm.cmdSelectAll.PerformClick()
         Assert.Equal("1", goUserSelection.Areas)
@@ -129,16 +125,16 @@ Public Class SelectScreensTests
         Assert.Equal(6, oForm.lstSel.Items.Count)
 
         oForm.DI5_ToolBar1.diprop_SearchValue = "th"
-        oForm.DI5_ToolBar1_DI_ToolBar_Button_Clicked(11)
+        ClickToolBar(oForm.DI5_ToolBar1, "Search")
         Assert.Equal(2, oForm.lstAvl.Items.Count)                          ' North, South
 
         ' The map of a province: a click in its middle picks it.
         oForm.btnClearAll.PerformClick()
-        ClickNode(oForm, "TreeView_AfterSelect", oUtopia.Nodes(0))
-        Member(oForm, "lblName_Click", oForm.lblMap, EventArgs.Empty)
-        Member(oForm, "DI5_ToolBar2_DI_ToolBar_Button_Clicked", 1)
+        ClickNode(oUtopia.Nodes(0))
+        Click(oForm.lblMap, New Drawing.Point(5, 5))
+        ClickToolBar(oForm.DI5_ToolBar2, "Select")
         ' The whole map is shown, so its middle (12, 42) lies in Central.
-        Member(oForm, "picMap_MouseUp", oForm.picMap, New MouseEventArgs(MouseButtons.Left, 1, oForm.picMap.Width \ 2, oForm.picMap.Height \ 2, 0))
+        Click(oForm.picMap, New Drawing.Point(oForm.picMap.Width \ 2, oForm.picMap.Height \ 2))
         Assert.Equal("Central", oForm.lstSel.Items(0).Text)
         Assert.Equal("6", goUserSelection.Areas)
     End Sub
@@ -198,11 +194,13 @@ Public Class SelectScreensTests
         goUserSelection.Indicators = "" : goUserSelection.Areas = "" : goUserSelection.Time = ""
 
         AnswerDialog(Of frmImport)(Sub(oDialog)
-                                       oDialog.DI5_SelectionList1.diprop_SetSelectedItems = "Mine.xml"
-                                       Member(oDialog, "DI5_SelectionList1_DoubleClickAVL")
+                                       ' A double click on the file.
+                                       Dim oFiles As ListBox = CType(oDialog.DI5_SelectionList1.Controls.Find("lstAvailable", True)(0), ListBox)
+                                       Dim oFile As Drawing.Rectangle = oFiles.GetItemRectangle(oFiles.FindStringExact("Mine.xml"))
+                                       Click(oFiles, New Drawing.Point(oFile.X + 5, oFile.Y + oFile.Height \ 2), iTimes:=2)
                                        oDialog.cmdOK.PerformClick()
                                    End Sub)
-        oTime.DI5_ToolBar1_DI_ToolBar_Button_Clicked(3)
+        ClickToolBar(oTime.DI5_ToolBar1, "Import")
         Assert.Equal("1", goUserSelection.Indicators)
         Assert.Equal("North", oAreas.lstSel.Items(0).Text)
         Assert.Equal("2,3", String.Join(",", goUserSelection.Areas.Split(","c).OrderBy(Function(s) s)))

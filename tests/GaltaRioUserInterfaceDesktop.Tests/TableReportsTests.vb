@@ -69,7 +69,7 @@ Public Class TableReportsTests
         oTable.NvBar.diprop_SelectedItem = 7
         oTable.txtGalleryLocation.Text = gsFldrGall
         oTable.txtFileName.Text = "Mortality"
-        oTable.DI5_NavigationBar1_DINav_Finish_Clicked()
+        CType(oTable.NvBar.Controls.Find("btnFinish", True)(0), Button).PerformClick()
         Assert.True(File.Exists(Path.Combine(gsFldrGall, "Mortality - Table.xls")))
         Assert.True(oTable.IsDisposed)
     End Sub

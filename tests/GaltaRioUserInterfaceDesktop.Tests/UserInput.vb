@@ -14,4 +14,30 @@ Friend Module UserInput
         Loop
     End Sub
 
+    ''' <summary>Clicks (iTimes times) a list view item, scrolled into view, at its left end (its icon).</summary>
+    Friend Sub ClickItem(ByVal oItem As ListViewItem, Optional ByVal iTimes As Integer = 1)
+        oItem.EnsureVisible()
+        Click(oItem.ListView, New Drawing.Point(oItem.Bounds.X + 5, oItem.Bounds.Y + oItem.Bounds.Height \ 2), iTimes:=iTimes)
+    End Sub
+
+    ''' <summary>Clicks the button captioned sCaption on a DI5 tool bar (the ToolStrip inside it).</summary>
+    Friend Sub ClickToolBar(ByVal oBar As Control, ByVal sCaption As String)
+        oBar.Controls.OfType(Of ToolStrip)().First().Items.OfType(Of ToolStripButton)().First(Function(oItem) oItem.Text = sCaption).PerformClick()
+    End Sub
+
+    ''' <summary>Types sName in the name box of a file dialog (Mono's) and clicks its Save button.</summary>
+    Friend Sub SaveAs(ByVal oDialog As Form, ByVal sName As String)
+        Dim oSave As Button = Nothing
+        TypeInto(oDialog, sName, oSave)
+        oSave.PerformClick()
+    End Sub
+
+    Private Sub TypeInto(ByVal oParent As Control, ByVal sName As String, ByRef oSave As Button)
+        For Each oControl As Control In oParent.Controls
+            If TypeOf oControl Is ComboBox Then oControl.Text = sName
+            If TypeOf oControl Is Button AndAlso oControl.Text.Replace("&", "") = "Save" Then oSave = CType(oControl, Button)
+            TypeInto(oControl, sName, oSave)
+        Next
+    End Sub
+
 End Module
