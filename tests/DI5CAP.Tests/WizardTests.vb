@@ -131,14 +131,9 @@ Public Class WizardTests
         DirectCast(oForm.Controls(sButton), Button).PerformClick()
     End Sub
 
-    ''' <summary>Clicks (iTimes times) a point of a control with the mouse (xdotool, on the display the tests run on).</summary>
-    Private Shared Sub Click(ByVal oControl As Control, ByVal oAt As Drawing.Point, Optional ByVal iTimes As Integer = 1)
-        Dim oPoint As Drawing.Point = oControl.PointToScreen(oAt)
-        Process.Start("xdotool", "mousemove " & oPoint.X & " " & oPoint.Y & " click --repeat " & iTimes & " 1").WaitForExit()
-        Dim dUntil As Date = Now.AddSeconds(1)
-        Do While Now < dUntil
-            Application.DoEvents()
-        Loop
+    ''' <summary>Clicks a tree node with the mouse, as the user picks it.</summary>
+    Private Shared Sub ClickNode(ByVal oNode As TreeNode)
+        Click(oNode.TreeView, New Drawing.Point(oNode.Bounds.X + 5, oNode.Bounds.Y + oNode.Bounds.Height \ 2))
     End Sub
 
     ''' <summary>Clicks a check box cell until it shows bTicked, as the user does.</summary>
@@ -157,23 +152,23 @@ Public Class WizardTests
     Private Sub WalkTo(ByVal iStep As Integer)
         OpenSampleDatabase()
         Dim oIndicator As frmIndicator = WizardStep(Of frmIndicator)(1)
-        oIndicator.trvIndicator.SelectedNode = oIndicator.trvIndicator.Nodes(0).Nodes(0)
+        ClickNode(oIndicator.trvIndicator.Nodes(0).Nodes(0))
         Highlight(oIndicator.lstAvl, "Total")
-        oIndicator.Add_Highlighted(Nothing, Nothing)
+        oIndicator.btnAvlTopSelectHighLighted.PerformClick()
         oIndicator.Grid_Sel.Rows(0).Cells("RoundOffTo").Value = "0"
         If iStep = 1 Then Exit Sub
         PickStep(oIndicator.ucDI5NavigationBar, "frmArea")
         Dim oArea As frmArea = WizardStep(Of frmArea)(2)
         Highlight(oArea.lstAvl, "North")
-        oArea.Add_Highlighted(Nothing, Nothing)
+        oArea.btnAvlSelHighlighted.PerformClick()
         Press(oArea.ucDI5NavigationBar, "btnNext")
         Dim oRegion As frmRegion = WizardStep(Of frmRegion)(3)
         Highlight(oRegion.lstAvl, "Utopia")
-        oRegion.Add_Highlighted(Nothing, Nothing)
+        oRegion.btnAvlSelHighlighted.PerformClick()
         Press(oRegion.ucDI5NavigationBar, "btnNext")
         Dim oTime As frmTimePeriod = WizardStep(Of frmTimePeriod)(4)
         Highlight(oTime.lstAvl, "2007")
-        oTime.Add_Highlighted(Nothing, Nothing)
+        oTime.btnAvlSelHighlighted.PerformClick()
         Press(oTime.ucDI5NavigationBar, "btnNext")
         For i As Integer = 5 To iStep - 1
             Press(DirectCast(AppGeneral.goFormsArray(i).Controls.Find("ucDI5NavigationBar", True)(0), DI5_NavigationBar.DI5_NavigationBar), "btnNext")
@@ -310,7 +305,7 @@ Public Class WizardTests
         Dim sIndicator As String = AppGeneral.report.capreport.DataHelper.userSelection.Indicators
         ' The selected indicator removed with a double click, then imported again.
         Dim rCell As Drawing.Rectangle = oIndicator.Grid_Sel.GetCellDisplayRectangle(0, 0, False)
-        Click(oIndicator.Grid_Sel, New Drawing.Point(rCell.X + 5, rCell.Y + 5), 2)
+        Click(oIndicator.Grid_Sel, New Drawing.Point(rCell.X + 5, rCell.Y + 5), iTimes:=2)
         Assert.Equal(0, oIndicator.Grid_Sel.Rows.Count)
         ImportSavedSelections(oIndicator.ucDI5ToolBar)
         Assert.Equal(1, oIndicator.Grid_Sel.Rows.Count)

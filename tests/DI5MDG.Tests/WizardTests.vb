@@ -132,11 +132,9 @@ Public Class WizardTests
                         Function(f) f.Controls.ContainsKey("lblMessage"))
     End Sub
 
-    ''' <summary>Selects a tree node as a mouse click does (the lists load only for the user's choice).</summary>
-    Private Shared Sub ClickNode(ByVal oTree As TreeView, ByVal oNode As TreeNode)
-        oTree.SelectedNode = oNode
-        GetType(TreeView).GetMethod("OnAfterSelect", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oTree, New Object() {New TreeViewEventArgs(oNode, TreeViewAction.ByMouse)})
-        Application.DoEvents()
+    ''' <summary>Clicks a tree node with the mouse (the lists load only for the user's choice).</summary>
+    Private Shared Sub ClickNode(ByVal oNode As TreeNode)
+        Click(oNode.TreeView, New Drawing.Point(oNode.Bounds.X + 5, oNode.Bounds.Y + oNode.Bounds.Height \ 2))
     End Sub
 
     Private Sub OpenSampleDatabase()
@@ -150,32 +148,32 @@ Public Class WizardTests
     ''' <summary>The five districts under Utopia.</summary>
     Private Sub PickAreas()
         Dim f As FrmDE_Area = CType(goFormsArray(1), FrmDE_Area)
-        ClickNode(f.trvArea, f.trvArea.Nodes(0).Nodes(0))
-        f.Add_All(Nothing, Nothing)
+        ClickNode(f.trvArea.Nodes(0).Nodes(0))
+        f.btnavltopselectall.PerformClick()
         GoTo_("frmIndicator")
     End Sub
 
     ''' <summary>The three IUS of the Education classification.</summary>
     Private Sub PickIndicators()
         Dim f As frmIndicator = CType(goFormsArray(2), frmIndicator)
-        ClickNode(f.trvArea, f.trvArea.Nodes(0).Nodes(0))
-        f.Add_All(Nothing, Nothing)
+        ClickNode(f.trvArea.Nodes(0).Nodes(0))
+        f.btnavltopselectall.PerformClick()
         GoTo_("frmFirstYear")
     End Sub
 
-    Private Sub PickYear(ByVal lstAvl As ListView, ByVal sYear As String, ByVal oAdd As EventHandler, ByVal sNext As String)
+    Private Sub PickYear(ByVal lstAvl As ListView, ByVal sYear As String, ByVal btnAdd As DI5_XPControls.Forms.Controls.DI5_HoverGradientButton, ByVal sNext As String)
         lstAvl.Items.Cast(Of ListViewItem)().First(Function(o) o.Text = sYear).Selected = True
-        oAdd(Nothing, Nothing)
+        btnAdd.PerformClick()
         GoTo_(sNext)
     End Sub
 
     ''' <summary>Baseline 1990 (range 1990-1990), latest 2007 with range 2005-2007.</summary>
     Private Sub PickYears()
         Dim fFirst As frmFirstYear = CType(goFormsArray(3), frmFirstYear)
-        PickYear(fFirst.lstAvl, "1990", AddressOf fFirst.Add_Highlighted, "frmFirstYearRange")
+        PickYear(fFirst.lstAvl, "1990", fFirst.btnAvlSelHighlighted, "frmFirstYearRange")
         GoTo_("frmLastYear")
         Dim fLast As frmLastYear = CType(goFormsArray(5), frmLastYear)
-        PickYear(fLast.lstAvl, "2007", AddressOf fLast.Add_Highlighted, "frmLastYearRange")
+        PickYear(fLast.lstAvl, "2007", fLast.btnAvlSelHighlighted, "frmLastYearRange")
         CType(goFormsArray(6), frmLastYearRange).UltraGrid1.Rows(0).Cells(GetLngStringValue(moLng, "FROM")).Value = "2005"
         GoTo_("frmUDFormula")
     End Sub
@@ -256,7 +254,7 @@ Public Class WizardTests
         PickAreas()
         PickIndicators()
         Dim f As frmFirstYear = CType(goFormsArray(3), frmFirstYear)
-        PickYear(f.lstAvl, "1990", AddressOf f.Add_Highlighted, "frmFirstYearRange")
+        PickYear(f.lstAvl, "1990", f.btnAvlSelHighlighted, "frmFirstYearRange")
         GoTo_("frmLastYear")
 
         Assert.Equal("1990", report.mdgreport.FirstYear)
@@ -323,12 +321,11 @@ Public Class WizardTests
         PickYears()
         GoTo_("frmTrafficLights")
         GoTo_("frmSource")
-        Dim oClick As Reflection.MethodInfo = GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         ' In the sort dialog: remove all, add Source, OK.
         Answer(Of frmDataSort)(Sub(f)
-                                   oClick.Invoke(f.btnSortRemoveAll, New Object() {EventArgs.Empty})
+                                   f.btnSortRemoveAll.PerformClick()
                                    f.lstSortAvl.Items.Cast(Of ListViewItem)().Single(Function(o) o.Tag.ToString = "IC_Name").Selected = True
-                                   oClick.Invoke(f.btnSortSelect, New Object() {EventArgs.Empty})
+                                   f.btnSortSelect.PerformClick()
                                    f.btnOk.PerformClick()
                                End Sub)
         Dim oSource As frmSource = CType(goFormsArray(9), frmSource)
@@ -393,11 +390,12 @@ Public Class WizardTests
         Start()
         OpenSampleDatabase()
 
-        Dim oImport As New frmImport
-        oImport.Show()
-        Application.DoEvents()
-        oImport.DI5_SelectionList1.diprop_SetSelectedItems = Path.GetFileName(sFile)
-        oImport.cmdOK.PerformClick()
+        ' The area step's Import button; in its dialog the saved selections, then OK.
+        Answer(Of frmImport)(Sub(f)
+                                 f.DI5_SelectionList1.diprop_SetSelectedItems = Path.GetFileName(sFile)
+                                 f.cmdOK.PerformClick()
+                             End Sub)
+        CType(goFormsArray(1), FrmDE_Area).ucDI5ToolBar.Controls.OfType(Of ToolStrip)().Single().Items("Import").PerformClick()
 
         Assert.Equal(5, CType(goFormsArray(1), FrmDE_Area).lstSel.Items.Count)
     End Sub
