@@ -10,6 +10,7 @@ Public Class MapScreensTests
     Private ReadOnly msFolder As String = gsAppPath
     Private ReadOnly moWindowManager As Process
     Private moMap As frmMap
+    Private ReadOnly moTimers As New List(Of Timer)
 
     Public Sub New()
         For Each sItem As String In New String() {"Stock", "Bin", "Gallery"}
@@ -25,6 +26,9 @@ Public Class MapScreensTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If Not moWindowManager.HasExited Then moWindowManager.Kill() : moWindowManager.WaitForExit()
+        For Each oTimer As Timer In moTimers
+            oTimer.Dispose()
+        Next
         If moMap IsNot Nothing AndAlso Not moMap.IsDisposed Then moMap.Dispose()
         moStart.Dispose()
     End Sub
@@ -40,11 +44,13 @@ Public Class MapScreensTests
 
     ''' <summary>
     ''' Opens the map screen with the data view's Map button and runs the case on it once it has
-    ''' built its map; then closes it, unless the case did, and rethrows what the case threw.
+    ''' built its map; then closes it, unless the case did, and rethrows what the case threw. A
+    ''' dialog still open a minute on (where the case would hang) is closed and fails the case.
     ''' </summary>
     Private Sub OnMap(ByVal aCase As Action)
         Dim oError As Exception = Nothing
         Dim bClosed As Boolean
+        Dim sLeftOpen As String = Nothing
         Dim dUntil As Date = Now.AddSeconds(20)
         WhenShown("frmMap", Sub(f)
                                 AddHandler moMap.FormClosed, Sub() bClosed = True
@@ -59,7 +65,16 @@ Public Class MapScreensTests
                                          moMap = CType(f, frmMap)
                                          Return CBool(Field("mb_FormLoad")) OrElse Now > dUntil
                                      End Function)
+        WhenShown("", Nothing, Function(f)
+                                   If f.Modal AndAlso f IsNot moMap AndAlso Now > dUntil.AddSeconds(40) Then sLeftOpen = f.Name : f.Close()
+                                   Return False
+                               End Function)
         UserInput.Click(CType(IsFormLoaded("frmData"), frmData).lblPresentationMap, New System.Drawing.Point(3, 3))
+        WaitFor(Function() bClosed)
+        For Each oTimer As Timer In moTimers
+            oTimer.Dispose()
+        Next
+        Assert.True(sLeftOpen Is Nothing, sLeftOpen & " was left open")
         If oError IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(oError).Throw()
         Assert.True(bClosed)
     End Sub
@@ -87,11 +102,12 @@ Public Class MapScreensTests
     ''' Acts once on the program's next shown form of the type named, once bReady holds for it (its
     ''' dialogs are modal; a timer ticks in each of their loops, also in one a click opened).
     ''' </summary>
-    Private Shared Sub WhenShown(ByVal sType As String, ByVal aAction As Action(Of Form), Optional ByVal bReady As Func(Of Form, Boolean) = Nothing)
+    Private Sub WhenShown(ByVal sType As String, ByVal aAction As Action(Of Form), Optional ByVal bReady As Func(Of Form, Boolean) = Nothing)
         Dim oTimer As New Timer With {.Interval = 100}
+        moTimers.Add(oTimer)
         AddHandler oTimer.Tick, Sub()
-                                    For Each f As Form In Application.OpenForms
-                                        If f.GetType.Name = sType AndAlso f.Visible AndAlso (bReady Is Nothing OrElse bReady(f)) Then
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray
+                                        If (sType = "" OrElse f.GetType.Name = sType) AndAlso f.Visible AndAlso (bReady Is Nothing OrElse bReady(f)) Then
                                             oTimer.Dispose()
                                             aAction(f)
                                             Exit Sub
@@ -121,6 +137,7 @@ Public Class MapScreensTests
     ''' <summary>Opens a collapsed pane of the map's left side (layers, features) with a click on its header.</summary>
     Private Shared Sub Expand(ByVal oPane As SteepValley.Windows.Forms.ThemedControls.XPTaskBoxSpecial)
         UserInput.Click(oPane, New System.Drawing.Point(40, 10))
+        WaitFor(Function() oPane.IsExpanded)
         Assert.True(oPane.IsExpanded)
     End Sub
 
@@ -152,8 +169,7 @@ Public Class MapScreensTests
         Next
         WhenShown("frmMapAddLayer", Sub(f)
                                         Dim oAdd As frmMapAddLayer = CType(f, frmMapAddLayer)
-                                        oAdd.FileDlg.FileName = Path.Combine(msFolder, "Districts.shp")
-                                        WhenShown("DialogForm", Sub(d) d.AcceptButton.PerformClick())
+                                        WhenShown("DialogForm", Sub(d) UserInput.SaveAs(d, Path.Combine(msFolder, "Districts.shp"), "Open"))
                                         oAdd.btnBrowse.PerformClick()
                                         oAdd.btnOk.PerformClick()
                                     End Sub)
@@ -203,6 +219,7 @@ Public Class MapScreensTests
         OnMap(Sub()
                   ClickTool(DI5_ToolBar.clsButton.ButtonTypes.INFORMATION)
                   UserInput.Click(moMap.picMap, AreaPixel("UTO001"))
+                  WaitFor(Function() Field("mo_frmMapIdentify") IsNot Nothing)
                   Dim oIdentify As frmMapIdentify = CType(Field("mo_frmMapIdentify"), frmMapIdentify)
                   Assert.NotNull(oIdentify)
                   Assert.True(oIdentify.Visible)
@@ -217,11 +234,13 @@ Public Class MapScreensTests
                   Dim oFull As System.Drawing.RectangleF = Map.CurrentExtent
                   ClickTool(DI5_ToolBar.clsButton.ButtonTypes.ZOOMIN_RUBBER)
                   UserInput.Drag(moMap.picMap, New System.Drawing.Point(10, 10), New System.Drawing.Point(moMap.picMap.Width \ 2, moMap.picMap.Height \ 2))
+                  WaitFor(Function() Map.CurrentExtent.Width < oFull.Width * 0.75)
                   Assert.False(moMap.lblDrag.Visible)
                   Assert.True(Map.CurrentExtent.Width < oFull.Width * 0.75)
                   Dim oZoomed As System.Drawing.RectangleF = Map.CurrentExtent
                   ClickTool(DI5_ToolBar.clsButton.ButtonTypes.PAN)
                   UserInput.Drag(moMap.picMap, New System.Drawing.Point(100, 100), New System.Drawing.Point(150, 100))
+                  WaitFor(Function() Map.CurrentExtent.X < oZoomed.X)
                   Assert.True(Map.CurrentExtent.X < oZoomed.X)
                   Assert.Equal(oZoomed.Width, Map.CurrentExtent.Width, 3)
               End Sub)
@@ -242,8 +261,10 @@ Public Class MapScreensTests
                   Dim p As System.Drawing.Point = AreaPixel("UTO002")
                   UserInput.Click(moMap.picMap, p)
                   UserInput.Click(moMap.picMap, New System.Drawing.Point(p.X + 20, p.Y))
+                  WaitFor(Function() Field("moBufferPts") IsNot Nothing AndAlso CType(Field("moBufferPts"), System.Drawing.PointF()).Length = 2)
                   Assert.Equal(2, CType(Field("moBufferPts"), System.Drawing.PointF()).Length)
                   UserInput.Drag(moMap.picMap, p, p, 3)
+                  WaitFor(Function() Field("moBufferPts") Is Nothing)
                   Dim oLayer As Galtario.Userinterface.Mapping.Layer = Map.Layers("Clinics")
                   Assert.NotNull(oLayer)
                   Assert.Equal(2, oLayer.Records.Count)
@@ -271,15 +292,13 @@ Public Class MapScreensTests
                   ClickStep("btnBack", 2)
                   Dim oTheme As Galtario.Userinterface.Mapping.Theme = Map.Themes.GetActiveTheme
                   Dim dTo As Double = oTheme.Legends(0).RangeTo
-                  moMap.SaveDlg.FileName = Path.Combine(msFolder, "Four.plf")
-                  WhenShown("DialogForm", Sub(d) d.AcceptButton.PerformClick())
+                  WhenShown("DialogForm", Sub(d) UserInput.SaveAs(d, "Four"))
                   moMap.btnSaveLegend.PerformClick()
                   moMap.nudBreakCount.Value = 2
                   moMap.btnBreakApply.PerformClick()
                   WhenShown("frmMapLoadLegend", Sub(f)
                                                     With CType(f, frmMapLoadLegend)
-                                                        .BrowsedFolder = msFolder
-                                                        .lstLegend.SelectedIndex = 0
+                                                        .lstLegend.SelectedIndex = .lstLegend.FindStringExact("Four.plf")
                                                         .chkRange.Checked = True
                                                         .btnApply.PerformClick()
                                                     End With
@@ -321,6 +340,7 @@ Public Class MapScreensTests
                   Expand(moMap.xptbsLayers)
                   Dim oButton As Control = Ctl(moMap.xptbsLayers, "btnLayer2")
                   UserInput.Click(oButton, Middle(oButton.ClientRectangle))
+                  WaitFor(Function() CInt(Map.Layers("Districts").FillStyle) = 3)
                   Assert.Equal(3, CInt(Map.Layers("Districts").FillStyle))
               End Sub)
     End Sub
@@ -331,6 +351,7 @@ Public Class MapScreensTests
                   Expand(moMap.xptbsLayers)
                   Dim oProvinces As Control = Ctl(moMap.xptbsLayers, "lblLayer1")
                   UserInput.Click(oProvinces, New System.Drawing.Point(3, 3))
+                  WaitFor(Function() oProvinces.BackColor = System.Drawing.Color.LightGray)
                   Assert.Equal(System.Drawing.Color.LightGray, oProvinces.BackColor)
                   WhenShown("frmMapLabel", Sub(f)
                                                With CType(f, frmMapLabel)
@@ -354,9 +375,11 @@ Public Class MapScreensTests
                   ClickTool(DI5_ToolBar.clsButton.ButtonTypes.ADDTOINSET)
                   Assert.Equal(1, Map.Insets.Count)
                   UserInput.Click(Ctl(moMap.xptbsInsets, "rbInset0"), New System.Drawing.Point(7, 7))
+                  WaitFor(Function() Not moMap.DI5_ToolBar1.Enabled)
                   Assert.NotNull(moMap.picMap.Image)
                   Assert.False(moMap.DI5_ToolBar1.Enabled)
                   UserInput.Click(Ctl(moMap.xptbsInsets, "rbInset-1"), New System.Drawing.Point(7, 7))
+                  WaitFor(Function() moMap.DI5_ToolBar1.Enabled)
                   Assert.True(moMap.DI5_ToolBar1.Enabled)
               End Sub)
     End Sub
@@ -368,13 +391,19 @@ Public Class MapScreensTests
                                              Dim oCFL As frmMapCFL = CType(f, frmMapCFL)
                                              Dim iRow As Integer = 0
                                              While CStr(oCFL.dgvCFL.Rows(iRow).Cells(0).Value) <> "UTO003" : iRow += 1 : End While
-                                             WhenShown("frmMapLabel", Sub(l) CType(l, frmMapLabel).btnOk.PerformClick())
+                                             Dim bLabelled As Boolean
+                                             WhenShown("frmMapLabel", Sub(l)
+                                                                          bLabelled = True
+                                                                          CType(l, frmMapLabel).btnOk.PerformClick()
+                                                                      End Sub)
                                              UserInput.Click(oCFL.dgvCFL, Middle(oCFL.dgvCFL.GetCellDisplayRectangle(3, iRow, False)))
+                                             WaitFor(Function() bLabelled)
                                              oCFL.cboCFL.Text = "Regions"
                                              oCFL.btnSave.PerformClick()
                                          End Sub)
                   Expand(moMap.xptbsFeatures)
                   UserInput.Click(moMap.tbFeatures, Middle(moMap.tbbCFL.Rectangle))
+                  WaitFor(Function() Map.CFL.Count > 0)
                   Assert.True(File.Exists(Path.Combine(gsFldrStock & "Map\Custom Feature Layers", "Regions.dif")))
                   Assert.True(CType(CType(Map.CFL(0), Galtario.Userinterface.Mapping.CustomFeature).FeatureCol("uto003"), Galtario.Userinterface.Mapping.FeatureInfo).LabelSet)
                   Assert.NotEmpty(moMap.xptbsFeatures.Controls.Find("chkCFL0", True))
@@ -408,6 +437,7 @@ Public Class MapScreensTests
                   Assert.Equal("1990", moMap.tcTimePeriod.TabPages(2).Text)
                   ' A click on the 1990 tab: the map, on screen and as saved, shows the 1990 values.
                   UserInput.Click(moMap.tcTimePeriod, Middle(moMap.tcTimePeriod.GetTabRect(2)))
+                  WaitFor(Function() CType(oTheme.AreaIndexes("UTO002"), Galtario.Userinterface.Mapping.AreaInfo).Time = "1990")
                   Dim oSouth As Galtario.Userinterface.Mapping.AreaInfo = CType(oTheme.AreaIndexes("UTO002"), Galtario.Userinterface.Mapping.AreaInfo)
                   Assert.Equal("1990", oSouth.Time)
                   Assert.Equal(154, oSouth.DataValue)
@@ -469,10 +499,12 @@ Public Class MapScreensTests
                                                 With CType(f, frmMapSymbol)
                                                     ' A click on "#", the fourth character of the grid.
                                                     UserInput.Click(.dgSymbol, Middle(.dgSymbol.GetCellDisplayRectangle(3, 0, False)))
+                                                    WaitFor(Function() .dgSymbol.CurrentCell IsNot Nothing AndAlso .dgSymbol.CurrentCell.ColumnIndex = 3)
                                                     .btnOk.PerformClick()
                                                 End With
                                             End Sub)
                   UserInput.Click(moMap.dgvColorLegend, Middle(moMap.dgvColorLegend.GetCellDisplayRectangle(moMap.dgvColorLegend.Columns("Color").Index, 0, False)))
+                  WaitFor(Function() Map.Themes(Map.Themes.Count - 1).Legends(0).MarkerChar = "#"c)
                   Dim oLegend As Galtario.Userinterface.Mapping.Legend = Map.Themes(Map.Themes.Count - 1).Legends(0)
                   Assert.Equal(Galtario.Userinterface.Mapping.MarkerStyle.CharMarker, oLegend.MarkerType)
                   Assert.Equal("#"c, oLegend.MarkerChar)

@@ -35,18 +35,18 @@ Friend Module UserInput
         oBar.Controls.OfType(Of ToolStrip)().First().Items.OfType(Of ToolStripButton)().First(Function(oItem) oItem.Text = sCaption).PerformClick()
     End Sub
 
-    ''' <summary>Types sName in the name box of a file dialog (Mono's) and clicks its Save button.</summary>
-    Friend Sub SaveAs(ByVal oDialog As Form, ByVal sName As String)
+    ''' <summary>Types sName in the name box of a file dialog (Mono's) and clicks its Save button (or the one captioned sButton).</summary>
+    Friend Sub SaveAs(ByVal oDialog As Form, ByVal sName As String, Optional ByVal sButton As String = "Save")
         Dim oSave As Button = Nothing
-        TypeInto(oDialog, sName, oSave)
+        TypeInto(oDialog, sName, sButton, oSave)
         oSave.PerformClick()
     End Sub
 
-    Private Sub TypeInto(ByVal oParent As Control, ByVal sName As String, ByRef oSave As Button)
+    Private Sub TypeInto(ByVal oParent As Control, ByVal sName As String, ByVal sButton As String, ByRef oSave As Button)
         For Each oControl As Control In oParent.Controls
             If TypeOf oControl Is ComboBox Then oControl.Text = sName
-            If TypeOf oControl Is Button AndAlso oControl.Text.Replace("&", "") = "Save" Then oSave = CType(oControl, Button)
-            TypeInto(oControl, sName, oSave)
+            If TypeOf oControl Is Button AndAlso oControl.Text.Replace("&", "") = sButton Then oSave = CType(oControl, Button)
+            TypeInto(oControl, sName, sButton, oSave)
         Next
     End Sub
 
