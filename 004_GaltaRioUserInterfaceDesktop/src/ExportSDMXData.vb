@@ -26,13 +26,6 @@ Public Class ExportSDMXData
         End If
 
         Dim oWriter As New Xml.XmlTextWriter(sFileName, Text.Encoding.UTF8)
-        ' A generic:Value of a series key or of attributes.
-        Dim WriteValue As Action(Of String, Object) = Sub(sConcept As String, oValue As Object)
-                                                          oWriter.WriteStartElement("Value", SDMX_GENERIC)
-                                                          oWriter.WriteAttributeString("concept", sConcept)
-                                                          oWriter.WriteAttributeString("value", oValue.ToString)
-                                                          oWriter.WriteEndElement()
-                                                      End Sub
         Try
             oWriter.Formatting = Xml.Formatting.Indented
             oWriter.WriteStartDocument()
@@ -57,10 +50,10 @@ Public Class ExportSDMXData
                     sSeries = oRow("IUSNId").ToString & "," & oRow("Area_NId").ToString
                     oWriter.WriteStartElement("Series", SDMX_GENERIC)
                     oWriter.WriteStartElement("SeriesKey", SDMX_GENERIC)
-                    WriteValue("INDICATOR", oRow("Indicator_GId"))
-                    WriteValue("UNIT", oRow("Unit_GId"))
-                    WriteValue("SUBGROUP", oRow("Subgroup_Val_GId"))
-                    WriteValue("AREA", oRow("Area_ID"))
+                    WriteValue(oWriter, "INDICATOR", oRow("Indicator_GId"))
+                    WriteValue(oWriter, "UNIT", oRow("Unit_GId"))
+                    WriteValue(oWriter, "SUBGROUP", oRow("Subgroup_Val_GId"))
+                    WriteValue(oWriter, "AREA", oRow("Area_ID"))
                     oWriter.WriteEndElement()
                 End If
                 oWriter.WriteStartElement("Obs", SDMX_GENERIC)
@@ -70,8 +63,8 @@ Public Class ExportSDMXData
                 oWriter.WriteEndElement()
                 If oRow("IC_Name").ToString.Length > 0 OrElse oRow("FootNote").ToString.Length > 0 Then
                     oWriter.WriteStartElement("Attributes", SDMX_GENERIC)
-                    If oRow("IC_Name").ToString.Length > 0 Then WriteValue("SOURCE", oRow("IC_Name"))
-                    If oRow("FootNote").ToString.Length > 0 Then WriteValue("FOOTNOTE", oRow("FootNote"))
+                    If oRow("IC_Name").ToString.Length > 0 Then WriteValue(oWriter, "SOURCE", oRow("IC_Name"))
+                    If oRow("FootNote").ToString.Length > 0 Then WriteValue(oWriter, "FOOTNOTE", oRow("FootNote"))
                     oWriter.WriteEndElement()
                 End If
                 oWriter.WriteEndElement()
@@ -90,6 +83,14 @@ Public Class ExportSDMXData
                 ' As with the other exports, a file that no program opens stays written.
             End Try
         End If
+    End Sub
+
+    ''' <summary>A generic:Value of a series key or of attributes.</summary>
+    Private Shared Sub WriteValue(ByVal oWriter As Xml.XmlTextWriter, ByVal sConcept As String, ByVal oValue As Object)
+        oWriter.WriteStartElement("Value", SDMX_GENERIC)
+        oWriter.WriteAttributeString("concept", sConcept)
+        oWriter.WriteAttributeString("value", oValue.ToString)
+        oWriter.WriteEndElement()
     End Sub
 
 End Class
