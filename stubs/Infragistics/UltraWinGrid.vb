@@ -322,8 +322,10 @@ Namespace Infragistics.Win.UltraWinGrid
                     AlternatingRowsDefaultCellStyle.BackColor = If(.RowAlternateAppearance.BackColor.A = 0, Color.Empty, .RowAlternateAppearance.BackColor)
                     Select Case .CellClickAction
                         Case CellClickAction.RowSelect
+                            ' A click selects the row and no cell is edited (Mono's grid begins edits on keys and
+                            ' check-box clicks whatever its edit mode).
                             SelectionMode = DataGridViewSelectionMode.FullRowSelect
-                            EditMode = DataGridViewEditMode.EditProgrammatically
+                            Me.ReadOnly = True
                         Case CellClickAction.CellSelect
                             SelectionMode = DataGridViewSelectionMode.CellSelect
                         Case CellClickAction.Edit, CellClickAction.EditAndSelectText
@@ -430,7 +432,9 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Private Sub ApplyAll()
             ApplyLayout()
-            For Each oSetting As UltraGridColumn In New List(Of UltraGridColumn)(ColumnSettings.Values)
+            ' The positions from the first to the last: in any other order a column put in front shifts
+            ' those put before it, and the shown columns stand among hidden ones where no caller put them.
+            For Each oSetting As UltraGridColumn In ColumnSettings.Values.OrderBy(Function(c) c.Header.VisiblePosition).ToList()
                 ApplyColumn(oSetting)
             Next
         End Sub

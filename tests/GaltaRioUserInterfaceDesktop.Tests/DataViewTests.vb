@@ -28,6 +28,23 @@ Public Class DataViewTests
         Assert.True(moData.lstSourceSel.Items.Count + moData.lstSourceAvl.Items.Count >= 2)
         moData.ChangeView(0)
         Assert.Equal(28, moData.dgdata.Rows.Count)
+
+        ' Loaded again (2000 double-clicked off the time screen's selected list), the grid shows
+        ' the check-box column first: a click there ticks the row off, and ctrl+A then selects
+        ' every row and opens no edit box.
+        Click(goFrmMain.pnlNavTimeCenter, New Drawing.Point(20, 10))
+        ClickItem(CType(IsFormLoaded("frmTime"), frmTime).lstSel.Items(1), 2)
+        Click(goFrmMain.pnlNavDataCenter, New Drawing.Point(20, 10))
+        Dim oGrid As DataGridView = moData.dgdata
+        Assert.Equal(22, oGrid.Rows.Count)
+        Dim rRow As Drawing.Rectangle = oGrid.GetRowDisplayRectangle(0, False)
+        Dim oAt As New Drawing.Point(If(oGrid.RowHeadersVisible, oGrid.RowHeadersWidth, 0) + 7, rRow.Top + rRow.Height \ 2)
+        Assert.Equal("Selected", oGrid.Columns(oGrid.HitTest(oAt.X, oAt.Y).ColumnIndex).Name)
+        Click(oGrid, oAt, "key ctrl+a")
+        Assert.False(CBool(oGrid.Rows(0).Cells("Selected").Value))
+        Assert.Equal(CStr(oGrid.Rows(0).Cells("Data_NId").Value), goUserSelection.NormalDeleted)
+        Assert.Equal(22, moData.dgdata.Selected.Rows.Count)
+        Assert.False(oGrid.IsCurrentCellInEditMode)
     End Sub
 
     <Fact>
