@@ -685,7 +685,7 @@ Public Class frmGallery
             Try
                 With New IO.DirectoryInfo(sPath)
                     'Get all files
-                    Dim oFiles = .GetFiles("*" & sSearchText & "*.xls")
+                    Dim oFiles = Array.FindAll(.GetFiles(), Function(f) f.Name.ToLower Like ("*" & sSearchText & "*.xls").ToLower)
                     For Each oFileInfo In oFiles
                         oNode = New TreeNode
 

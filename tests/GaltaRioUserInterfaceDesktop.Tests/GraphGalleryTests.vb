@@ -96,7 +96,7 @@ Public Class GraphGalleryTests
         Dim sFile As String = MakeGraph("Mortality")
         Dim oGallery As frmGallery = OpenInGallery(sFile)
         Dim oBar As DI5_ToolBar.DI5_ToolBar = oGallery.DI5_ToolBar1
-        oBar.diprop_SearchValue = "ortal"
+        oBar.diprop_SearchValue = "mortal"
         CType(oBar.Controls.Find("tsBar", True)(0), ToolStrip).Items.OfType(Of ToolStripButton).First(Function(b) CType(b.Tag, DI5_ToolBar.clsButton).ButtonType = DI5_ToolBar.clsButton.ButtonTypes.Search).PerformClick()
         Assert.Equal(New String() {"Mortality - Graph.xls"}, oGallery.trvFolders.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray())
         oGallery.trvFolders.SelectedNode = oGallery.trvFolders.Nodes(0)
