@@ -309,10 +309,17 @@ Namespace Global.Galtario.Userinterface.Mapping
         ''' <summary>Computes the ranges of the theme at iIndex again (after its break settings changed).</summary>
         Public Sub setThemeRange(ByVal iIndex As Integer)
             Dim oTheme As Theme = Themes(iIndex)
+            SetMissingCount(oTheme)
+            oTheme.SetRange(New Color() {FirstColor, SecondColor, ThirdColor, FourthColor}, MissingColor, MissingValue)
+        End Sub
+
+        ''' <summary>The theme's missing count: the point and polygon shapes of the area level drawn that have no value.</summary>
+        Private Sub SetMissingCount(ByVal oTheme As Theme)
             Dim iMissing As Integer = 0
             Dim oSeen As New Hashtable
             For Each oLayer As Layer In Layers
                 If oLayer.LayerType <> ShapeType.Point AndAlso oLayer.LayerType <> ShapeType.Polygon Then Continue For
+                If miAreaLevel <> -1 AndAlso oLayer.AreaLevel <> -1 AndAlso oLayer.AreaLevel <> miAreaLevel Then Continue For
                 For Each sArea As String In oLayer.Records.Keys
                     Dim sId As String = CType(oLayer.Records(sArea), Shape).AreaId
                     If Not oSeen.ContainsKey(sId) AndAlso Not oTheme.AreaIndexes.ContainsKey(sId) Then iMissing += 1
@@ -320,7 +327,6 @@ Namespace Global.Galtario.Userinterface.Mapping
                 Next
             Next
             oTheme.MissingCount = iMissing
-            oTheme.SetRange(New Color() {FirstColor, SecondColor, ThirdColor, FourthColor}, MissingColor, MissingValue)
         End Sub
 
         Public Function GetTheme(ByVal iIndex As Integer) As Theme
@@ -719,8 +725,11 @@ Namespace Global.Galtario.Userinterface.Mapping
             If g Is Nothing Then Exit Sub
             Dim sTime As String = CStr(oTimeNId)
             miAreaLevel = CInt(oAreaLevel)
+            ' The ranges stay (they span every period); the areas drawn are counted in them again.
             For Each oTheme As Theme In Themes
                 SetAreaValues(oTheme, sTime, miAreaLevel)
+                SetMissingCount(oTheme)
+                oTheme.UpdateLegendBreakCount()
             Next
             msTimeText = Nothing
             If bShowTime AndAlso sTime <> "-1" AndAlso moData IsNot Nothing Then

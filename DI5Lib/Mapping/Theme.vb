@@ -250,7 +250,7 @@ Namespace Global.Galtario.Userinterface.Mapping
             Legends(Legends.Count - 1).ShapeCount = MissingCount
         End Sub
 
-        ''' <summary>Areas on the map's layers that have no value (set by the map).</summary>
+        ''' <summary>Shapes of the area level drawn that have no value (set by the map).</summary>
         Friend MissingCount As Integer
 
         ''' <summary>Spreads the colours evenly from the first range's colour to the last range's.</summary>

@@ -134,6 +134,11 @@ Public Class MapScreensTests
         End Using
     End Function
 
+    ''' <summary>The counts of a theme's legends, the "no data" legend last.</summary>
+    Private Shared Function Counts(ByVal oTheme As Galtario.Userinterface.Mapping.Theme) As Integer()
+        Return oTheme.Legends.Cast(Of Galtario.Userinterface.Mapping.Legend).Select(Function(l) l.ShapeCount).ToArray
+    End Function
+
     ''' <summary>Opens a collapsed pane of the map's left side (layers, features) with a click on its header.</summary>
     Private Shared Sub Expand(ByVal oPane As SteepValley.Windows.Forms.ThemedControls.XPTaskBoxSpecial)
         UserInput.Click(oPane, New System.Drawing.Point(40, 10))
@@ -183,6 +188,12 @@ Public Class MapScreensTests
                   Assert.Equal(Galtario.Userinterface.Mapping.ThemeType.Color, oTheme.Type)
                   Assert.Equal("Under-five mortality rate", moMap.txtTitle.Text)
                   Assert.Equal(2, Map.Layers.Count)
+                  ' Shown by area at the provinces' level: Utopia, not drawn there, is not counted as missing.
+                  ClickTool(DI5_ToolBar.clsButton.ButtonTypes.SHOWBYAREA)
+                  Assert.Equal("Province", moMap.tcAreaLevel.TabPages(3).Text)
+                  UserInput.Click(moMap.tcAreaLevel, Middle(moMap.tcAreaLevel.GetTabRect(3)))
+                  WaitFor(Function() oTheme.AreaIndexes.Count = 5)
+                  Assert.Equal(5, oTheme.AreaIndexes.Count)
                   ClickStep("btnBack", 2)
                   moMap.nudBreakCount.Value = 2
                   moMap.cboBreakMethod.SelectedIndex = 1 ' equal size
@@ -195,6 +206,7 @@ Public Class MapScreensTests
                   Next
                   ' Two breaks and the "no data" legend; every area with data falls in one break.
                   Assert.Equal(3, oTheme.Legends.Count)
+                  Assert.Equal(0, oTheme.Legends(2).ShapeCount)
                   Assert.Equal(oTheme.AreaIndexes.Count, iCount)
                   Assert.True(oTheme.Legends(0).RangeTo < oTheme.Legends(1).RangeFrom)
               End Sub)
@@ -442,6 +454,11 @@ Public Class MapScreensTests
                   Assert.Equal("1990", oSouth.Time)
                   Assert.Equal(154, oSouth.DataValue)
                   Assert.NotEqual(iRecent, MapPixel(p))
+                  ' The legend counts the 1990 values in the ranges (of every period), then the 2007 tab's again.
+                  Assert.Equal(New Integer() {0, 0, 0, 6, 0}, Counts(oTheme))
+                  UserInput.Click(moMap.tcTimePeriod, Middle(moMap.tcTimePeriod.GetTabRect(5)))
+                  WaitFor(Function() CType(oTheme.AreaIndexes("UTO002"), Galtario.Userinterface.Mapping.AreaInfo).Time = "2007")
+                  Assert.Equal(New Integer() {1, 2, 1, 2, 0}, Counts(oTheme))
                   ' Finish saves a map sheet for each period after the summary's.
                   ClickStep("btnNext", 2)
                   moMap.txtGallery.Text = msFolder
