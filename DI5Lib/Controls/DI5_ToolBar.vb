@@ -250,6 +250,8 @@ Namespace Global.DI5_ToolBar
             mbLoaded = True
             Dim sSearch As String = diprop_SearchValue
             tsBar.SuspendLayout()
+            ' The search box laid out before goes with its text box's window (the buttons hold none).
+            If txtSearch IsNot Nothing Then txtSearch.Dispose()
             tsBar.Items.Clear()
             txtSearch = Nothing
 
@@ -268,6 +270,9 @@ Namespace Global.DI5_ToolBar
             For Each oButton As clsButton In aShown
                 If Array.IndexOf(maSearch, oButton.ButtonType) >= 0 Then
                     txtSearch = New ToolStripTextBox("txtSearch")
+                    ' Mono's tool strip text box disposes its text box even when finalized: at the
+                    ' program's End that lays the bar out again with fonts already finalized.
+                    GC.SuppressFinalize(txtSearch)
                     txtSearch.Text = sSearch
                     ' The usual 100 px of a tool strip text box: Mono lays the item out at its
                     ' text box's preferred width (0 when empty), which only a minimum widens.
