@@ -291,6 +291,8 @@ Namespace Microsoft.Office.Interop.Excel
         Private ReadOnly moGrid As New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False, .AllowUserToDeleteRows = False, .RowHeadersWidth = 50}
         ' A chart sheet shows its chart's picture instead of the grid.
         Private ReadOnly moPicture As New PictureBox With {.Dock = DockStyle.Fill, .SizeMode = PictureBoxSizeMode.Zoom, .BackColor = Color.White, .Visible = False}
+        ' The sheet's pictures, each with its place on the grid's cells (from the top left cell's corner).
+        Private ReadOnly mlstPictures As New List(Of KeyValuePair(Of Image, Rectangle))
 
         Public Sub New(ByVal application As Application)
             Text = application.Caption
@@ -298,12 +300,16 @@ Namespace Microsoft.Office.Interop.Excel
             ShowInTaskbar = False
             Controls.Add(moGrid)
             Controls.Add(moPicture)
+            AddHandler moGrid.Paint, AddressOf DrawPictures
         End Sub
 
-        ''' <summary>Lists the sheet's used block with Excel's row numbers and column letters.</summary>
+        ''' <summary>Lists the sheet's used block with Excel's row numbers and column letters, each cell
+        ''' in its fill colour, with the sheet's pictures over the cells, the grid reaching as far as they do.</summary>
         Public Sub ShowSheet(ByVal sheet As Worksheet)
             moGrid.Rows.Clear()
             moGrid.Columns.Clear()
+            mlstPictures.ForEach(Sub(p) p.Key.Dispose())
+            mlstPictures.Clear()
             If sheet Is Nothing Then Return
             Text = sheet.Parent.Name & " - " & sheet.Name
             Dim oChart As Chart = sheet.Parent.Charts.OnSheet(sheet.Sheet)
@@ -316,17 +322,60 @@ Namespace Microsoft.Office.Interop.Excel
             Dim oUsed As Range = sheet.UsedRange
             Dim iLastRow As Integer = oUsed.Row + oUsed.Rows.Count - 1
             Dim iLastCol As Integer = oUsed.Column + oUsed.Columns.Count - 1
-            For iCol As Integer = 1 To iLastCol
+            ' The grid's column widths (7 pixels a character) and the sheet's row heights in pixels (4/3 of a point).
+            Dim fnColumnPixels As Func(Of Integer, Integer) = Function(iCol) Math.Max(20, CInt(sheet.Cells(1, iCol).ColumnWidth * 7))
+            Dim fnRowPixels As Func(Of Integer, Double) = Function(iRow) CDbl(sheet.Cells(iRow, 1).RowHeight) * 4 / 3
+            Dim iRowHeight As Integer = moGrid.RowTemplate.Height, iRight As Integer = 0
+            ' Each picture from its anchor cell and offset (Dx in 1/1024 of the column, Dy in 1/256 of
+            ' the row) on the grid, at its anchored size (its width and the heights of its rows).
+            For Each oPicture As Picture In sheet.Pictures
+                Dim oAnchor As NPOI.HSSF.UserModel.HSSFClientAnchor = DirectCast(oPicture.moShape.Anchor, NPOI.HSSF.UserModel.HSSFClientAnchor)
+                Dim dHeight As Double = (oAnchor.Dy2 * fnRowPixels(oAnchor.Row2 + 1) - oAnchor.Dy1 * fnRowPixels(oAnchor.Row1 + 1)) / 256
+                For iRow As Integer = oAnchor.Row1 + 1 To oAnchor.Row2
+                    dHeight += fnRowPixels(iRow)
+                Next
+                Dim oPlace As New Rectangle(oAnchor.Dx1 * fnColumnPixels(oAnchor.Col1 + 1) \ 1024, (oAnchor.Row1 * 256 + oAnchor.Dy1) * iRowHeight \ 256, CInt(oPicture.Width / 0.75), CInt(dHeight))
+                For iCol As Integer = 1 To oAnchor.Col1
+                    oPlace.X += fnColumnPixels(iCol)
+                Next
+                Using oStream As New System.IO.MemoryStream(oPicture.moShape.PictureData.Data), oImage As Image = Image.FromStream(oStream)
+                    mlstPictures.Add(New KeyValuePair(Of Image, Rectangle)(New Bitmap(oImage), oPlace))
+                End Using
+                iLastRow = Math.Max(iLastRow, CInt(Math.Ceiling(oPlace.Bottom / iRowHeight)))
+                iRight = Math.Max(iRight, oPlace.Right)
+            Next
+            Dim iWidth As Integer = 0
+            Do While moGrid.Columns.Count < iLastCol OrElse iWidth < iRight
+                Dim iCol As Integer = moGrid.Columns.Count + 1
                 Dim iIndex As Integer = moGrid.Columns.Add("C" & iCol, NPOI.SS.Util.CellReference.ConvertNumToColString(iCol - 1))
                 moGrid.Columns(iIndex).SortMode = DataGridViewColumnSortMode.NotSortable
-                moGrid.Columns(iIndex).Width = Math.Max(20, CInt(sheet.Cells(1, iCol).ColumnWidth * 7))
-            Next
+                moGrid.Columns(iIndex).Width = fnColumnPixels(iCol)
+                iWidth += fnColumnPixels(iCol)
+            Loop
+            iLastCol = moGrid.Columns.Count
             For iRow As Integer = 1 To iLastRow
-                Dim arrTexts(iLastCol - 1) As Object
+                Dim oRow As DataGridViewRow = moGrid.Rows(moGrid.Rows.Add())
+                oRow.HeaderCell.Value = iRow.ToString()
                 For iCol As Integer = 1 To iLastCol
-                    arrTexts(iCol - 1) = sheet.Cells(iRow, iCol).Text
+                    Dim oCell As Range = sheet.Cells(iRow, iCol)
+                    oRow.Cells(iCol - 1).Value = oCell.Text
+                    If CInt(oCell.Interior.Pattern) = XlPattern.xlPatternSolid Then oRow.Cells(iCol - 1).Style.BackColor = Range.FromRGB(oCell.Interior.Color)
                 Next
-                moGrid.Rows(moGrid.Rows.Add(arrTexts)).HeaderCell.Value = iRow.ToString()
+            Next
+        End Sub
+
+        ''' <summary>Draws the sheet's pictures over the cells, from the corner of the first cell shown
+        ''' back by the columns and rows scrolled away (the grid scrolls by whole columns and rows).</summary>
+        Private Sub DrawPictures(ByVal sender As Object, ByVal e As PaintEventArgs)
+            Dim oFirst As DataGridView.HitTestInfo = moGrid.HitTest(moGrid.RowHeadersWidth + 2, moGrid.ColumnHeadersHeight + 2)
+            If mlstPictures.Count = 0 OrElse oFirst.RowIndex < 0 OrElse oFirst.ColumnIndex < 0 Then Return
+            Dim oCorner As Point = moGrid.GetCellDisplayRectangle(oFirst.ColumnIndex, oFirst.RowIndex, False).Location
+            e.Graphics.SetClip(New Rectangle(oCorner, moGrid.Size))
+            oCorner.Offset(-moGrid.Columns.Cast(Of DataGridViewColumn).Take(oFirst.ColumnIndex).Sum(Function(c) c.Width), -oFirst.RowIndex * moGrid.RowTemplate.Height)
+            For Each oPicture As KeyValuePair(Of Image, Rectangle) In mlstPictures
+                Dim oPlace As Rectangle = oPicture.Value
+                oPlace.Offset(oCorner)
+                e.Graphics.DrawImage(oPicture.Key, oPlace)
             Next
         End Sub
     End Class
@@ -1584,7 +1633,7 @@ Namespace Microsoft.Office.Interop.Excel
     ''' <summary>A picture on a sheet; its size is in points, read from and set on its anchor.</summary>
     Public Class Picture
         Private ReadOnly moSheet As Worksheet
-        Private ReadOnly moShape As NPOI.HSSF.UserModel.HSSFPicture
+        Friend ReadOnly moShape As NPOI.HSSF.UserModel.HSSFPicture
 
         Friend Sub New(ByVal sheet As Worksheet, ByVal shape As NPOI.HSSF.UserModel.HSSFPicture, ByVal name As String)
             moSheet = sheet
