@@ -1240,9 +1240,9 @@ Partial Public Class frmIndicator
         Dim row As DataRow
 
         ds = New DataSet()
-        ' The existing file is read to get its inferred table and columns (Indicator_Gid,
-        ' Decimal). Callers must make sure the file exists first, as SaveSelectedValue does
-        ' through IsXMLAvailable.
+        ' The existing file is read to get its table and columns (Indicator_Gid, Decimal): inferred
+        ' from the skeleton, or from the schema written below, which keeps them when no row is saved.
+        ' Callers must make sure the file exists first, as SaveSelectedValue does through IsXMLAvailable.
         ds.ReadXml(gsDI5Path.TrimEnd & "Data\" & "TALMENEX_CAP_IND_SELECTIONS.xml")
         ds.Tables(0).clear()
 
@@ -1257,7 +1257,7 @@ Partial Public Class frmIndicator
                 Next
             End If
         End If
-        ds.WriteXml(gsDI5Path.TrimEnd & "Data\" & "TALMENEX_CAP_IND_SELECTIONS.xml")
+        ds.WriteXml(gsDI5Path.TrimEnd & "Data\" & "TALMENEX_CAP_IND_SELECTIONS.xml", XmlWriteMode.WriteSchema)
     End Sub
 
     Private Sub LoadSelections()

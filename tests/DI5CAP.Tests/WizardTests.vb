@@ -245,6 +245,32 @@ Public Class WizardTests
         Assert.Equal(1, oRoundOff.Count)
         Assert.Equal("0", oRoundOff(AppGeneral.report.capreport.DataHelper.userSelection.Indicators))
         Assert.Same(AppGeneral.goFormsArray(2), AppGeneral.goFrmMain.ActiveMdiChild)
+        ' Back at the indicators, the selected one removed with a double click, the step left with Back.
+        Dim oIndicator As frmIndicator = WizardStep(Of frmIndicator)(1)
+        PickStep(WizardStep(Of frmArea)(2).ucDI5NavigationBar, "frmIndicator")
+        Dim rCell As Drawing.Rectangle = oIndicator.Grid_Sel.GetCellDisplayRectangle(0, 0, False)
+        Click(oIndicator.Grid_Sel, New Drawing.Point(rCell.X + 5, rCell.Y + 5), iTimes:=2)
+        Assert.Equal(0, oIndicator.Grid_Sel.Rows.Count)
+        Press(oIndicator.ucDI5NavigationBar, "btnBack")
+        ' A new start reads the empty selection: the indicators listed, one picked with a double click.
+        ResetWizard()
+        StartWizard()
+        OpenSampleDatabase()
+        oIndicator = WizardStep(Of frmIndicator)(1)
+        Assert.Equal(0, oIndicator.Grid_Sel.Rows.Count)
+        ClickNode(oIndicator.trvIndicator.Nodes(0).Nodes(0))
+        Assert.NotEmpty(oIndicator.lstAvl.Items)
+        ClickItem(oIndicator.lstAvl.Items(0), 2)
+        Assert.Equal(1, oIndicator.Grid_Sel.Rows.Count)
+        Dim sGid As String = oIndicator.Grid_Sel.Rows(0).Cells("GID").Value.ToString
+        PickStep(oIndicator.ucDI5NavigationBar, "frmArea")
+        ' The start after it reads the pick back.
+        ResetWizard()
+        StartWizard()
+        OpenSampleDatabase()
+        oIndicator = WizardStep(Of frmIndicator)(1)
+        Assert.Equal(1, oIndicator.Grid_Sel.Rows.Count)
+        Assert.Equal(sGid, oIndicator.Grid_Sel.Rows(0).Cells("GID").Value.ToString)
     End Sub
 
     <Fact>
