@@ -2,7 +2,8 @@
 ' CreateObject("Excel.Application"): an application holding workbooks, sheets, ranges and charts
 ' as data, opening and saving .xls files through NPOI (via the SpreadsheetGear stand-in's XlsBook),
 ' saving a web archive (.mht) as an HTML table per sheet, and showing its active sheet in a plain
-' grid window (a chart sheet as a plain picture of its chart, kept in the file's custom properties).
+' grid window with its cells' fills and its pictures (a chart sheet as a plain picture of its chart,
+' kept in the file's custom properties).
 ' Rows and columns are counted from 1, as in Excel.
 
 Namespace Microsoft.Office.Interop.Excel
