@@ -288,13 +288,15 @@ Module AppGeneral
         gsDI5Path = GetCommandLineArgs(System.Environment.CommandLine)
         gsAppLng = ""
         gsAppLngCode = ""
-        ' A second copy only brings forward the window of the first listed process with the same
+        ' A second copy only brings forward the window of another listed process with the same
         ' name and then exits without showing a form. Minimizing before restoring makes the
         ' restore take effect.
         If Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName).Length > 1 Then
             Dim procList() As Process = Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName)
-            ShowWindowAsync(procList(0).MainWindowHandle, geShowWindowConstants.SW_SHOWMINIMIZED)
-            ShowWindowAsync(procList(0).MainWindowHandle, geShowWindowConstants.SW_RESTORE)
+            Dim oOther As Process = procList(0)
+            If oOther.Id = Process.GetCurrentProcess.Id Then oOther = procList(1)
+            ShowWindowAsync(oOther.MainWindowHandle, geShowWindowConstants.SW_SHOWMINIMIZED)
+            ShowWindowAsync(oOther.MainWindowHandle, geShowWindowConstants.SW_RESTORE)
             Application.ExitThread()
             Application.Exit()
         Else
@@ -515,15 +517,16 @@ Module AppGeneral
                     goDE_DB = Nothing
                 End If
                 If goDE_Queries.Language.StartsWith("__") Then
-                    goDE_Queries.Language = goDE_Queries.Language.Chars(2)
+                    goDE_Queries.Language = goDE_Queries.Language.Substring(2)
                 End If
             Catch ex As Exception
                 ShowErrorMessage(ex)
             Finally
-                Dv.Dispose()
+                If Dv IsNot Nothing Then Dv.Dispose()
                 Dv = Nothing
             End Try
         Catch exp As Exception
+            ShowErrorMessage(exp)
         Finally
             oXMLReader = Nothing
             sSectionName = Nothing
@@ -732,9 +735,9 @@ Module AppGeneral
                 Return oDB
             End If
         Catch ex As Exception
+            If Not IsNothing(oDB) Then oDB.Dispose()
             Return Nothing
         Finally
-            If Not IsNothing(oDB) Then oDB.Dispose()
             oDB = Nothing
         End Try
     End Function
@@ -766,6 +769,8 @@ Module AppGeneral
             Return True
         Catch ex As Exception
             Return False
+        Finally
+            If Not IsNothing(odb) Then odb.Dispose()
         End Try
     End Function
 
