@@ -155,7 +155,7 @@ Public Class CAPAllSourcesSheet
                 ' Split always returns at least one entry, so country rows always start at row
                 ' 4, below the assessment label in row 3.
                 suTrA = 4
-                If tp_word(yearIndex).Length <> 0 Then
+                If tp_word(yearIndex).Length <> 0 AndAlso Array.IndexOf(tp_word, tp_word(yearIndex)) = yearIndex Then
                     sheet.Cells(2, colIFoot).Value = tp_word(yearIndex)
                     sheet.Cells(2, colIFoot).ColumnWidth = 15
                     colIFoot = colIFoot + 2
@@ -338,9 +338,11 @@ Public Class CAPAllSourcesSheet
                                             For Each row In temp
 
                                                 'Add footnote to Hashtable, add symbols incrementing
-                                                footnoteHash.Add(row("FootNote_Nid").ToString, footnoteIndex.ToString + "." + row("FootNote").ToString)
+                                                Dim footKey As String = row("FootNote_Nid").ToString
+                                                If footnoteHash.ContainsKey(footKey) Then footKey = footKey + "#" + footnoteIndex.ToString
+                                                footnoteHash.Add(footKey, footnoteIndex.ToString + "." + row("FootNote").ToString)
 
-                                                arraylistFootnote.Add(row("FootNote_Nid").ToString)
+                                                arraylistFootnote.Add(footKey)
 
                                                 footnoteIndex = footnoteIndex + 1
 
@@ -348,6 +350,7 @@ Public Class CAPAllSourcesSheet
 
                                         End If
 
+                                        foot = IIf(rowCount <> 0, SubGroupStr, "")
                                         Try
                                             Dim dotindex As Integer
                                             Dim footnoteSym As String
