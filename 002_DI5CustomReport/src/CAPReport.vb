@@ -950,6 +950,7 @@ Partial Public Class CAPReport
                 arrRow = arrRow + 1
                 Dim tempString As String = ""
                 If DVData.Count <> 0 Then
+                    removeIndicators.AddRange(FootnoteNids.Keys)
                     For cnt As Integer = 0 To removeIndicators.Count - 1
                         mRange = objWorkSheet.Range(arrRow, 0)
                         Utility.InsertValue(objWorkSheet, mRange, CStr(FootnoteNids(removeIndicators(cnt).ToString)), 7, False, False)
@@ -1145,7 +1146,7 @@ Partial Public Class CAPReport
             If source.Length = 0 Then
                 If ht.ContainsKey(iusNid + "#" + timePeriod + "#" + area) Then
                     Dim strSource As String = CType(ht(iusNid + "#" + timePeriod + "#" + area), String)
-                    drs = DVData.Table.Select("IUSNID=" + iusNid + " and TimePeriod ='" + timePeriod + "' and Area_Name ='" + area.Replace("'", "''") + "' and IC_Name='" + strSource + "'", sort)
+                    drs = DVData.Table.Select("IUSNID=" + iusNid + " and TimePeriod ='" + timePeriod + "' and Area_Name ='" + area.Replace("'", "''") + "' and IC_Name='" + strSource.Replace("'", "''") + "'", sort)
                 End If
             Else
                 drs = DVData.Table.Select("IUSNID=" + iusNid + " and TimePeriod ='" + timePeriod + "' and Area_Name ='" + area.Replace("'", "''") + "' and IC_Name='" + source + "'")
@@ -1331,8 +1332,13 @@ Partial Public Class CAPReport
 
             ' The query is switched to the regions, all selected IUS and no period filter.
             ' setQueryBase is called after each switch so the query base follows
-            ' userSelection, and the saved userSelection is assigned back afterwards.
+            ' userSelection, and the saved area, time, indicator and ShowIUS values are
+            ' assigned back afterwards.
             Dim userSelection As Galtario.Userinterface.Queries.UserSelections = Me.DataHelper.userSelection
+            Dim savedShowIUS As Boolean = userSelection.ShowIUS
+            Dim savedTime As String = userSelection.Time
+            Dim savedAreas As String = userSelection.Areas
+            Dim savedIndicators As String = userSelection.Indicators
             Dim UserSelectionForRegion As Galtario.Userinterface.Queries.UserSelections = Me.DataHelper.userSelection
             UserSelectionForRegion.ShowIUS = True
             UserSelectionForRegion.Time = ""
@@ -1354,6 +1360,10 @@ Partial Public Class CAPReport
                 End If
             Next
 
+            userSelection.ShowIUS = savedShowIUS
+            userSelection.Time = savedTime
+            userSelection.Areas = savedAreas
+            userSelection.Indicators = savedIndicators
             Me.DataHelper.userSelection = userSelection
             Me.DataHelper.setQueryBase()
 
@@ -1501,7 +1511,7 @@ Partial Public Class CAPReport
                         strTimeperiod = row("Timeperiod").ToString()
                         Indicator_Nid = ""
                         areaGid = row("Area").ToString()
-                        areaId = row("Area").ToString()
+                        areaId = row("AreaId").ToString()
                         areaNid = CInt(sourceSplitArray(iSourceCount))
                         isRegion = False
                         Me.Sources.Add(areaNid, New Source(CInt(IUSNId), IUSGid, areaName, areaId, areaGid, strTimeperiod, strSource, areaNid, Indicator_Nid, isRegion))
@@ -2027,7 +2037,7 @@ Partial Public Class CAPReport
                             strSubgroupValId = drIUS(0)("Subgroup_Val").ToString()
                             strSubgroupValGid = drIUS(0)("Subgroup_Val_Gid").ToString()
                             Me.IndicatorsOrIUS.Add(iIUSNid, New IUS(strIndicatorName, strIndicatorGid, iIndicatorNid, strUnitName, strUnitGid, iUnitNid, strSubgroupValId, strSubgroupValGid, iSubgroupId))
-                            IndicatorNidWithRoundOff.Add(sIUSValue, sIUSRoundOff)
+                            IndicatorNidWithRoundOff.Add(iIUSNid.ToString(), sIUSRoundOff)
                             Me.DataHelper.userSelection.Indicators = Me.DataHelper.userSelection.Indicators + drIUS(0)("IUSNID").ToString() + ","
                         End If
                     Else
@@ -2043,7 +2053,7 @@ Partial Public Class CAPReport
                             iIUSNid = iIndicatorNid
 
                             Me.IndicatorsOrIUS.Add(iIUSNid, New IUS(strIndicatorName, strIndicatorGid, iIndicatorNid))
-                            IndicatorNidWithRoundOff.Add(sIUSValue, sIUSRoundOff)
+                            IndicatorNidWithRoundOff.Add(iIndicatorNid.ToString(), sIUSRoundOff)
                             Me.DataHelper.userSelection.Indicators = Me.DataHelper.userSelection.Indicators + dr("Indicator_nid").ToString + ","
                         Next
                     End If
@@ -2068,7 +2078,7 @@ Partial Public Class CAPReport
             Dim isRegion As Boolean = False
             ' This is the same pairing with SelectedData.DataNids as in importSources, but
             ' here the area Id comes from the AreaId column.
-            If (ReportDataSet.Tables.Contains("IUSTimeperiodSource")) Then
+            If (ReportDataSet.Tables.Contains("IUSTimeperiodSource")) AndAlso ReportDataSet.Tables("IUSTimeperiodSource").Rows.Count > 0 Then
                 Dim iSourceCount As Integer = 0
                 Dim sourceSplitArray() As String =
                 ReportDataSet.Tables("SelectedData").Rows(0)("DataNids").ToString.Split(","c)
