@@ -225,8 +225,9 @@ Public Class Formula
     ''' </summary>
     Public Function processsFormula(ByVal formulaValues As FormulaValues, ByVal iusNid As String, ByVal areaNid As String, ByVal dataHelper As DataHelper) As Boolean
         Dim result As Boolean = True
+        Dim workBook As SpreadsheetGear.IWorkbook = Nothing
         Try
-            Dim workBook As SpreadsheetGear.IWorkbook = SpreadsheetGear.Factory.GetWorkbook
+            workBook = SpreadsheetGear.Factory.GetWorkbook
             Dim workSheet As SpreadsheetGear.IWorksheet = workBook.Worksheets(0)
             workSheet = workBook.ActiveSheet
 
@@ -405,11 +406,17 @@ Public Class Formula
                 End Try
             End If
 
-            ' The workbook is only closed on the normal path. An exception in the outer Try
-            ' skips this call.
+            ' The workbook is closed here on the normal path. An exception in the outer Try
+            ' skips this call, so the Catch below closes it instead.
             workBook.Close()
 
         Catch ex As Exception
+            If workBook IsNot Nothing Then
+                Try
+                    workBook.Close()
+                Catch
+                End Try
+            End If
             ' The string "False" converts to Boolean False. The same applies to CAT4, which is
             ' stored internally as a string.
             formulaValues.CAT1 = "False"
@@ -452,7 +459,7 @@ Public Class FormulaValues
     ''' CAT4 keeps its value as the string form of a Boolean ("True"/"False"). The CAT4 property
     ''' converts it back on every read.
     ''' </summary>
-    Private _CAT4 As String
+    Private _CAT4 As String = CType(False, String)
 
 
 
