@@ -124,7 +124,7 @@ Public Class MDGAllSourcesSheet
                     ' Each distinct footnote text is numbered in order of first appearance. For
                     ' footnotes A, B, A the list shows "1.A" and "2.B", and the third value reuses
                     ' 1.
-                    If Not drv("Footnote") = "" Then
+                    If Not drv("Footnote").ToString() = "" Then
                         If Not countryFootnote.ContainsKey(drv("Footnote")) Then
                             countryFootnote.Add(drv("Footnote"), footnoteIndex.ToString() + "." + drv("FootNote"))
                             footnotesList.Add(footnoteIndex.ToString() + "." + drv("FootNote"))
