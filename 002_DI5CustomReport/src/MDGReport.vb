@@ -319,7 +319,8 @@ Public Class MDGReport
 
                 response = True
             End If
-        Catch
+        Catch ex As Exception
+            DIException.ThrowException(ex)
         End Try
         Return response
     End Function
@@ -806,6 +807,7 @@ Public Class MDGReport
 
         Catch ex As Exception
             response = ""
+            DIException.ThrowException(ex)
         Finally
             myCurrentThread.CurrentCulture = tmpCulture
         End Try
@@ -997,7 +999,8 @@ Public Class MDGReport
 
             Return _array
 
-        Catch
+        Catch ex As Exception
+            DIException.ThrowException(ex)
         End Try
     End Function
 
@@ -1362,7 +1365,7 @@ Public Class MDGReport
         Try
             localDataset = SavedDataSet
             datahelper.setQueryBase()
-            If localDataset.Tables.Contains("IUSTimeperiodSource") Then
+            If localDataset.Tables.Contains("IUSTimeperiodSource") AndAlso localDataset.Tables("SelectedData").Rows.Count > 0 Then
                 iusnidcount = 0
                 iusnids = localDataset.Tables("SelectedData").Rows(0)("DataNids").ToString.Split(",")
                 For Each dr As DataRow In localDataset.Tables("IUSTimeperiodSource").Rows
@@ -1430,7 +1433,7 @@ Public Class MDGReport
                     caption = localDataset.Tables("TrafficLights").Rows(cntTraffic)("Caption").ToString
                     number = localDataset.Tables("TrafficLights").Rows(cntTraffic)("Number").ToString
                     color = System.Drawing.ColorTranslator.FromHtml(CType(localDataset.Tables("TrafficLights").Rows(cntTraffic)("Color"), String))
-                    TrafficLights.Add(cntTraffic + 1, New TrafficLight(caption, number, color, strValArr(0), strValArr(1), strValArr(2), strValArr(3)))
+                    TrafficLights(cntTraffic + 1) = New TrafficLight(caption, number, color, strValArr(0), strValArr(1), strValArr(2), strValArr(3))
                 Catch
                 End Try
             Next
@@ -1523,6 +1526,7 @@ Public Class MDGReport
 
                 End Try
             Next
+            Return True
 
         Catch ex As Exception
             DIException.ThrowException(ex)
@@ -1869,7 +1873,7 @@ Public Class MDGReport
             Dim Source As String = String.Empty
             Dim checkedSource As Boolean = False
 
-            If localDataset.Tables.Contains("IUSTimeperiodSource") Then
+            If localDataset.Tables.Contains("IUSTimeperiodSource") AndAlso localDataset.Tables("SelectedData").Rows.Count > 0 Then
                 iusnidcount = 0
                 iusnids = localDataset.Tables("SelectedData").Rows(0)("DataNids").ToString.Split(",")
                 For Each dr In localDataset.Tables("IUSTimeperiodSource").Rows
