@@ -68,7 +68,7 @@ Imports Microsoft.Office.Interop
                     ' Single quotes are doubled for the filter syntax, so Cote d'Ivoire
                     ' becomes 'Cote d''Ivoire'. Column names in filters and row lookups are
                     ' case-insensitive, so Area_name matches AREA_NAME.
-                    iusSelectedRows = SelectedSourceDataTable.Select("Area_name='" + areaname.Replace("'", "''") + "'")
+                    iusSelectedRows = SelectedSourceDataTable.Select("Area_name='" + areaname.Replace("'", "''") + "'", "Area_Name,Timeperiod")
                     ' An area without rows gets no heading at all.
                     If iusSelectedRows.Length = 0 Then
                         Continue For
@@ -141,15 +141,12 @@ Imports Microsoft.Office.Interop
 
 
                         ' The cell marker uses the number of a footnote's first occurrence,
-                        ' but footnotesArray gets a new number on every occurrence. Rows with
-                        ' footnotes A, B, A list 1.A, 2.B and 3.A, while the third cell shows
+                        ' and footnotesArray lists each footnote once under that number. Rows
+                        ' with footnotes A, B, A list 1.A and 2.B, while the third cell shows
                         ' 1.
                         If (Not (mdgselectedsourcedatarow("Footnote") = "")) Then
                             If Not footnotes.ContainsKey(mdgselectedsourcedatarow("Footnote")) Then
                                 footnotes.Add(mdgselectedsourcedatarow("Footnote"), footnoteCount.ToString + "." + mdgselectedsourcedatarow("FootNote"))
-                                footnotesArray.Add(footnoteCount.ToString + "." + mdgselectedsourcedatarow("FootNote"))
-                                footnoteCount = footnoteCount + 1
-                            Else
                                 footnotesArray.Add(footnoteCount.ToString + "." + mdgselectedsourcedatarow("FootNote"))
                                 footnoteCount = footnoteCount + 1
                             End If
