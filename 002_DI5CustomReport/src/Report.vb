@@ -180,9 +180,13 @@ Public MustInherit Class Report
         Dim selectedIUSGid As String = String.Empty
         Dim iusItem As IUS
         Try
-            ' Item(0) looks up the entry whose key is 0, not the first entry. If no key is 0,
-            ' KeyNotFoundException goes to the handler below.
-            If Me.IndicatorsOrIUS.Item(0).ShowIUS Then
+            ' The first entry enumerated decides whether IUS GIDs are produced.
+            Dim firstItem As IUS = Nothing
+            For Each iusItem In Me.IndicatorsOrIUS.Values
+                firstItem = iusItem
+                Exit For
+            Next
+            If firstItem IsNot Nothing AndAlso firstItem.ShowIUS Then
                 For Each iusItem In Me.IndicatorsOrIUS.Values
                     selectedIUSGid = Utility.concatenateDelimiter(selectedIUSGid, iusItem.IUSGid, Report.GidDelimiter)
                 Next
