@@ -63,9 +63,9 @@ Public Class DIException
     Public Shared Sub WriteToLog(ByVal logFile As String, ByVal exception As Exception)
         Dim sline As String = String.Empty
         sline = DateTime.Now.ToShortDateString.ToString & " " & DateTime.Now.ToLongTimeString.ToString & " ==> "
-        ' A StreamWriter opened on a path overwrites the file, so the log holds only the
-        ' latest exception.
-        Dim log As New IO.StreamWriter(logFile)
+        ' The StreamWriter is opened in append mode, so each exception is added after the
+        ' earlier entries.
+        Dim log As New IO.StreamWriter(logFile, True)
         log.WriteLine(sline & exception.ToString)
         log.Flush()
         log.Close()
