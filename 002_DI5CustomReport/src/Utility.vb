@@ -362,12 +362,14 @@ Public Class Utility
                 ' Only the trailing comma is removed. The value is a quoted, comma-separated list
                 ' that can be dropped into an IN clause.
                 NewtimePeriod = NewtimePeriod.TrimEnd(","c)
-                ' Add throws on a repeated key text. The catch below then returns the ranges built
-                ' so far, as it also does when CInt fails on a non-numeric period.
-                htTimeRanges.Add(sTimeRange, NewtimePeriod)
+                ' A repeated key text keeps its first list. The catch below rethrows when CInt
+                ' fails on a non-numeric period.
+                If Not htTimeRanges.ContainsKey(sTimeRange) Then
+                    htTimeRanges.Add(sTimeRange, NewtimePeriod)
+                End If
             Next
         Catch ex As Exception
-
+            Throw
         End Try
 
         Return htTimeRanges
