@@ -113,6 +113,7 @@ Public Class FrmDI5_Update_Client
             ' Only the ClientApp processes: a process that ends while the names are read throws.
             processes = Process.GetProcessesByName("ClientApp")
             Dim nameprocess As String
+            Dim bInstalled As Boolean = False
             For Each KillProcess In processes
                 nameprocess = KillProcess.ProcessName
                 If nameprocess.CompareTo("ClientApp") = 0 Then
@@ -134,14 +135,17 @@ Public Class FrmDI5_Update_Client
 
                     _Downloader.RecursiveDirectoryCopy(srcpath, dstpath, True, True)
                     Directory.Delete(Application.StartupPath + "\temp", True)
+                    bInstalled = True
                 End If
             End If
             tmrTimeRemain.Enabled = False
             Cursor = Cursors.Default
             lvListView.Cursor = Cursors.Default
             btn_Cancel.Cursor = Cursors.Default
-            MessageBox.Show("GaltaRio 5.0 Updates Completed, Please restart your application", "GaltaRio 5.0 Updates")
-            End
+            If bInstalled = True Then
+                MessageBox.Show("GaltaRio 5.0 Updates Completed, Please restart your application", "GaltaRio 5.0 Updates")
+                End
+            End If
 
         Catch Er As Exception
             MessageBox.Show("Exception occurred in..update_click().." + Er.ToString, "GaltaRio 5.0 Updates")
@@ -206,8 +210,11 @@ Public Class FrmDI5_Update_Client
         Dim iIndex As Integer
         sCmdLnArg = System.Environment.CommandLine
         iIndex = sCmdLnArg.LastIndexOf("/f")
+        If iIndex < 0 Then
+            Return False
+        End If
         Dim sOption As String
-        sOption = sCmdLnArg.Substring(iIndex + 2, 3)
+        sOption = sCmdLnArg.Substring(iIndex + 2, Math.Min(3, sCmdLnArg.Length - (iIndex + 2)))
         sOption = sOption.Trim()
 
         Dim sFolderStructure As String
@@ -311,7 +318,9 @@ Public Class FrmDI5_Update_Client
                 lvListView.Items.Item(i).BackColor = Color.LightSlateGray
                 lvListView.Focus()
                 lvListView.Items.Item(i).EnsureVisible()
-                _Downloader.DownloadFileWithProgress(msDownloadpath & maFolderStructure.Item(i) & "\" & malFilesToUpdate.Item(i), tempPath + "\" & maFolderStructure.Item(i) & "\" & malFilesToUpdate.Item(i))
+                If Not _Downloader.DownloadFileWithProgress(msDownloadpath & maFolderStructure.Item(i) & "\" & malFilesToUpdate.Item(i), tempPath + "\" & maFolderStructure.Item(i) & "\" & malFilesToUpdate.Item(i)) Then
+                    Return False
+                End If
 
                 miCurrentIndex = i
                 lvListView.Items.Item(i).Checked = True
