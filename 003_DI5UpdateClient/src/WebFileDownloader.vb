@@ -32,12 +32,12 @@ Public Class WebFileDownloader
 				' Set the current file attribute to the filename from URL
 				mCurrentFile = GetFileName(URL)
 				ReDim bBuffer(256)
-				' Open a stream from provided URL destination
-				fStream = New System.IO.FileStream(Location, IO.FileMode.Create, IO.FileAccess.Write)
 				' Create a request to the file we are downloading 
 				wRemote = System.Net.WebRequest.Create(URL)
 				'Set the response value to the file we are downloading
 				wResp = wRemote.GetResponse()
+				' Open a stream from provided URL destination
+				fStream = New System.IO.FileStream(Location, IO.FileMode.Create, IO.FileAccess.Write)
 				'Launches an event to set maximum range of progress bar
 				RaiseEvent FileDownloadSizeObtained(wResp.ContentLength)
 				'Returns the source stream of the file we are downloading
@@ -48,7 +48,7 @@ Public Class WebFileDownloader
 					 fStream.Write(bBuffer, 0, iBytesRead)
 					 iTotalBytesRead += iBytesRead
 					 'Creates event to update progress elsewhere
-					 If wResp.ContentLength < iTotalBytesRead Then
+					 If wResp.ContentLength >= 0 AndAlso wResp.ContentLength < iTotalBytesRead Then
 						  RaiseEvent AmountDownloadedChanged(wResp.ContentLength)
 					 Else
 						  RaiseEvent AmountDownloadedChanged(iTotalBytesRead)
@@ -65,6 +65,12 @@ Public Class WebFileDownloader
 				If Not fStream Is Nothing Then
 					 fStream.Close()
 					 fStream = Nothing
+				End If
+				If Not sChunks Is Nothing Then
+					 sChunks.Close()
+				End If
+				If Not wResp Is Nothing Then
+					 wResp.Close()
 				End If
 				RaiseEvent FileDownloadFailed(ex)
 				Return False
