@@ -72,6 +72,8 @@ Public Class DataGridGlobalTextBoxColumn
 
         Dim bEnable As Boolean = True
         Dim strDisableBrush As New SolidBrush(goGlobalColor)
+        Dim bgBrush As SolidBrush = Nothing
+        Dim bgForeBrush As SolidBrush = Nothing
 
         Dim ev As New DataGridEnableEventArgs(rowNum, _col, bEnable)
         RaiseEvent CheckCellGlobal(Me, ev)
@@ -81,10 +83,13 @@ Public Class DataGridGlobalTextBoxColumn
         ' BackClr is applied to the text brush too, which hides the text. Only ApplyForeClr,
         ' checked next, gives it a separate colour.
         If ev.ApplyBGClr = True Then
-            backBrush = New SolidBrush(System.Drawing.ColorTranslator.FromHtml(ev.BackClr))
-            foreBrush = New SolidBrush(System.Drawing.ColorTranslator.FromHtml(ev.BackClr))
+            bgBrush = New SolidBrush(System.Drawing.ColorTranslator.FromHtml(ev.BackClr))
+            backBrush = bgBrush
+            bgForeBrush = New SolidBrush(System.Drawing.ColorTranslator.FromHtml(ev.BackClr))
+            foreBrush = bgForeBrush
         End If
         If ev.ApplyForeClr = True Then
+            strDisableBrush.Dispose()
             strDisableBrush = New SolidBrush(System.Drawing.ColorTranslator.FromHtml(ev.ForeClr))
             foreBrush = strDisableBrush
         End If
@@ -99,6 +104,7 @@ Public Class DataGridGlobalTextBoxColumn
             Dim rect As New Rectangle(bounds.X + bounds.Width - icon1.Size.Width, bounds.Y, icon1.Size.Width, icon1.Size.Height)
             g.FillRectangle(backBrush, rect)
             g.DrawImage(icon1, rect)
+            icon1.Dispose()
             bounds.X += rect.Width
             bounds.Width -= rect.Width
         Else
@@ -114,6 +120,10 @@ Public Class DataGridGlobalTextBoxColumn
                 g.DrawString(displayText, Me.TextBox.Font, foreBrush, rectTxt, mDrawTxt)
             End If
         End If
+
+        strDisableBrush.Dispose()
+        If bgBrush IsNot Nothing Then bgBrush.Dispose()
+        If bgForeBrush IsNot Nothing Then bgForeBrush.Dispose()
 
         replayed = True
     End Sub
