@@ -60,7 +60,7 @@ Partial Friend Module ExportData
                 End If
 
             Catch exp_print As Exception
-
+                Return ""
             End Try
         ElseIf TypeOf oDataObject Is System.Windows.Forms.ListView Then
             Try
@@ -99,11 +99,11 @@ Partial Friend Module ExportData
                 End If
 
             Catch exp_print As Exception
-
+                Return ""
             End Try
         End If
 
-        ' The path is returned whether or not a write above succeeded.
+        ' The path is returned only when no write above failed.
         Return sXMLFile
 
     End Function
@@ -276,7 +276,7 @@ Partial Friend Module ExportData
 
         Try
             ' Written as UTF-16 (Encoding.Unicode), which the reader must expect.
-            Dim sw As New StreamWriter(sCSVFile, False, System.Text.Encoding.Unicode)
+            Using sw As New StreamWriter(sCSVFile, False, System.Text.Encoding.Unicode)
 
             If TypeOf oDataObject Is Infragistics.Win.UltraWinGrid.UltraGrid Then
                 ' Holds the separator: empty before the first field, then a comma.
@@ -321,7 +321,7 @@ Partial Friend Module ExportData
                         ' written in their default text form.
                         If TypeOf obj Is String Then
                             sw.Write(Chr(34))
-                            sw.Write(obj)
+                            sw.Write(CStr(obj).Replace(CStr(Chr(34)), Chr(34) & Chr(34)))
                             sw.Write(Chr(34))
                         Else
                             sw.Write(obj)
@@ -446,7 +446,9 @@ Partial Friend Module ExportData
                 Next
             End If
             sw.Close()
+            End Using
         Catch ep As Exception
+            Return ""
         End Try
         Return sCSVFile
 
