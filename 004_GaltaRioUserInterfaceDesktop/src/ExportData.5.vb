@@ -147,6 +147,7 @@ Partial Friend Module ExportData
                             iRowIndex2 = 1
                             For iColIndex = 0 To UBound(dlstArrCol) - 1
                                 bGlobalVal = False
+                                sCellValue = ""
 
                                 ' The global flag column is "<key>_Global" if the table has
                                 ' it. Otherwise it falls back to the part of the key before
@@ -320,17 +321,21 @@ Partial Friend Module ExportData
         Try
             ' The workbook is saved in shared access mode under the timestamped name.
             oWBook.SaveAs(sFileName, , , , , , Excel.XlSaveAsAccessMode.xlShared)
-
-            ' The workbook is closed and Excel quit before the references are dropped and the
-            ' wrapper is closed. This lets the Excel process end.
-            oWBook.Close()
-            oExcelApp.Quit()
-            oSheet = Nothing
-            oWBook = Nothing
-            oExcelApp = Nothing
-            oExcel.Close()
         Catch ex As Exception
             ShowErrorMessage(ex)
+        Finally
+            Try
+                ' The workbook is closed and Excel quit before the references are dropped and the
+                ' wrapper is closed. This lets the Excel process end.
+                If oWBook IsNot Nothing Then oWBook.Close(False)
+                oExcelApp.Quit()
+                oSheet = Nothing
+                oWBook = Nothing
+                oExcelApp = Nothing
+                oExcel.Close()
+            Catch ex2 As Exception
+                ShowErrorMessage(ex2)
+            End Try
         End Try
         ' The path is returned even when an error was shown above, so callers should not
         ' assume the file exists.
