@@ -138,6 +138,7 @@ Partial Module ExportData
                             StreamWriter_HTM.Write("<TD>")
                             StreamWriter_HTM.WriteLine()
                             bColorFont = False
+                            sPDataValue = ""
 
 
                             If aVoiMain IsNot Nothing Then
@@ -244,14 +245,17 @@ Partial Module ExportData
                 StreamWriter_HTM.Close()
 
             Catch ex As Exception
-                '' DONOTHING
+                ' Release the file and return an empty path so the caller sees the export failed.
+                If StreamWriter_HTM IsNot Nothing Then StreamWriter_HTM.Close()
+                Return ""
             End Try
 
         ElseIf TypeOf oDataObject Is ListView Then
 
+            Dim streamWriter_HTML As System.IO.StreamWriter = Nothing
             Try
 
-                Dim streamWriter_HTML As New System.IO.StreamWriter(sHTMLFilePath, False, System.Text.Encoding.UTF8)
+                streamWriter_HTML = New System.IO.StreamWriter(sHTMLFilePath, False, System.Text.Encoding.UTF8)
                 Dim lv As ListView = CType(oDataObject, ListView)
                 Dim lvi As ListViewItem
                 Dim lvs As ListViewItem.ListViewSubItem
@@ -322,7 +326,9 @@ Partial Module ExportData
                 streamWriter_HTML.Close()
 
             Catch ex As Exception
-                '' DONOTHING
+                ' Release the file and return an empty path so the caller sees the export failed.
+                If streamWriter_HTML IsNot Nothing Then streamWriter_HTML.Close()
+                Return ""
             End Try
         End If
 
