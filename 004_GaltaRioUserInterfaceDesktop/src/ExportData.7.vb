@@ -34,7 +34,7 @@ Partial Friend Module ExportData
         If goUserSelection.Sort.Length > 0 Then
             ' The Sort string is non-empty here, so ar holds at least one entry.
             ar = Split(goUserSelection.Sort, ",", -1)
-            ' aSort and oXlSortOrder hold one key range and one order per entry in ar, in the
+            ' aSort and oXlSortOrder hold a key range and an order for each entry in ar, in the
             ' same order.
             ReDim aSort(UBound(ar))
             ReDim oXlSortOrder(UBound(ar))
@@ -47,11 +47,13 @@ Partial Friend Module ExportData
                (ar(0).ToLower.Contains("indicator_name") And ar(1).ToLower.Contains("unit_name") Or ar(1).ToLower.Contains("indicator_name") And ar(0).ToLower.Contains("unit_name")) Then
                 ' do nothing when goes for sort when sorting on indicator name and unit name
             Else
+                ar = Filter(ar, "indicator_name", False, CompareMethod.Text)
+                ar = Filter(ar, "unit_name", False, CompareMethod.Text)
                 For j = 0 To UBound(ar)
                     k = Excel.XlSortOrder.xlAscending
                     ' The entry is lowercased here, so the Select Case below compares against
                     ' lowercased names.
-                    ar(j) = Replace(ar(j).ToLower, " asc", "")
+                    ar(j) = Replace(Trim(ar(j)).ToLower, " asc", "")
 
                     ' An entry is ascending unless it contains "desc".
                     If InStr(1, ar(j).ToLower, "desc") > 0 Then
