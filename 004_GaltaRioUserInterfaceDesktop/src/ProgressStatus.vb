@@ -1,5 +1,6 @@
 Imports System.Windows.Forms
 Imports System.Drawing
+Imports System.Runtime.InteropServices
 
 ''' <summary>
 ''' Status bar that can overlay up to two progress bars on chosen panels.
@@ -9,6 +10,11 @@ Public Class ProgressStatus
 
     Public progressBar As ProgressBar
     Public progressBar1 As ProgressBar
+    Private _soundIcon As Icon
+
+    <DllImport("user32.dll")> _
+    Private Shared Function DestroyIcon(ByVal hIcon As IntPtr) As Boolean
+    End Function
 
     Public Sub New()
         ' -1 means no panel has a progress bar yet.
@@ -83,7 +89,15 @@ Public Class ProgressStatus
                     bitMp = CType(goFrmMain.picMuteSound.Image, Bitmap)
                 End If
 
-                goStatusBar.Panels(4).Icon = System.Drawing.Icon.FromHandle(bitMp.GetHicon())
+                Dim hIcon As IntPtr = bitMp.GetHicon()
+                Dim oldIcon As Icon = _soundIcon
+                Using tmpIcon As Icon = System.Drawing.Icon.FromHandle(hIcon)
+                    _soundIcon = CType(tmpIcon.Clone(), Icon)
+                End Using
+                ' user32 exists on Windows only; under Mono the icon handle is not a Win32 one.
+                If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIcon(hIcon)
+                goStatusBar.Panels(4).Icon = _soundIcon
+                If oldIcon IsNot Nothing Then oldIcon.Dispose()
             End If
 
         Catch ex As Exception
