@@ -40,6 +40,8 @@ Public Class frmArea
     ''' True while lstAvl shows search results.
     ''' </summary>
     Private mbSearchOn As Boolean
+    Private moMapCursor As Cursor
+    Private moToolTip As ToolTip
 
     'Colors from ini file specific to this form
     Private moMapCanvasClr As Color
@@ -188,9 +190,12 @@ Public Class frmArea
         End If
 
 
+        Dim sAreaIDs As String = ""
         For Each moDVA As DataRowView In moDV
+            sAreaIDs &= "," & moDVA.Item("Area_ID").ToString
             AddToList(True, moDVA.Item("Area_Nid").ToString, moDVA.Item("Area_Name").ToString, CBool(moDVA.Item("Area_Global").ToString), moDVA.Item("Area_ID").ToString, CInt(moDVA.Item("Area_Level")), True, False)
         Next
+        If sAreaIDs.Length > 0 Then SetMapSelections(Mid(sAreaIDs, 2))
 
         ' Rebuilt from the list afterwards, so goUserSelection.Areas holds NIds in the order of
         ' lstSel.
@@ -226,6 +231,7 @@ Public Class frmArea
                 bIndicator = frmA.Indicator
                 bTime = frmA.Time
                 If Not frmA.Continue Then
+                    frmA.Dispose()
                     Exit Sub
                 End If
                 frmA.Dispose()
@@ -250,6 +256,7 @@ Public Class frmArea
                 ' goUserSelection.Areas are emptied, and bAddSuccess True then makes AddToList
                 ' skip its duplicate check.
                 lstSel.Items.Clear()
+                SetMapSelections("", True)
 
                 'Delete user selection of Areas from the Selected listview and from goUserSelection
                 goUserSelection.Areas = ""
@@ -424,6 +431,13 @@ Public Class frmArea
         End Select
     End Sub
 #Region "Map"
+    Private Sub SetMapCursor(ByVal sFile As String)
+        Dim oOld As Cursor = moMapCursor
+        moMapCursor = New Cursor(gsFldrMapImages + sFile)
+        picMap.Cursor = moMapCursor
+        If oOld IsNot Nothing Then oOld.Dispose()
+    End Sub
+
     Private Sub SetMapHighlighter()
         eMapFunction = MapFunction.MapSelect
 
@@ -433,7 +447,7 @@ Public Class frmArea
         DI5_ToolBar2.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.HighLight_Highlight_Pointer) = True
 
         ' The cursor file is loaded from gsFldrMapImages each time a mode is set.
-        picMap.Cursor = New Cursor(gsFldrMapImages + "\Select_to_highlight.CUR")
+        SetMapCursor("\Select_to_highlight.CUR")
     End Sub
 
     Private Sub DI5_ToolBar2_DI_ToolBar_Button_Clicked(ByVal iButtonLocation As Integer) Handles DI5_ToolBar2.DI_ToolBar_Button_Clicked
@@ -460,7 +474,7 @@ Public Class frmArea
                     'Uncheck other buttons
                     UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.App_RubberZoom)
 
-                    picMap.Cursor = New Cursor(gsFldrMapImages + "\Zoom_rubber.CUR")
+                    SetMapCursor("\Zoom_rubber.CUR")
                 Else
                     'Set Map highlighter
                     SetMapHighlighter()
@@ -473,7 +487,7 @@ Public Class frmArea
                     'Uncheck other buttons
                     UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.App_ZoomIn)
 
-                    picMap.Cursor = New Cursor(gsFldrMapImages + "\Zoom_in.CUR")
+                    SetMapCursor("\Zoom_in.CUR")
                 Else
                     'Set Map highlighter
                     SetMapHighlighter()
@@ -486,7 +500,7 @@ Public Class frmArea
                     'Uncheck other buttons
                     UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.App_ZoomOut)
 
-                    picMap.Cursor = New Cursor(gsFldrMapImages + "\Zoom_out.CUR")
+                    SetMapCursor("\Zoom_out.CUR")
                 Else
                     'Set Map highlighter
                     SetMapHighlighter()
@@ -499,7 +513,7 @@ Public Class frmArea
                     'Uncheck other buttons
                     UncheckAllBut(DI5_ToolBar.clsButton.ButtonTypes.App_Pan)
 
-                    picMap.Cursor = New Cursor(gsFldrMapImages + "\pan_up.cur")
+                    SetMapCursor("\pan_up.cur")
                 Else
                     'Set Map highlighter
                     SetMapHighlighter()
@@ -565,7 +579,7 @@ Public Class frmArea
             PanelRB.Visible = True
             PanelRB.BringToFront()
         ElseIf eMapFunction = MapFunction.Pan Then
-            picMap.Cursor = New Cursor(gsFldrMapImages + "\pan_down.cur")
+            SetMapCursor("\pan_down.cur")
         End If
     End Sub
 
@@ -627,7 +641,7 @@ Public Class frmArea
             picMap.Refresh()
         ElseIf eMapFunction = MapFunction.Pan Then
             moMap.Pan(mi_MouseX, mi_MouseY, e.X, e.Y)
-            picMap.Cursor = New Cursor(gsFldrMapImages + "\pan_up.cur")
+            SetMapCursor("\pan_up.cur")
             picMap.Refresh()
         ElseIf eMapFunction = MapFunction.MapSelect Then
             Map_Select_UnSelect(e)
@@ -800,6 +814,7 @@ Public Class frmArea
                     ' list_DoubleClick, so goUserSelection.Areas and the counts are updated the
                     ' same way as for a double click.
                     If lstSel.Items(i).Tag = iArNid Then
+                        lstSel.SelectedItems.Clear()
                         lstSel.Items(i).Selected = True
                         list_DoubleClick(lstSel, Nothing)
                         Exit For
@@ -969,9 +984,9 @@ Public Class frmArea
                         End If
 
                         Me.Cursor = Cursors.Default
-
-                        .Dispose()
                     End If
+
+                    .Dispose()
                 End With
 
             Case 5  'view information
@@ -1049,9 +1064,10 @@ Public Class frmArea
         Dim lsLevel As String
         Dim oLstItem As System.Windows.Forms.ListViewItem
 
-        ' The dragged data is read from its first format. lstAvl_ItemDrag supplies the
-        ' SelectedListViewItemCollection of lstAvl.
-        oColl = e.Data.GetData(e.Data.GetFormats()(0), True)
+        ' The dragged data is read as the SelectedListViewItemCollection of lstAvl that
+        ' lstAvl_ItemDrag supplies. Other data is ignored.
+        oColl = TryCast(e.Data.GetData(GetType(System.Windows.Forms.ListView.SelectedListViewItemCollection)), System.Windows.Forms.ListView.SelectedListViewItemCollection)
+        If oColl Is Nothing Then Exit Sub
 
         For Each oLstItem In oColl
             LsID = oLstItem.Tag.ToString
@@ -1277,7 +1293,8 @@ Public Class frmArea
         Call SetLabelPanel(lblPanSel, "SELECTED", "")
 
         'Set tooltip for buttons 
-        Dim tol_Tooptip As New ToolTip()
+        If moToolTip Is Nothing Then moToolTip = New ToolTip()
+        Dim tol_Tooptip As ToolTip = moToolTip
 
         tol_Tooptip.SetToolTip(cmdSelectAll, GetLngStringValue(XmlDocIni, "SELECTALL"))
         tol_Tooptip.SetToolTip(btntrautoselect, GetLngStringValue(XmlDocIni, "AUTOSELECT"))
@@ -1552,8 +1569,8 @@ Public Class frmArea
                 If lstSel.Items.Count > 0 Then iScroll = SystemInformation.VerticalScrollBarWidth
 
                 lstSel.Columns(0).Width = pnlSel.Width / 2 - 20
-                lstSel.Columns(1).Width = pnlAvl.Width / 4 + 30
-                lstSel.Columns(2).Width = pnlAvl.Width / 4 - 10 - iScroll
+                lstSel.Columns(1).Width = pnlSel.Width / 4 + 30
+                lstSel.Columns(2).Width = pnlSel.Width / 4 - 10 - iScroll
             End If
         Catch ex As Exception
 
