@@ -39,7 +39,7 @@ Partial Class frmAutoselect
            '
            Me.chkArea.Checked = True
            Me.chkArea.CheckState = System.Windows.Forms.CheckState.Checked
-           Me.chkArea.Location = New System.Drawing.Point(24, 72)
+           Me.chkArea.Location = New System.Drawing.Point(24, 80)
            Me.chkArea.Name = "chkArea"
            Me.chkArea.Size = New System.Drawing.Size(232, 24)
            Me.chkArea.TabIndex = 2
@@ -49,7 +49,7 @@ Partial Class frmAutoselect
            '
            Me.chkTime.Checked = True
            Me.chkTime.CheckState = System.Windows.Forms.CheckState.Checked
-           Me.chkTime.Location = New System.Drawing.Point(112, 56)
+           Me.chkTime.Location = New System.Drawing.Point(24, 56)
            Me.chkTime.Name = "chkTime"
            Me.chkTime.Size = New System.Drawing.Size(198, 24)
            Me.chkTime.TabIndex = 1
