@@ -144,7 +144,7 @@ Partial Public Class frmCalculates
 				If IsNumeric(arrDate(0)) And IsNumeric(arrDate(1)) And IsNumeric(arrDate(2)) Then
 					If CInt(arrDate(1)) < 1 Or CInt(arrDate(1)) > 12 Then Return False
 					If CInt(arrDate(2)) < 1 Then Return False
-					Select Case CInt(arrDate(2))
+					Select Case CInt(arrDate(1))
 						Case Is = 1, 3, 5, 7, 8, 10, 12
 							If CInt(arrDate(2)) > 31 Then Return False
 						Case Is = 4, 6, 9, 11
@@ -193,7 +193,7 @@ Partial Public Class frmCalculates
 				If IsNumeric(arrDate(0)) And IsNumeric(arrDate(1)) And IsNumeric(arrDate(2)) Then
 					If CInt(arrDate(1)) < 1 Or CInt(arrDate(1)) > 12 Then Return False
 					If CInt(arrDate(2)) < 1 Then Return False
-					Select Case CInt(arrDate(2))
+					Select Case CInt(arrDate(1))
 						Case Is = 1, 3, 5, 7, 8, 10, 12
 							If CInt(arrDate(2)) > 31 Then Return False
 						Case Is = 4, 6, 9, 11
@@ -215,7 +215,7 @@ Partial Public Class frmCalculates
 				If IsNumeric(arrDate(0)) And IsNumeric(arrDate(1)) And IsNumeric(arrDate(2)) Then
 					If CInt(arrDate(1)) < 1 Or CInt(arrDate(1)) > 12 Then Return False
 					If CInt(arrDate(2)) < 1 Then Return False
-					Select Case CInt(arrDate(2))
+					Select Case CInt(arrDate(1))
 						Case Is = 1, 3, 5, 7, 8, 10, 12
 							If CInt(arrDate(2)) > 31 Then Return False
 						Case Is = 4, 6, 9, 11
@@ -320,6 +320,7 @@ Partial Public Class frmCalculates
 						End If
 						System.IO.File.Copy(sNewName, sNewDB)
 					Catch ex As Exception
+						MessageBox.Show(ex.Message)
 					End Try
 				End If
 				moExcel.Close()
