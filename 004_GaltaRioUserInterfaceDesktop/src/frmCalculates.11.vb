@@ -488,9 +488,9 @@ Partial Public Class frmCalculates
 				moDESheetInfo.Unit = txt6_2_Unit.Text
 			End If
 		ElseIf meWizardType = WizardType.SubTotal Then
-			' The subtotal reads its indicator from the first available item, not from the
-			' selected list.
-			sTmpIndicator = lv4_1_Available.Items(0).Tag.ToString().Split("_"c)(0)
+			' The subtotal reads its indicator from the first selected item, the same one
+			' that names the indicator above.
+			sTmpIndicator = lv4_1_Selected.Items(0).Tag.ToString().Split("_"c)(0)
 			oDV = ExecuteMethod("Data_GetUniqueList", Queries.SelectionType.IUList)
 			oDV.RowFilter = "Indicator_NId=" + sTmpIndicator
 			If (oDV.Count > 0) Then
