@@ -435,9 +435,12 @@ Partial Public Class frmCalculates
             oResultSheet = Nothing
             oWorkBook = Nothing
         Catch ex As Exception
-            ' Any failure stops the fill where it is and is only written to the console. The
-            ' Finally still restores the cursor.
+            ' Any failure stops the fill where it is, is written to the console and shown to
+            ' the user. The Finally still restores the cursor.
             System.Console.Write(ex.Message)
+            moStatusBar.progressBar.Visible = False
+            moStatusBar.progressBar1.Visible = False
+            MessageBox.Show(ex.Message)
         Finally
             Me.Cursor = Cursors.Default
         End Try
