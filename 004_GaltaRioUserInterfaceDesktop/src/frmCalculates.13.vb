@@ -180,9 +180,8 @@ Partial Public Class frmCalculates : Inherits RTLForm
 
             For lRow = 0 To strArrListAreaID.Count - 1
                 dtv = CType(ExecuteMethod("GetElementDetails", strArrListAreaID(lRow), 1, 3), DataView)
-                moDESheetInfo.Subgroup(lRow) = dtv(0)("Subgroup_Val")
-
                 If dtv.Count > 0 Then
+                    moDESheetInfo.Subgroup(lRow) = dtv(0)("Subgroup_Val")
                     moDESheetInfo.SubgroupGUID(lRow) = dtv(0)("Subgroup_Val_GId")
                 Else
                     moDESheetInfo.SubgroupGUID(lRow) = System.Guid.NewGuid.ToString
