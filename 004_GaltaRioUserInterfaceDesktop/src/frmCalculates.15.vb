@@ -417,9 +417,12 @@ Partial Public Class frmCalculates
             wsCompositeIndex = Nothing
             wbLogExcel = Nothing
         Catch ex As Exception
-            ' Exceptions are only written to the console and not rethrown, so the workbook may be
-            ' left partly filled.
+            ' Exceptions are written to the console and shown to the user but not rethrown, so the
+            ' workbook may be left partly filled.
             Console.Write(ex.Message)
+            moStatusBar.progressBar.Visible = False
+            moStatusBar.progressBar1.Visible = False
+            MessageBox.Show(ex.Message)
         Finally
             ' The cursor is restored whether or not an error occurred.
             Me.Cursor = Cursors.Default
