@@ -16,6 +16,7 @@ Partial Public Class frmCalculates
 #Region "Log Excel sheet"
 
     Private Sub FillSubtotalSummaryLog()
+        Dim moExcelWkBk As Object = Nothing
         Try
 
             Me.Cursor = Cursors.WaitCursor
@@ -28,7 +29,6 @@ Partial Public Class frmCalculates
             Dim mAreaDataview As DataView
             Dim mTSDataview As DataView
             Dim mTSDataviewFilter As DataView
-            Dim moExcelWkBk As Object
 
             Dim arrHstSubgroup As Object
 
@@ -549,8 +549,18 @@ Partial Public Class frmCalculates
             moExcelWkBk = Nothing
 
         Catch ex As Exception
-            ' Failures are only written to the console; the Finally still restores the cursor.
+            ' Failures are written to the console and shown to the user; the Finally still restores the cursor.
             Console.Write(ex.Message)
+            moStatusBar.progressBar.Visible = False
+            moStatusBar.progressBar1.Visible = False
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            If moExcelWkBk IsNot Nothing Then
+                Try
+                    moExcelWkBk.Close(False)
+                Catch
+                End Try
+                moExcelWkBk = Nothing
+            End If
         Finally
             Me.Cursor = Cursors.Default
         End Try
