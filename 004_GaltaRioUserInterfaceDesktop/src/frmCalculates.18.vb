@@ -167,8 +167,8 @@ Partial Public Class frmCalculates
                 ' dvDataView is reused here because the area data has already been copied into
                 ' the arrays.
                 dvDataView = ExecuteMethod("GetElementDetails", arlSubgroup(i), 1, 3)
-                moDESheetInfo.Subgroup(i) = dvDataView(0)("Subgroup_Val")
                 If dvDataView.Count > 0 Then
+                    moDESheetInfo.Subgroup(i) = dvDataView(0)("Subgroup_Val")
                     moDESheetInfo.SubgroupGUID(i) = dvDataView(0)("Subgroup_Val_GId")
                 Else
                     moDESheetInfo.SubgroupGUID(i) = System.Guid.NewGuid.ToString()
@@ -296,9 +296,12 @@ Partial Public Class frmCalculates
             oE2 = Nothing
             oWkB = Nothing
         Catch ex As Exception
-            ' Failures are only written to the console. The cursor is still restored in
-            ' Finally.
+            ' Failures are written to the console and shown to the user. The cursor is still
+            ' restored in Finally.
             Console.Write(ex.Message)
+            moStatusBar.progressBar.Visible = False
+            moStatusBar.progressBar1.Visible = False
+            MsgBox(ex.Message)
 
         Finally
             Me.Cursor = Cursors.Default
