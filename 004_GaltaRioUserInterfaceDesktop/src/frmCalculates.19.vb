@@ -82,10 +82,12 @@ Partial Public Class frmCalculates
     End If
 
     lcFormulaChar = txt6_1_Formula.Text.Trim.ToCharArray
-    If (Index = -1) OrElse (Index > lcFormulaChar.Length - 1) Then
-      Index = lcFormulaChar.Length - 1
+    If (Index = -1) OrElse (Index > lcFormulaChar.Length) Then
+      Index = lcFormulaChar.Length
+    ElseIf (Index = 0) Then
+      Return True
     End If
-    For liCtr As Integer = Index To 0 Step -1
+    For liCtr As Integer = Index - 1 To 0 Step -1
       If (lcFormulaChar(liCtr) = " ") Then
       Else
         lsLastOperator = lcFormulaChar(liCtr)
