@@ -310,8 +310,11 @@ Partial Public Class frmCalculates
 
 
         Catch ex As Exception
-            ' Errors are only written to the console. The cursor is still restored in Finally.
+            ' Errors are written to the console and shown to the user. The cursor is still restored in Finally.
             Console.Write(ex.Message)
+            moStatusBar.progressBar.Visible = False
+            moStatusBar.progressBar1.Visible = False
+            MessageBox.Show(ex.Message, msLangugeString.VAR_WIZARD_NAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             Me.Cursor = Cursors.Default
         End Try
