@@ -239,6 +239,7 @@ Partial Public Class frmData
         Dim dvSubgrp As DataView
         Dim drSubgrp As DataRowView
         Dim strSelVal As String
+        Dim oldImage As System.Drawing.Image = btnSGInd.Image
         Me.Cursor = Cursors.WaitCursor
         'Hide Indicator
         If btnSGInd.Tag = "I_SHOW" Then
@@ -250,6 +251,7 @@ Partial Public Class frmData
             mbSGHideInd = False
             btnSGInd.Image = System.Drawing.Image.FromFile(gsFldrCommonImages & "IND_down.png")
         End If
+        If oldImage IsNot Nothing Then oldImage.Dispose()
 
         'Re-sets the user selection
         goUserSelection.FilterBySubgroup = mbSGHideInd
@@ -406,13 +408,13 @@ Partial Public Class frmData
 
         iRecordCount = giRecordCount
         objWhatSheet = New frmTable1
-
+        objWhatSheet.Dispose()
         objWhatSheet = New frmTable1
 
         objWhatSheet.IncludeDenominator = mnuDenominator.Checked
 
         objWhatSheet.ShowDialog()
-
+        objWhatSheet.Dispose()
         objWhatSheet = Nothing
         giRecordCount = iRecordCount
     End Sub
@@ -625,10 +627,11 @@ Partial Public Class frmData
                 msComments_ProfileNId = UctNotes11.di_prp_ProfileNId
             End If
 
-            ' Any exception from reading the settings or applying the filter is discarded, so
-            ' neither shows a message.
+            ' Any exception from reading the settings or applying the filter is shown to the
+            ' user as an error message.
             ApplyFilterCondition()
         Catch ex As Exception
+            ShowErrorMessage(ex)
         End Try
     End Sub
 
