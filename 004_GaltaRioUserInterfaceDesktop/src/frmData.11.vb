@@ -18,8 +18,7 @@ Partial Public Class frmData
 #Region "Daily footnoting/comments project "
     ''' <summary>
     ''' Rebuilds the icon on each data_value cell from the notes-filtered view. On an empty
-    ''' grid, Rows(0) throws and the empty Catch ends the method with no icons changed, as it
-    ''' does for any other exception.
+    ''' grid no icons are changed. Any exception ends the method and its message is shown.
     ''' </summary>
     Private Sub DisplayFilteredImages(Optional ByVal ds As DataSet = Nothing)
         Try
@@ -36,7 +35,7 @@ Partial Public Class frmData
             ds.Tables.Add(dv.ToTable())
             ' Only the first row is checked: the whole grid is walked either as a tree or as
             ' flat rows.
-            If dgdata.Rows(0).IsExpandable Then
+            If dgdata.Rows.Count > 0 AndAlso dgdata.Rows(0).IsExpandable Then
                 For i As Integer = 0 To dgdata.Rows.Count - 1
                     DisplayNote(dgdata.Rows(i), ds)
                 Next
@@ -87,6 +86,7 @@ Partial Public Class frmData
             End If
             ds.Dispose()
         Catch ex As Exception
+            MsgBox(ex.Message)
 
         End Try
     End Sub
@@ -157,7 +157,7 @@ Partial Public Class frmData
                                  IIf(gsDX_Type = "DXN", False, True))
 
                 ds.Tables.Add(dv.ToTable())
-                If dgdata.Rows(0).IsExpandable Then
+                If dgdata.Rows.Count > 0 AndAlso dgdata.Rows(0).IsExpandable Then
                     For i As Integer = 0 To dgdata.Rows.Count - 1
                         DisplayNote(dgdata.Rows(i), ds)
                     Next
@@ -188,6 +188,7 @@ Partial Public Class frmData
                 ds.Dispose()
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
 
         End Try
     End Sub
