@@ -49,7 +49,7 @@ Partial Public Class frmData
                     odvwData = [Global].ExecuteMethod("AvailableDataView_Fast", True)
                     ' The capacity is only a starting size. For example, 40 rows reserve 199
                     ' characters, and the builder grows past that as needed.
-                    osbData = New StringBuilder("", (5 * odvwData.Count) - 1)
+                    osbData = New StringBuilder("", Math.Max(0, (5 * odvwData.Count) - 1))
                     For iCount = 0 To odvwData.Count - 1
                         osbData.Append(odvwData.Item(iCount)(0) & ",")
                     Next
@@ -317,12 +317,12 @@ Partial Public Class frmData
 
                     End If
                 Next
-                odvwArea.Dispose()
-                odvwInd.Dispose()
-                odvwSG_Val.Dispose()
-                odvwUnit.Dispose()
-                odvwTime.Dispose()
-                odvwIndicator.Dispose()
+                If odvwArea IsNot Nothing Then odvwArea.Dispose()
+                If odvwInd IsNot Nothing Then odvwInd.Dispose()
+                If odvwSG_Val IsNot Nothing Then odvwSG_Val.Dispose()
+                If odvwUnit IsNot Nothing Then odvwUnit.Dispose()
+                If odvwTime IsNot Nothing Then odvwTime.Dispose()
+                If odvwIndicator IsNot Nothing Then odvwIndicator.Dispose()
                 [Global].gbChangeDataview = False
             End If
 
@@ -464,7 +464,7 @@ Partial Public Class frmData
                 End If
 
             End If
-            odvData.Dispose()
+            If odvData IsNot Nothing Then odvData.Dispose()
 
             If Not mdtNotes Is Nothing Then
                 mdtNotes.Dispose()
