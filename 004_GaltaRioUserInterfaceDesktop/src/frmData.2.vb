@@ -15,6 +15,9 @@ Partial Public Class frmData
 
     'Variable for showing hiding IUS selection panel in Data view
 
+    'Tooltip set up by ApplyLanguageSettings, kept so the next call can release it
+    Private mLanguageToolTip As ToolTip
+
 #End Region
 
 #Region "Controls"
@@ -215,7 +218,9 @@ Partial Public Class frmData
 
             ' The four select and remove buttons of the unit, source and subgroup lists share
             ' the same four translation keys.
+            If mLanguageToolTip IsNot Nothing Then mLanguageToolTip.Dispose()
             Dim lToolTip As New ToolTip
+            mLanguageToolTip = lToolTip
 
             With lToolTip
                 .SetToolTip(btnUnitRemove, GetLngStringValue(xmlDoc, "REMOVEHIGHLIGHTED"))
@@ -318,25 +323,25 @@ Partial Public Class frmData
     ''' not one already flipped, so repeated activations never flip an arrow twice.
     ''' </summary>
     Private Sub LoadImages()
-        btnUnitRemove.Image = System.Drawing.Image.FromFile(gsFldrCommonImages & "clear_highlighted.png")
-        btnUnitRemoveAll.Image = System.Drawing.Image.FromFile(gsFldrCommonImages & "clear_all.png")
-        btnunitselect.Image = System.Drawing.Image.FromFile(gsFldrCommonImages & "select_highlighted.png")
-        btnUnitSelectAll.Image = System.Drawing.Image.FromFile(gsFldrCommonImages & "select_all.png")
+        btnUnitRemove.Image = LoadFreshImage(btnUnitRemove.Image, gsFldrCommonImages & "clear_highlighted.png")
+        btnUnitRemoveAll.Image = LoadFreshImage(btnUnitRemoveAll.Image, gsFldrCommonImages & "clear_all.png")
+        btnunitselect.Image = LoadFreshImage(btnunitselect.Image, gsFldrCommonImages & "select_highlighted.png")
+        btnUnitSelectAll.Image = LoadFreshImage(btnUnitSelectAll.Image, gsFldrCommonImages & "select_all.png")
 
-        btnSubgrpRemove.Image = System.Drawing.Image.FromFile(gsFldrCommonImages & "clear_highlighted.png")
-        btnsubgrpremoveall.Image = System.Drawing.Image.FromFile(gsFldrCommonImages & "clear_all.png")
-        btnSubgrpSelect.Image = System.Drawing.Image.FromFile(gsFldrCommonImages & "select_highlighted.png")
-        btnSubgrpSelectAll.Image = System.Drawing.Image.FromFile(gsFldrCommonImages & "select_all.png")
+        btnSubgrpRemove.Image = LoadFreshImage(btnSubgrpRemove.Image, gsFldrCommonImages & "clear_highlighted.png")
+        btnsubgrpremoveall.Image = LoadFreshImage(btnsubgrpremoveall.Image, gsFldrCommonImages & "clear_all.png")
+        btnSubgrpSelect.Image = LoadFreshImage(btnSubgrpSelect.Image, gsFldrCommonImages & "select_highlighted.png")
+        btnSubgrpSelectAll.Image = LoadFreshImage(btnSubgrpSelectAll.Image, gsFldrCommonImages & "select_all.png")
 
-        btnSrcRmv.Image = System.Drawing.Image.FromFile(gsFldrCommonImages & "clear_highlighted.png")
-        btnSrcRmvAll.Image = System.Drawing.Image.FromFile(gsFldrCommonImages & "clear_all.png")
-        btnsrcselect.Image = System.Drawing.Image.FromFile(gsFldrCommonImages & "select_highlighted.png")
-        btnSrcSelAll.Image = System.Drawing.Image.FromFile(gsFldrCommonImages & "select_all.png")
+        btnSrcRmv.Image = LoadFreshImage(btnSrcRmv.Image, gsFldrCommonImages & "clear_highlighted.png")
+        btnSrcRmvAll.Image = LoadFreshImage(btnSrcRmvAll.Image, gsFldrCommonImages & "clear_all.png")
+        btnsrcselect.Image = LoadFreshImage(btnsrcselect.Image, gsFldrCommonImages & "select_highlighted.png")
+        btnSrcSelAll.Image = LoadFreshImage(btnSrcSelAll.Image, gsFldrCommonImages & "select_all.png")
 
-        imgFirst.Image = System.Drawing.Image.FromFile(gsFldrCommonImages & "arrow_first.gif")
-        imgLast.Image = System.Drawing.Image.FromFile(gsFldrCommonImages & "arrow_last.gif")
-        imgNext.Image = System.Drawing.Image.FromFile(gsFldrCommonImages & "arrow_next.gif")
-        imgPrevious.Image = System.Drawing.Image.FromFile(gsFldrCommonImages & "arrow_prev.gif")
+        imgFirst.Image = LoadFreshImage(imgFirst.Image, gsFldrCommonImages & "arrow_first.gif")
+        imgLast.Image = LoadFreshImage(imgLast.Image, gsFldrCommonImages & "arrow_last.gif")
+        imgNext.Image = LoadFreshImage(imgNext.Image, gsFldrCommonImages & "arrow_next.gif")
+        imgPrevious.Image = LoadFreshImage(imgPrevious.Image, gsFldrCommonImages & "arrow_prev.gif")
 
         ' Rotate180FlipNone turns each image half a turn, so arrows such as first and last
         ' point the other way in right-to-left layouts.
@@ -359,6 +364,12 @@ Partial Public Class frmData
             imgPrevious.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
         End If
     End Sub
+
+    Private Shared Function LoadFreshImage(ByVal oldImage As Image, ByVal sPath As String) As Image
+        Dim newImage As Image = System.Drawing.Image.FromFile(sPath)
+        If oldImage IsNot Nothing Then oldImage.Dispose()
+        Return newImage
+    End Function
 
 #End Region
 
