@@ -230,12 +230,15 @@ Partial Public Class frmData
         ' the show state.
         mbSrcHideIUS = False
         btnIUS.Tag = "IUS_SHOW"
+        If btnIUS.Image IsNot Nothing Then btnIUS.Image.Dispose()
         btnIUS.Image = Image.FromFile(gsFldrCommonImages & "IUS_down.png")
         mbUnitHideInd = False
         btnUnitInd.Tag = "I_SHOW"
+        If btnUnitInd.Image IsNot Nothing Then btnUnitInd.Image.Dispose()
         btnUnitInd.Image = Image.FromFile(gsFldrCommonImages & "IND_down.png")
         mbSGHideInd = False
         btnSGInd.Tag = "I_SHOW"
+        If btnSGInd.Image IsNot Nothing Then btnSGInd.Image.Dispose()
         btnSGInd.Image = Image.FromFile(gsFldrCommonImages & "IND_down.png")
 
         ' Reset all the Filters
@@ -385,6 +388,8 @@ Partial Public Class frmData
 
                     Me.Cursor = Cursors.Default
                     m_Frm_ExportOptions.Dispose()
+                Else
+                    m_Frm_ExportOptions.Dispose()
                 End If
 
             Case 5 ' Information
@@ -494,8 +499,8 @@ Partial Public Class frmData
                     Try
                         For Each frm As Form In Me.ParentForm.MdiChildren
                             If Not frm.Name.ToLower = "frmHome".ToLower Then Continue For
-                            CType(frm, frmHome).txtSearch.Text = DI5_ToolBar1.diprop_SearchValue
-                            CType(frm, frmHome).txtSearch_ClassicView.Text = DI5_ToolBar1.diprop_SearchValue
+                            CType(frm, frmHome).txtSearch.Text = sTempSearch
+                            CType(frm, frmHome).txtSearch_ClassicView.Text = sTempSearch
                             Exit For
                         Next
                     Catch ex As Exception
