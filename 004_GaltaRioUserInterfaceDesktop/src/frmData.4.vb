@@ -175,6 +175,7 @@ Partial Public Class frmData
         iIndNID = 0
         iAreaNID = 0
         iSourceNID = 0
+        objfrmInfo.Dispose()
         objfrmInfo = Nothing
 
         goUserSelection.ShowIUS = bIUSFlag
