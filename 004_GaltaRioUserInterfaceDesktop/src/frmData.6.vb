@@ -17,8 +17,8 @@ Partial Public Class frmData
         Dim strCols As String
         Dim iIndex As Integer
         Dim strCol As String
-        ' Any exception, such as a listed name with no matching grid column, ends the styling
-        ' quietly. Columns not yet reached stay hidden.
+        ' An exception for one listed name, such as a name with no matching grid column, skips
+        ' that column only. The remaining columns are still styled.
         Try
             loxmlDOC = GetLanguageFile()
 
@@ -85,6 +85,7 @@ Partial Public Class frmData
                 CType(dgdata.DisplayLayout.Bands(0).Columns("Selected").Header, Infragistics.Win.UltraWinGrid.ColumnHeader).Caption = ""
 
                 For Each strCol In marrShowColumns
+                    Try
                     If strCol.ToLower = "source_name" Then
                         strCol = "ic_name"
                         ' The list says source_name but the grid column is ic_name. Its position
@@ -194,6 +195,8 @@ Partial Public Class frmData
                             .DisplayLayout.Bands(0).Columns(strCol).Width = iAvlWidth * 5 / 100
                             CType(.DisplayLayout.Bands(0).Columns(strCol).Header, Infragistics.Win.UltraWinGrid.ColumnHeader).Tag = "DN"
                     End Select
+                    Catch
+                    End Try
                 Next
                 loxmlDOC = Nothing
                 iAvlWidth = 0
@@ -349,8 +352,11 @@ Partial Public Class frmData
 
         Dim oActiveRow As UltraGridRow
 
-        ' The ids are class fields. With no active row, the values from the previous call stay,
-        ' and the sheet opens for that earlier row.
+        ' The ids are class fields. They are cleared first, so with no active row no sheet
+        ' opens.
+        iIndNID = 0
+        iAreaNID = 0
+        iSourceNID = 0
         If Not IsNothing(dgdata.ActiveRow) Then
             oActiveRow = dgdata.ActiveRow
             If Not IsNothing(oActiveRow.Cells) Then
