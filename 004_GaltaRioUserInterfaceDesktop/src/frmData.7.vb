@@ -19,8 +19,8 @@ Partial Public Class frmData
         ' setting yields one empty entry that matches nothing.
         marrShowColumns = Split(gsDataViewCols, ",")
         Dim sCol As String
-        ' The DataTable row is found by the grid row's Index.
-        With CType(dgdata.DataSource, DataTable).Rows(e.Row.Index)
+        ' The DataTable row is found through the grid row's bound list object.
+        With CType(e.Row.ListObject, DataRowView).Row
 
             For Each sCol In marrShowColumns
                 Select Case sCol.ToLower
@@ -186,7 +186,7 @@ Partial Public Class frmData
             End If
 
         Catch ex As Exception
-
+            ShowErrorMessage(ex)
         End Try
     End Sub
 
@@ -227,7 +227,7 @@ Partial Public Class frmData
                 End If
             End If
         Catch ex As Exception
-
+            ShowErrorMessage(ex)
         End Try
 
 
@@ -241,8 +241,8 @@ Partial Public Class frmData
 
         'First currency cell or any cell in the row
 
-        If Not IsNothing(dgdata.ActiveRow) Then
-            With CType(dgdata.DataSource, DataTable).Rows(dgdata.ActiveRow.Index)
+        If Not IsNothing(dgdata.ActiveRow) AndAlso Not IsNothing(dgdata.ActiveRow.ListObject) Then
+            With CType(dgdata.ActiveRow.ListObject, DataRowView).Row
                 iIndNID = CInt(.Item("Indicator_Nid"))
                 iAreaNID = CInt(.Item("Area_Nid"))
                 iSourceNID = CInt(.Item("IC_Nid"))
@@ -430,9 +430,9 @@ Partial Public Class frmData
             'There is no need to call ExecuteQueryTwice if the pagination is not shown as ExecuteQuery returns back all records
             'In case of sort by data_value, we need to get All data records and show them. So execute the query
             Try
-                ' The direction flips on every requery; it starts False, so the first requery is
-                ' ascending.
-                mbDataSortAsc = Not mbDataSortAsc
+                ' The direction flips when the column last fetched ascending is clicked again; any
+                ' other column starts ascending.
+                mbDataSortAsc = (LCase(goUserSelection.Sort) <> LCase(msSortColumnName & " ASC"))
                 'Show wait cursor as this might become time consuming operation
                 Me.Cursor = Cursors.WaitCursor
                 If msSortColumnName <> "" Then
@@ -445,7 +445,8 @@ Partial Public Class frmData
                 End If
                 Me.Cursor = Cursors.Default
             Catch ex As Exception
-
+                Me.Cursor = Cursors.Default
+                ShowErrorMessage(ex)
             End Try
         Else
             'Need to do this as report (other than Stats was not using tht property

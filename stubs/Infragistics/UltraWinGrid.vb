@@ -1560,6 +1560,14 @@ Namespace Infragistics.Win.UltraWinGrid
             End Get
         End Property
 
+        ''' <summary>The data source item the row shows (a DataRowView for a DataTable); Nothing for a group-by row.</summary>
+        Public ReadOnly Property ListObject() As Object
+            Get
+                If Row Is Nothing Then Return Nothing
+                Return Row.DataBoundItem
+            End Get
+        End Property
+
         ''' <summary>The group-by row the row stands in, or Nothing.</summary>
         Public Overridable ReadOnly Property ParentRow() As UltraGridRow
             Get
