@@ -109,7 +109,7 @@ Partial Public Class frmData
     Private Sub dgStats_InitializeRow(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.InitializeRowEventArgs) Handles dgStats.InitializeRow
         'Changes forecolor if value is global
 
-        Dim l_DRow As DataRow = CType(dgStats.DataSource, DataTable).Rows(e.Row.Index)
+        Dim l_DRow As DataRow = CType(e.Row.ListObject, DataRowView).Row
         ' Cells(i) uses the band's column index, not VisiblePosition. So the table's first three
         ' columns must be the indicator, unit and subgroup columns whose global flags are read
         ' below.
@@ -324,7 +324,7 @@ Partial Public Class frmData
             ' Every row goes into the available list. A row also goes into the selected list
             ' unless its ID was removed earlier.
             For Each l_DRaux In l_dv
-                AddSource(False, l_DRaux("Source_NId").ToString(), "", False, "", False, "", False, l_DRaux("IC_Name").ToString(), CBool(l_DRaux("IC_Global").ToString()), True, CInt(IIf(CBool(l_DRaux("RecommendedSource")), Icons_16x16.IMG_IDX_REC_SRC, Icons_16x16.IMG_IDX_INDICATOR)))
+                AddSource(False, l_DRaux("Source_NId").ToString(), "", False, "", False, "", False, l_DRaux("IC_Name").ToString(), CBool(l_DRaux("IC_Global").ToString()), True, CInt(IIf(CBool(IIf(l_DRaux("RecommendedSource").ToString() = "", "False", l_DRaux("RecommendedSource"))), Icons_16x16.IMG_IDX_REC_SRC, Icons_16x16.IMG_IDX_INDICATOR)))
                 lb_Found = False
                 If Not l_SrcDeleted Is Nothing Then
                     For l_Count = 0 To UBound(l_SrcDeleted)
@@ -338,7 +338,7 @@ Partial Public Class frmData
                 End If
 
                 If lb_Found = False Then
-                    AddSource(True, l_DRaux("Source_NId").ToString(), "", False, "", False, "", False, l_DRaux("IC_Name").ToString(), CBool(l_DRaux("IC_Global").ToString()), True, CInt(IIf(CBool(l_DRaux("RecommendedSource")), Icons_16x16.IMG_IDX_REC_SRC, Icons_16x16.IMG_IDX_INDICATOR)))
+                    AddSource(True, l_DRaux("Source_NId").ToString(), "", False, "", False, "", False, l_DRaux("IC_Name").ToString(), CBool(l_DRaux("IC_Global").ToString()), True, CInt(IIf(CBool(IIf(l_DRaux("RecommendedSource").ToString() = "", "False", l_DRaux("RecommendedSource"))), Icons_16x16.IMG_IDX_REC_SRC, Icons_16x16.IMG_IDX_INDICATOR)))
                 End If
             Next
         Else
@@ -442,6 +442,7 @@ Partial Public Class frmData
                 If p_SPGlobal = True AndAlso gbShowGlobalColor = True Then l_lstItem.SubItems(2).ForeColor = goGlobalColor
 
                 l_lstItem.SubItems.Add(p_SourceName)
+                If p_SourceGlobal = True AndAlso gbShowGlobalColor = True Then l_lstItem.SubItems(3).ForeColor = goGlobalColor
             Else
                 l_lstItem.Text = p_SourceName
                 If p_SourceGlobal = True AndAlso gbShowGlobalColor = True Then l_lstItem.SubItems(0).ForeColor = goGlobalColor
