@@ -56,6 +56,7 @@ Partial Public Class frmData
 
         Me.Cursor = Cursors.WaitCursor
 
+        Dim oPrevImage As Image = btnIUS.Image
         If btnIUS.Tag = "IUS_SHOW" Then
             mbSrcHideIUS = True
             btnIUS.Tag = "IUS_HIDE"
@@ -65,6 +66,7 @@ Partial Public Class frmData
             mbSrcHideIUS = False
             btnIUS.Image = Image.FromFile(gsFldrCommonImages & "IUS_down.png")
         End If
+        If Not oPrevImage Is Nothing Then oPrevImage.Dispose()
 
         ' The toggle state is stored in the shared selection so that GetSource and AddSource build
         ' the matching layout.
@@ -455,6 +457,9 @@ Partial Public Class frmData
             ' indicator name is always passed as "", so the item has a single column.
             If p_IndicatorName.Length > 0 Then
                 lvwItem.SubItems.Add(p_UnitName)
+                If p_UnitGlobal = True AndAlso gbShowGlobalColor Then
+                    lvwItem.SubItems(1).ForeColor = goGlobalColor
+                End If
             End If
 
             If p_SelectedList Then
@@ -499,6 +504,7 @@ Partial Public Class frmData
 
         Me.Cursor = Cursors.WaitCursor
 
+        Dim oPrevImage As Image = btnUnitInd.Image
         If btnUnitInd.Tag = "I_SHOW" Then
             mbUnitHideInd = True
             btnUnitInd.Tag = "I_HIDE"
@@ -509,6 +515,7 @@ Partial Public Class frmData
             btnUnitInd.Image = Image.FromFile(gsFldrCommonImages & "IND_down.png")
 
         End If
+        If Not oPrevImage Is Nothing Then oPrevImage.Dispose()
 
         ' The filter flag must be set before GetUnit runs, because GetUnit and AddUnit read it to
         ' choose single or two-column layout.
@@ -551,7 +558,8 @@ Partial Public Class frmData
 
         ' The drop data is the SelectedItems collection that lstUnitAvl_ItemDrag started the drag
         ' with.
-        oItemEnum = CType(e.Data.GetData(e.Data.GetFormats()(0), True), ListView.SelectedListViewItemCollection)
+        oItemEnum = TryCast(e.Data.GetData(e.Data.GetFormats()(0), True), ListView.SelectedListViewItemCollection)
+        If oItemEnum Is Nothing Then Exit Sub
 
         If goUserSelection.FilterByUnit Then
             For Each lvwItem In oItemEnum
