@@ -39,20 +39,22 @@ Public Class frmDataFilters
 #Region "Form Load"
   Private mbHideInd As Boolean
   Private moIUSFilters As DataTable
+  Private msFiltersAtLoad As String
     Private Sub frmDataFilters_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The mode is recovered from the shape of the kept table. Only the indicator-level table
         ' has Indicator_NId. With no table kept, indicator mode is the default.
+        msFiltersAtLoad = goUserSelection.Filters
         If IsNothing(goIUSFilters) OrElse goIUSFilters.Columns.Contains("Indicator_NId") Then
             mbHideInd = False
             ' Tag "I_SHOW" means the grid lists indicators and filters on Indicator_NId. "I_HIDE"
             ' means it lists IUS rows and filters on IUSNId.
             btnShowInd.Tag = "I_SHOW"
-            btnShowInd.Image = Image.FromFile(gsFldrCommonImages & "IUS_normal.png")
+            SetShowIndImage("IUS_normal.png")
 
         Else
             mbHideInd = True
             btnShowInd.Tag = "I_HIDE"
-            btnShowInd.Image = Image.FromFile(gsFldrCommonImages & "IUS_down.png")
+            SetShowIndImage("IUS_down.png")
         End If
         FillComboFilters()
             ActivateForm()
@@ -128,6 +130,7 @@ Public Class frmDataFilters
         If Not IsNothing(moIUSFilters) Then
             goIUSFilters = moIUSFilters
         End If
+        goUserSelection.Filters = msFiltersAtLoad
         mbChangeRequired = False
         Me.Close()
     End Sub
@@ -200,12 +203,12 @@ Public Class frmDataFilters
         If btnShowInd.Tag = "I_SHOW" Then
             mbHideInd = True
             btnShowInd.Tag = "I_HIDE"
-            btnShowInd.Image = Image.FromFile(gsFldrCommonImages & "IUS_down.png")
+            SetShowIndImage("IUS_down.png")
             oToolTip.SetToolTip(btnShowInd, GetLngStringValue(xmlDoc, "SHOW_INDICATOR"))
         Else
             btnShowInd.Tag = "I_SHOW"
             mbHideInd = False
-            btnShowInd.Image = Image.FromFile(gsFldrCommonImages & "IUS_normal.png")
+            SetShowIndImage("IUS_normal.png")
             oToolTip.SetToolTip(btnShowInd, GetLngStringValue(xmlDoc, "SHOW_IUS"))
         End If
         ' Switching level drops the kept table and any ranges typed in it, so FillFilterGrid
@@ -214,6 +217,14 @@ Public Class frmDataFilters
         goIUSFilters = Nothing
         FillFilterGrid()
 
+    End Sub
+
+    Private Sub SetShowIndImage(ByVal sFileName As String)
+        Dim oOldImage As Image = btnShowInd.Image
+        btnShowInd.Image = Image.FromFile(gsFldrCommonImages & sFileName)
+        If Not IsNothing(oOldImage) Then
+            oOldImage.Dispose()
+        End If
     End Sub
 #End Region ' Form Load
 
@@ -264,7 +275,11 @@ Public Class frmDataFilters
                 oToolTip.SetToolTip(btnOk, GetLngStringValue(xmlDoc, "OK"))
                 oToolTip.SetToolTip(btnCancel, GetLngStringValue(xmlDoc, "CANCEL"))
                 oToolTip.SetToolTip(btnReset, GetLngStringValue(xmlDoc, "RESET"))
-                oToolTip.SetToolTip(btnShowInd, GetLngStringValue(xmlDoc, "SHOW_IUS"))
+                If btnShowInd.Tag = "I_HIDE" Then
+                    oToolTip.SetToolTip(btnShowInd, GetLngStringValue(xmlDoc, "SHOW_INDICATOR"))
+                Else
+                    oToolTip.SetToolTip(btnShowInd, GetLngStringValue(xmlDoc, "SHOW_IUS"))
+                End If
             Catch ex As Exception
 
             End Try
