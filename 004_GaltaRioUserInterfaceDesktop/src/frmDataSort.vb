@@ -88,11 +88,11 @@ Public Class frmDataSort
 
     Private Sub lstsortSel_RemoveItems(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSortRemove.Click, lstSortSel.DoubleClick
         Dim liLstLoop As ListViewItem
-        Dim oMousePos As Drawing.Point = Cursor.Position
-        ' Removal is skipped while the pointer's screen X is left of the available panel width
-        ' plus splitter plus 16. This also applies to the button and to the Enter and Delete
-        ' keys, which call this handler.
-        If oMousePos.X < pnlSortAvl.Width + spltSort.Width + 16 Then
+        Dim oMousePos As Drawing.Point = Me.PointToClient(Cursor.Position)
+        ' A double-click removal is skipped while the pointer's X within the form is left of
+        ' the available panel width plus splitter plus 16. The button and the Enter and Delete
+        ' keys, which also call this handler, always remove.
+        If sender Is lstSortSel AndAlso oMousePos.X < pnlSortAvl.Width + spltSort.Width + 16 Then
             Exit Sub
         End If
         For Each liLstLoop In lstSortSel.SelectedItems
@@ -199,7 +199,10 @@ Public Class frmDataSort
         Dim liLstLoop As ListViewItem
         Dim i As Integer
         Dim x As Integer
-        For Each liLstLoop In lstSortSel.SelectedItems
+        Dim aSel(lstSortSel.SelectedItems.Count - 1) As ListViewItem
+        lstSortSel.SelectedItems.CopyTo(aSel, 0)
+        For x = aSel.Length - 1 To 0 Step -1
+            liLstLoop = aSel(x)
             i = lstSortSel.Items.IndexOf(liLstLoop)
             If i < lstSortSel.Items.Count - 1 Then
                 ' The clone goes in at i+2 and the original at i is removed. For example,
@@ -455,8 +458,9 @@ Public Class frmDataSort
         Dim liLstLoop As ListViewItem
 
         ' This reads the SelectedListViewItemCollection that lstsortAvl_ItemDrag hands to
-        ' DoDragDrop, taking the first format the data offers.
-        oSelItems = e.Data.GetData(e.Data.GetFormats()(0), True)
+        ' DoDragDrop. Other dropped data is ignored.
+        oSelItems = TryCast(e.Data.GetData(GetType(ListView.SelectedListViewItemCollection)), ListView.SelectedListViewItemCollection)
+        If oSelItems Is Nothing Then Exit Sub
 
         For Each liLstLoop In oSelItems
             AddSort(True, liLstLoop.Tag.ToString, liLstLoop.Text, False, liLstLoop.SubItems(1).Text)
