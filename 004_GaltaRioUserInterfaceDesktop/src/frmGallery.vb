@@ -132,7 +132,11 @@ Public Class frmGallery
                 ' whole folder tree. An empty search restores the normal tree.
                 If Me.DI5_ToolBar1.diprop_SearchValue.Length > 0 Then
                     Me.trvFolders.Nodes.Clear()
-                    SearchFolder(gsFldrGall, RemoveQuotes(Me.DI5_ToolBar1.diprop_SearchValue))
+                    Try
+                        SearchFolder(gsFldrGall, RemoveQuotes(Me.DI5_ToolBar1.diprop_SearchValue))
+                    Catch ex As Exception
+                        ShowErrorMessage(ex)
+                    End Try
                 Else
                     Me.trvFolders.Nodes.Clear()
                     Me.FillTree(gsFldrGall, Nothing)
@@ -185,8 +189,12 @@ Public Class frmGallery
             Next
 
             'Remove file from the tree
-            trvFolders.Nodes.Remove(trvFolders.SelectedNode)
-            System.IO.File.Delete(sFileName)
+            Try
+                System.IO.File.Delete(sFileName)
+                trvFolders.Nodes.Remove(trvFolders.SelectedNode)
+            Catch ex As Exception
+                ShowErrorMessage(ex)
+            End Try
         End If
     End Sub
 
@@ -417,6 +425,7 @@ Public Class frmGallery
                 'Get name of the file 
                 .ShowDialog()
                 If .sOptionSel.Length = 0 Then
+                    .Dispose()
                     Return False
                 End If
 
@@ -501,10 +510,10 @@ Public Class frmGallery
         Try
 
             If Len(Trim(msCurrentFileName)) > 0 Then
-                If InStr(1, msCurrentFileName.ToLower, "table") > 0 Then
+                If InStr(1, Path.GetFileName(msCurrentFileName).ToLower, "table") > 0 Then
                     SelectAllOnSheet()
                     InsertSlide_PasteClipboard()
-                ElseIf InStr(1, msCurrentFileName.ToLower, "graph") > 0 Then
+                ElseIf InStr(1, Path.GetFileName(msCurrentFileName).ToLower, "graph") > 0 Then
                     Try
                         ' VB "And" evaluates both sides, so the sheet's chart objects are always
                         ' read. The first chart is activated when none is active.
@@ -520,7 +529,7 @@ Public Class frmGallery
                     Catch ex As Exception
                         ShowErrorMessage(ex)
                     End Try
-                ElseIf InStr(1, msCurrentFileName.ToLower, "map") > 0 Then
+                ElseIf InStr(1, Path.GetFileName(msCurrentFileName).ToLower, "map") > 0 Then
                     Try
                         iCount = moExcel.ExcelApp.ActiveSheet.Shapes.count()
                         ' This assumes the shapes are named "Picture 1" to "Picture N". The first
@@ -597,15 +606,15 @@ Public Class frmGallery
         Dim arrAddress As Object
 
         Try
-            ' Find "*" searching backward by columns gives the last filled cell in the rightmost
-            ' used column. Its address such as "$D$12" splits on "$" into "", "D" and "12", so the
-            ' copy covers A1:D12. On an empty sheet Find returns Nothing and the error message is
-            ' shown.
+            ' Find "*" searching backward by columns gives a cell in the rightmost used column, and
+            ' by rows a cell in the last used row. An address such as "$D$12" splits on "$" into "",
+            ' "D" and "12", so the copy covers A1:D12. On an empty sheet Find returns Nothing and the
+            ' error message is shown.
             sRange = moExcel.ExcelApp.ActiveSheet.Cells.Find(What:="*", SearchDirection:=Excel.XlSearchDirection.xlPrevious, Searchorder:=Excel.XlSearchOrder.xlByColumns).Rows.Address
             arrAddress = Split(sRange, "$")
             iStartColumnLetter = arrAddress(1)
 
-            sRange = moExcel.ExcelApp.ActiveSheet.Cells.Find(What:="*", SearchDirection:=Excel.XlSearchDirection.xlPrevious, Searchorder:=Excel.XlSearchOrder.xlByColumns).Rows.Address
+            sRange = moExcel.ExcelApp.ActiveSheet.Cells.Find(What:="*", SearchDirection:=Excel.XlSearchDirection.xlPrevious, Searchorder:=Excel.XlSearchOrder.xlByRows).Rows.Address
             arrAddress = Split(sRange, "$")
             iEndColumnLetter = arrAddress(2)
 
