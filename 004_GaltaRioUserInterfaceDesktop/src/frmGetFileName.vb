@@ -17,6 +17,10 @@ Public Class frmGetFileName
 
     Private msFilename As String = ""
     Private Sub frmGetFileName_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' This replaces the designer text "TemplateF1"; it is empty unless sFileName was set
+        ' before the form was shown.
+        Me.txtFileName.Text = Me.msFilename
+
         Try
             Dim oXmlDoc As Xml.XmlDocument = GetLanguageFile()
             Me.Text = GetLngStringValue(oXmlDoc, msCaptionVariable)
@@ -31,14 +35,10 @@ Public Class frmGetFileName
             oToolTip = Nothing
             oXmlDoc = Nothing
 
-            ' This replaces the designer text "TemplateF1"; it is empty unless sFileName was set
-            ' before the form was shown.
-            Me.txtFileName.Text = Me.msFilename
-
             Me.txtFileName.Focus()
 
         Catch ex As Exception
-
+            System.Diagnostics.Debug.WriteLine(ex.ToString())
         End Try
     End Sub
 
