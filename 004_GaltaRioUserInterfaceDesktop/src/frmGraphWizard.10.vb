@@ -81,17 +81,17 @@ Partial Public Class frmGraphWizard
         Next
 
         'display the contents of the goDataView object in the excel sheet
-        For iTblRow = 1 To goDataView.Rows.Count - 1
+        For iTblRow = 1 To goDataView.Rows.Count
             For iTblCol = 0 To sColumns.Length - 1
                 sFieldName = GetFieldName(sColumns(iTblCol))
-                msTableArr(iTblRow, iTblCol) = goDataView.Rows(iTblRow)(sFieldName)
+                msTableArr(iTblRow, iTblCol) = goDataView.Rows(iTblRow - 1)(sFieldName)
             Next
         Next
 
         '---displaying data in excel steps---
         xlSheet = mxlBook.Sheets(1)
         ' The block starts at row 3, which leaves rows 1 and 2 of the sheet free.
-        xlRange = xlSheet.Range(xlSheet.Cells(3, 1), xlSheet.Cells(3 + goDataView.Rows.Count, sColumns.Length + sRows.Length - 1))
+        xlRange = xlSheet.Range(xlSheet.Cells(3, 1), xlSheet.Cells(3 + goDataView.Rows.Count, sColumns.Length + sRows.Length))
         ' Assigning the 2-D array writes the whole block in one call instead of one interop
         ' call per cell.
         xlRange.Value = msTableArr
