@@ -384,7 +384,7 @@ Partial Public Class frmGraphWizard
         ' When this branch runs, AreaID leaves the row axis for Available. Example: rows
         ' "AreaID,AreaName" become "AreaName" and Available gains "AreaID". Columns are checked
         ' only if this branch is not taken.
-        If msAvlRows.IndexOf("AreaID") > -1 AndAlso msAvlRows.IndexOf("AreaName") Then
+        If msAvlRows.IndexOf("AreaID") > -1 AndAlso msAvlRows.IndexOf("AreaName") > -1 Then
             If msAvl.Length > 0 Then
                 msAvl = msAvl & ","
             End If
@@ -403,7 +403,7 @@ Partial Public Class frmGraphWizard
                     msAvlRows = msAvlRows & arrAxisAvl(iCnt1)
                 End If
             Next
-        ElseIf msAvlCols.IndexOf("AreaID") > -1 AndAlso msAvlCols.IndexOf("AreaName") Then
+        ElseIf msAvlCols.IndexOf("AreaID") > -1 AndAlso msAvlCols.IndexOf("AreaName") > -1 Then
             If msAvl.Length > 0 Then
                 msAvl = msAvl & ","
             End If
@@ -592,7 +592,10 @@ Partial Public Class frmGraphWizard
     Private Sub SortDown(ByVal lst As ListView)
         Dim l As ListViewItem
         Dim iPos As Integer
-        For Each l In lst.SelectedItems
+        Dim arrSel(lst.SelectedItems.Count - 1) As ListViewItem
+        lst.SelectedItems.CopyTo(arrSel, 0)
+        For iSel As Integer = arrSel.Length - 1 To 0 Step -1
+            l = arrSel(iSel)
             iPos = lst.Items.IndexOf(l)
             If iPos < lst.Items.Count - 1 Then
                 lst.Items.Insert(iPos + 2, CType(lst.Items(iPos).Clone(), ListViewItem)).Selected = True
