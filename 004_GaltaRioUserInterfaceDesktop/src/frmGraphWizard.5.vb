@@ -39,6 +39,7 @@ Partial Public Class frmGraphWizard
 
                     itemAdd = False
                     For intCnt As Integer = 0 To lstrSelItems.Items.Count - 1
+                        If lstrSelItems.Items(intCnt).Tag Is Nothing Then Continue For
 
                         If oItem.Tag.ToString.ToUpper.StartsWith("MD_IND_") AndAlso lstrSelItems.Items(intCnt).Tag.ToLower = "indicator" Then
                             itemAdd = True
