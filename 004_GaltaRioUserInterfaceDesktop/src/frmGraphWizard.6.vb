@@ -224,6 +224,7 @@ Partial Public Class frmGraphWizard
 
             Next
         Catch excp As Exception
+            System.Diagnostics.Trace.TraceError(excp.ToString())
         End Try
     End Sub
 
