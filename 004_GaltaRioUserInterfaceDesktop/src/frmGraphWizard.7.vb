@@ -14,15 +14,18 @@ Partial Public Class frmGraphWizard
             With oSheet
                 'Title Font
                 fName = txtTitleFont.Font.Name
-                ' Font.Style is a flag set where Regular is 0, so any other style, such as Italic
-                ' alone (2), turns Bold on further down.
+                ' Font.Style is a flag set where Regular is 0, so each style, such as Italic
+                ' (2), is read from its own flag further down.
                 fStyle = CInt(CInt(txtTitleFont.Font.Style).ToString)
                 fSize = CInt(txtTitleFont.Font.Size)
                 fCBg = System.Drawing.ColorTranslator.ToHtml(txtTitleBGColor.BackColor)
                 fFCol = System.Drawing.ColorTranslator.ToHtml(txtTitleFColor.BackColor)
 
                 .Range(.Cells(1, 1), .Cells(1, 1)).Font.Size = fSize
-                .Range(.Cells(1, 1), .Cells(1, 1)).Font.Bold = CBool(fStyle)
+                .Range(.Cells(1, 1), .Cells(1, 1)).Font.Bold = CBool(fStyle And System.Drawing.FontStyle.Bold)
+                .Range(.Cells(1, 1), .Cells(1, 1)).Font.Italic = CBool(fStyle And System.Drawing.FontStyle.Italic)
+                .Range(.Cells(1, 1), .Cells(1, 1)).Font.Underline = CBool(fStyle And System.Drawing.FontStyle.Underline)
+                .Range(.Cells(1, 1), .Cells(1, 1)).Font.Strikethrough = CBool(fStyle And System.Drawing.FontStyle.Strikeout)
                 .Range(.Cells(1, 1), .Cells(1, 1)).Font.Name = fName
                 ' Excel wants an OLE colour, which stores red in the low byte. Pure red (255,0,0)
                 ' becomes 255.
@@ -37,7 +40,10 @@ Partial Public Class frmGraphWizard
                 fFCol = System.Drawing.ColorTranslator.ToHtml(txtSTitleFColor.BackColor)
 
                 .Range(.Cells(2, 1), .Cells(2, 1)).Font.Size = fSize
-                .Range(.Cells(2, 1), .Cells(2, 1)).Font.Bold = CBool(fStyle)
+                .Range(.Cells(2, 1), .Cells(2, 1)).Font.Bold = CBool(fStyle And System.Drawing.FontStyle.Bold)
+                .Range(.Cells(2, 1), .Cells(2, 1)).Font.Italic = CBool(fStyle And System.Drawing.FontStyle.Italic)
+                .Range(.Cells(2, 1), .Cells(2, 1)).Font.Underline = CBool(fStyle And System.Drawing.FontStyle.Underline)
+                .Range(.Cells(2, 1), .Cells(2, 1)).Font.Strikethrough = CBool(fStyle And System.Drawing.FontStyle.Strikeout)
                 .Range(.Cells(2, 1), .Cells(2, 1)).Font.Name = fName
                 .Range(.Cells(2, 1), .Cells(2, 1)).Interior.Color = System.Drawing.ColorTranslator.ToOle(System.Drawing.ColorTranslator.FromHtml(fCBg))
                 .Range(.Cells(2, 1), .Cells(2, 1)).Font.Color = System.Drawing.ColorTranslator.ToOle(System.Drawing.ColorTranslator.FromHtml(fFCol))
@@ -55,7 +61,10 @@ Partial Public Class frmGraphWizard
                 ' Row headers start at row 6. Rows 3 and 5 are left unformatted.
                 .Range(.Cells(6, 1), .Cells(iRows, iLowRow)).Font.Name = fName
                 .Range(.Cells(6, 1), .Cells(iRows, iLowRow)).Font.Size = fSize
-                .Range(.Cells(6, 1), .Cells(iRows, iLowRow)).Font.Bold = CBool(fStyle)
+                .Range(.Cells(6, 1), .Cells(iRows, iLowRow)).Font.Bold = CBool(fStyle And System.Drawing.FontStyle.Bold)
+                .Range(.Cells(6, 1), .Cells(iRows, iLowRow)).Font.Italic = CBool(fStyle And System.Drawing.FontStyle.Italic)
+                .Range(.Cells(6, 1), .Cells(iRows, iLowRow)).Font.Underline = CBool(fStyle And System.Drawing.FontStyle.Underline)
+                .Range(.Cells(6, 1), .Cells(iRows, iLowRow)).Font.Strikethrough = CBool(fStyle And System.Drawing.FontStyle.Strikeout)
                 .Range(.Cells(6, 1), .Cells(iRows, iLowRow)).Interior.Color = System.Drawing.ColorTranslator.ToOle(System.Drawing.ColorTranslator.FromHtml(fCBg))
                 .Range(.Cells(6, 1), .Cells(iRows, iLowRow)).Font.Color = System.Drawing.ColorTranslator.ToOle(System.Drawing.ColorTranslator.FromHtml(fFCol))
 
@@ -69,7 +78,10 @@ Partial Public Class frmGraphWizard
                 ' The column header row spans every column, including those above the row headers.
                 .Range(.Cells(4, 1), .Cells(4, iColumns)).Font.Name = fName
                 .Range(.Cells(4, 1), .Cells(4, iColumns)).Font.Size = fSize
-                .Range(.Cells(4, 1), .Cells(4, iColumns)).Font.Bold = CBool(fStyle)
+                .Range(.Cells(4, 1), .Cells(4, iColumns)).Font.Bold = CBool(fStyle And System.Drawing.FontStyle.Bold)
+                .Range(.Cells(4, 1), .Cells(4, iColumns)).Font.Italic = CBool(fStyle And System.Drawing.FontStyle.Italic)
+                .Range(.Cells(4, 1), .Cells(4, iColumns)).Font.Underline = CBool(fStyle And System.Drawing.FontStyle.Underline)
+                .Range(.Cells(4, 1), .Cells(4, iColumns)).Font.Strikethrough = CBool(fStyle And System.Drawing.FontStyle.Strikeout)
                 .Range(.Cells(4, 1), .Cells(4, iColumns)).Interior.Color = System.Drawing.ColorTranslator.ToOle(System.Drawing.ColorTranslator.FromHtml(fCBg))
                 .Range(.Cells(4, 1), .Cells(4, iColumns)).Font.Color = System.Drawing.ColorTranslator.ToOle(System.Drawing.ColorTranslator.FromHtml(fFCol))
 
@@ -85,7 +97,10 @@ Partial Public Class frmGraphWizard
                 iLowRow = iLowRow + 1
                 .Range(.Cells(6, iLowRow), .Cells(iRows, iColumns)).Font.Name = fName
                 .Range(.Cells(6, iLowRow), .Cells(iRows, iColumns)).Font.Size = fSize
-                .Range(.Cells(6, iLowRow), .Cells(iRows, iColumns)).Font.Bold = CBool(fStyle)
+                .Range(.Cells(6, iLowRow), .Cells(iRows, iColumns)).Font.Bold = CBool(fStyle And System.Drawing.FontStyle.Bold)
+                .Range(.Cells(6, iLowRow), .Cells(iRows, iColumns)).Font.Italic = CBool(fStyle And System.Drawing.FontStyle.Italic)
+                .Range(.Cells(6, iLowRow), .Cells(iRows, iColumns)).Font.Underline = CBool(fStyle And System.Drawing.FontStyle.Underline)
+                .Range(.Cells(6, iLowRow), .Cells(iRows, iColumns)).Font.Strikethrough = CBool(fStyle And System.Drawing.FontStyle.Strikeout)
                 .Range(.Cells(6, iLowRow), .Cells(iRows, iColumns)).Interior.Color = System.Drawing.ColorTranslator.ToOle(System.Drawing.ColorTranslator.FromHtml(fCBg))
                 .Range(.Cells(6, iLowRow), .Cells(iRows, iColumns)).Font.Color = System.Drawing.ColorTranslator.ToOle(System.Drawing.ColorTranslator.FromHtml(fFCol))
 
