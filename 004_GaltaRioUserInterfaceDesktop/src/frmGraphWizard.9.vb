@@ -197,7 +197,7 @@ Partial Public Class frmGraphWizard
             End If
             ' Only fixed columns 0 to 8 take a language-file heading here. Metadata headings
             ' were written above.
-            If liCol < 9 Then
+            If liCol < 9 AndAlso liCol <= liMaxCol Then
                 asStringArray(0, liCol) = lColValue
             End If
             SetLocalProgressbar(moStatusBar.progressBar1, 1, goDataView.Rows.Count)
@@ -215,7 +215,7 @@ Partial Public Class frmGraphWizard
             Next
 
             Dim liNotesCount As Integer = 0
-            If (liCol = 8) And gbNotesExists = True Then  'Column is 'Comments' i.e Notes 
+            If (liCol = 8) And gbNotesExists = True And liCol <= liMaxCol Then  'Column is 'Comments' i.e Notes 
                 Dim DVNotes As New DataView()
                 Dim vSplitter As String = " "
                 DVNotes = goDataView.DefaultView
@@ -507,7 +507,7 @@ Partial Public Class frmGraphWizard
 
         ' Orders columns left to right within the block that starts at row 4 and column
         ' lstRows.Items.Count + 1.
-        Dim theSortOrder1 As Object = objDataSheet.Range(objDataSheet.Cells(4, lstRows.Items.Count + 1), objDataSheet.Cells(liWorkSourceRows + 1, lFirstRow))
+        Dim theSortOrder1 As Object = objDataSheet.Range(objDataSheet.Cells(4, lstRows.Items.Count + 1), objDataSheet.Cells(liWorkSourceRows + 4, lFirstRow))
         theSortOrder1.Sort( _
            Key1:=theSortOrder1, Order1:=Excel.XlSortOrder.xlAscending, _
            Header:=Excel.XlYesNoGuess.xlGuess, OrderCustom:=1, MatchCase:=False, _
