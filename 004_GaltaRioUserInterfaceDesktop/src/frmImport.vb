@@ -274,7 +274,8 @@ Partial Public Class frmImport
 				oDs.Dispose()
 			End If
 		Catch ex As Exception
-
+			Me.Cursor = Cursors.Default
+			MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
 		End Try
 	End Sub
 
@@ -333,7 +334,11 @@ Partial Public Class frmImport
 		If Not DI5_SelectionList1.diprop_GetSelectedItems = "" Then
 
 			oDS = New DataSet
-			oDS.ReadXml(gsFldrData & "\" & DI5_SelectionList1.diprop_GetSelectedItems)
+			Try
+				oDS.ReadXml(gsFldrData & "\" & DI5_SelectionList1.diprop_GetSelectedItems)
+			Catch ex As Exception
+				oDS = Nothing
+			End Try
 			'Checks whether the selected file has IUS table
 			If Not oDS Is Nothing Then
 				If oDS.Tables.Contains("IUS") Then
