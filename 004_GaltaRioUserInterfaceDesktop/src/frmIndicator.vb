@@ -350,6 +350,7 @@ Public Class frmIndicator
                 TimeIncludesSubPeriods = oAutoselect.Time
                 ' Cancelling stops before any query and leaves the selected list untouched.
                 If oAutoselect.Continue = False Then
+                    oAutoselect.Dispose()
                     Exit Sub
                 End If
                 oAutoselect.Dispose()
@@ -770,8 +771,8 @@ Public Class frmIndicator
                         lstSel = CType(oSender, RTLListView)
                     End If
                     Me.Cursor = Cursors.Default
-                    oFrmExportOptions.Dispose()
                 End If
+                oFrmExportOptions.Dispose()
             Case 5 ' Show information sheet
                 ShowInformation()
             Case 6 ' Dock Toolbar 
