@@ -510,6 +510,7 @@ Public Class frmInformation
     Private Sub frmInformation_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         'applied after latest changes to tabinformation control
         Me.Width += 1
+        Me.Width -= 1
     End Sub
 
 #Region "Metadata Information handeling"
@@ -769,7 +770,9 @@ Public Class frmInformation
                         ' name, and column 2 the Icon_Type used as the extension.
                         imageBytes = oDataSet.Tables(0).Rows(i).Item(0)
                         Dim ms As New MemoryStream(imageBytes)
-                        System.Drawing.Image.FromStream(ms).Save(msFldrTemp + "\" + oDataSet.Tables(0).Rows(i).Item(1).ToString + "." + oDataSet.Tables(0).Rows(i).Item(2))
+                        Using oImage As System.Drawing.Image = System.Drawing.Image.FromStream(ms)
+                            oImage.Save(msFldrTemp + "\" + oDataSet.Tables(0).Rows(i).Item(1).ToString + "." + oDataSet.Tables(0).Rows(i).Item(2))
+                        End Using
                         ms.Dispose()
 
                     Next
