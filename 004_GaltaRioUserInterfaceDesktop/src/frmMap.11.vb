@@ -39,11 +39,13 @@ Partial Public Class frmMap
 
                 ' The area-level tag is passed for labels only when MapLabels is checked and an
                 ' area-level tab above index 1 is selected. Otherwise that argument is omitted.
-                If DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.MapLabels) And tcAreaLevel.SelectedIndex > 1 Then
-                    mo_Map.DrawMap(tcTimePeriod.TabPages(i).Tag, tcAreaLevel.TabPages(tcAreaLevel.SelectedIndex).Tag, , picMap.CreateGraphics, tcTimePeriod.Visible)
-                Else
-                    mo_Map.DrawMap(tcTimePeriod.TabPages(i).Tag, , , picMap.CreateGraphics, tcTimePeriod.Visible)
-                End If
+                Using g As System.Drawing.Graphics = picMap.CreateGraphics
+                    If DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.MapLabels) And tcAreaLevel.SelectedIndex > 1 Then
+                        mo_Map.DrawMap(tcTimePeriod.TabPages(i).Tag, tcAreaLevel.TabPages(tcAreaLevel.SelectedIndex).Tag, , g, tcTimePeriod.Visible)
+                    Else
+                        mo_Map.DrawMap(tcTimePeriod.TabPages(i).Tag, , , g, tcTimePeriod.Visible)
+                    End If
+                End Using
 
                 ' Selecting each drawn tab keeps the visible tab in step with the map. The loop
                 ' ends on the last period.
@@ -57,11 +59,13 @@ Partial Public Class frmMap
 
             Me.Cursor = Cursors.WaitCursor
 
-            If DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.MapLabels) And tcAreaLevel.SelectedIndex > 1 Then
-                mo_Map.DrawMap(tcTimePeriod.TabPages(iTab).Tag, tcAreaLevel.TabPages(tcAreaLevel.SelectedIndex).Tag, , picMap.CreateGraphics, tcTimePeriod.Visible)
-            Else
-                mo_Map.DrawMap(tcTimePeriod.TabPages(iTab).Tag, , , picMap.CreateGraphics, tcTimePeriod.Visible)
-            End If
+            Using g As System.Drawing.Graphics = picMap.CreateGraphics
+                If DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.MapLabels) And tcAreaLevel.SelectedIndex > 1 Then
+                    mo_Map.DrawMap(tcTimePeriod.TabPages(iTab).Tag, tcAreaLevel.TabPages(tcAreaLevel.SelectedIndex).Tag, , g, tcTimePeriod.Visible)
+                Else
+                    mo_Map.DrawMap(tcTimePeriod.TabPages(iTab).Tag, , , g, tcTimePeriod.Visible)
+                End If
+            End Using
 
             Me.Cursor = Cursors.Default
         End If
