@@ -113,7 +113,9 @@ Partial Public Class frmMap
 				Thread.CurrentThread.CurrentCulture = originalCulture
 				' DrawMap runs under the user's culture; the en-US switch only covers the image
 				' export.
-				mo_Map.DrawMap(CInt(tcTimePeriod.TabPages(liCntr).Tag), -1, "", picMap.CreateGraphics, True)
+				Using loGraphics As System.Drawing.Graphics = picMap.CreateGraphics
+					mo_Map.DrawMap(CInt(tcTimePeriod.TabPages(liCntr).Tag), -1, "", loGraphics, True)
+				End Using
 
 				'Need to force 'en-US' locale so the measurement units for Width and Height are in inches
 				'regardless of the user's regional settings
@@ -172,7 +174,9 @@ Partial Public Class frmMap
 				Thread.CurrentThread.CurrentCulture = originalCulture
 				' Same layout as the time-period branch, except the tab's Tag goes in the second
 				' DrawMap argument and the first is -1.
-				mo_Map.DrawMap(-1, CInt(tcAreaLevel.TabPages(liCntr).Tag), "", picMap.CreateGraphics, True)
+				Using loGraphics As System.Drawing.Graphics = picMap.CreateGraphics
+					mo_Map.DrawMap(-1, CInt(tcAreaLevel.TabPages(liCntr).Tag), "", loGraphics, True)
+				End Using
 				' Forced to en-US for the same reason as in the time-period branch.
 				Thread.CurrentThread.CurrentCulture = New CultureInfo("en-US")
 				mo_Map.GetMapImage(titleImagePath, "Map" & liCntr, "emf", True)
@@ -238,7 +242,9 @@ Partial Public Class frmMap
 		' summary image is taken.
 		If mbTimePeriod Or mbAreaLevel Then
 			Thread.CurrentThread.CurrentCulture = originalCulture
-			mo_Map.DrawMap(-1, -1, "", picMap.CreateGraphics, True)
+			Using loGraphics As System.Drawing.Graphics = picMap.CreateGraphics
+				mo_Map.DrawMap(-1, -1, "", loGraphics, True)
+			End Using
 
 			'Need to force 'en-US' locale so the measurement units for Width and Height are in inches
 			'regardless of the user's regional settings
