@@ -349,8 +349,13 @@ Partial Public Class frmMap
             End If
             Dim lo_DGVRow1 As DataGridViewRow = Me.dgvColorLegend.Rows(li_RowIndex)
             lo_DGVRow1.Cells("Range").Value = lo_Legend.Title
-            lo_DGVRow1.Cells("From").Value = FormatNumber(lo_Legend.RangeFrom, _Theme.Decimals, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault)
-            lo_DGVRow1.Cells("To").Value = FormatNumber(lo_Legend.RangeTo, _Theme.Decimals, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault)
+            If li_Index < (li_Count - 1) Then
+                lo_DGVRow1.Cells("From").Value = FormatNumber(lo_Legend.RangeFrom, _Theme.Decimals, TriState.UseDefault, TriState.UseDefault, TriState.False)
+                lo_DGVRow1.Cells("To").Value = FormatNumber(lo_Legend.RangeTo, _Theme.Decimals, TriState.UseDefault, TriState.UseDefault, TriState.False)
+            Else
+                lo_DGVRow1.Cells("From").Value = ""
+                lo_DGVRow1.Cells("To").Value = ""
+            End If
             lo_DGVRow1.Cells("Count").Value = lo_Legend.ShapeCount
             If Me.dgvColorLegend.Columns.Contains("Size") Then
                 lo_DGVRow1.Cells("Size").Value = lo_Legend.MarkerSize
@@ -631,6 +636,7 @@ Partial Public Class frmMap
                         End If
                         Dim lfrmMapSymbol As New frmMapSymbol(lo_Legend, frmMapSymbol.ObjectType.BreakLegend)
                         lfrmMapSymbol.ShowDialog()
+                        lfrmMapSymbol.Dispose()
                         lfrmMapSymbol = Nothing
                 End Select
             Case Galtario.Userinterface.Mapping.ThemeType.LabelTheme
