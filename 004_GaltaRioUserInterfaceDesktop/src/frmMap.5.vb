@@ -37,7 +37,9 @@ Partial Public Class frmMap
 
            ' Item i previews HatchStyle i, so the list order must follow the HatchStyle
            ' enumeration.
-           e.Graphics.FillRectangle(New System.Drawing.Drawing2D.HatchBrush(CType(e.Index, System.Drawing.Drawing2D.HatchStyle), Color.Black, Color.Transparent), e.Bounds)
+           Using hb As New System.Drawing.Drawing2D.HatchBrush(CType(e.Index, System.Drawing.Drawing2D.HatchStyle), Color.Black, Color.Transparent)
+               e.Graphics.FillRectangle(hb, e.Bounds)
+           End Using
        End Sub
 
        Private Sub lblBorderColor_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblBorderColor.Click
