@@ -3,6 +3,8 @@ Imports Galtario.Userinterface.Mapping
 Partial Public Class frmMap
     Inherits RTLForm
 
+    Private mo_ToolCursor As Cursor
+
     ''' <summary>
     ''' Copies the stored font of list item ItemIndex (0 to 5) into the name, size and style
     ''' controls. For items 3 to 5 it also copies the colour into the swatch. Any other index leaves
@@ -144,6 +146,7 @@ Partial Public Class frmMap
                         ' The label font is stored only on ByAttribute themes. Layers of all six
                         ' point, polyline and polygon types, including ZM, also receive it.
                         If mo_Theme.Type = Galtario.Userinterface.Mapping.ThemeType.ByAttribute Then mo_Theme.LabelFont = mo_Font
+                    Next
 
                         For Each mo_Layer In Me.mo_Map.Layers
                             Select Case mo_Layer.LayerType
@@ -163,7 +166,6 @@ Partial Public Class frmMap
                                     End While
                             End Select
                         Next
-                    Next
                     mo_Layer = Nothing
                     ln = Nothing
             End Select
@@ -197,6 +199,7 @@ Partial Public Class frmMap
                         If mo_Theme.Type = Galtario.Userinterface.Mapping.ThemeType.ByAttribute Then
                             mo_Theme.LabelColor = ClrDlg.Color
                         End If
+                    Next
 
                         For Each mo_Layer In Me.mo_Map.Layers
                             Select Case mo_Layer.LayerType
@@ -214,7 +217,6 @@ Partial Public Class frmMap
                                     End While
                             End Select
                         Next
-                    Next
                     mo_Layer = Nothing
                     ln = Nothing
             End Select
@@ -295,6 +297,7 @@ Partial Public Class frmMap
         Me.DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.SelectShape) = False
         Me.DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.LabelNudging) = False
 
+        Dim mo_OldCursor As Cursor = mo_ToolCursor
         Select Case meMapAction
             Case MapAction.Pointer
                 Me.DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.Pointer) = True
@@ -303,34 +306,42 @@ Partial Public Class frmMap
             Case MapAction.ZoomToRectangle
                 Me.DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.ZoomToRectangle) = True
                 ' The Cursor constructor throws if the file is not found in gsFldrMapImages.
-                Me.picMap.Cursor = New Cursor(gsFldrMapImages & "\Zoom_Rubber.CUR")
+                mo_ToolCursor = New Cursor(gsFldrMapImages & "\Zoom_Rubber.CUR")
+                Me.picMap.Cursor = mo_ToolCursor
 
             Case MapAction.ZoomIn
                 Me.DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.ZoomIn) = True
-                Me.picMap.Cursor = New Cursor(gsFldrMapImages & "\Zoom_In.CUR")
+                mo_ToolCursor = New Cursor(gsFldrMapImages & "\Zoom_In.CUR")
+                Me.picMap.Cursor = mo_ToolCursor
 
             Case MapAction.ZoomOut
                 Me.DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.ZoomOut) = True
-                Me.picMap.Cursor = New Cursor(gsFldrMapImages & "\Zoom_Out.CUR")
+                mo_ToolCursor = New Cursor(gsFldrMapImages & "\Zoom_Out.CUR")
+                Me.picMap.Cursor = mo_ToolCursor
 
             Case MapAction.Pan
                 Me.DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.Pan) = True
-                Me.picMap.Cursor = New Cursor(gsFldrMapImages & "\Pan_Up.cur")
+                mo_ToolCursor = New Cursor(gsFldrMapImages & "\Pan_Up.cur")
+                Me.picMap.Cursor = mo_ToolCursor
 
             Case MapAction.Info
                 Me.DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.Information) = True
-                Me.picMap.Cursor = New Cursor(gsFldrMapImages & "\Information.CUR")
+                mo_ToolCursor = New Cursor(gsFldrMapImages & "\Information.CUR")
+                Me.picMap.Cursor = mo_ToolCursor
                 Me.picMap.Cursor = Cursors.Default
 
             Case MapAction.SelectShape
                 Me.DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.SelectShape) = True
-                Me.picMap.Cursor = New Cursor(gsFldrMapImages & "\Select_To_Highlight.CUR")
+                mo_ToolCursor = New Cursor(gsFldrMapImages & "\Select_To_Highlight.CUR")
+                Me.picMap.Cursor = mo_ToolCursor
 
             Case MapAction.LabelNudging
                 Me.DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.LabelNudging) = True
-                Me.picMap.Cursor = New Cursor(gsFldrMapImages & "\Label_Nudge.CUR")
+                mo_ToolCursor = New Cursor(gsFldrMapImages & "\Label_Nudge.CUR")
+                Me.picMap.Cursor = mo_ToolCursor
 
         End Select
+        If mo_OldCursor IsNot Nothing AndAlso mo_OldCursor IsNot mo_ToolCursor Then mo_OldCursor.Dispose()
     End Sub
 
 End Class
