@@ -12,6 +12,8 @@ Partial Public Class frmMap
 
     ' Buffer variables
 
+    Private mo_PanUpCursor As Cursor
+
 #End Region
 
     ''' <summary>
@@ -338,7 +340,7 @@ IgnoreAll:
                     oSW.WriteLine("<?xml version=""1.0"" encoding=""UTF-8""?>")
                     oSW.WriteLine("<LayerSet Name=""DI5 Themes"" ShowOnlyOneLayer=""true"" ShowAtStartup=""true"" xmlns:xsi=""http://www.w3.org/2001/XMLSchema-instance"">")
                     oSW.WriteLine("  <ImageLayer ShowAtStartup=""true"">")
-                    oSW.WriteLine("      <Name>" & sMapName & "</Name>")
+                    oSW.WriteLine("      <Name>" & System.Security.SecurityElement.Escape(sMapName) & "</Name>")
                     oSW.WriteLine("      <DistanceAboveSurface>2900</DistanceAboveSurface>")
                     oSW.WriteLine("      <BoundingBox>")
                     ' Bounds are clamped to the globe, so an east edge at 195 is written as
@@ -494,6 +496,8 @@ IgnoreAll:
             ' Zoom to rectangle
             If eventArgs.X < mi_MouseX Then
                 lblDrag.Left = eventArgs.X
+            Else
+                lblDrag.Left = mi_MouseX
             End If
             If eventArgs.Y < mi_MouseY Then
                 lblDrag.Top = eventArgs.Y
@@ -669,7 +673,8 @@ IgnoreAll:
                 mb_Paint = True
 
                 mo_Map.Pan(mi_MouseX, mi_MouseY, eventArgs.X, eventArgs.Y)
-                picMap.Cursor = New Cursor(gsFldrMapImages & "\Pan_Up.cur")
+                If IsNothing(mo_PanUpCursor) Then mo_PanUpCursor = New Cursor(gsFldrMapImages & "\Pan_Up.cur")
+                picMap.Cursor = mo_PanUpCursor
                 picMap.Refresh()
 
             Case MapAction.Info
