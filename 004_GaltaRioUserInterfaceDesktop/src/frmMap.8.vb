@@ -32,7 +32,13 @@ Partial Public Class frmMap
 
         ' The legend is rebuilt from scratch on every call, so control names and tags always match
         ' the current theme indexes.
+        Dim oOldControls(xptbsThemeLegend.Controls.Count - 1) As Control
+        xptbsThemeLegend.Controls.CopyTo(oOldControls, 0)
+        DisposeLegendImages(xptbsThemeLegend.Controls)
         xptbsThemeLegend.Controls.Clear()
+        For Each oOldCtl As Control In oOldControls
+            oOldCtl.Dispose()
+        Next
         oPnlThemeLeg = New Panel
         oPnlThemeLeg.Name = "pnlThemeLegend"
         ' The top 40 px of the task box are left for its header. The scrolling panel fills the
@@ -384,7 +390,7 @@ Partial Public Class frmMap
         bmpVectorImg = New Bitmap(16, 13)
         g = Graphics.FromImage(bmpVectorImg)
         Dim memStream As New MemoryStream()
-        Dim toolTip As New ToolTip
+        Dim toolTip As ToolTip = oToolTip
 
         For j = 0 To _Legends.Count - 1
             oLeg = _Legends.Item(j)
@@ -397,26 +403,37 @@ Partial Public Class frmMap
 
                 ' FillStyle is used as the HatchStyle, and a transparent background lets the label
                 ' behind show through.
+                oHatchBrush.Dispose()
                 oHatchBrush = New HatchBrush(oLeg.FillStyle, oLeg.Color, Color.Transparent)
 
                 g.Clear(Color.Transparent)
                 g.FillRectangle(oHatchBrush, 0, 0, 16, 13)
+                memStream.SetLength(0)
                 bmpVectorImg.Save(memStream, System.Drawing.Imaging.ImageFormat.Png)
+                memStream.Position = 0
 
-                oLblColor.Image = Image.FromStream(memStream)
+                Using oStreamImg As Image = Image.FromStream(memStream)
+                    oLblColor.Image = New Bitmap(oStreamImg)
+                End Using
             ElseIf _ThemeType = Galtario.Userinterface.Mapping.ThemeType.SymbolTheme Then
                 g.Clear(Color.Transparent)
                 ' Falls back to drawing the marker character when no symbol image is set or the
                 ' file does not exist.
                 If oLeg.SymbolImage = "" OrElse Not File.Exists(oLeg.SymbolImage) Then
-                    g.DrawString(oLeg.MarkerChar, oLeg.MarkerFont, New System.Drawing.SolidBrush(oLeg.Color), 0, 0)
+                    Using oMarkerBrush As New System.Drawing.SolidBrush(oLeg.Color)
+                        g.DrawString(oLeg.MarkerChar, oLeg.MarkerFont, oMarkerBrush, 0, 0)
+                    End Using
                 Else
                     g.DrawImage(GetImage(oLeg.SymbolImage, 16, 13), 0, 0, 16, 13)
                 End If
+                memStream.SetLength(0)
                 bmpVectorImg.Save(memStream, System.Drawing.Imaging.ImageFormat.Png)
+                memStream.Position = 0
 
                 'Retrieve the image from the stream.
-                oLblColor.Image = Image.FromStream(memStream)
+                Using oStreamImg As Image = Image.FromStream(memStream)
+                    oLblColor.Image = New Bitmap(oStreamImg)
+                End Using
             ElseIf _ThemeType = Galtario.Userinterface.Mapping.ThemeType.LabelTheme Then
                 oLblColor.BackColor = oLeg.Color
             ElseIf _ThemeType = Galtario.Userinterface.Mapping.ThemeType.Choropleth Then
@@ -478,6 +495,15 @@ Partial Public Class frmMap
         oHatchBrush = Nothing
 
 
+    End Sub
+
+    Private Sub DisposeLegendImages(ByVal oControls As Control.ControlCollection)
+        For Each oCtl As Control In oControls
+            DisposeLegendImages(oCtl.Controls)
+            oToolTip.SetToolTip(oCtl, Nothing)
+            If TypeOf oCtl Is Label AndAlso CType(oCtl, Label).Image IsNot Nothing Then CType(oCtl, Label).Image.Dispose()
+            If oCtl.BackgroundImage IsNot Nothing Then oCtl.BackgroundImage.Dispose()
+        Next
     End Sub
 
     Private Sub nudBorderSize_Changed(ByVal sender As Object, ByVal e As System.EventArgs)
