@@ -164,6 +164,7 @@ Partial Public Class frmMap
                             Dim oFrm As New frmMapSymbol(oLegend, frmMapSymbol.ObjectType.BreakLegend)
                             ' *** DI0048 (16 Aug 2006 10:06 am): This form now sets the Symbol ***
                             oFrm.ShowDialog()
+                            oFrm.Dispose()
                             oFrm = Nothing
 
                             ' The 16 x 13 swatch is drawn after frmMapSymbol has changed the
@@ -196,7 +197,7 @@ Partial Public Class frmMap
                             Me.picMap.Refresh()
 
                         Catch Excep As Exception
-                            ' Do nothing
+                            ShowErrorMessage(Excep)
                         End Try
 
                     Case Mapping.ThemeType.Label
@@ -341,7 +342,12 @@ Partial Public Class frmMap
 
         ' Clear all the Controls from thire Controls collection
 
+        Dim oOldControls(Me.xptbsLayers.Controls.Count - 1) As Control
+        Me.xptbsLayers.Controls.CopyTo(oOldControls, 0)
         Me.xptbsLayers.Controls.Clear()
+        For Each oOldControl As Control In oOldControls
+            If (oOldControl.Name = "pnlLayerLegend") Then Me.DisposeLayerLegendPanel(oOldControl)
+        Next
 
         ' Rebuilds the layer legend from scratch: one row per point, line, polygon, custom or
         ' image layer. Each row holds a check box, a type icon button and a name label. Other
@@ -511,6 +517,16 @@ Partial Public Class frmMap
 
         Me.xptbsLayers.Controls.Add(oPanel)
 
+    End Sub
+
+    Private Sub DisposeLayerLegendPanel(ByVal oPanel As Control)
+        Dim oChildren(oPanel.Controls.Count - 1) As Control
+        oPanel.Controls.CopyTo(oChildren, 0)
+        oPanel.Dispose()
+        For Each oChild As Control In oChildren
+            If (oChild.BackgroundImage IsNot Nothing) Then oChild.BackgroundImage.Dispose()
+            If (TypeOf oChild Is Label) Then oChild.Font.Dispose()
+        Next
     End Sub
 
     ' Created : 28 Apr 2005  08:39:51
