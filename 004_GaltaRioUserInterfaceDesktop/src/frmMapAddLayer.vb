@@ -277,15 +277,14 @@ Partial Public Class frmMapAddLayer
         Dim oShapeInfo As Galtario.Userinterface.Mapping.ShapeInfo
         Dim shpReader As Galtario.Userinterface.Mapping.ShapeFileReader
 
-        'If Base layer delete prevoiusly added file and add only one file
-        If mbBaseLayer Then
-            lvSelected.Items.Clear()
-        End If
-
         With FileDlg
             .Filter = "Shape Files (*.shp)|*.shp"
             .InitialDirectory = gsFldrMap
             If .ShowDialog <> DialogResult.Cancel Then
+                'If Base layer delete prevoiusly added file and add only one file
+                If mbBaseLayer Then
+                    lvSelected.Items.Clear()
+                End If
                 For Each oItem In lvSelected.Items
                     ' A name matching an existing entry (ignoring case) shows a message and
                     ' nothing is added.
@@ -406,7 +405,9 @@ Partial Public Class frmMapAddLayer
         lvSelected.Items.Clear()
 
         moMap.SetFullExtent()
+        Dim oOldImage As Image = moPic.Image
         moPic.Image = Nothing
+        If oOldImage IsNot Nothing Then oOldImage.Dispose()
         ' mbPaint is true only for the duration of this synchronous Refresh.
         mbPaint = True
         moPic.Refresh()
