@@ -126,7 +126,7 @@ Public Class frmMapBuffer
         ' A reference layer may not also be the target.
         If Not rbCustom.Checked And cboTargetLayerId.Text = cboReferenceLayerId.Text Then
             ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.Msg_Exclamation, frmMessage.Msg_ButtonType.Msg_OK, True, Nothing)
-            cboTargetLayerId.Focus()
+            cboTargetLayer.Focus()
             Me.DialogResult = DialogResult.None
             Exit Sub
         End If
