@@ -162,7 +162,7 @@ Public Class frmMapCFL
         ElseIf moCFL.MetadataField = "" Then
             cboCriteria.SelectedIndex = CInt(moCFL.FeatureType)
         Else
-            cboCriteria.SelectedIndex = cboCriteria.Items.IndexOf(moCFL.MetadataField)
+            cboCriteria.SelectedIndex = Array.IndexOf(moMDKeys, moCFL.MetadataField) + 7
         End If
 
         oLngDoc = Nothing
@@ -371,8 +371,9 @@ Public Class frmMapCFL
             If moCFL.MetadataField = "" Then
                 cboCriteria.SelectedIndex = CInt(moCFL.FeatureType)
             Else
-                cboCriteria.SelectedIndex = cboCriteria.Items.IndexOf(moCFL.MetadataField)
+                cboCriteria.SelectedIndex = Array.IndexOf(moMDKeys, moCFL.MetadataField) + 7
             End If
+            dgvCFL.Columns(1).HeaderText = cboCriteria.Text
 
             Dim oEnum As IDictionaryEnumerator
             oEnum = moCFL.FeatureCol.GetEnumerator
@@ -440,32 +441,32 @@ Public Class frmMapCFL
                 If Not IsNothing(oDataView) Then
                     Select Case oCfl.FeatureType
                         Case Mapping.CustomFeature.FeatureField.iSource
-                            oDataView.RowFilter = "IC_Name = '" & oEnum.Key & "'"
+                            oDataView.RowFilter = "IC_Name = '" & oEnum.Key.ToString.Replace("'", "''") & "'"
                             If oDataView.Count > 0 Then .Caption = oDataView(0).Item("IC_Name")
 
                         Case Mapping.CustomFeature.FeatureField.iArea
-                            oDataView.RowFilter = "Area_ID = '" & oEnum.Key & "'"
+                            oDataView.RowFilter = "Area_ID = '" & oEnum.Key.ToString.Replace("'", "''") & "'"
                             If oDataView.Count > 0 Then .Caption = oDataView(0).Item("Area_Name")
 
                         Case Mapping.CustomFeature.FeatureField.iIndicator
-                            oDataView.RowFilter = "Indicator_GId = '" & oEnum.Key & "'"
+                            oDataView.RowFilter = "Indicator_GId = '" & oEnum.Key.ToString.Replace("'", "''") & "'"
                             If oDataView.Count > 0 Then .Caption = oDataView(0).Item("Indicator_Name")
 
                         Case Mapping.CustomFeature.FeatureField.iUnit
-                            oDataView.RowFilter = "Unit_GId = '" & oEnum.Key & "'"
+                            oDataView.RowFilter = "Unit_GId = '" & oEnum.Key.ToString.Replace("'", "''") & "'"
                             If oDataView.Count > 0 Then .Caption = oDataView(0).Item("Unit_Name")
 
                         Case Mapping.CustomFeature.FeatureField.iSubGroupVal
-                            oDataView.RowFilter = "Subgroup_Val_GId = '" & oEnum.Key & "'"
+                            oDataView.RowFilter = "Subgroup_Val_GId = '" & oEnum.Key.ToString.Replace("'", "''") & "'"
                             If oDataView.Count > 0 Then .Caption = oDataView(0).Item("Subgroup_Val")
 
                         Case Mapping.CustomFeature.FeatureField.iTime
-                            oDataView.RowFilter = "TimePeriod = '" & oEnum.Key & "'"
+                            oDataView.RowFilter = "TimePeriod = '" & oEnum.Key.ToString.Replace("'", "''") & "'"
                             If oDataView.Count > 0 Then .Caption = oDataView(0).Item("TimePeriod")
 
                         Case Mapping.CustomFeature.FeatureField.iUniqueIds
                             ' Unique-id features are keyed by IC_GId but captioned with IC_Name.
-                            oDataView.RowFilter = "IC_GId = '" & oEnum.Key & "'"
+                            oDataView.RowFilter = "IC_GId = '" & oEnum.Key.ToString.Replace("'", "''") & "'"
                             If oDataView.Count > 0 Then .Caption = oDataView(0).Item("IC_Name")
 
                         Case Mapping.CustomFeature.FeatureField.iMetadata
@@ -621,7 +622,10 @@ Public Class frmMapCFL
                         End If
 
                         Dim oFeatureSetup As New frmMapLabel(oFeat)
-                        If oFeatureSetup.ShowDialog = Windows.Forms.DialogResult.OK Then
+                        ' Apply writes to the feature as OK does, so a Cancel after it keeps the label.
+                        Dim bApplied As Boolean
+                        AddHandler oFeatureSetup.btnApply.Click, Sub() bApplied = True
+                        If oFeatureSetup.ShowDialog = Windows.Forms.DialogResult.OK Or bApplied Then
                             If .LabelSet Then
                                 dgvCFL.Rows(e.RowIndex).Cells(3).Style.ForeColor = .LabelColor
                                 dgvCFL.Rows(e.RowIndex).Cells(3).Style.Font = .LabelFont
@@ -629,6 +633,8 @@ Public Class frmMapCFL
                             Else
                                 dgvCFL.Rows(e.RowIndex).Cells(3).Value = "..."
                             End If
+                        ElseIf dgvCFL.Rows(e.RowIndex).Cells(3).Value = "..." Then
+                            .LabelSet = False
                         End If
                         oFeatureSetup.Dispose()
                         oFeatureSetup = Nothing
