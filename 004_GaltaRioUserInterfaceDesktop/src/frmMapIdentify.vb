@@ -155,6 +155,7 @@ Public Class frmMapIdentify : Inherits RTLForm
                         ' Intersecting a clone keeps the buffer region whole for the next
                         ' shape; an empty intersection bound means the shape lies outside the
                         ' buffer.
+                        If rgn2 IsNot Nothing Then rgn2.Dispose()
                         rgn2 = pRegion.Clone
                         'Intersect boundary of shape and buffer poligon
                         rgn2.Intersect(pPath)
@@ -208,6 +209,7 @@ Public Class frmMapIdentify : Inherits RTLForm
                      Next j
 
                      pPath.Transform(mat)
+                     If rgn2 IsNot Nothing Then rgn2.Dispose()
                      rgn2 = pRegion.Clone
                      'Intersect boundary of shape and buffer poligon
                      rgn2.Intersect(pPath)
