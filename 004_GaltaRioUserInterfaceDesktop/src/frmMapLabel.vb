@@ -299,6 +299,13 @@ Public Class frmMapLabel
 
         ElseIf mi_Mode = 1 Then
             With moLegend
+                ChkAreaId.Checked = False
+                chkAreaName.Checked = False
+                chkDataValue.Checked = False
+                chkUnit.Checked = False
+                chkSubgroup.Checked = False
+                chkTimePeriod.Checked = False
+
                 chkLabel.Checked = .LabelVisible
                 fraLabelField.Enabled = chkLabel.Checked
                 charArray = .LabelField.Replace(",", "").ToCharArray()
@@ -635,7 +642,11 @@ Public Class frmMapLabel
 
             ' The old image is cleared and the box refreshed before SetMapImage builds a fresh
             ' bitmap of the map.
+            Dim oOldImage As Image = mo_PicMap.Image
             mo_PicMap.Image = Nothing
+            If Not IsNothing(oOldImage) Then
+                oOldImage.Dispose()
+            End If
             mb_Paint = True
             mo_PicMap.Refresh()
             mb_Paint = False
@@ -907,7 +918,9 @@ Public Class frmMapLabel
                                 oStr.LineAlignment = StringAlignment.Center
                                 ' Measuring on the picture box's graphics gives the caption size
                                 ' in its pixels for oFont, centred on the transformed point.
-                                rectangle.Size = mo_PicMap.CreateGraphics.MeasureString(.Caption, oFont, pointFs(0), oStr)
+                                Using oMeasureGraphics As Graphics = mo_PicMap.CreateGraphics
+                                    rectangle.Size = oMeasureGraphics.MeasureString(.Caption, oFont, pointFs(0), oStr)
+                                End Using
 
                                 'Position the output rectangle centered on the current point: 
                                 rectangle.X = pointFs(0).X - (rectangle.Size.Width / 2)
@@ -944,7 +957,11 @@ Public Class frmMapLabel
 
             ' Only mode 0 redraws here. Legend and feature-info changes are written to their
             ' objects without a redraw.
+            Dim oOldImage As Image = mo_PicMap.Image
             mo_PicMap.Image = Nothing
+            If Not IsNothing(oOldImage) Then
+                oOldImage.Dispose()
+            End If
             mb_Paint = True
             mo_PicMap.Refresh()
             mb_Paint = False
