@@ -175,6 +175,7 @@ Public Class frmMapLayerSetting
                     Dim oTmpFontFamily As FontFamily
 
                     eTmpFontFamily = FontFamily.GetFamilies(oGraphics)
+                    oGraphics.Dispose()
 
                     For i = 0 To eTmpFontFamily.Length - 1
 
@@ -285,7 +286,9 @@ Public Class frmMapLayerSetting
                 ' item.
                 e.Graphics.FillRectangle(Brushes.Transparent, rectangleF1)
             Case Else 'All other index's use appropriate hatch brush - minus 2 because solid (0) and Transparent (1) are not on the hatchstyle enum
-                e.Graphics.FillRectangle(New HatchBrush(CType(e.Index - 2, HatchStyle), Color.Black, Color.Transparent), rectangleF1)
+                Using oHatchBrush As New HatchBrush(CType(e.Index - 2, HatchStyle), Color.Black, Color.Transparent)
+                    e.Graphics.FillRectangle(oHatchBrush, rectangleF1)
+                End Using
         End Select
 
     End Sub
