@@ -29,7 +29,12 @@ Partial Public Class frmMapLoadLegend
             lstLegend.Items.Clear()
             ' GetFiles throws if the folder does not exist, after the text box already shows the
             ' new path.
-            Dim aryFi As FileInfo() = di.GetFiles("*.plf")
+            Dim aryFi As FileInfo() = New FileInfo() {}
+            Try
+                aryFi = di.GetFiles("*.plf")
+            Catch ex As IOException
+            Catch ex As UnauthorizedAccessException
+            End Try
             Dim fi As FileInfo
             For Each fi In aryFi
                 ' Only the file name is listed, so the full path needs BrowsedFolder.
@@ -68,11 +73,12 @@ Partial Public Class frmMapLoadLegend
     End Sub
 
     Private Sub btnBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBrowse.Click
-        Dim fldr As New FolderBrowserDialog
-        fldr.SelectedPath = _BrowsedFolder
-        If fldr.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            BrowsedFolder = fldr.SelectedPath
-        End If
+        Using fldr As New FolderBrowserDialog
+            fldr.SelectedPath = _BrowsedFolder
+            If fldr.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                BrowsedFolder = fldr.SelectedPath
+            End If
+        End Using
     End Sub
 
     Private Sub ApplyLanguageSetings()
@@ -88,6 +94,7 @@ Partial Public Class frmMapLoadLegend
             .SetToolTip(btnApply, GetLngStringValue(xmlDoc, "OK"))
             .SetToolTip(btnCancel, GetLngStringValue(xmlDoc, "CANCEL"))
         End With
+        AddHandler Me.Disposed, AddressOf toolTpSr.Dispose
         ' Set Null
         toolTpSr = Nothing
         xmlDoc = Nothing
