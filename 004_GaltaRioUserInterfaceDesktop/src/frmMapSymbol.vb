@@ -105,7 +105,10 @@ Public Class frmMapSymbol
     Private Sub SetSymbolTab()
         Dim sSelFont As String
         mbFormLoad = False
-        Dim aFonts() As FontFamily = FontFamily.GetFamilies(Me.CreateGraphics())
+        Dim aFonts() As FontFamily
+        Using oFontGraphic As Graphics = Me.CreateGraphics()
+            aFonts = FontFamily.GetFamilies(oFontGraphic)
+        End Using
 
         If meObjType = ObjectType.BreakLegend Then
             sSelFont = moLegend.MarkerFont.FontFamily.Name
@@ -604,17 +607,24 @@ Public Class frmMapSymbol
     End Sub
 
     Private Sub GetSymbolImage(ByVal sFileName As String)
+        If lblSymbolPreview.Text = "" Then
+            Exit Sub
+        End If
         Dim newImage As New Bitmap(1, 1)
         Dim newGraphic As Graphics = Graphics.FromImage(newImage)
         ' Measures on a 1x1 bitmap first so the real bitmap fits the character in the preview
         ' font.
         Dim imageSize As SizeF = newGraphic.MeasureString(lblSymbolPreview.Text, lblSymbolPreview.Font)
+        newGraphic.Dispose()
+        newImage.Dispose()
         newImage = New Bitmap(CInt(imageSize.Width), CInt(imageSize.Height))
         newGraphic = Graphics.FromImage(newImage)
         Try
             newGraphic.SmoothingMode = SmoothingMode.AntiAlias
             newGraphic.FillRectangle(Brushes.Transparent, New Rectangle(0, 0, newImage.Width, newImage.Height))
-            newGraphic.DrawString(lblSymbolPreview.Text, lblSymbolPreview.Font, New SolidBrush(lblSymbolPreview.ForeColor), 0, 0)
+            Using oBrush As New SolidBrush(lblSymbolPreview.ForeColor)
+                newGraphic.DrawString(lblSymbolPreview.Text, lblSymbolPreview.Font, oBrush, 0, 0)
+            End Using
             ' Save errors are ignored, and the graphics and bitmap are disposed either way.
             newImage.Save(msSymbolFolder & "\" & sFileName & ".png", Imaging.ImageFormat.Png)
         Catch Exp As Exception
@@ -662,6 +672,7 @@ Public Class frmMapSymbol
                 SetCustomTab(Path.GetFileName(sFileName))
                 txtImage.Text = sFileName
             Catch ex As Exception
+                MessageBox.Show(ex.Message)
             End Try
         End If
     End Sub
