@@ -312,6 +312,10 @@ Public Class frmMapTheme
         End If
         If mb_FormLoad Then
             cboSubgroup.SelectedIndex = 0
+            ' The subgroup rows depend on the unit, so a subgroup legend grid is rebuilt.
+            If chkMultiLegend.Checked And cboMultiLegendCriteria.SelectedIndex = 1 Then
+                cboMultiLegendCriteria_SelectedIndexChanged(Nothing, Nothing)
+            End If
         End If
 
         drv = Nothing
@@ -461,7 +465,7 @@ Public Class frmMapTheme
 
     Private Sub btnApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnApply.Click
         Dim lenTheme As Galtario.Userinterface.Mapping.ThemeType
-        mb_Apply = True
+        mb_Apply = False
         If rbColor.Checked Then
             lenTheme = Galtario.Userinterface.Mapping.ThemeType.theme_Color
         End If
@@ -556,13 +560,15 @@ Public Class frmMapTheme
             Catch exErr As Exception
                 Cursor = Cursors.Default
                 ' Message "3" means the entry already exists and "5" means no records. Any other
-                ' failure is silent. In all cases the dialog stays open.
+                ' failure shows its own message. In all cases the dialog stays open.
                 If exErr.Message = "3" Then
                     ' '//"Entry already exists.")
                     ShowMsg(MessageStrings.Entry_already_exists, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_OK, True, Nothing)
                 ElseIf exErr.Message = "5" Then
                     ' '//"No records found!")
                     ShowMsg(MessageStrings.No_records_found, DI5_MessageBox.frmMessage.Msg_IconType.Msg_Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_OK, True, Nothing)
+                Else
+                    MessageBox.Show(exErr.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 End If
                 Exit Sub
 
@@ -670,6 +676,7 @@ Public Class frmMapTheme
             mo_Theme.MultiLegendCol.Clear()
         End If
         ' Callers read Apply, ThemeType and ModifiedThemeIndex after the dialog closes.
+        mb_Apply = True
         Me.Close()
     End Sub
 
