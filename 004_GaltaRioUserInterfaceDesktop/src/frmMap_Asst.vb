@@ -80,12 +80,18 @@ Partial Public Class frmMap
             ' This lets the progress bar repaint before Initialize, which blocks the UI
             ' thread.
             Application.DoEvents()
-            ' Any exception from Initialize is caught here, and the form carries on to read
-            ' titles, fonts and themes from mo_Map.
+            ' Any exception from Initialize is caught here; its message is shown and the form
+            ' closes without reading titles, fonts or themes from mo_Map.
             Try
                 mo_Map.Initialize(gsFldrStock & "Map\Temp", sSpatialMapPath, _
                     gsFldrStock & "Map\Custom Feature Layers")
             Catch ex As Exception
+                mb_FormLoad = True
+                Me.Cursor = Cursors.Default
+                moStatusBar.progressBar.Visible = False
+                MessageBox.Show(ex.Message)
+                Me.Close()
+                Exit Sub
             End Try
             moStatusBar.progressBar.Value = 60
             ' The time period and area level tabs come from the map's data and layers.
@@ -439,7 +445,9 @@ Partial Public Class frmMap
         Next
 
         ' Font families are listed for the map picture box's graphics context.
-        oFontFamilies = FontFamily.GetFamilies(picMap.CreateGraphics)
+        Using oGraphics As Graphics = picMap.CreateGraphics
+            oFontFamilies = FontFamily.GetFamilies(oGraphics)
+        End Using
         For i = 0 To oFontFamilies.Length - 1
             oFontFamily = CType(oFontFamilies(i), FontFamily)
             cboCustomFont.Items.Add(oFontFamily.Name)
@@ -495,9 +503,22 @@ Partial Public Class frmMap
         pnlStep1.Visible = False
         pnlStep3.Visible = False
 
-        pnlStep3.Visible = False
+        pnlStep2.Visible = False
         pnlStep4.Visible = False
         pnlStep5.Visible = False
+
+        Select Case pnlIndex
+            Case 1
+                pnlStep1.Visible = True
+            Case 2
+                pnlStep2.Visible = True
+            Case 3
+                pnlStep3.Visible = True
+            Case 4
+                pnlStep4.Visible = True
+            Case 5
+                pnlStep5.Visible = True
+        End Select
 
         btnLoadLegend.Visible = False
         btnSaveLegend.Visible = False
