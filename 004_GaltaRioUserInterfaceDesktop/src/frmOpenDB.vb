@@ -88,7 +88,7 @@ Public Class frmOpenDB
     End Sub
 
     Private Sub lstOfflineDB_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstOfflineDB.Click
-
+        SelectedDBName = String.Empty
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
@@ -98,11 +98,11 @@ Public Class frmOpenDB
     End Sub
 
     Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
-        ' If a step throws, the exception is dropped and the dialog stays open.
+        ' If a step throws, the error is shown and the dialog stays open.
         Try
             mbCanceled = False
-            ' A non-empty name means an online database was picked in the online control. It wins
-            ' over any offline list selection because it is never cleared here.
+            ' A non-empty name means an online database was picked in the online control. A click
+            ' in the offline list clears it, so the later pick wins.
             If SelectedDBName <> "" Then
 
                 'Online mode
@@ -120,7 +120,8 @@ Public Class frmOpenDB
                 End If
             End If
         Catch ex As Exception
-
+            Me.Cursor = Cursors.Default
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
