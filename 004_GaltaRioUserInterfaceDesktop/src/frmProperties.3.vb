@@ -259,8 +259,9 @@ Partial Public Class frmProperties
 		If txtPagesize.Text.Length > 0 Then
 			' Setting Text here raises TextChanged again, so invalid characters are trimmed
 			' one at a time until the text is numeric and at least 1, or empty. For example,
-			' "12x" becomes "12", and "0" becomes "".
-			If (Not IsNumeric(txtPagesize.Text)) OrElse CInt(txtPagesize.Text) < 1 Then
+			' "12x" becomes "12", and "0" becomes "". A value too large for an Integer is
+			' trimmed the same way.
+			If (Not IsNumeric(txtPagesize.Text)) OrElse CDbl(txtPagesize.Text) > Integer.MaxValue OrElse CInt(txtPagesize.Text) < 1 Then
 				txtPagesize.Text = txtPagesize.Text.Substring(0, txtPagesize.Text.Length - 1)
 			End If
 		End If
@@ -285,6 +286,7 @@ Partial Public Class frmProperties
 			' The font is built only to test that this name, size and style combination can be
 			' created. On failure, all three controls return to the saved values.
 			Dim tesFont As New Font(cmbFontName.Text, Convert.ToSingle(cmbFontSize1.Value), CType(cmbFontStyle.SelectedValue, System.Drawing.FontStyle))
+			tesFont.Dispose()
 
 		Catch ex As Exception
 			ShowMsg(MessageStrings.Invalid_selections, frmMessage.Msg_IconType.mICritical, frmMessage.Msg_ButtonType.mOK, True, Nothing)
@@ -315,7 +317,9 @@ Partial Public Class frmProperties
 					' with a path separator.
 					If System.IO.File.Exists(gsFldrLng & Path.GetFileName(ofdBrowse.FileName)) Then
 						If ShowMsg(MessageStrings.Overwrite, frmMessage.Msg_IconType.mIQuestion, frmMessage.Msg_ButtonType.mYesNo, True, Nothing) = frmMessage.Msg_Buttons.mYes Then
-							System.IO.File.Copy(ofdBrowse.FileName, gsFldrLng & System.IO.Path.GetFileName(ofdBrowse.FileName), True)
+							If String.Compare(Path.GetFullPath(ofdBrowse.FileName), Path.GetFullPath(gsFldrLng & System.IO.Path.GetFileName(ofdBrowse.FileName)), True) <> 0 Then
+								System.IO.File.Copy(ofdBrowse.FileName, gsFldrLng & System.IO.Path.GetFileName(ofdBrowse.FileName), True)
+							End If
 							cmbLanguages.Text = Path.GetFileNameWithoutExtension(ofdBrowse.FileName)
 						End If
 					Else
@@ -648,7 +652,10 @@ Partial Public Class frmProperties
 		Dim iCount As Integer
 
 		'Row Down
-		For Each tLstVItem In lstDVSel.SelectedItems()
+		Dim aSelItems(lstDVSel.SelectedItems.Count - 1) As ListViewItem
+		lstDVSel.SelectedItems.CopyTo(aSelItems, 0)
+		For iCount = aSelItems.Length - 1 To 0 Step -1
+			tLstVItem = aSelItems(iCount)
 			iItemsAdded = lstDVSel.Items.IndexOf(tLstVItem)
 			' The last item is not moved.
 			If iItemsAdded < lstDVSel.Items.Count - 1 Then
