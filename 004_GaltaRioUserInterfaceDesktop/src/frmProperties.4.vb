@@ -10,6 +10,9 @@ Imports GaltaRio.Lib.DI_LibDAL
 Partial Public Class frmProperties
     Inherits RTLForm
 
+    Private Declare Function DestroyIconHandle Lib "user32.dll" Alias "DestroyIcon" (ByVal hIcon As IntPtr) As Boolean
+    Private moSoundIcon As Icon
+
     Private Sub MapColors(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblMapClr1Fill.Click, lblMapClr2Fill.Click, lblMapClr3Fill.Click, lblMapClr4Fill.Click
 
         ' The handler is shared by all four map colour labels, so the clicked label is told apart
@@ -45,7 +48,9 @@ Partial Public Class frmProperties
         If oFD.FileName.Length > 0 Then
             ' The chosen file is copied into the sounds folder and overwrites any file with the
             ' same name. gsFldrSounds must end with a path separator.
-            IO.File.Copy(oFD.FileName, gsFldrSounds & IO.Path.GetFileName(oFD.FileName), True)
+            If String.Compare(IO.Path.GetFullPath(oFD.FileName), IO.Path.GetFullPath(gsFldrSounds & IO.Path.GetFileName(oFD.FileName)), True) <> 0 Then
+                IO.File.Copy(oFD.FileName, gsFldrSounds & IO.Path.GetFileName(oFD.FileName), True)
+            End If
             ' Items.Add returns the new index, so the added sound becomes selected and
             ' SelectedIndexChanged plays it. A name that is already listed is added a second time.
             cmbSounds.SelectedIndex = cmbSounds.Items.Add(IO.Path.GetFileName(oFD.FileName))
@@ -83,7 +88,15 @@ Partial Public Class frmProperties
             oBitMap = goFrmMain.picPlaySound.Image
 
         End If
-        goStatusBar.Panels(4).Icon = Icon.FromHandle(oBitMap.GetHicon)
+        Dim hIcon As IntPtr = oBitMap.GetHicon
+        Dim oTmpIcon As Icon = Icon.FromHandle(hIcon)
+        Dim oNewIcon As Icon = CType(oTmpIcon.Clone, Icon)
+        oTmpIcon.Dispose()
+        ' user32 exists on Windows only; under Mono the icon handle is not a Win32 one.
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then DestroyIconHandle(hIcon)
+        goStatusBar.Panels(4).Icon = oNewIcon
+        If moSoundIcon IsNot Nothing Then moSoundIcon.Dispose()
+        moSoundIcon = oNewIcon
 
 
     End Sub
