@@ -254,8 +254,8 @@ Partial Public Class frmProperties
         Dim oMDIchild As Object
         Dim i As Integer
 
-        ' The active child is read before the loop. Both the frmdata check and the final activate
-        ' dereference it, so an active MDI child must exist.
+        ' The active child is read before the loop. It is Nothing when no MDI child is open, so
+        ' the frmdata check and the final activate test it first.
         oActiveChild = [Global].goFrmMain.ActiveMdiChild
 
         For i = 0 To [Global].goFrmMain.MdiChildren.Length - 1
@@ -293,7 +293,7 @@ Partial Public Class frmProperties
                     ' VB And/Or do not short-circuit, so oActiveChild.Name and all three Length
                     ' calls are evaluated even when the first test is True. frmdata is refreshed
                     ' only if it is active, or if indicators, time and areas are all non-empty.
-                    If (oActiveChild.Name.ToLower = "frmdata" Or ([Global].goUserSelection.Indicators.Length > 0 And [Global].goUserSelection.Time.Length > 0 And [Global].goUserSelection.Areas.Length > 0)) Then
+                    If ((oActiveChild IsNot Nothing AndAlso oActiveChild.Name.ToLower = "frmdata") Or ([Global].goUserSelection.Indicators.Length > 0 And [Global].goUserSelection.Time.Length > 0 And [Global].goUserSelection.Areas.Length > 0)) Then
                         If mbDataAffected Then
                             oMDIchild = [Global].goFrmMain.MdiChildren(i)
                             oMDIchild.visible = False
@@ -308,7 +308,9 @@ Partial Public Class frmProperties
         Next
 
         ' Activation goes back to the child that was active when the loop began.
-        oActiveChild.activate()
+        If oActiveChild IsNot Nothing Then
+            oActiveChild.activate()
+        End If
 
         If mbAppRestart Then
             [Global].ShowMsg([Global].MessageStrings.Restart_Application, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
