@@ -179,9 +179,8 @@ Public Class frmPropertiesDataField
             If CBool(dr.Item("IC_GLOBAL").ToString) AndAlso gbShowGlobalColor Then
                 childNode.ForeColor = goGlobalColor
             End If
-            ' This is a substring test, so a GID contained in a longer GID also ticks the node. An
-            ' empty GID always matches, because IndexOf("") returns 0.
-            If msSelectedGIDs.IndexOf(dr.Item("IC_GID").ToString) > -1 Then
+            ' The GID must equal one entry of the comma-separated selected list.
+            If msSelectedGIDs <> "" AndAlso Array.IndexOf(msSelectedGIDs.Split(","c), dr.Item("IC_GID").ToString) > -1 Then
                 childNode.Checked = True
             End If
             p_ParentNode.Nodes.Add(childNode)
