@@ -26,6 +26,7 @@ Handles btnOk.Click, lstReports.DoubleClick
         End If
         If RtlTCReports.SelectedIndex = 1 Then
             ExecuteReport()
+            Exit Sub
         End If
         If lstReports.SelectedItems.Count = 0 Then
             Exit Sub
@@ -118,6 +119,7 @@ Handles btnOk.Click, lstReports.DoubleClick
 
 
         oUserSelections = Nothing
+        oTable1.Dispose()
         oTable1 = Nothing
 
         Me.Cursor = Cursors.Default
