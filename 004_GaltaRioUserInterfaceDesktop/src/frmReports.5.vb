@@ -109,8 +109,8 @@ Partial Public Class frmReports
 
                 oXcelBookkAppCAP.Visible = True
                 oXcelBookkAppCAP = Nothing
-            Catch
-
+            Catch ex As Exception
+                System.Windows.Forms.MessageBox.Show(ex.Message)
             Finally
                 currentCulture.CurrentCulture = previousCulture
             End Try
