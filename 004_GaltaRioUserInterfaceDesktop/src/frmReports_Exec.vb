@@ -178,7 +178,7 @@ Nxtgid:
         With TLBRReports
             ' Outside import mode, the count includes the "NEW" item. A count of 1 therefore
             ' means no saved reports, so only Copy stays enabled.
-            If lstAvl.Items.Count > 1 Then
+            If lstAvl.Items.Count > 1 OrElse (mbImportMode AndAlso lstAvl.Items.Count = 1) Then
                 .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DI5_ben_Modify, True)
                 .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DI5_ben_Delete, True)
                 .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.DI5_ben_Copy, True)
@@ -243,6 +243,7 @@ Nxtgid:
                     ' Mono reads the arguments as a shell command line, where "\" escapes.
                     Process.Start(lvItem.Tag, (" /a " & [Global].gsAppPath & "\").Replace("\", "/"))
                 Else
+                    dsTypeInfo = New DataSet
                     dsTypeInfo.ReadXml(lvItem.Tag)
                     sType = dsTypeInfo.Tables("TypeInfo").Rows(0)("Type").ToString()
                     ' A file without a DatabaseInfo table fails on these reads and shows the
