@@ -170,6 +170,8 @@ Public Class frmSelectDBOnline
             Next
             If dfltSelItemIdx <> -1 Then
                 cmbServerType.SelectedIndex = dfltSelItemIdx
+            ElseIf cmbServerType.Items.Count > 0 Then
+                cmbServerType.SelectedIndex = 0
             End If
         End If
     End Sub
@@ -184,7 +186,7 @@ Public Class frmSelectDBOnline
             Case 3
                 lblPort.Visible = True
                 txtPort.Visible = True
-                txtServerName.Width = txtPassword.Width - txtPort.Left + txtPort.Width - 5
+                txtServerName.Width = lblPort.Left - txtServerName.Left - 5
         End Select
     End Sub
 End Class
