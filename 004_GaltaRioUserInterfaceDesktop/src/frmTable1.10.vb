@@ -286,7 +286,7 @@ Partial Public Class frmTable1
             ' exactly "Field Direction" separated by a space, and an entry without a space
             ' throws at index (1). "Area_Name DESC" becomes field Area_Name, label AreaName,
             ' direction DESC.
-            aSorts = Split(msSort, ",")
+            If String.IsNullOrEmpty(msSort) Then aSorts = New String() {} Else aSorts = Split(msSort, ",")
             Dim xmlDoc As XmlDocument = GetLanguageFile()
             For i = 0 To aSorts.Length - 1
                 Select Case Split(aSorts(i), " ")(0).ToLower
@@ -329,11 +329,11 @@ Partial Public Class frmTable1
         Dim oItm As ListViewItem
         Dim oMousePoint As Point
 
-        ' Cursor.Position is in screen coordinates, and the check applies even to calls from
-        ' the keyboard handler. Removal is skipped unless the pointer's X is past the
-        ' available-sort panel, the splitter and 16 more pixels.
-        oMousePoint = Cursor.Position
-        If oMousePoint.X < (pnlRowSortAvl.Width + Splitter1.Width + 16) Then Exit Sub
+        ' The pointer is taken in the selected list's client coordinates, and the check
+        ' applies only to a double-click on that list. Removal is skipped when the pointer's
+        ' X is within 16 pixels of the list's left edge.
+        oMousePoint = lstRowsSortSel.PointToClient(Cursor.Position)
+        If sender Is lstRowsSortSel AndAlso oMousePoint.X < 16 Then Exit Sub
 
         For Each oItm In lstRowsSortSel.SelectedItems
             oItm.Remove()
@@ -428,9 +428,12 @@ Partial Public Class frmTable1
     Private Sub btnSortDown_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRowsSortSelMoveDown.Click
         Dim oItm As ListViewItem
         Dim i, j As Integer
-        For Each oItm In lstRowsSortSel.SelectedItems
+        Dim aSel(lstRowsSortSel.SelectedItems.Count - 1) As ListViewItem
+        lstRowsSortSel.SelectedItems.CopyTo(aSel, 0)
+        For i = aSel.Length - 1 To 0 Step -1
+            oItm = aSel(i)
             j = lstRowsSortSel.Items.IndexOf(oItm)
-            If j < lstRowsSortSel.Items.Count - 1 Then
+            If j < lstRowsSortSel.Items.Count - 1 AndAlso Not lstRowsSortSel.Items(j + 1).Selected Then
                 ' Inserting at j + 2 places the clone after the next item. Removing j then
                 ' shifts it to j + 1. For example, j = 1 inserts at 3, removes 1, and the
                 ' clone ends at 2.
@@ -482,6 +485,14 @@ Partial Public Class frmTable1
                         sSelCol = "Subgroup_Val"
                     Case "Source".ToLower
                         sSelCol = "IC_Name"
+                    Case "Sex".ToLower
+                        sSelCol = "Subgroup_Val_Sex"
+                    Case "Age".ToLower
+                        sSelCol = "Subgroup_Val_Age"
+                    Case "Location".ToLower
+                        sSelCol = "Subgroup_Val_Location"
+                    Case "Others".ToLower
+                        sSelCol = "Subgroup_Val_Others"
                 End Select
                 AddSort(True, sSelCol, cmbRowsList.Text, True, "ASC")
             Else
