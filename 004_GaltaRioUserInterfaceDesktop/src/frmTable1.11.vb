@@ -67,7 +67,8 @@ Partial Public Class frmTable1
         ' Only the first format on the data object is read. The payload is expected to be the
         ' selected-item collection passed by lstRowsSortAvl_ItemDrag, with each item's order text
         ' in SubItems(1).
-        oCol = e.Data.GetData(e.Data.GetFormats()(0), True)
+        oCol = TryCast(e.Data.GetData(e.Data.GetFormats()(0), True), System.Windows.Forms.ListView.SelectedListViewItemCollection)
+        If oCol Is Nothing Then Exit Sub
 
         For Each oItem In oCol
             AddSort(True, oItem.Tag.ToString(), oItem.Text, False, oItem.SubItems(1).Text)
@@ -358,9 +359,9 @@ Partial Public Class frmTable1
             .ValueMember = "StyleID"
             .DisplayMember = "StyleName"
         End With
-        ' This runs after SelectedText is assigned and selects the first installed family in the
-        ' list.
-        CType(ComboFontName, ComboBox).SelectedIndex = 0
+        ' This runs after SelectedText is assigned and selects the application font, or the first
+        ' installed family in the list when the application font is not listed.
+        CType(ComboFontName, ComboBox).SelectedIndex = Math.Max(0, CType(ComboFontName, ComboBox).Items.IndexOf(gsAppFontName))
     End Sub
 
     Private Sub SetNewTemplate()
