@@ -244,6 +244,8 @@ Partial Public Class frmTable1
 			' The new template name is kept in msNewTemplate for use after the dialog closes.
 			msNewTemplate = .sFileName
 
+			.Dispose()
+
 		End With
 
 		' An empty name from the dialog means nothing is saved.
