@@ -112,7 +112,7 @@ Partial Public Class frmTable1
                         If iCol >= iColumnCount Then
                             ' "&#44;" is the HTML entity for a comma, and it is turned back
                             ' into a comma before the lookup.
-                            dDataRowNotAggr(iCol) = DT.Select(sArea_Id & "= '" & GetValue(dDataRowOrig(GetLngStringValue(xmlLanguage, sAreaID)), False, "_").Replace("&#44;", ",") & "'")(0)(DTNotAggr.Columns(iCol).ColumnName)
+                            dDataRowNotAggr(iCol) = DT.Select(sArea_Id & "= '" & GetValue(dDataRowOrig(GetLngStringValue(xmlLanguage, sAreaID)), False, "_").Replace("&#44;", ",").Replace("'", "''") & "'")(0)(DTNotAggr.Columns(iCol).ColumnName)
                         Else
                             dDataRowNotAggr(iCol) = dDataRowOrig(iCol)
                         End If
@@ -188,7 +188,7 @@ Partial Public Class frmTable1
                     If sRowField.ToUpper = "AreaId".ToUpper Or sRowField.ToUpper = "AreaName".ToUpper Then
                         sAggrField = "Area_Parent_NId = '" & DRUnique(0) & "'"
                     Else
-                        sAggrField = " [" & GetLngStringValue(xmlLanguage, sRowField) & "] = '" & DRUnique(0) & "'"
+                        sAggrField = " [" & GetLngStringValue(xmlLanguage, sRowField) & "] = '" & DRUnique(0).ToString.Replace("'", "''") & "'"
                     End If
                     Dim DRFound As DataRow()
                     DRFound = DTNotAggr.Select(sAggrField)
@@ -420,7 +420,7 @@ Partial Public Class frmTable1
                         p_ColumnCode.ToLower = "Age".ToLower Or _
                        p_ColumnCode.ToLower = "Location".ToLower Or _
                         p_ColumnCode.ToLower = "Others".ToLower Then
-                    sUnqRowValues = sUnqRowValues & "'" & DV_From.Item(iCounter).Item(p_ColumnName).ToString & "'"
+                    sUnqRowValues = sUnqRowValues & "'" & DV_From.Item(iCounter).Item(p_ColumnName).ToString.Replace("'", "''") & "'"
                 Else
                     sUnqRowValues = sUnqRowValues & (DV_From.Item(iCounter).Item(p_ColumnName)).ToString
                 End If
