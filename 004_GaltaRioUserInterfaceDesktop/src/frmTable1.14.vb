@@ -110,11 +110,12 @@ Partial Public Class frmTable1
                             End If
                         End If
                     Next
-                    ' Columns.Add throws on a duplicate name. The empty Catch skips that entry, so
-                    ' the table can hold fewer value columns than lstColVal has items.
+                    ' Columns.Add throws on a duplicate name. The Catch then adds a column with a
+                    ' default name, so the table keeps one value column per lstColVal item.
                     Try
                         dtTempTable.Columns.Add(sCombinationColumnName)
                     Catch ex As Exception
+                        dtTempTable.Columns.Add().Caption = sCombinationColumnName
                     End Try
                 Next
             Else
@@ -517,9 +518,13 @@ Partial Public Class frmTable1
                                         If colname.Length > 0 Then
                                             colname &= ","
                                         End If
-                                        ' In this branch MD and CLS parts are also cut to their
-                                        ' last segment.
-                                        colname &= _VarName(_VarName.Length - 1)
+                                        ' As in the other branch, MD and CLS parts are kept
+                                        ' whole.
+                                        If _VarName(0).ToUpper = "MD" Or _VarName(0).ToUpper = "CLS" Then
+                                            colname &= _Columns(k)
+                                        Else
+                                            colname &= _VarName(_VarName.Length - 1)
+                                        End If
                                     Next
                                 End If
 
@@ -552,20 +557,18 @@ Partial Public Class frmTable1
         Dim iNodeId As String
         Dim iSelColumn As String = ""
         If sField.Length = 0 Then bFieldFound = True
-        ' The loop bound comes from lstRowSel but each Tag is read from lstRows, so lstRows must
-        ' hold at least as many items as lstRowSel.
+        ' The loop bound and each Tag both come from lstRowSel.
         For i = 0 To lstRowSel.Items.Count - 1
 
-            iNodeId = lstRows.Items(i).Tag
+            iNodeId = lstRowSel.Items(i).Tag
             If bFieldFound = True Then
                 If dtRowValArrang.Select("RowN = '" & iNodeId & "'").Length > 0 Then
                     iSelColumn = lstRowSel.Items(i).Tag
                     Exit For
                 End If
             Else
-                ' sField is matched against lstRows tags, case-insensitively, while the value
-                ' returned comes from lstRowSel. The chain only advances when both lists hold the
-                ' same tag at each index.
+                ' sField is matched against lstRowSel tags, case-insensitively, and the value
+                ' returned also comes from lstRowSel. The chain follows the order of lstRowSel.
                 If sField.ToLower = iNodeId.ToLower Then
                     bFieldFound = True
                     Continue For
