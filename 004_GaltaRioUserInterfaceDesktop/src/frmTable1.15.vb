@@ -144,8 +144,8 @@ Partial Public Class frmTable1
 
                 '------ Begin get the excel file from the of Template.xls to Table.xls
                 ' at the destination of StockPath/Temp
-                If Not System.IO.Directory.Exists(sFldrStock) Then
-                    System.IO.Directory.CreateDirectory(sFldrStock)
+                If Not System.IO.Directory.Exists(sFldrStock + "Temp") Then
+                    System.IO.Directory.CreateDirectory(sFldrStock + "Temp")
                 End If
                 ' The stamp joins day, month, year, hours, minutes and seconds without padding or
                 ' separators. A copy made in the same second gets the same name, so any leftover
