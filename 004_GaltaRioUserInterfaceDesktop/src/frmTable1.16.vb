@@ -58,7 +58,7 @@ Partial Public Class frmTable1
     ''' cells of goDataView are rewritten in place with footnote and note suffixes. The table is
     ''' then built and written, numeric cells are re-converted and marked blocks are sorted.
     ''' Legend, footnote, note and source sections follow below the used range. Any exception
-    ''' ends the fill silently, leaving whatever was already written.
+    ''' ends the fill and is passed on to the caller, leaving whatever was already written.
     ''' </summary>
     Private Sub FillExcel(ByVal iSheetIndex As Integer)
         Dim j As Integer, i As Integer, lLastRow As Integer, iColCount As Integer, iRowCount As Integer
@@ -418,7 +418,7 @@ Partial Public Class frmTable1
                 ' Column ordering needs only its checkbox, while row ordering also needs rows
                 ' in dtRowValArrang. When both run, rows are ordered first and the result is
                 ' then column-ordered.
-                If chkRowArrang.Checked = False And chkColArrang.Checked = True Then  ' //Function 1
+                If (chkRowArrang.Checked = False OrElse dtRowValArrang.Rows.Count = 0) And chkColArrang.Checked = True Then  ' //Function 1
                     dv = GetColsOrdereDv(dvTemp, lstRows.Items.Count, False)
                 ElseIf chkRowArrang.Checked = True And dtRowValArrang.Rows.Count > 0 And chkColArrang.Checked = False Then ' Function 2
                     dv = GetRowsOrderDV(dvTemp, lstRows.Items.Count)
@@ -585,7 +585,7 @@ Partial Public Class frmTable1
                                             ' and with more than eight no sort is done.
                                             If UBound(arr) = 0 Then ' For single key sort
                                                 range.Sort(Key1:=sColKey(0), Order1:=objValOrder(0), _
-                                                           Header:=Excel.XlYesNoGuess.xlGuess, OrderCustom:=1, MatchCase:=False, _
+                                                           Header:=Excel.XlYesNoGuess.xlNo, OrderCustom:=1, MatchCase:=False, _
                                                            Orientation:=Excel.XlSortOrientation.xlSortColumns, _
                                                            DataOption1:=Excel.XlSortDataOption.xlSortTextAsNumbers)
                                             End If
@@ -593,7 +593,7 @@ Partial Public Class frmTable1
 
                                                 range.Sort(Key1:=sColKey(0), Order1:=objValOrder(0), _
                                                            Key2:=sColKey(1), Order2:=objValOrder(1), _
-                                                           Header:=Excel.XlYesNoGuess.xlGuess, OrderCustom:=1, MatchCase:=False, _
+                                                           Header:=Excel.XlYesNoGuess.xlNo, OrderCustom:=1, MatchCase:=False, _
                                                            Orientation:=Excel.XlSortOrientation.xlSortColumns, _
                                                            DataOption1:=Excel.XlSortDataOption.xlSortTextAsNumbers)
                                             End If
@@ -602,7 +602,7 @@ Partial Public Class frmTable1
                                                 range.Sort(Key1:=sColKey(0), Order1:=objValOrder(0), _
                                                            Key2:=sColKey(1), Order2:=objValOrder(1), _
                                                            Key3:=sColKey(2), Order3:=objValOrder(2), _
-                                                           Header:=Excel.XlYesNoGuess.xlGuess, OrderCustom:=1, MatchCase:=False, _
+                                                           Header:=Excel.XlYesNoGuess.xlNo, OrderCustom:=1, MatchCase:=False, _
                                                            Orientation:=Excel.XlSortOrientation.xlSortColumns, _
                                                            DataOption1:=Excel.XlSortDataOption.xlSortTextAsNumbers)
                                             End If
@@ -875,6 +875,7 @@ Partial Public Class frmTable1
             moStatusBar.progressBar1.Value = moStatusBar.progressBar1.Maximum
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
