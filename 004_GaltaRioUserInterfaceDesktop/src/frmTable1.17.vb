@@ -211,7 +211,7 @@ Partial Public Class frmTable1
                 Next
             End If
         Next
-        ' Excel errors here are ignored, so the progress update and the Sources sheet still run.
+        ' Excel errors here are reported, and the progress update and the Sources sheet still run.
         Try
             Dim oXlsSheet As Object
 
@@ -227,6 +227,7 @@ Partial Public Class frmTable1
             Next
             oXlsSheet = Nothing
         Catch ex As Exception
+            ShowErrorMessage(ex)
         End Try
 
 
@@ -246,6 +247,7 @@ Partial Public Class frmTable1
             oXlsSheet = Nothing
 
         Catch ex As Exception
+            ShowErrorMessage(ex)
         End Try
     End Sub
     ''' <summary>
