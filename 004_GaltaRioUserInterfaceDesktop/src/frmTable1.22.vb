@@ -48,7 +48,7 @@ Partial Public Class frmTable1
         Try
             With xlSheet
                 For iq = 4 To lstColumns.Items.Count + 4
-                    For ip = lstRows.Items.Count + 1 To .UsedRange.Columns.Count
+                    For ip = lstRows.Items.Count + 1 To .UsedRange.Columns.Count + 1
                         If (strLastValue = "") Then
                             ' Step back over the cells read in the last run so reading resumes
                             ' near where the value changed. For example, a run starting at
@@ -90,7 +90,7 @@ Partial Public Class frmTable1
                                                         .AddIndent = False
                                                         .IndentLevel = 0
                                                         .ShrinkToFit = False
-                                                        .ReadingOrder = Excel.XlOrder.xlDownThenOver
+                                                        .ReadingOrder = Excel.XlReadingOrder.xlContext
                                                         .MergeCells = True
                                                     End With
                                                     dtb.Rows.Add(iPosStart1, iPosStart2, iPosEnd1, iPosEnd2)
@@ -107,7 +107,7 @@ Partial Public Class frmTable1
                                                         .AddIndent = False
                                                         .IndentLevel = 0
                                                         .ShrinkToFit = False
-                                                        .ReadingOrder = Excel.XlOrder.xlDownThenOver
+                                                        .ReadingOrder = Excel.XlReadingOrder.xlContext
                                                         .MergeCells = True
                                                     End With
                                                     dtb.Rows.Add(iPosStart1, dtr("start2"), iPosEnd1, dtr("end2"))
@@ -122,7 +122,7 @@ Partial Public Class frmTable1
                                                 .AddIndent = False
                                                 .IndentLevel = 0
                                                 .ShrinkToFit = False
-                                                .ReadingOrder = Excel.XlOrder.xlDownThenOver
+                                                .ReadingOrder = Excel.XlReadingOrder.xlContext
                                                 .MergeCells = True
                                             End With
                                             dtb.Rows.Add(iPosStart1, iPosStart2, iPosEnd1, iPosEnd2)

@@ -89,6 +89,10 @@ Namespace Microsoft.Office.Interop.Excel
         xlPatternNone = -4142
     End Enum
 
+    Public Enum XlReadingOrder
+        xlContext = -5002
+    End Enum
+
     Public Enum XlOrder
         xlDownThenOver = 1
         xlOverThenDown = 2
