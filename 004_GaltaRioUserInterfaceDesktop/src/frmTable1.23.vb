@@ -181,7 +181,7 @@ Partial Public Class frmTable1
                             ElseIf (Not IsNumeric(arrNotes(0))) Then
                                 ' Element 1 is a comma-separated list of note NIds; "-1" means
                                 ' none.
-                                arrxNotesNo = Split(arrNotes(1), ",")
+                                arrxNotesNo = Split(If(arrNotes.Length >= 2, arrNotes(1), "-1"), ",")
 
                                 sNotes = ""
                                 If (arrxNotesNo(0) <> "-1") Then
@@ -260,7 +260,9 @@ Partial Public Class frmTable1
 
                                     End If
                                 Catch ex As Exception
-
+                                    If chkFootnotes.Checked <> True Then
+                                        .Cells(5 + lstColumns.Items.Count + k, lstRows.Items.Count + 1 + l) = GetProperNumberValue(arrNotes(0))
+                                    End If
                                 End Try
                             End If
 
