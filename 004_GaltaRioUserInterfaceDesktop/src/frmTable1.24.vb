@@ -42,6 +42,7 @@ Partial Public Class frmTable1
                             Next
                             ' A non-numeric key or a failed load is ignored, and the cell keeps
                             ' only its label.
+                            Image1 = Nothing
                             Try
                                 Image1 = LoadImage(CInt(tarr(tarr.Length - 1)), tarr(tarr.Length - 2))
                             Catch eximg As Exception
