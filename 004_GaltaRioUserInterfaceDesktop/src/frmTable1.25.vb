@@ -214,7 +214,7 @@ Partial Public Class frmTable1
                 End With
                 moStatusBar.progressBar1.Value = 50
 
-                Tfont = cmbContentFName.Font.Name
+                Tfont = cmbContentFName.Text
                 sFontStyle = cmbContentFontStyle.Text
                 sFontSize = Convert.ToInt32(nudContent.Value)
                 Precolor = System.Drawing.ColorTranslator.ToHtml(btnContentBgColor.BackColor)
