@@ -288,6 +288,7 @@ Partial Public Class frmTable1
                 SaveReport(oFileName.sFileName)
             End If
         End If
+        oFileName.Dispose()
         oFileName = Nothing
     End Sub
 
