@@ -201,7 +201,7 @@ Partial Public Class frmTable1
             Dim sbTime As Text.StringBuilder
 
             ' The capacity is only a starting size; the builder grows as values are appended.
-            sbTime = New System.Text.StringBuilder("", 6 * oDvDataNID.Count - 1)
+            sbTime = New System.Text.StringBuilder("", 6 * oDvDataNID.Count)
             For iCtr = 0 To oDvDataNID.Count - 1
                 sbTime.Append(oDvDataNID(iCtr)("TimePeriod") & "{[#]}")
             Next
@@ -271,7 +271,7 @@ Partial Public Class frmTable1
         ' sTimePeriod is reused here only as scratch for the DataNId list; timeperiod_values
         ' was already written above, so this must stay after that call. Values are the first
         ' column of each row, comma separated, e.g. "5,9,14".
-        Dim sbDataNId = New System.Text.StringBuilder("", 5 * oDvDataNID.Count - 1)
+        Dim sbDataNId = New System.Text.StringBuilder("", 5 * oDvDataNID.Count)
 
         sTimePeriod = ""
 
@@ -642,7 +642,7 @@ Partial Public Class frmTable1
                     ' The separator is added before the match, so a column whose tag is not
                     ' listed below still gets an empty slot and later values keep their
                     ' positions.
-                    If sColValueSet.Length > 0 Then sColValueSet = sColValueSet & "{#}"
+                    If k > 0 Then sColValueSet = sColValueSet & "{#}"
 
                     Select Case lstColumns.Items(k).Tag.ToString.ToLower
                         Case "indicator"
