@@ -262,10 +262,10 @@ Partial Public Class frmTable1
                 sUnitGIDs &= "'" & Split(dtIUS.Select("Field_Name='IUS' AND NID =" & drRow("NId"))(0)("GID"), "_{#}_")(1) & "'"
                 sSubgroupGIDs &= "'" & Split(dtIUS.Select("Field_Name='IUS' AND NID =" & drRow("NId"))(0)("GID"), "_{#}_")(2) & "'"
             Next
-            ' When nothing matches, True is returned with goDataView still Nothing and none of
-            ' the later settings restored. This return skips the gbReport reset at the end.
+            ' When nothing matches, True is returned with goDataView still Nothing, which Load
+            ' reports as invalid selections. Leaving the Try still reaches the gbReport reset.
             If goUserSelection.Indicators.Length = 0 Then
-                Return bFinalPass
+                Exit Try
             End If
 
             dtTimeIndNIds = ExecuteMethod("Report_GetTimeIndNIds", sIndicatorGIDs, sUnitGIDs, sSubgroupGIDs).Table
