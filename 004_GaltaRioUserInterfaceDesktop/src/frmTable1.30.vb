@@ -72,7 +72,7 @@ Partial Public Class frmTable1
 			Case 2, 3
 				' Filter expressions expect "." as the decimal separator, so the current
 				' culture's separator is swapped out.
-				DRow("COUNT") = goDataView.Select("Indicator_Name='" & DRow("IndicatorName") & "' AND Data_Value >= '" & Replace(DRow("RangeFrom"), System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator, ".") & "' AND Data_Value <= '" & Replace(DRow("RangeTo"), System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator, ".") & "'").Length
+				DRow("COUNT") = goDataView.Select("Indicator_Name='" & Replace(CStr(DRow("IndicatorName")), "'", "''") & "' AND Data_Value >= '" & Replace(DRow("RangeFrom"), System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator, ".") & "' AND Data_Value <= '" & Replace(DRow("RangeTo"), System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator, ".") & "'").Length
 		End Select
 
 	End Sub
@@ -321,14 +321,16 @@ Partial Public Class frmTable1
 				For Each drv In _DV
 					dtRowCount = dtRowCount + 1
 					' Text before the delimiter goes to the value column, and the rest goes
-					' through GetNotesString. Rows without the delimiter leave both new
-					' columns empty.
+					' through GetNotesString. Rows without the delimiter keep their whole
+					' value in the value column and leave the notes column empty.
 					If drv(nSortCol).ToString().IndexOf(NOTES_DELIMITER) <> -1 Then
 						bContentsFound = True
 						iContentIndexFrom = drv(nSortCol).ToString().IndexOf(NOTES_DELIMITER)
 						dt.Rows(dtRowCount)(iContentIndexTo) = drv(nSortCol).ToString().Substring(0, iContentIndexFrom)
 
 						dt.Rows(dtRowCount)(iContentIndexTo + 1) = ExecuteMethod("GetNotesString", drv(nSortCol).ToString().Substring(iContentIndexFrom + NOTES_DELIMITER.Length(), drv(nSortCol).ToString().Length() - (iContentIndexFrom + NOTES_DELIMITER.Length()))).Table.Rows(0)(0).ToString()
+					Else
+						dt.Rows(dtRowCount)(iContentIndexTo) = drv(nSortCol).ToString()
 					End If
 				Next
 
