@@ -143,11 +143,14 @@ Partial Public Class frmTable1
         Dim i As Integer
         Dim index As Integer
         Dim loListViewItem As ListViewItem
-        For Each loListViewItem In lst.SelectedItems
+        Dim loSelected(lst.SelectedItems.Count - 1) As ListViewItem
+        lst.SelectedItems.CopyTo(loSelected, 0)
+        Array.Reverse(loSelected)
+        For Each loListViewItem In loSelected
 
             index = lst.Items.IndexOf(loListViewItem)
-            ' The last item cannot move down.
-            If index < (lst.Items.Count - 1) Then
+            ' The last item cannot move down, nor can an item resting on a selected one.
+            If index < (lst.Items.Count - 1) AndAlso Not lst.Items(index + 1).Selected Then
                 'remove the one from the list before the first selected item and insert it in the location of the first selected item.
                 lst.Items.Insert(index + 2, CType(lst.Items(index).Clone, ListViewItem)).Selected = True
                 ' The clone goes in after the next item, so the original keeps its index and is
