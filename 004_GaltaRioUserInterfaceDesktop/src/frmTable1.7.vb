@@ -92,10 +92,10 @@ Partial Public Class frmTable1
        End Sub 'btnApplyRangeSettings_Click
 
        Private Sub cmbIndicator_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbIndicator.SelectedIndexChanged
-           Me.Cursor = Cursors.WaitCursor
            ' mbProcessing is True while FillRangeGrid sets the controls itself, so that
            ' programmatic changes do not trigger another load.
            If mbProcessing Then Return
+           Me.Cursor = Cursors.WaitCursor
            ' mbProcessedRange is False during this call, so the equal-count generators receive
            ' True for their last argument only on an indicator change.
            mbProcessedRange = False
