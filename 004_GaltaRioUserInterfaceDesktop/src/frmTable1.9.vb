@@ -244,8 +244,14 @@ Partial Public Class frmTable1
                                                         listItem = lstColVal.Items.Add(it.Value)
                                                     End If
                                                     listItem.Tag = CStr((it.Key))
+                                                    bIndisFound = True
                                                 End If
                                             End While
+                                            If Not bIndisFound Then
+                                                listItem = New ListViewItem
+                                                listItem = lstColVal.Items.Add("")
+                                                listItem.Tag = tblNewCols.Columns(ix).ColumnName.ToUpper
+                                            End If
                                         Else
                                             listItem = New ListViewItem
                                             listItem = lstColVal.Items.Add("")
@@ -386,8 +392,13 @@ Partial Public Class frmTable1
                                                     listItem.SubItems.Add(it.Value)
                                                 End If
                                                 listItem.Tag &= "_" & it.Key
+                                                bIsFirst = True
                                             End If
                                         End While
+                                        If Not bIsFirst Then
+                                            listItem.SubItems.Add("")
+                                            listItem.Tag &= "_" & tblNewCols.Columns(ix).ColumnName.ToUpper
+                                        End If
 
                                     Else
                                         listItem.SubItems.Add("")
