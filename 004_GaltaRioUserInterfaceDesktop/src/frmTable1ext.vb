@@ -31,14 +31,14 @@ Partial Public Class frmTable1
                         Case ("underline").ToLower()
                             .Underline = True
                     End Select
-                    .FontStyle = "Bold"
+                    If cmbNotesFStyle.Text.ToString().ToLower() = ("Bold").ToLower() Then .FontStyle = "Bold"
                     .Size = nudNotesFSize.Value
                     .OutlineFont = False
                     .Shadow = True
                     ' ToOle gives the BGR integer Excel uses for colours.
                     .Color = System.Drawing.ColorTranslator.ToOle(btnNotesFClr.BackColor)
                 End With
-                .Cells(iRowNumber, iColNumber).Characters(Start:=.Cells(iRowNumber, iColNumber).value.length - iStart, Length:=iStart + 1).Interior.Color = System.Drawing.ColorTranslator.ToOle(btnNotesBgclr.BackColor)
+                .Cells(iRowNumber, iColNumber).Interior.Color = System.Drawing.ColorTranslator.ToOle(btnNotesBgclr.BackColor)
             End With
 
         Catch ex As Exception
