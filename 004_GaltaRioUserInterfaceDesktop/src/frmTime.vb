@@ -80,7 +80,7 @@ Public Class frmTime
                 oAutoselect.ShowDialog()
                 bIndicator = oAutoselect.Indicator
                 bArea = oAutoselect.Area
-                If Not oAutoselect.Continue Then Exit Sub
+                If Not oAutoselect.Continue Then oAutoselect.Dispose() : Exit Sub
                 oAutoselect.Dispose()
             End If
         End If
@@ -166,7 +166,7 @@ Public Class frmTime
                 If Not gbSP2 Then oForm.HideControls()
                 oForm.ShowDialog()
                 Me.Refresh()
-                If oForm.IsCanceled Then Exit Sub
+                If oForm.IsCanceled Then oForm.Dispose() : Exit Sub
                 Me.Cursor = Cursors.WaitCursor
                 ' With SP2, XML export passes no list and uses the indicator, time and area
                 ' choices from the dialog. Without SP2 it passes a table built from the selected
@@ -351,8 +351,8 @@ Public Class frmTime
         SetLabelPanel(lblPanSel, "SELECTED", "")
 
 
-        ' A new ToolTip is created on each call of ApplyLanguageSettings.
-        Dim ToolTip1 As New ToolTip()
+        ' One ToolTip is created per form and reused on later calls of ApplyLanguageSettings.
+        Static ToolTip1 As New ToolTip()
         ToolTip1.SetToolTip(btnselecthighlighted, GetLngStringValue(oDoc, "SELECTHIGHLIGHTED"))
         ToolTip1.SetToolTip(btnselectall, GetLngStringValue(oDoc, "SELECTALL"))
         ToolTip1.SetToolTip(btnAutoselect, GetLngStringValue(oDoc, "AUTOSELECT"))
