@@ -500,7 +500,7 @@ Public Class tables
         If sAdd.Length > 0 Then
             sFilter = sAdd & " AND "
         End If
-        sFilter = "Indicator_Name = '" & (RemoveQuotes(sIndicatorName)) & "'"
+        sFilter = sFilter & "Indicator_Name = '" & (RemoveQuotes(sIndicatorName)) & "'"
         dvMain.RowFilter = sFilter
         dvMain.Sort = "Data_Value Asc"
 
@@ -643,7 +643,7 @@ Public Class tables
                     ' whole-number digits, minus 1 for the separator. Example: text 12.345
                     ' gives 6 - 2 - 1 = 3. A whole number such as 12 gives -1 and never raises
                     ' iDecimal.
-                    iDecTemp = (GetProperNumberValue(CStr(dvData_RowView("data_Value"))).Length) - CLng(dvData_RowView("data_Value")).ToString.Length - 1
+                    iDecTemp = (GetProperNumberValue(CStr(dvData_RowView("data_Value"))).Length) - CLng(Math.Truncate(CDbl(dvData_RowView("data_Value")))).ToString.Length - 1
                 Catch ex As OverflowException
                     ' CLng overflows beyond the Long range, so Math.Floor supplies the whole
                     ' part in that case.
@@ -858,8 +858,8 @@ Public Class tables
                     ' Bounds are inclusive, and the value is rounded to iDecimal first to
                     ' match the class edges. Adjacent classes are one unit apart, so each
                     ' value lands in at most one class.
-                    If Math.Round(CDbl(GetValue(CStr(dvData("Data_Value")), False, FOOTNOTES_DELIMITER)), iDecimal) >= dFrom Then
-                        If Math.Round(CDbl(GetValue(CStr(dvData("Data_Value")), False, FOOTNOTES_DELIMITER)), iDecimal) <= dTo Then
+                    If Math.Round(CDbl(GetProperNumberValue(GetValue(CStr(dvData("Data_Value")), False, FOOTNOTES_DELIMITER))), iDecimal) >= dFrom Then
+                        If Math.Round(CDbl(GetProperNumberValue(GetValue(CStr(dvData("Data_Value")), False, FOOTNOTES_DELIMITER))), iDecimal) <= dTo Then
                             iCount1 += 1
                         End If
                     End If
@@ -1019,6 +1019,7 @@ Public Class tables
                 ' Column 0 holds the group name, so every row field sits one place later, both
                 ' here and in the key parts.
                 .Columns.Add("IC_NId", GetType(System.String))
+                myCols(0) = .Columns(0)
                 For iRow = 0 To rowFiledArray.Length - 1
                     If rowFiledArray(iRow).ToUpper.StartsWith("MD_") Then
                         .Columns.Add(goMDCaption(rowFiledArray(iRow)).ToString.ToUpper, GetType(String))
