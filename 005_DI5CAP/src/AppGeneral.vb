@@ -198,12 +198,16 @@ Module AppGeneral
             ' Reached when another process with this name exists. That window is brought forward
             ' instead of starting a second wizard.
             oRunningDI5_UI = Process.GetProcessesByName(System.Diagnostics.Process.GetCurrentProcess.ProcessName)
+            Dim iOther As Integer = 0
+            For iIdx As Integer = 0 To oRunningDI5_UI.Length - 1
+                If oRunningDI5_UI(iIdx).Id <> Process.GetCurrentProcess.Id Then iOther = iIdx
+            Next
             Const SW_RESTORE As Integer = 9
             Const SW_SHOWMINIMIZED As Integer = 2
             ' Minimising and then restoring brings the running instance to the foreground and out
             ' of a minimised state.
-            Call ShowWindowAsync(oRunningDI5_UI(0).MainWindowHandle, SW_SHOWMINIMIZED)
-            Call ShowWindowAsync(oRunningDI5_UI(0).MainWindowHandle, SW_RESTORE)
+            Call ShowWindowAsync(oRunningDI5_UI(iOther).MainWindowHandle, SW_SHOWMINIMIZED)
+            Call ShowWindowAsync(oRunningDI5_UI(iOther).MainWindowHandle, SW_RESTORE)
             System.Windows.Forms.Application.ExitThread()
             System.Windows.Forms.Application.Exit()
         Else
@@ -319,6 +323,7 @@ Module AppGeneral
             oCtrl.RightToLeft = System.Windows.Forms.RightToLeft.No
         End If
     End Sub
+    Private mbShowingLngError As Boolean = False
     'Get Language XML
     Friend Function GetLanguageFile(Optional ByVal sLngCode As String = "") As XmlDocument
         ' On a load failure the error is shown and an empty document is returned, so every later
@@ -332,7 +337,14 @@ Module AppGeneral
                 xmlDoc.Load(gsFldrLanguages & gsAppLng & ".xml")
             End If
         Catch ex As Exception
-            Call ShowErrorMessage(ex)
+            If Not mbShowingLngError Then
+                mbShowingLngError = True
+                Try
+                    Call ShowErrorMessage(ex)
+                Finally
+                    mbShowingLngError = False
+                End Try
+            End If
         End Try
         Return xmlDoc
     End Function
@@ -798,13 +810,15 @@ Module AppGeneral
             If IsNothing(oDB) Then
                 Return Nothing
             Else
-                Return oDB
+                Dim oRet As DataBase = oDB
+                oDB = Nothing
+                Return oRet
             End If
         Catch ex As Exception
             Return Nothing
         Finally
-            ' Finally runs after the Return value is taken, so a returned DataBase has already had
-            ' Dispose called.
+            ' Finally runs after the Return value is taken; a DataBase still held in oDB is
+            ' disposed here.
             If Not oDB Is Nothing Then
                 oDB.Dispose()
             End If
@@ -832,16 +846,19 @@ Module AppGeneral
                 Dim obj As Object = dbTempDes.ExecuteScalar("SELECT count(*) FROM " & sTbl & " WHERE 1=1")
                 If obj Is Nothing Then
                     bValidDB = False
+                    dbTempDes.Dispose()
                     Return bValidDB
                 End If
             Catch ex As Exception
                 bValidDB = False
+                dbTempDes.Dispose()
                 Return bValidDB
             End Try
             dbTempDes.Dispose()
             dbTempDes = Nothing
             Return True
         Catch ex As Exception
+            If Not dbTempDes Is Nothing Then dbTempDes.Dispose()
             Return False
         End Try
     End Function
@@ -1365,6 +1382,7 @@ FoundMRU:
         oDataView = oDataSet.Tables(0).Copy().DefaultView
         oDataSet.Dispose()
         oDataSet = Nothing
+        oDB.Dispose()
         Return oDataView
     End Function
 
