@@ -80,8 +80,9 @@ Public Class frmAbout
         oReg = Registry.LocalMachine
         Try
             oKey = oReg.OpenSubKey(sKeyName)
-            ' A missing value yields Chr(0), one character long, not an empty string.
-            sKeyVal = CStr(oKey.GetValue(sSubKeyRef, Chr(0)))
+            ' A missing value yields an empty string.
+            sKeyVal = CStr(oKey.GetValue(sSubKeyRef, String.Empty))
+            oKey.Close()
         Catch ex As Exception
             Console.WriteLine("GetKeyValue - Error: " & ex.Message.ToString)
 
@@ -121,7 +122,7 @@ Public Class frmAbout
             Else
                 sReportError = "MSInfo Registry Entries not found"
             End If
-            If sPath.Length > 0 Then
+            If sPath IsNot Nothing AndAlso sPath.Length > 0 Then
                 If File.Exists(sPath) Then
                     ' Shell does not wait for the tool; exiting here skips the unavailable
                     ' message.
