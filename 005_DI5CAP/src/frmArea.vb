@@ -10,6 +10,8 @@ Imports DI5_CAP.AppGeneral
 Public Class frmArea
     Private msLastFilePath As String = ""
     Private msTempAreas As String = String.Empty
+    Private mbImagesRotated As Boolean = False
+    Private mttToolTips As New ToolTip
 
     Private Sub Frm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         'CAP-33
@@ -154,13 +156,14 @@ Public Class frmArea
         lstAvl.Mirrored = gbRTL
         lstSel.Mirrored = gbRTL
 
-        If gbRTL Then
+        If gbRTL <> mbImagesRotated Then
             btnAvlSelHighlighted.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
             btnSelRemoveHighlighted.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
+            mbImagesRotated = gbRTL
         End If
 
         'tool tips.
-        Dim ttToolTips As New ToolTip
+        Dim ttToolTips As ToolTip = mttToolTips
         With ttToolTips
             .SetToolTip(btnAvlSelHighlighted, GetLngStringValue(xmlDoc, "SELECTHIGHLIGHTED"))
             .SetToolTip(btnSelRemoveHighlighted, GetLngStringValue(xmlDoc, "REMOVEHIGHLIGHTED"))
@@ -310,7 +313,11 @@ Public Class frmArea
 
         ' Expects the SelectedListViewItemCollection that lstAvl_ItemDrag passes to DoDragDrop,
         ' and reads it by the first format the payload offers.
-        Dim sColletcion As ListView.SelectedListViewItemCollection = e.Data.GetData(e.Data.GetFormats()(0), True)
+        Dim sColletcion As ListView.SelectedListViewItemCollection = TryCast(e.Data.GetData(e.Data.GetFormats()(0), True), ListView.SelectedListViewItemCollection)
+        If sColletcion Is Nothing Then
+            Exit Sub
+        End If
+        report.capreport.DataHelper.UserSelection.Areas = ""
 
         For Each liItem As ListViewItem In sColletcion
             strID = liItem.Tag.ToString
@@ -589,8 +596,12 @@ Public Class frmArea
         CmbLevel.Sorted() = True
         Try
             ' Level 2 is the default. Choosing it changes SelectedIndex, which runs FillList
-            ' through CmbLevel_SelectedIndexChanged. The Catch falls back to "-".
-            CmbLevel.Text = "2"
+            ' through CmbLevel_SelectedIndexChanged. Without a level 2 entry it falls back to "-".
+            If CmbLevel.FindStringExact("2") > -1 Then
+                CmbLevel.Text = "2"
+            Else
+                CmbLevel.Text = "-"
+            End If
         Catch
             CmbLevel.Text = "-"
         End Try
