@@ -22,6 +22,7 @@ Public Class frmCAPReport
     Private mDVFootNotes As DataView
     Private dvUpperTimePeriods, dvLowerTimePeriods As DataView
     Private mhtSelectedYearWithRange As Hashtable = New Hashtable
+    Private mttpSaveReport As ToolTip
     Private Sub Frm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         goFrmMain.ResetMDIForm()
         ucDI5NavigationBar.diprop_SelectedItem = Me.Name
@@ -38,6 +39,9 @@ Public Class frmCAPReport
             Me.Refresh()
             ' Progress events are attached before the report is generated so that generation can
             ' drive the status bar progress bar.
+            RemoveHandler report.capreport.SetProgressBar, AddressOf InitProgressBar
+            RemoveHandler report.capreport.SetProgressBarValue, AddressOf SetProgressBarValue
+            RemoveHandler report.capreport.HideProgressBar, AddressOf HideProgressBar
             AddHandler report.capreport.SetProgressBar, AddressOf InitProgressBar
             AddHandler report.capreport.SetProgressBarValue, AddressOf SetProgressBarValue
             AddHandler report.capreport.HideProgressBar, AddressOf HideProgressBar
@@ -123,9 +127,10 @@ Public Class frmCAPReport
             fraExcel.Dock = DockStyle.Fill
             Me.Cursor = Cursors.Default
             Me.EnableButtons()
-        Catch
+        Catch ex As Exception
             Me.Cursor = Cursors.Default
             Me.EnableButtons()
+            ShowErrorMessage(ex)
         End Try
     End Sub
 
@@ -136,8 +141,10 @@ Public Class frmCAPReport
 
     Private Sub frmCAPReport_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         ' Re-embeds and resizes Excel each time the form size changes.
-        moExcel.SetParent(fraExcel.Handle.ToInt32)
-        moExcel.SetAppSize(fraExcel, False, True)
+        If moExcel IsNot Nothing Then
+            moExcel.SetParent(fraExcel.Handle.ToInt32)
+            moExcel.SetAppSize(fraExcel, False, True)
+        End If
     End Sub
 
     Private Sub frmReport_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
@@ -178,10 +185,12 @@ Public Class frmCAPReport
         ucDI5NavigationBar.diprop_BackText = GetLngStringValue(xeLang, "BACK")
         ucDI5NavigationBar.diprop_FinishText = GetLngStringValue(xeLang, "FINISH")
 
+        If mttpSaveReport IsNot Nothing Then mttpSaveReport.Dispose()
         Dim ttp As New ToolTip
         With ttp
             .SetToolTip(btnSaveReport, GetLngStringValue(xeLang, "SAVEREPORT"))
         End With
+        mttpSaveReport = ttp
 
         'Setting the nave bar
         SetNavigationBarText(xeLang, ucDI5NavigationBar)
