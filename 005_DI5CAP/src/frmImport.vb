@@ -351,7 +351,8 @@ Public Class frmImport
 
             Cursor = Cursors.Default
         Catch ex As Exception
-
+            Cursor = Cursors.Default
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
     Private Sub ApplyLanguageSettings()
