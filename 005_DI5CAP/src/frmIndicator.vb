@@ -26,6 +26,8 @@ Partial Public Class frmIndicator
     Dim mdts As DataSet
     Dim mbLoadSelections As Boolean = False
     Private msTempIndicators As String = String.Empty 'hold the value of previous selection. In case no selection change.
+    Private mbArrowsFlipped As Boolean = False
+    Private moToolTip As ToolTip
 
     Dim COL_INDICATOR As String = String.Empty
     Dim COL_UNIT As String = String.Empty
@@ -54,6 +56,7 @@ Partial Public Class frmIndicator
             btnClearAll.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
             btnClearHighlighted.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
             cmdSelectAll.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
+            mbArrowsFlipped = True
         End If
 
         'Add any initialization after the InitializeComponent() call
@@ -322,7 +325,7 @@ Partial Public Class frmIndicator
             sFormName = checkFormToDisplay(sFormName)
 
             If sFormName = Me.Name And Grid_Sel.DisplayLayout.Rows.Count = 0 Then
-                ShowMsg(geMessageStrings.SELECT_AREA, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+                ShowMsg(geMessageStrings.SELECT_INDICATOR, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 ucDI5NavigationBar.diprop_SelectedItem = Me.Name
                 Exit Sub
             End If
@@ -423,16 +426,20 @@ Partial Public Class frmIndicator
         lstAvl.Mirrored = gbRTL
 
 
-        If gbRTL Then
+        If gbRTL <> mbArrowsFlipped Then
             cmdSelectAll.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
             btnAvlTopSelectHighLighted.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
             btnavltopselectall.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
             btnClearAll.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
             btnClearHighlighted.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
+            mbArrowsFlipped = gbRTL
         End If
 
 
-        Dim oToolTip As New ToolTip()
+        If moToolTip Is Nothing Then
+            moToolTip = New ToolTip()
+        End If
+        Dim oToolTip As ToolTip = moToolTip
 
         With oToolTip
             .SetToolTip(cmdSelectAll, AppGeneral.GetLngStringValue(xmlDocLng, "SELECTALL"))
@@ -596,7 +603,7 @@ Partial Public Class frmIndicator
 
                 ' Duplicate rows are detected by display text: indicator, unit and subgroup in IUS
                 ' mode, indicator alone otherwise.
-                odr = mdts.Tables(0).Select(COL_INDICATOR & "='" & sIndicator.Replace("'", "") & "' and " & COL_UNIT & "='" & sUnit & "' and " & COL_SUBGROUP & "='" & sSubgroup & "'")
+                odr = mdts.Tables(0).Select(COL_INDICATOR & "='" & sIndicator.Replace("'", "''") & "' and " & COL_UNIT & "='" & sUnit.Replace("'", "''") & "' and " & COL_SUBGROUP & "='" & sSubgroup.Replace("'", "''") & "'")
 
                 If odr.Length = 0 Then
                     oRow = mdts.Tables(0).NewRow()
@@ -615,7 +622,7 @@ Partial Public Class frmIndicator
                 End If
             Else
 
-                odr = mdts.Tables(0).Select(COL_INDICATOR & "='" & sIndicator.Replace("'", "") & "'")
+                odr = mdts.Tables(0).Select(COL_INDICATOR & "='" & sIndicator.Replace("'", "''") & "'")
 
                 If odr.Length = 0 Then
                     oRow = mdts.Tables(0).NewRow()
@@ -1126,6 +1133,7 @@ Partial Public Class frmIndicator
         lstAvl.LabelWrap = True
         lstAvl.Cursor = Cursors.Hand
 
+        Dim oOldImage As System.Drawing.Image = btnIUS.Image
         If report.capreport.DataHelper.userSelection.ShowIUS Then
             btnIUS.Image = System.Drawing.Image.FromFile(AppGeneral.gsFldrCommonImages & "IUS_down.png")
             lstAvl.Columns.Add(AppGeneral.GetLngStringValue(xmlDocLng, "INDICATOR"), CInt(pnlAvl.Width * 0.5), HorizontalAlignment.Left)
@@ -1134,6 +1142,9 @@ Partial Public Class frmIndicator
         Else
             btnIUS.Image = Bitmap.FromFile(AppGeneral.gsFldrCommonImages & "IUS_normal.png")
             lstAvl.Columns.Add(AppGeneral.GetLngStringValue(xmlDocLng, "INDICATOR"), CInt(pnlAvl.Width * 0.95), HorizontalAlignment.Left)
+        End If
+        If oOldImage IsNot Nothing Then
+            oOldImage.Dispose()
         End If
         ' The grid table is recreated empty here, so any call to FormatListViews clears the
         ' selection grid.
@@ -1320,8 +1331,8 @@ Partial Public Class frmIndicator
 
         For Each row In dts.Tables(0).Rows
 
-            rows = report.capreport.DataHelper.GetIndicatorByGid(sIndicators)
             sIndGIDs = row("Indicator_Gid").ToString
+            rows = report.capreport.DataHelper.GetIndicatorByGid("'" & sIndGIDs.Replace("'", "''") & "'")
             sDecimals = row("Decimal").ToString
             For Each IndRow As DataRowView In rows
 
