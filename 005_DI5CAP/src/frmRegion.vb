@@ -443,7 +443,11 @@ Public Class frmRegion
         Dim tooltip As String
 
         ' Takes the first offered format. lstAvl_ItemDrag supplies its SelectedItems collection.
-        objTNs = e.Data.GetData(e.Data.GetFormats()(0), True)
+        objTNs = TryCast(e.Data.GetData(e.Data.GetFormats()(0), True), ListView.SelectedListViewItemCollection)
+        If objTNs Is Nothing Then
+            Exit Sub
+        End If
+        report.RegionNid = ""
 
         For Each objTN In objTNs
             'clear everything
