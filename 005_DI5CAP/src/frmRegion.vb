@@ -15,6 +15,8 @@ Public Class frmRegion
     Private msAreaParentId As String = ""
     Private msAreaParentAreaLevel As String = ""
     Private msTempRegions As String = String.Empty
+    Private mbImagesRotated As Boolean = False
+    Private mttToolTips As New ToolTip
     Private Sub Frm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         goFrmMain.ResetMDIForm()
         ucDI5NavigationBar.diprop_SelectedItem = Me.Name
@@ -110,14 +112,15 @@ Public Class frmRegion
         lstAvl.Mirrored = gbRTL
         lstSel.Mirrored = gbRTL
 
-        If gbRTL Then
-            ' RotateFlip turns the button image itself. Every pass with RTL on turns it another
-            ' 180 degrees.
+        If gbRTL <> mbImagesRotated Then
+            ' RotateFlip turns the button image itself, so it runs only when the direction
+            ' changes.
             btnAvlSelHighlighted.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
             btnSelRemoveHighlighted.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
+            mbImagesRotated = gbRTL
         End If
 
-        Dim toolTips As New ToolTip
+        Dim toolTips As ToolTip = mttToolTips
         With toolTips
             .SetToolTip(btnAvlSelHighlighted, GetLngStringValue(XnDoc, "SELECTHIGHLIGHTED"))
             .SetToolTip(btnSelRemoveHighlighted, GetLngStringValue(XnDoc, "REMOVEHIGHLIGHTED"))
