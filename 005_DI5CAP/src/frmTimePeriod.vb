@@ -284,7 +284,10 @@ Public Class frmTimePeriod
         Dim itmTemp As ListViewItem
         ' Reads the first format offered. This expects the SelectedListViewItemCollection passed
         ' by lstAvl_ItemDrag.
-        oEnum = e.Data.GetData(e.Data.GetFormats()(0), True)
+        oEnum = TryCast(e.Data.GetData(e.Data.GetFormats()(0), True), ListView.SelectedListViewItemCollection)
+        If oEnum Is Nothing Then
+            Exit Sub
+        End If
 
         For Each itmTemp In oEnum
             sItem = itmTemp.SubItems(0).Text
