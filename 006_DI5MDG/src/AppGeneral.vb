@@ -433,10 +433,14 @@ Module AppGeneral
         If Diagnostics.Process.GetProcessesByName(Diagnostics.Process.GetCurrentProcess.ProcessName).Length > 1 Then
             ' Application already running.  
             Dim prc As System.Diagnostics.Process() = Diagnostics.Process.GetProcessesByName(Diagnostics.Process.GetCurrentProcess.ProcessName)
+            Dim iOther As Integer = 0
+            For iIdx As Integer = 0 To prc.Length - 1
+                If prc(iIdx).Id <> Diagnostics.Process.GetCurrentProcess.Id Then iOther = iIdx
+            Next
             'minimize the running instance
-            ShowWindowAsync(prc(0).MainWindowHandle, geShowWindowConstants.SW_SHOWMINIMIZED)
+            ShowWindowAsync(prc(iOther).MainWindowHandle, geShowWindowConstants.SW_SHOWMINIMIZED)
             ' restore it so the application pops up
-            ShowWindowAsync(prc(0).MainWindowHandle, geShowWindowConstants.SW_RESTORE)
+            ShowWindowAsync(prc(iOther).MainWindowHandle, geShowWindowConstants.SW_RESTORE)
             'Exit current instance of application 
             System.Windows.Forms.Application.ExitThread()
             System.Windows.Forms.Application.Exit()
