@@ -550,6 +550,7 @@ Module AppGeneral
         End If
     End Sub
 
+    Private mbShowingLngError As Boolean = False
     ''' <summary>
     ''' Reads the file from disk on every call; nothing is cached. On failure it shows the error and
     ''' returns an empty document, so every lookup yields "". sLngCode is a file name without
@@ -565,7 +566,14 @@ Module AppGeneral
             End If
 
         Catch ex As Exception
-            ShowErrorMessage(ex)
+            If Not mbShowingLngError Then
+                mbShowingLngError = True
+                Try
+                    ShowErrorMessage(ex)
+                Finally
+                    mbShowingLngError = False
+                End Try
+            End If
 
         End Try
         Return oLngDoc
