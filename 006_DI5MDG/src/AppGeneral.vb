@@ -1040,7 +1040,9 @@ Module AppGeneral
 
             End Select
             If oDb Is Nothing Then Return Nothing
-            Return oDb
+            Dim oRet As DI5_DB.DataBase = oDb
+            oDb = Nothing
+            Return oRet
         Catch ex As Exception
             Return Nothing
         Finally
@@ -1073,10 +1075,12 @@ Module AppGeneral
                 oObj = oODB.ExecuteScalar(sSQL)
                 If oObj Is Nothing Then
                     bRet = False
+                    oODB.Dispose()
                     Return bRet
                 End If
             Catch
                 bRet = False
+                oODB.Dispose()
                 Return bRet
             End Try
 
@@ -1084,6 +1088,7 @@ Module AppGeneral
             oODB = Nothing
             bRet = True
         Catch
+            If Not oODB Is Nothing Then oODB.Dispose()
             bRet = False
         End Try
 
