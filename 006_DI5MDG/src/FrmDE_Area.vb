@@ -1141,7 +1141,10 @@ Partial Public Class FrmDE_Area
         ' lstAvl starts a drag, passing its SelectedItems. AddToList creates new items, so the
         ' dragged items stay in lstAvl.
         Dim oListItem As ListView.SelectedListViewItemCollection = _
-            CType(e.Data.GetData(e.Data.GetFormats()(0), True), ListView.SelectedListViewItemCollection)
+            TryCast(e.Data.GetData(e.Data.GetFormats()(0), True), ListView.SelectedListViewItemCollection)
+        If oListItem Is Nothing Then
+            Exit Sub
+        End If
 
         For Each oItem In oListItem
             p_ID = oItem.Tag.ToString()

@@ -437,7 +437,10 @@ Public Class frmDataSort
 
         ' This reads the SelectedListViewItemCollection that lstsortAvl_ItemDrag hands to
         ' DoDragDrop, taking the first format the data offers.
-        oSelItems = e.Data.GetData(e.Data.GetFormats()(0), True)
+        oSelItems = TryCast(e.Data.GetData(e.Data.GetFormats()(0), True), ListView.SelectedListViewItemCollection)
+        If oSelItems Is Nothing Then
+            Exit Sub
+        End If
 
         For Each liLstLoop In oSelItems
             AddSort(True, liLstLoop.Tag.ToString, liLstLoop.Text, False, liLstLoop.SubItems(1).Text)

@@ -286,7 +286,10 @@ Public Class frmLastYear
 
         ' The first format offered is used, which for drags from lstAvl is its SelectedItems
         ' collection.
-        Dim sl As ListView.SelectedListViewItemCollection = CType(e.Data.GetData(e.Data.GetFormats()(0), True), ListView.SelectedListViewItemCollection)
+        Dim sl As ListView.SelectedListViewItemCollection = TryCast(e.Data.GetData(e.Data.GetFormats()(0), True), ListView.SelectedListViewItemCollection)
+        If sl Is Nothing Then
+            Exit Sub
+        End If
         Dim i As ListViewItem
         For Each i In sl
             sTimePeriod = i.SubItems(0).Text
