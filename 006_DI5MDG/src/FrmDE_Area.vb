@@ -42,6 +42,8 @@ Partial Public Class FrmDE_Area
     End Enum
 
     Private eMapFunction As MapFunction
+    Private mbArrowsFlipped As Boolean = False
+    Private moToolTip As System.Windows.Forms.ToolTip
 
     ' ****************************************************************************************************************************************
     ' End Modification
@@ -81,6 +83,7 @@ Partial Public Class FrmDE_Area
 
             Me.btntrautoselect.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
             Me.cmdSelectAll.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
+            mbArrowsFlipped = True
 
         End If
         ' ****************************************************************************************************************************************
@@ -718,10 +721,9 @@ Partial Public Class FrmDE_Area
         Me.lstAvl.Mirrored = gbRTL
         Me.lstSel.Mirrored = gbRTL
 
-        ' RotateFlip turns the shared button Image in place. Every call with gbRTL on turns the
-        ' icons another 180 degrees, and the constructor does the same, so two passes bring them
-        ' back to their designer orientation.
-        If gbRTL Then
+        ' RotateFlip turns the shared button Image in place, so it runs only when the icons (as
+        ' the constructor may have flipped them) do not yet face the direction of gbRTL.
+        If gbRTL <> mbArrowsFlipped Then
             Me.cmdSelectAll.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
             Me.btntrautoselect.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
             Me.btnAvlAutoSelect.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
@@ -729,12 +731,14 @@ Partial Public Class FrmDE_Area
             Me.btnavltopselectall.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
             Me.btnClearAll.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
             Me.btnClearHighlighted.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
+            mbArrowsFlipped = gbRTL
         End If
 
         ' *******************************************************************************************
         ' Set ToolTip- This is used in the tooltip of buttons
         ' *******************************************************************************************
-        Dim oToolTip As System.Windows.Forms.ToolTip = New System.Windows.Forms.ToolTip
+        If moToolTip Is Nothing Then moToolTip = New System.Windows.Forms.ToolTip
+        Dim oToolTip As System.Windows.Forms.ToolTip = moToolTip
         With oToolTip
             .SetToolTip(Me.cmdSelectAll, GetLngStringValue(oLanguageDoc, "SELECTALL"))
             .SetToolTip(Me.btntrautoselect, GetLngStringValue(oLanguageDoc, "AUTOSELECT"))
