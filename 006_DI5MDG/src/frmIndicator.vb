@@ -44,6 +44,8 @@ Public Class frmIndicator
     Private COL_DECIMAL As String = String.Empty
 
     Dim mbShowIUS As Boolean = False
+    Private mbArrowsFlipped As Boolean = False
+    Private moToolTip As ToolTip
 
     ''' <summary>
     ''' In right-to-left mode the arrow images are rotated 180 degrees in place, so they point the
@@ -71,6 +73,7 @@ Public Class frmIndicator
             btnClearAll.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
             btnClearHighlighted.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
             cmdSelectAll.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
+            mbArrowsFlipped = True
         End If
     End Sub
 
@@ -515,17 +518,18 @@ Public Class frmIndicator
 
         ucDI5NavigationBar.diprop_RTL = gbRTL
         lstAvl.Mirrored = gbRTL
-        If gbRTL Then
+        If gbRTL <> mbArrowsFlipped Then
 
             cmdSelectAll.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
             btnAvlTopSelectHighLighted.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
             btnavltopselectall.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
             btnClearAll.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
             btnClearHighlighted.Image.RotateFlip(RotateFlipType.Rotate180FlipNone)
+            mbArrowsFlipped = gbRTL
 
         End If
-        ' A new ToolTip is created on every call.
-        Dim oToolTip As New ToolTip
+        If moToolTip Is Nothing Then moToolTip = New ToolTip
+        Dim oToolTip As ToolTip = moToolTip
         With oToolTip
 
             .SetToolTip(Me.cmdSelectAll, GetLngStringValue(oLanguageDom, "SELECTALL"))
@@ -918,6 +922,7 @@ Public Class frmIndicator
         lstSel.Cursor = Cursors.Hand
         Dim oLanguageDom As XmlDocument = AppGeneral.GetLanguageFile("")
 
+        Dim oOldImage As Image = btnIUS.Image
         If report.mdgreport.datahelper.userSelection.ShowIUS = True Then
             ' The button image shows whether IUS mode is on.
             btnIUS.Image = Image.FromFile(AppGeneral.gsFldrCommonImages + "IUS_down.png")
@@ -935,6 +940,9 @@ Public Class frmIndicator
             btnIUS.Image = Image.FromFile(AppGeneral.gsFldrCommonImages + "IUS_normal.png")
             lstAvl.Columns.Add(GetLngStringValue(oLanguageDom, "INDICATOR"), (pnlAvl.Width), HorizontalAlignment.Left)
             lstSel.Columns.Add(GetLngStringValue(oLanguageDom, "INDICATOR"), (pnlSel.Width), HorizontalAlignment.Left)
+        End If
+        If oOldImage IsNot Nothing Then
+            oOldImage.Dispose()
         End If
 
         ' Replaces the available-list widths set above with the 50/25/25 split.
