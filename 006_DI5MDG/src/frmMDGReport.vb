@@ -26,6 +26,9 @@ Partial Public Class frmMDGReport
         goFrmMain.Refresh()
         Me.Refresh()
         'Load the report
+        RemoveHandler report.mdgreport.SetProgressBar, AddressOf InitProgressBar
+        RemoveHandler report.mdgreport.SetProgressBarValue, AddressOf SetProgressBarValue
+        RemoveHandler report.mdgreport.HideProgressBar, AddressOf HideProgressBar
         AddHandler report.mdgreport.SetProgressBar, AddressOf InitProgressBar
         AddHandler report.mdgreport.SetProgressBarValue, AddressOf SetProgressBarValue
         AddHandler report.mdgreport.HideProgressBar, AddressOf HideProgressBar
