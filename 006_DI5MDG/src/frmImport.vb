@@ -497,7 +497,8 @@ Partial Public Class frmImport
             ' The cursor is reset only when the import runs to the end.
             Me.Cursor = System.Windows.Forms.Cursors.Default
         Catch ex As Exception
-
+            Me.Cursor = System.Windows.Forms.Cursors.Default
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
