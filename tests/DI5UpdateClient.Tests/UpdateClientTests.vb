@@ -175,6 +175,25 @@ Public Class UpdateClientTests
     End Sub
 
     <Fact>
+    Public Sub Update_DownloadFails_KeepsTheInstalledFile()
+        Offer("DI/Lib.dll", msNew)
+        Install("Lib.dll", msOld)
+        StartClient("/f DI /p India /m true")
+        Assert.True(WaitForWindow(LIST_WINDOW))
+        ' The file is gone from the server when Update is pressed: its download fails.
+        File.Delete(Path.Combine(msServer, "DI", "Lib.dll"))
+        PressReturn(LIST_WINDOW)
+        Assert.True(WaitForWindow(MESSAGE_WINDOW), "the download error")
+        PressReturn(MESSAGE_WINDOW)
+        ' No "Updates Completed" follows: the client stays open and the installed file is kept.
+        Threading.Thread.Sleep(3000)
+        Assert.False(WindowShown(MESSAGE_WINDOW), "no 'Updates Completed' message")
+        Assert.False(mobjClient.HasExited)
+        Assert.Equal(File.ReadAllBytes(msOld), File.ReadAllBytes(Path.Combine(msInstall, "Lib.dll")))
+        Assert.False(Directory.Exists(Path.Combine(msInstall, "BACKUP")))
+    End Sub
+
+    <Fact>
     Public Sub Switches_F_ChoosesTheProduct_M_False_EndsQuietly()
         Offer("DA/Tool.dll", msNew)
         StartClient("/f DI /p India /m false")
