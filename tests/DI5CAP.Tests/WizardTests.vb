@@ -286,6 +286,21 @@ Public Class WizardTests
     End Sub
 
     <Fact>
+    Public Sub C5_AreaStepOfAFileWithOneAreaLevelListsEveryArea()
+        ' A data file whose areas are all on level 1.
+        Using oDB As New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, Path.Combine(msFolder, "Data", "DevInfo.mdb"), "", "", "")
+            oDB.ExecuteNonQuery("DELETE FROM UT_Area_en WHERE Area_Level > 1")
+        End Using
+        StartWizard()
+        WalkTo(1)
+        PickStep(WizardStep(Of frmIndicator)(1).ucDI5NavigationBar, "frmArea")
+        Dim oArea As frmArea = WizardStep(Of frmArea)(2)
+        Assert.Same(oArea, AppGeneral.goFrmMain.ActiveMdiChild)
+        Assert.Equal("-", oArea.CmbLevel.Text)
+        Assert.Equal(New String() {"Utopia"}, oArea.lstAvl.Items.Cast(Of ListViewItem).Select(Function(o) o.Text).ToArray)
+    End Sub
+
+    <Fact>
     Public Sub C9_SourcesTickTheRecommendedOnes()
         StartWizard()
         WalkTo(6)
