@@ -508,9 +508,11 @@ Public Class CAPAllSourcesSheet
                                     For Each row2 In temp
 
                                         'Add footnote to Hashtable, add symbols incrementing
-                                        footnoteHash.Add(row2("FootNote_Nid").ToString, footnoteIndex.ToString + "." + row2("FootNote").ToString)
+                                        Dim footKey As String = row2("FootNote_Nid").ToString
+                                        If footnoteHash.ContainsKey(footKey) Then footKey = footKey + "#" + footnoteIndex.ToString
+                                        footnoteHash.Add(footKey, footnoteIndex.ToString + "." + row2("FootNote").ToString)
 
-                                        arraylistFootnote.Add(row2("FootNote_Nid").ToString)
+                                        arraylistFootnote.Add(footKey)
 
                                         footnoteIndex = footnoteIndex + 1
 
