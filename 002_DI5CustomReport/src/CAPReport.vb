@@ -1149,7 +1149,7 @@ Partial Public Class CAPReport
                     drs = DVData.Table.Select("IUSNID=" + iusNid + " and TimePeriod ='" + timePeriod + "' and Area_Name ='" + area.Replace("'", "''") + "' and IC_Name='" + strSource.Replace("'", "''") + "'", sort)
                 End If
             Else
-                drs = DVData.Table.Select("IUSNID=" + iusNid + " and TimePeriod ='" + timePeriod + "' and Area_Name ='" + area.Replace("'", "''") + "' and IC_Name='" + source + "'")
+                drs = DVData.Table.Select("IUSNID=" + iusNid + " and TimePeriod ='" + timePeriod + "' and Area_Name ='" + area.Replace("'", "''") + "' and IC_Name='" + source.Replace("'", "''") + "'")
             End If
 
             If drs.Length <> 0 Then
@@ -1196,10 +1196,10 @@ Partial Public Class CAPReport
             If source.Length = 0 Then
                 If ht.ContainsKey(iusNid + "#" + timePeriod + "#" + Area) Then
                     Dim strSource As String = CType(ht(iusNid + "#" + timePeriod + "#" + Area), String)
-                    drs = DVMRDForRegion.Table.Select("Indicator_Nid=" + indicatorNid + " and IUSNID=" + iusNid + " and TimePeriod ='" + timePeriod + "' and IC_Name='" + strSource + "'", sort)
+                    drs = DVMRDForRegion.Table.Select("Indicator_Nid=" + indicatorNid + " and IUSNID=" + iusNid + " and TimePeriod ='" + timePeriod + "' and IC_Name='" + strSource.Replace("'", "''") + "'", sort)
                 End If
             Else
-                drs = DVMRDForRegion.Table.Select("IUSNID=" + iusNid + " and TimePeriod ='" + timePeriod + "' and IC_Name='" + source + "'")
+                drs = DVMRDForRegion.Table.Select("IUSNID=" + iusNid + " and TimePeriod ='" + timePeriod + "' and IC_Name='" + source.Replace("'", "''") + "'")
             End If
             If drs.Length <> 0 Then
 
