@@ -1488,7 +1488,7 @@ Partial Public Class CAPReport
 
             ''Populate the Source Hash Table from the values in IUSTimeperiodSource
 
-            If (DatasetForSource.Tables.Contains("IUSTimeperiodSource")) Then
+            If (DatasetForSource.Tables.Contains("IUSTimeperiodSource")) AndAlso DatasetForSource.Tables("IUSTimeperiodSource").Rows.Count > 0 Then
                 Dim iSourceCount As Integer = 0
                 Dim sourceSplitArray() As String =
                             DatasetForSource.Tables("SelectedData").Rows(0)("DataNids").ToString.Split(","c)
