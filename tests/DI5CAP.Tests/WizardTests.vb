@@ -407,11 +407,20 @@ Public Class WizardTests
         StartWizard()
         WalkTo(7)
         SaveSelectionsAs()
+        ' The selections as saved with a round-off of 0 for the indicator.
+        Dim oSaved As New Xml.XmlDocument
+        oSaved.Load(SavedSelections)
+        For Each oDecimal As Xml.XmlNode In oSaved.SelectNodes("//IUS/Decimal")
+            oDecimal.InnerText = "0"
+        Next
+        oSaved.Save(SavedSelections)
         ResetWizard()
         StartWizard(SavedSelections)
         Assert.True(AppGeneral.bIsSavedReport)
         Assert.Same(AppGeneral.goFormsArray(7), AppGeneral.goFrmMain.ActiveMdiChild)
         Assert.Equal("2007", CStr(AppGeneral.mxlApp.ActiveSheet.Range("B3").Value))
+        ' The saved round-off rounds North's 79.9, as in C10.
+        Assert.Equal("80", CStr(AppGeneral.mxlApp.ActiveSheet.Range("B6").Value))
     End Sub
 
     <Fact>
