@@ -345,6 +345,34 @@ Public Class WizardTests
     End Sub
 
     <Fact>
+    Public Sub G12_SelectedSources_ListEachFootnoteOnce()
+        Start()
+        OpenSampleDatabase()
+        PickAreas()
+        PickIndicators()
+        ' Baseline 2000: Central's three values of that year carry the same footnote.
+        Dim fFirst As frmFirstYear = CType(goFormsArray(3), frmFirstYear)
+        PickYear(fFirst.lstAvl, "2000", fFirst.btnAvlSelHighlighted, "frmFirstYearRange")
+        GoTo_("frmLastYear")
+        Dim fLast As frmLastYear = CType(goFormsArray(5), frmLastYear)
+        PickYear(fLast.lstAvl, "2007", fLast.btnAvlSelHighlighted, "frmLastYearRange")
+        GoTo_("frmUDFormula")
+        GoTo_("frmTrafficLights")
+        GoTo_("frmSource")
+        GoTo_("frmMDGReport")
+
+        Dim oSheet As Object = mxlBook.Worksheets(5)
+        Dim lFootnotes As New List(Of String)
+        For i As Integer = 1 To 100
+            For Each sColumn As String In New String() {"A", "B"}
+                Dim sText As String = CStr(oSheet.Range(sColumn & i).Value)
+                If sText IsNot Nothing AndAlso sText.EndsWith("Urban areas only") Then lFootnotes.Add(sText)
+            Next
+        Next
+        Assert.Equal(New String() {"1.Urban areas only"}, lFootnotes.ToArray())
+    End Sub
+
+    <Fact>
     Public Sub G13_G01_SavedSelections_ReopenAtTheReportStep()
         RunToReport()
         Dim sFile As String = SaveSelections("Tested")
