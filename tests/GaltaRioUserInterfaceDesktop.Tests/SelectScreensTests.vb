@@ -137,6 +137,19 @@ Public Class SelectScreensTests
         Click(oForm.picMap, New Drawing.Point(oForm.picMap.Width \ 2, oForm.picMap.Height \ 2))
         Assert.Equal("Central", oForm.lstSel.Items(0).Text)
         Assert.Equal("6", goUserSelection.Areas)
+
+        ' Select All in map view marks the areas on the map too.
+        ClickNode(oUtopia)
+        oForm.cmdSelectAll.PerformClick()
+        Assert.Equal(6, oForm.lstSel.Items.Count)
+        Dim oMap As Galtario.Userinterface.Mapping.Map = CType(Field(oForm, "moMap"), Galtario.Userinterface.Mapping.Map)
+        Assert.Contains("UTO", oMap.Layers.Item(0).SelectedArea.Cast(Of String))
+
+        ' A click on a selected area takes off that area alone, not the rows highlighted in the list.
+        ClickNode(oUtopia.Nodes(0))
+        oForm.lstSel.Items.Cast(Of ListViewItem).First(Function(oItem) oItem.Text = "North").Selected = True
+        Click(oForm.picMap, New Drawing.Point(oForm.picMap.Width \ 2, oForm.picMap.Height \ 2))
+        Assert.Equal("East,North,South,Utopia,West", String.Join(",", oForm.lstSel.Items.Cast(Of ListViewItem).Select(Function(oItem) oItem.Text).OrderBy(Function(s) s)))
     End Sub
 
     <Fact>
