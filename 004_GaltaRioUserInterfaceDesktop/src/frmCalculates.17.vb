@@ -448,8 +448,8 @@ Partial Public Class frmCalculates
             ReDim moDESheetInfo.SubgroupGUID(arrSubgroupNid_Sort.Count - 1)
             For lRowNo = 0 To arrSubgroupNid_Sort.Count - 1
                 mTSDataview = ExecuteMethod("GetElementDetails", arrSubgroupNid_Sort.Item(lRowNo), 1, 3) 'Passing Subgroup value Nid for particular Subgroup value id
-                moDESheetInfo.Subgroup(lRowNo) = mTSDataview(0)("Subgroup_Val")
                 If mTSDataview.Count > 0 Then
+                    moDESheetInfo.Subgroup(lRowNo) = mTSDataview(0)("Subgroup_Val")
                     moDESheetInfo.SubgroupGUID(lRowNo) = mTSDataview(0)("Subgroup_Val_GId")
                 Else
                     moDESheetInfo.SubgroupGUID(lRowNo) = Guid.NewGuid.ToString
