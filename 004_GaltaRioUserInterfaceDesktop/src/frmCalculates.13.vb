@@ -324,9 +324,12 @@ Partial Public Class frmCalculates : Inherits RTLForm
             oAppBook = Nothing
 
         Catch ex As Exception
-            ' Failures are only written to the console and the method returns normally. The
-            ' progress bars stay visible in that case.
+            ' Failures are written to the console and shown to the user, and the method returns
+            ' normally.
             Console.Write(ex.Message)
+            moStatusBar.progressBar.Visible = False
+            moStatusBar.progressBar1.Visible = False
+            MessageBox.Show(ex.Message)
         Finally
             ' The wait cursor is reset on every path, including failures.
             Me.Cursor = Cursors.Default
