@@ -350,7 +350,7 @@ Partial Friend Module ExportData
                                         While oMDEnumerator.MoveNext()
                                             If sMetaArray(nMetaCount) = oMDEnumerator.Key Then
                                                 sw.Write(Chr(34))
-                                                sw.Write(oMDEnumerator.Value)
+                                                sw.Write(Convert.ToString(oMDEnumerator.Value).Replace(CStr(Chr(34)), Chr(34) & Chr(34)))
                                                 sw.Write(Chr(34))
                                             End If
 
@@ -374,7 +374,7 @@ Partial Friend Module ExportData
                                         While oMDEnumerator.MoveNext()
                                             If sMetaArray(nMetaCount) = oMDEnumerator.Key Then
                                                 sw.Write(Chr(34))
-                                                sw.Write(oMDEnumerator.Value)
+                                                sw.Write(Convert.ToString(oMDEnumerator.Value).Replace(CStr(Chr(34)), Chr(34) & Chr(34)))
                                                 sw.Write(Chr(34))
                                             End If
 
@@ -397,7 +397,7 @@ Partial Friend Module ExportData
                                         While oMDEnumerator.MoveNext()
                                             If sMetaArray(nMetaCount) = oMDEnumerator.Key Then
                                                 sw.Write(Chr(34))
-                                                sw.Write(oMDEnumerator.Value)
+                                                sw.Write(Convert.ToString(oMDEnumerator.Value).Replace(CStr(Chr(34)), Chr(34) & Chr(34)))
                                                 sw.Write(Chr(34))
                                             End If
                                         End While
@@ -435,7 +435,7 @@ Partial Friend Module ExportData
                         ' Text is always a String, so every ListView cell is quoted.
                         If TypeOf SubLi.Text Is String Then
                             sw.Write(Chr(34))
-                            sw.Write(SubLi.Text)
+                            sw.Write(SubLi.Text.Replace(CStr(Chr(34)), Chr(34) & Chr(34)))
                             sw.Write(Chr(34))
                         Else
                             sw.Write(SubLi.Text)
