@@ -113,7 +113,8 @@ Partial Public Class frmData
 
         ' The drag starts with a SelectedListViewItemCollection, so the first format offered is
         ' that collection.
-        oItemEnum = e.Data.GetData(e.Data.GetFormats()(0), True)
+        oItemEnum = TryCast(e.Data.GetData(e.Data.GetFormats()(0), True), ListView.SelectedListViewItemCollection)
+        If oItemEnum Is Nothing Then Exit Sub
 
         For Each lvwItem In oItemEnum
             If goUserSelection.FilterBySource = True Then
