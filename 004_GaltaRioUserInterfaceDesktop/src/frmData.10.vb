@@ -290,7 +290,8 @@ Partial Public Class frmData
 
         ' The payload is the SelectedItems collection passed by lstSubgrpAvl_ItemDrag, read back
         ' through its first format.
-        liColl = e.Data.GetData(e.Data.GetFormats()(0), True)
+        liColl = TryCast(e.Data.GetData(e.Data.GetFormats()(0), True), ListView.SelectedListViewItemCollection)
+        If liColl Is Nothing Then Exit Sub
 
         For Each itm In liColl
             If goUserSelection.FilterBySubgroup Then
