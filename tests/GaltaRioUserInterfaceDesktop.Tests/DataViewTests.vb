@@ -85,6 +85,24 @@ Public Class DataViewTests
     End Sub
 
     <Fact>
+    Public Sub Sort_MovesTwoChosenFieldsDownTogether()
+        Dim oSort As New frmDataSort
+        oSort.Getsort()
+        oSort.Show()
+        ' Time period, area ID and area name chosen, then the first two moved down one place.
+        For i As Integer = 0 To 2
+            oSort.lstSortAvl.Items(i).Selected = True
+        Next
+        oSort.btnSortSelect.PerformClick()
+        For Each oItem As ListViewItem In oSort.lstSortSel.Items
+            oItem.Selected = oItem.Index < 2
+        Next
+        oSort.btnSortDown.PerformClick()
+        oSort.btnOk.PerformClick()
+        Assert.Equal("Area_Name ASC,TimePeriod ASC,Area_ID ASC", goUserSelection.Sort)
+    End Sub
+
+    <Fact>
     Public Sub Footnotes_ShowTheFootnoteOfTheDataValue()
         Dim oFootnotes As New frmFootnotes
         oFootnotes.Data_NId = "5"
