@@ -17,7 +17,7 @@ Partial Public Class frmTable1
         Try
             ' Column 4 of the bound table holds the colour as an HTML colour string; the grid cell
             ' is repainted only when it differs. Any error leaves the row's colours as they were.
-            Dim sColorCode As String = CType(dgrange.DataSource, DataTable).Rows(e.Row.Index).Item(4).ToString()
+            Dim sColorCode As String = CType(e.Row.ListObject, DataRowView).Row.Item(4).ToString()
             If System.Drawing.ColorTranslator.ToHtml(e.Row.Cells(4).Appearance.BackColor) <> sColorCode Then
                 ' Back and fore colours are set alike so the cell shows a solid swatch and its
                 ' text cannot be read.
