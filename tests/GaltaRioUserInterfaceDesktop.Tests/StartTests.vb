@@ -96,6 +96,26 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub OpenDB_OpensTheFileClickedAfterAnOnlinePick()
+        ' A data set picked on the online tab, then a file clicked on the offline tab: OK opens the file.
+        File.Copy(Path.Combine(msFolder, "Data", "DevInfo.mdb"), Path.Combine(msFolder, "Data", "Other.mdb"))
+        Answer(Of frmOpenDB)(Sub(oOpen)
+                                 oOpen.tbMain.SelectedTab = oOpen.tbpgOnline
+                                 oOpen.DI5_DBConnectOnline1.ApplicationPath = gsAppPath
+                                 oOpen.DI5_DBConnectOnline1.CmbOnlineText = "Sample (MariaDB)"
+                                 oOpen.tbMain.SelectedTab = oOpen.tbpgOffline
+                                 Dim oItem As Drawing.Rectangle = oOpen.lstOfflineDB.GetItemRectangle(oOpen.lstOfflineDB.FindStringExact("localhost://Other.mdb"))
+                                 Click(oOpen.lstOfflineDB, New Drawing.Point(oItem.X + 5, oItem.Y + oItem.Height \ 2))
+                                 oOpen.btnOk.PerformClick()
+                             End Sub)
+        goFrmMain.mnuOpen.PerformClick()
+        Assert.Empty(Application.OpenForms.OfType(Of frmOpenDB))
+        Assert.Equal(DBLocation.offline, geDBLocation)
+        Assert.Equal("Other.mdb", goUserSelection.SelectedDbName)
+        Assert.Equal("GaltaRio 5.0 - Other.mdb", goFrmMain.Text)
+    End Sub
+
+    <Fact>
     Public Sub SelectDBOnline_SavesTheMariaDBConnectionAndOpenDBConnectsIt()
         ' File > Open, New Connection: typed, tested and saved, then chosen on the online tab and opened.
         Dim sChosen As String = ""
