@@ -101,6 +101,24 @@ Public Class PropertiesHelpTests
     End Sub
 
     <Fact>
+    Public Sub Properties_PlayButtonSwitchesTheSoundAndItsStatusBarIcon()
+        Dim bMute As Boolean = gbSoundMute
+        Dim oIcon As Drawing.Icon = goStatusBar.Panels(4).Icon
+        moAnswers(GetType(frmProperties)) = Sub(oForm)
+                                                With CType(oForm, frmProperties)
+                                                    .Tabs.SelectedTab = .tbSound
+                                                    Click(.btnPlay, New Drawing.Point(.btnPlay.Width \ 2, .btnPlay.Height \ 2))
+                                                    .btnCancel.PerformClick()
+                                                End With
+                                            End Sub
+        Run(goFrmMain.mnuProperties)
+        Assert.Equal("", msMessages)
+        Assert.NotEqual(bMute, gbSoundMute)
+        Assert.NotNull(goStatusBar.Panels(4).Icon)
+        Assert.NotSame(oIcon, goStatusBar.Panels(4).Icon)
+    End Sub
+
+    <Fact>
     Public Sub Properties_ShowsTheClassicViewBoxWhereTheAdaptationOffersIt()
         Dim oUI As New DI5_INIFile.DI5_IniFileReader(Path.Combine(gsAppPath, "DI5UI.xml"))
         oUI.SetIniValue("application", "classic_view_available", "True")
