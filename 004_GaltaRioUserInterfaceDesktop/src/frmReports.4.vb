@@ -476,7 +476,9 @@ Handles RtlTCReports.Selected
                     If [Global].ShowMsg([Global].MessageStrings.Overwrite, DI5_MessageBox.frmMessage.Msg_IconType.Information, _
                                      DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo) = DI5_MessageBox.frmMessage.Msg_Buttons.Button1 Then
 
-                        System.IO.File.Copy(ofD.FileName, gsFldrReports & "Custom Reports\" & trvReports.SelectedNode.Text & "\" & Path.GetFileName(ofD.FileName), True)
+                        If String.Compare(Path.GetFullPath(ofD.FileName), Path.GetFullPath(gsFldrReports & "Custom Reports\" & trvReports.SelectedNode.Text & "\" & Path.GetFileName(ofD.FileName)), True) <> 0 Then
+                            System.IO.File.Copy(ofD.FileName, gsFldrReports & "Custom Reports\" & trvReports.SelectedNode.Text & "\" & Path.GetFileName(ofD.FileName), True)
+                        End If
                         'Copy selected file to custom reports folder
                     End If
                 Else
@@ -511,7 +513,9 @@ Handles RtlTCReports.Selected
                     If System.IO.File.Exists(FolderBrowser.SelectedPath & "\" & itm.Text & ".xml") Then
                         If [Global].ShowMsg([Global].MessageStrings.Overwrite, DI5_MessageBox.frmMessage.Msg_IconType.Information, _
            DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo) = DI5_MessageBox.frmMessage.Msg_Buttons.Button1 Then
-                            System.IO.File.Copy(itm.Tag, FolderBrowser.SelectedPath & "\" & itm.Text & ".xml", True)
+                            If String.Compare(Path.GetFullPath(itm.Tag), Path.GetFullPath(FolderBrowser.SelectedPath & "\" & itm.Text & ".xml"), True) <> 0 Then
+                                System.IO.File.Copy(itm.Tag, FolderBrowser.SelectedPath & "\" & itm.Text & ".xml", True)
+                            End If
                         End If
                     Else
                         System.IO.File.Copy(itm.Tag, FolderBrowser.SelectedPath & "\" & itm.Text & ".xml", False)
