@@ -42,7 +42,9 @@ Partial Public Class frmReports
                             ' same name is replaced only after the user agrees.
                             If File.Exists([Global].gsFldrReports & Path.GetFileName(.FileName)) Then
                                 If [Global].ShowMsg([Global].MessageStrings.Overwrite, Msg_IconType.MsgIcon_Question, Msg_ButtonType.MsgButton_YesNo, True, Nothing) = Msg_Buttons.btnYes Then
-                                    File.Copy(.FileName, [Global].gsFldrReports & Path.GetFileName(.FileName), True)
+                                    If String.Compare(Path.GetFullPath(.FileName), Path.GetFullPath([Global].gsFldrReports & Path.GetFileName(.FileName)), True) <> 0 Then
+                                        File.Copy(.FileName, [Global].gsFldrReports & Path.GetFileName(.FileName), True)
+                                    End If
                                 End If
                             Else
                                 File.Copy(.FileName, [Global].gsFldrReports & Path.GetFileName(.FileName), False)
@@ -69,7 +71,9 @@ Partial Public Class frmReports
                     If .SelectedPath.Length > 0 Then
                         If File.Exists(.SelectedPath & "\" & lstReports.SelectedItem & ".xml") Then
                             If [Global].ShowMsg([Global].MessageStrings.Overwrite, Msg_IconType.MsgIcon_Question, Msg_ButtonType.MsgButton_YesNo, True, Nothing) = Msg_Buttons.btnYes Then
-                                File.Copy([Global].gsFldrReports & lstReports.SelectedItem & ".xml", .SelectedPath & "\" & lstReports.SelectedItem & ".xml", True)
+                                If String.Compare(Path.GetFullPath([Global].gsFldrReports & lstReports.SelectedItem & ".xml"), Path.GetFullPath(.SelectedPath & "\" & lstReports.SelectedItem & ".xml"), True) <> 0 Then
+                                    File.Copy([Global].gsFldrReports & lstReports.SelectedItem & ".xml", .SelectedPath & "\" & lstReports.SelectedItem & ".xml", True)
+                                End If
                             End If
                         Else
                             File.Copy([Global].gsFldrReports & lstReports.SelectedItem & ".xml", .SelectedPath & "\" & lstReports.SelectedItem & ".xml", False)
