@@ -759,8 +759,8 @@ Partial Public Class frmTable1
                         Case "underline".ToLower
                             .Range(.Cells(lLastRow + 4, 2), .Cells(lLastRow + 4 + arrRangeColor.Length - 1, 2)).Font.Underline = True
                     End Select
-                    ' The font name comes from the combo box's Font, not from its text.
-                    .Range(.Cells(lLastRow + 4, 2), .Cells(lLastRow + 4 + arrRangeColor.Length - 1, 2)).Font.Name = cmbLegendFName.Font.Name
+                    ' The font name is the one chosen in the combo box.
+                    .Range(.Cells(lLastRow + 4, 2), .Cells(lLastRow + 4 + arrRangeColor.Length - 1, 2)).Font.Name = cmbLegendFName.Text
                     .Range(.Cells(lLastRow + 4, 2), .Cells(lLastRow + 4 + arrRangeColor.Length - 1, 2)).Interior.Color = System.Drawing.ColorTranslator.ToOle(btnLegendBgClr.BackColor)
                     .Range(.Cells(lLastRow + 4, 2), .Cells(lLastRow + 4 + arrRangeColor.Length - 1, 2)).Font.Color = System.Drawing.ColorTranslator.ToOle(btnLegendForeClr.BackColor)
                 End With
@@ -809,7 +809,7 @@ Partial Public Class frmTable1
                             Case "underline".ToLower
                                 .Range(.Cells(lLastRow + 4, 1), .Cells(lLastRow + tblFootnotes.Rows.Count + 3 - iFootNoteRowCount, 2)).Font.Underline = True
                         End Select
-                        .Range(.Cells(lLastRow + 4, 1), .Cells(lLastRow + tblFootnotes.Rows.Count + 3 - iFootNoteRowCount, 2)).Font.Name = cmbFootnotesFName.Font.Name
+                        .Range(.Cells(lLastRow + 4, 1), .Cells(lLastRow + tblFootnotes.Rows.Count + 3 - iFootNoteRowCount, 2)).Font.Name = cmbFootnotesFName.Text
                         .Range(.Cells(lLastRow + 4, 1), .Cells(lLastRow + tblFootnotes.Rows.Count + 3 - iFootNoteRowCount, 2)).Interior.Color = System.Drawing.ColorTranslator.ToOle(btnFootnotesBgclr.BackColor)
                         .Range(.Cells(lLastRow + 4, 1), .Cells(lLastRow + tblFootnotes.Rows.Count + 3 - iFootNoteRowCount, 2)).Font.Color = System.Drawing.ColorTranslator.ToOle(btnFootnotesFClr.BackColor)
                     End With
@@ -857,7 +857,7 @@ Partial Public Class frmTable1
                                 .Range(.Cells(lLastRow + 4, 1), .Cells(lLastRow + tblNotes.Rows.Count + 3 - iFootNoteRowCount, 2)).Font.Underline = True
                         End Select
 
-                        .Range(.Cells(lLastRow + 4, 1), .Cells(lLastRow + tblNotes.Rows.Count + 3 - iFootNoteRowCount, 2)).Font.Name = cmbNotesFName.Font.Name
+                        .Range(.Cells(lLastRow + 4, 1), .Cells(lLastRow + tblNotes.Rows.Count + 3 - iFootNoteRowCount, 2)).Font.Name = cmbNotesFName.Text
                         .Range(.Cells(lLastRow + 4, 1), .Cells(lLastRow + tblNotes.Rows.Count + 3 - iFootNoteRowCount, 2)).Interior.Color = System.Drawing.ColorTranslator.ToOle(btnNotesBgclr.BackColor)
                         .Range(.Cells(lLastRow + 4, 1), .Cells(lLastRow + tblNotes.Rows.Count + 3 - iFootNoteRowCount, 2)).Font.Color = System.Drawing.ColorTranslator.ToOle(btnNotesFClr.BackColor)
                     End With
