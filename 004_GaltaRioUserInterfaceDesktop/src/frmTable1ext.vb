@@ -17,7 +17,7 @@ Partial Public Class frmTable1
                 ' Covers the whole cell text; an empty or null cell value raises an error here and
                 ' skips all styling below.
                 With .Cells(iRowNumber, iColNumber).Characters(Start:=0, Length:=.Cells(iRowNumber, iColNumber).value.length).Font
-                    .Name = cmbNotesFName.Font.Name
+                    .Name = cmbNotesFName.Text
                     ' The style name is matched case-insensitively; "Regular" leaves the font
                     ' flags as they are.
                     Select Case cmbNotesFStyle.Text.ToString().ToLower()
