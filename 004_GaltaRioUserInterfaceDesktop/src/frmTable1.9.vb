@@ -285,9 +285,15 @@ Partial Public Class frmTable1
                                                         listItem = lstColVal.Items.Add(it.Value)
                                                     End If
                                                     listItem.Tag = CStr((it.Key))
+                                                    bAreaisFound = True
                                                 End If
 
                                             End While
+                                            If Not bAreaisFound Then
+                                                listItem = New ListViewItem
+                                                listItem = lstColVal.Items.Add("")
+                                                listItem.Tag = tblNewCols.Columns(ix).ColumnName.ToUpper
+                                            End If
                                         Else
                                             listItem = New ListViewItem
                                             listItem = lstColVal.Items.Add("")
@@ -309,8 +315,14 @@ Partial Public Class frmTable1
                                                         listItem = lstColVal.Items.Add(it.Value)
                                                     End If
                                                     listItem.Tag = CStr((it.Key))
+                                                    bSrcisFound = True
                                                 End If
                                             End While
+                                            If Not bSrcisFound Then
+                                                listItem = New ListViewItem
+                                                listItem = lstColVal.Items.Add("")
+                                                listItem.Tag = tblNewCols.Columns(ix).ColumnName.ToUpper
+                                            End If
                                         Else
                                             listItem = New ListViewItem
                                             listItem = lstColVal.Items.Add("")
@@ -335,8 +347,14 @@ Partial Public Class frmTable1
                                                     listItem = lstColVal.Items.Add(it.Value)
                                                 End If
                                                 listItem.Tag = CStr((it.Key))
+                                                bClsisFound = True
                                             End If
                                         End While
+                                        If Not bClsisFound Then
+                                            listItem = New ListViewItem
+                                            listItem = lstColVal.Items.Add("")
+                                            listItem.Tag = tblNewCols.Columns(ix).ColumnName.ToUpper
+                                        End If
                                     Else
                                         listItem = New ListViewItem
                                         listItem = lstColVal.Items.Add("")
@@ -371,8 +389,13 @@ Partial Public Class frmTable1
                                                 listItem.SubItems.Add(it.Value)
                                             End If
                                             listItem.Tag &= "_" & it.Key
+                                            bClsisFound = True
                                         End If
                                     End While
+                                    If Not bClsisFound Then
+                                        listItem.SubItems.Add("")
+                                        listItem.Tag &= "_" & tblNewCols.Columns(ix).ColumnName.ToUpper
+                                    End If
 
                                 Else
                                     listItem.SubItems.Add("")
@@ -432,6 +455,10 @@ Partial Public Class frmTable1
                                             End If
 
                                         End While
+                                        If Not bAreaisFound Then
+                                            listItem.SubItems.Add("")
+                                            listItem.Tag &= "_" & tblNewCols.Columns(ix).ColumnName.ToUpper
+                                        End If
                                     Else
                                         listItem.SubItems.Add("")
                                         listItem.Tag &= "_" & tblNewCols.Columns(ix).ColumnName.ToUpper
@@ -455,6 +482,10 @@ Partial Public Class frmTable1
                                             End If
 
                                         End While
+                                        If Not bSrcisFound Then
+                                            listItem.SubItems.Add("")
+                                            listItem.Tag &= "_" & tblNewCols.Columns(ix).ColumnName.ToUpper
+                                        End If
                                     Else
                                         listItem.SubItems.Add("")
                                         listItem.Tag &= "_" & tblNewCols.Columns(ix).ColumnName.ToUpper
