@@ -391,6 +391,7 @@ Partial Public Class frmTable1
             Dim RowSelected As Boolean = False
             Dim sCombinationColumnName As String = ""
             Dim dtTempTable As New DataTable
+            Dim aColIndex(lstColVal.Items.Count - 1) As Integer
 
             'Add all Row Columns
             For i = 0 To iCols - 1
@@ -461,6 +462,7 @@ Partial Public Class frmTable1
                     ' Items that build the same combination name share one column.
                     dtTempTable.Columns.Add(sCombinationColumnName)
                 End If
+                aColIndex(i) = dtTempTable.Columns.IndexOf(sCombinationColumnName)
 
             Next
 
@@ -498,7 +500,7 @@ Partial Public Class frmTable1
                                 ' Unlike GetColsOrdereDv, this compares against the Tag without
                                 ' lower-casing it, so the match is case-sensitive.
                                 If Replace(colname, ",", "_") = lstColVal.Items(j).Tag Then
-                                    NewRow(iRowFixed + 1 + j) = _DataRow(i)
+                                    NewRow(aColIndex(j)) = _DataRow(i)
                                 End If
                             Next
                         End If
@@ -529,7 +531,7 @@ Partial Public Class frmTable1
                                 End If
 
                                 If Replace(colname, ",", "_") = lstColVal.Items(j).Tag Then
-                                    NewRow(iRowFixed + j) = _DataRow(i)
+                                    NewRow(aColIndex(j)) = _DataRow(i)
                                 End If
                             Next
                         End If
