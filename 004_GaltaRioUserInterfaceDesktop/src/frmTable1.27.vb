@@ -228,7 +228,7 @@ Partial Public Class frmTable1
 
             Dim sbArea As Text.StringBuilder
 
-            sbArea = New System.Text.StringBuilder("", 6 * oDvDataNID.Count - 1)
+            sbArea = New System.Text.StringBuilder("", 6 * oDvDataNID.Count)
             For iCtr = 0 To oDvDataNID.Count - 1
                 sbArea.Append(oDvDataNID(iCtr)("Area_Id") & "{[#]}")
             Next
