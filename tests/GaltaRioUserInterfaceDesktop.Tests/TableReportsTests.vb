@@ -27,8 +27,8 @@ Public Class TableReportsTests
         moStart.Dispose()
     End Sub
 
-    ''' <summary>Answers the next modal dialog: types sText into its text box (if any) and clicks sButton.</summary>
-    Private Shared Sub AnswerNextDialog(ByVal sText As String, Optional ByVal sButton As String = "btnOk")
+    ''' <summary>Answers the next modal dialog: types sText into its text box (if any) and clicks sButton. The timer returned stops once it has.</summary>
+    Private Shared Function AnswerNextDialog(ByVal sText As String, Optional ByVal sButton As String = "btnOk") As Timer
         Dim oTimer As New Timer With {.Interval = 200}
         AddHandler oTimer.Tick, Sub()
                                     For Each oForm As Form In Application.OpenForms
@@ -42,7 +42,8 @@ Public Class TableReportsTests
                                     Next
                                 End Sub
         oTimer.Start()
-    End Sub
+        Return oTimer
+    End Function
 
     <Fact>
     Public Sub TableWizard_SavesTheWorkbookToTheGalleryAndTheReport()
@@ -132,9 +133,11 @@ Public Class TableReportsTests
         Dim oArea As ListViewItem = oTable.lstRows.Items.Cast(Of ListViewItem)().First(Function(i) i.Tag.ToString.ToLower = "areaname")
         oTable.lstRows.Items.Remove(oArea)
         oTable.lstColumns.Items.Add(oArea)
+        ' On the sort step every sort field is removed.
         For iStep As Integer = 2 To 6
             oTable.NvBar.diprop_SelectedItem = iStep
             Application.DoEvents()
+            If iStep = 4 Then oTable.btnRowSortRemoveAll.PerformClick()
         Next
         oTable.chkColArrang.Checked = True
         ' The last area column moved to the front.
@@ -146,12 +149,44 @@ Public Class TableReportsTests
         oTable.Close()
         Dim sCombinations As String = New DI5_INIFile.DI5_IniFileReader(gsFldrReports & "Areas.xml").GetIniValue("column_arrangement", "combinations")
         Assert.Contains("UTO005", sCombinations.Split(New String() {"{[#]}"}, StringSplitOptions.None))
-        ' Opened again as a report, the area columns come in the saved order.
+        ' Opened again as a report, with no message (the answer to one still waits), the area
+        ' columns come in the saved order.
         gbReport = True
         Dim oReport As New frmTable1 With {.ReportName = "Areas"}
+        Dim oAnswer As Timer = AnswerNextDialog("", "btn1")
         oReport.Show()
+        Assert.True(oAnswer.Enabled)
+        oAnswer.Stop()
         Assert.Equal(oLast.Text, oReport.lstColVal.Items(0).Text)
         oReport.Close()
+    End Sub
+
+    <Fact>
+    Public Sub TableWizard_SuppressDuplicatesMergesEqualHeadingsUpToTheLastColumn()
+        Dim oTable As New frmTable1
+        oTable.Show()
+        oTable.NvBar.diprop_SelectedItem = 1
+        ' Columns Indicator and Source: the one indicator heads both source columns (C and D, the
+        ' last of the table, after the row fields Area Name and Time Period).
+        Dim oIndicator As ListViewItem = oTable.lstAvl.Items.Cast(Of ListViewItem)().First(Function(i) i.Tag.ToString.ToLower = "indicator")
+        Dim oSource As ListViewItem = oTable.lstRows.Items.Cast(Of ListViewItem)().First(Function(i) i.Tag.ToString.ToLower = "source")
+        oTable.lstAvl.Items.Remove(oIndicator)
+        oTable.lstRows.Items.Remove(oSource)
+        oTable.lstColumns.Items.Add(oIndicator)
+        oTable.lstColumns.Items.Add(oSource)
+        oTable.chkSuppressDuplicate.Checked = True
+        For iStep As Integer = 2 To 7
+            oTable.NvBar.diprop_SelectedItem = iStep
+            Application.DoEvents()
+        Next
+        oTable.txtGalleryLocation.Text = gsFldrGall
+        oTable.txtFileName.Text = "Headings"
+        CType(oTable.NvBar.Controls.Find("btnFinish", True)(0), Button).PerformClick()
+        Using oStream As New FileStream(Path.Combine(gsFldrGall, "Headings - Table.xls"), FileMode.Open, FileAccess.Read)
+            Dim oSheet As NPOI.SS.UserModel.ISheet = New NPOI.HSSF.UserModel.HSSFWorkbook(oStream).GetSheetAt(0)
+            Assert.Equal("Under-five mortality rate", oSheet.GetRow(3).GetCell(2).ToString())
+            Assert.Contains("C4:D4", Enumerable.Range(0, oSheet.NumMergedRegions).Select(Function(i) oSheet.GetMergedRegion(i).FormatAsString()))
+        End Using
     End Sub
 
     <Fact>
