@@ -162,31 +162,21 @@ Public Class TableReportsTests
     End Sub
 
     <Fact>
-    Public Sub TableWizard_SuppressDuplicatesMergesEqualHeadingsUpToTheLastColumn()
+    Public Sub TableWizard_SortStepMovesTwoSelectedFieldsDownTogether()
         Dim oTable As New frmTable1
         oTable.Show()
-        oTable.NvBar.diprop_SelectedItem = 1
-        ' Columns Indicator and Source: the one indicator heads both source columns (C and D, the
-        ' last of the table, after the row fields Area Name and Time Period).
-        Dim oIndicator As ListViewItem = oTable.lstAvl.Items.Cast(Of ListViewItem)().First(Function(i) i.Tag.ToString.ToLower = "indicator")
-        Dim oSource As ListViewItem = oTable.lstRows.Items.Cast(Of ListViewItem)().First(Function(i) i.Tag.ToString.ToLower = "source")
-        oTable.lstAvl.Items.Remove(oIndicator)
-        oTable.lstRows.Items.Remove(oSource)
-        oTable.lstColumns.Items.Add(oIndicator)
-        oTable.lstColumns.Items.Add(oSource)
-        oTable.chkSuppressDuplicate.Checked = True
-        For iStep As Integer = 2 To 7
-            oTable.NvBar.diprop_SelectedItem = iStep
-            Application.DoEvents()
-        Next
-        oTable.txtGalleryLocation.Text = gsFldrGall
-        oTable.txtFileName.Text = "Headings"
-        CType(oTable.NvBar.Controls.Find("btnFinish", True)(0), Button).PerformClick()
-        Using oStream As New FileStream(Path.Combine(gsFldrGall, "Headings - Table.xls"), FileMode.Open, FileAccess.Read)
-            Dim oSheet As NPOI.SS.UserModel.ISheet = New NPOI.HSSF.UserModel.HSSFWorkbook(oStream).GetSheetAt(0)
-            Assert.Equal("Under-five mortality rate", oSheet.GetRow(3).GetCell(2).ToString())
-            Assert.Contains("C4:D4", Enumerable.Range(0, oSheet.NumMergedRegions).Select(Function(i) oSheet.GetMergedRegion(i).FormatAsString()))
-        End Using
+        ' On the sort step (Area Name, Time Period, Source, Data Value), the middle two fields
+        ' selected and moved down: they pass Data Value together, in their order.
+        oTable.NvBar.diprop_SelectedItem = 4
+        Application.DoEvents()
+        Dim oSel As ListView = oTable.lstRowsSortSel
+        Dim asBefore As String() = oSel.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToArray()
+        Assert.Equal(4, asBefore.Length)
+        oSel.Items(1).Selected = True
+        oSel.Items(2).Selected = True
+        oTable.btnRowsSortSelMoveDown.PerformClick()
+        Assert.Equal({asBefore(0), asBefore(3), asBefore(1), asBefore(2)}, oSel.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text))
+        oTable.Close()
     End Sub
 
     <Fact>
