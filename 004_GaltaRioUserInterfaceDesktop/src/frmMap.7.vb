@@ -501,6 +501,8 @@ IgnoreAll:
             End If
             If eventArgs.Y < mi_MouseY Then
                 lblDrag.Top = eventArgs.Y
+            Else
+                lblDrag.Top = mi_MouseY
             End If
             lblDrag.Width = Math.Abs(eventArgs.X - mi_MouseX)
             lblDrag.Height = Math.Abs(eventArgs.Y - mi_MouseY)
