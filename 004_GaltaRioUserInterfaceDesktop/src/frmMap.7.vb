@@ -13,6 +13,7 @@ Partial Public Class frmMap
     ' Buffer variables
 
     Private mo_PanUpCursor As Cursor
+    Private mo_PanDownCursor As Cursor
 
 #End Region
 
@@ -575,7 +576,8 @@ IgnoreAll:
                 lblDrag.SetBounds(picMap.Left, picMap.Top, picMap.Width, picMap.Height)
                 lblDrag.Visible = True
                 lblDrag.BringToFront()
-                picMap.Cursor = New Cursor(gsFldrMapImages & "\Pan_Down.cur")
+                If IsNothing(mo_PanDownCursor) Then mo_PanDownCursor = New Cursor(gsFldrMapImages & "\Pan_Down.cur")
+                picMap.Cursor = mo_PanDownCursor
 
             Case MapAction.LabelNudging
                 ' GetArea gives the layer id, area id and area name under the mouse.
