@@ -178,7 +178,9 @@ Partial Public Class frmMap
                             grf.Clear(Color.Transparent)
 
                             If oLegend.SymbolImage = "" OrElse IO.File.Exists(oLegend.SymbolImage) = False Then
-                                grf.DrawString(oLegend.MarkerChar, oLegend.MarkerFont, New SolidBrush(oLegend.Color), 0, 0)
+                                Using oBrush As New SolidBrush(oLegend.Color)
+                                    grf.DrawString(oLegend.MarkerChar, oLegend.MarkerFont, oBrush, 0, 0)
+                                End Using
                             Else
                                 grf.DrawImage(GetImage(oLegend.SymbolImage, 16, 13), 0, 0, 16, 13)
                             End If
