@@ -482,11 +482,13 @@ Partial Public Class frmMap
 
 				' A specific time period is used only when animation is on and a real period
 				' tab (index > 1) is selected; otherwise -1 is passed.
-				If DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.Animation) And tcTimePeriod.SelectedIndex > 1 Then
-					mo_Map.DrawMap(tcTimePeriod.TabPages(tcTimePeriod.SelectedIndex).Tag, tcAreaLevel.TabPages(i).Tag, "", Me.picMap.CreateGraphics, tcTimePeriod.Visible)
-				Else
-					mo_Map.DrawMap(-1, tcAreaLevel.TabPages(i).Tag, "", Me.picMap.CreateGraphics, True)
-				End If
+				Using g As System.Drawing.Graphics = Me.picMap.CreateGraphics
+					If DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.Animation) And tcTimePeriod.SelectedIndex > 1 Then
+						mo_Map.DrawMap(tcTimePeriod.TabPages(tcTimePeriod.SelectedIndex).Tag, tcAreaLevel.TabPages(i).Tag, "", g, tcTimePeriod.Visible)
+					Else
+						mo_Map.DrawMap(-1, tcAreaLevel.TabPages(i).Tag, "", g, True)
+					End If
+				End Using
 				tcAreaLevel.SelectedIndex = i
 				Me.Cursor = Cursors.Default
 			Next
@@ -494,11 +496,13 @@ Partial Public Class frmMap
 			Me.Cursor = Cursors.WaitCursor
 
 
-			If DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.Animation) And tcTimePeriod.SelectedIndex > 1 Then
-				mo_Map.DrawMap(tcTimePeriod.TabPages(tcTimePeriod.SelectedIndex).Tag, tcAreaLevel.TabPages(iAreaLevelSel).Tag, "", Me.picMap.CreateGraphics, tcTimePeriod.Visible)
-			Else
-				mo_Map.DrawMap(-1, tcAreaLevel.TabPages(iAreaLevelSel).Tag, "", Me.picMap.CreateGraphics, True)
-			End If
+			Using g As System.Drawing.Graphics = Me.picMap.CreateGraphics
+				If DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.Animation) And tcTimePeriod.SelectedIndex > 1 Then
+					mo_Map.DrawMap(tcTimePeriod.TabPages(tcTimePeriod.SelectedIndex).Tag, tcAreaLevel.TabPages(iAreaLevelSel).Tag, "", g, tcTimePeriod.Visible)
+				Else
+					mo_Map.DrawMap(-1, tcAreaLevel.TabPages(iAreaLevelSel).Tag, "", g, True)
+				End If
+			End Using
 
 			Me.Cursor = Cursors.Default
 		End If
