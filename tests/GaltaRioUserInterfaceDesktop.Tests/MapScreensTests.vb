@@ -134,6 +134,13 @@ Public Class MapScreensTests
         End Using
     End Function
 
+    ''' <summary>The colours of a picture's pixels, row by row.</summary>
+    Private Shared Function Pixels(ByVal oImage As System.Drawing.Image) As Integer()
+        Using oBitmap As New System.Drawing.Bitmap(oImage)
+            Return (From y In Enumerable.Range(0, oBitmap.Height) From x In Enumerable.Range(0, oBitmap.Width) Select oBitmap.GetPixel(x, y).ToArgb).ToArray
+        End Using
+    End Function
+
     ''' <summary>The counts of a theme's legends, the "no data" legend last.</summary>
     Private Shared Function Counts(ByVal oTheme As Galtario.Userinterface.Mapping.Theme) As Integer()
         Return oTheme.Legends.Cast(Of Galtario.Userinterface.Mapping.Legend).Select(Function(l) l.ShapeCount).ToArray
@@ -223,6 +230,15 @@ Public Class MapScreensTests
                       Assert.True(New FileInfo(Path.Combine(msFolder, sKind & ".png")).Length > 0)
                   Next
                   Assert.Equal(6, Map.Themes.Count)
+                  ' On the map step the legend shows each range of the hatch and symbol themes in its own swatch.
+                  ClickStep("btnNext", 2)
+                  For Each iTheme As Integer In New Integer() {1, 4}
+                      Dim aSwatches As Integer()() = (From sName In New String() {"lblColor0", "lblColor1"} _
+                                                      From c In moMap.xptbsThemeLegend.Controls.Find(sName, True) _
+                                                      Where CInt(c.Tag) = iTheme Select Pixels(CType(c, Label).Image)).ToArray
+                      Assert.Equal(2, aSwatches.Length)
+                      Assert.NotEqual(aSwatches(0), aSwatches(1))
+                  Next
               End Sub)
     End Sub
 
