@@ -612,9 +612,11 @@ Namespace Global.Galtario.Userinterface.Queries
             Return dtResult.DefaultView
         End Function
 
-        ''' <summary>The text of note p_NotesNId (column 0, Notes).</summary>
+        ''' <summary>One row: the text of note p_NotesNId (column 0, Notes), blank for no note ("-1").</summary>
         Public Function GetNotesString(ByVal p_NotesNId As String) As DataView
-            Return GetDataView("SELECT Notes, Notes_NId FROM " & TblL("Notes") & " WHERE Notes_NId = @p0", CInt(Val(p_NotesNId)))
+            Dim dtNotes As DataTable = GetDataTable("SELECT Notes, Notes_NId FROM " & TblL("Notes") & " WHERE Notes_NId = @p0", CInt(Val(p_NotesNId)))
+            If dtNotes.Rows.Count = 0 Then dtNotes.Rows.Add("")
+            Return dtNotes.DefaultView
         End Function
 #End Region
 
