@@ -50,15 +50,24 @@ Public Class TableReportsTests
         Dim oTable As New frmTable1
         oTable.Show()
         ' Steps 1 to 6 (the preview workbook), where the table can be saved as a report; on the
-        ' way, a new template on the templates step.
+        ' way, a new template on the templates step, and the notes shown inline on step 2.
+        Dim oError As Timer = Nothing
         For iStep As Integer = 1 To 6
+            If iStep = 6 Then oError = AnswerNextDialog("", "btn1")
             oTable.NvBar.diprop_SelectedItem = iStep
             Application.DoEvents()
+            If iStep = 2 Then
+                oTable.chkNotes.Checked = True
+                oTable.chkNotesInline.Checked = True
+            End If
             If iStep = 5 Then
                 AnswerNextDialog("MPfmt")
                 oTable.btnTemplateNew.PerformClick()
             End If
         Next
+        ' The preview came with no message, though no value of the selection has a note.
+        Assert.True(oError.Enabled)
+        oError.Stop()
         ' Saved in the folder that the templates step lists.
         Assert.Equal("MPfmt", oTable.cmbTemplate.Text)
         Assert.True(File.Exists(Path.Combine(msFolder, "Stock", "Table", "Step2", "MPfmt.xml")))
