@@ -243,6 +243,24 @@ Public Class MapScreensTests
     End Sub
 
     <Fact>
+    Public Sub Theme_NewCancelledAfterABlankNameLeavesTheSelection()
+        OnMap(Sub()
+                  ClickStep("btnBack", 2)
+                  NewTheme("rbHatch")
+                  Assert.Equal(1, moMap.cboTheme.SelectedIndex)
+                  WhenShown("frmMapTheme", Sub(f)
+                                               CType(Ctl(f, "txtTheme"), TextBox).Text = ""
+                                               WhenShown("Form", Sub(m) m.Close())
+                                               CType(Ctl(f, "btnApply"), Button).PerformClick()
+                                               CType(Ctl(f, "btnCancel"), Button).PerformClick()
+                                           End Sub)
+                  moMap.btnThemeNew.PerformClick()
+                  Assert.Equal(2, Map.Themes.Count)
+                  Assert.Equal(1, moMap.cboTheme.SelectedIndex)
+              End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Identify_ShowsTheAreaClicked()
         OnMap(Sub()
                   ClickTool(DI5_ToolBar.clsButton.ButtonTypes.INFORMATION)
@@ -426,6 +444,19 @@ Public Class MapScreensTests
                                                                       End Sub)
                                              UserInput.Click(oCFL.dgvCFL, Middle(oCFL.dgvCFL.GetCellDisplayRectangle(3, iRow, False)))
                                              WaitFor(Function() bLabelled)
+                                             ' The label dialog of UTO004 cancelled: no label; that of UTO001 applied, then cancelled: labelled.
+                                             For Each sArea As String In New String() {"UTO004", "UTO001"}
+                                                 iRow = 0
+                                                 While CStr(oCFL.dgvCFL.Rows(iRow).Cells(0).Value) <> sArea : iRow += 1 : End While
+                                                 Dim bClosed As Boolean = False
+                                                 WhenShown("frmMapLabel", Sub(l)
+                                                                              If sArea = "UTO001" Then CType(l, frmMapLabel).btnApply.PerformClick()
+                                                                              CType(l, frmMapLabel).btnCancel.PerformClick()
+                                                                              bClosed = True
+                                                                          End Sub)
+                                                 UserInput.Click(oCFL.dgvCFL, Middle(oCFL.dgvCFL.GetCellDisplayRectangle(3, iRow, False)))
+                                                 WaitFor(Function() bClosed)
+                                             Next
                                              oCFL.cboCFL.Text = "Regions"
                                              oCFL.btnSave.PerformClick()
                                          End Sub)
@@ -434,6 +465,8 @@ Public Class MapScreensTests
                   WaitFor(Function() Map.CFL.Count > 0)
                   Assert.True(File.Exists(Path.Combine(gsFldrStock & "Map\Custom Feature Layers", "Regions.dif")))
                   Assert.True(CType(CType(Map.CFL(0), Galtario.Userinterface.Mapping.CustomFeature).FeatureCol("uto003"), Galtario.Userinterface.Mapping.FeatureInfo).LabelSet)
+                  Assert.False(CType(CType(Map.CFL(0), Galtario.Userinterface.Mapping.CustomFeature).FeatureCol("uto004"), Galtario.Userinterface.Mapping.FeatureInfo).LabelSet)
+                  Assert.True(CType(CType(Map.CFL(0), Galtario.Userinterface.Mapping.CustomFeature).FeatureCol("uto001"), Galtario.Userinterface.Mapping.FeatureInfo).LabelSet)
                   Assert.NotEmpty(moMap.xptbsFeatures.Controls.Find("chkCFL0", True))
               End Sub)
     End Sub
