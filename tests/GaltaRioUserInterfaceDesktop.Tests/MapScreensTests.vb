@@ -99,15 +99,16 @@ Public Class MapScreensTests
     End Function
 
     ''' <summary>
-    ''' Acts once on the program's next shown form of the type named, once bReady holds for it (its
-    ''' dialogs are modal; a timer ticks in each of their loops, also in one a click opened).
+    ''' Acts once on the program's next shown form of the type named, once it is the active form, as a
+    ''' user finds it, and bReady holds for it (its dialogs are modal; a timer ticks in each of their
+    ''' loops, also in one a click opened). Mono ignores a Close while another modal form is active.
     ''' </summary>
     Private Sub WhenShown(ByVal sType As String, ByVal aAction As Action(Of Form), Optional ByVal bReady As Func(Of Form, Boolean) = Nothing)
         Dim oTimer As New Timer With {.Interval = 100}
         moTimers.Add(oTimer)
         AddHandler oTimer.Tick, Sub()
                                     For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray
-                                        If (sType = "" OrElse f.GetType.Name = sType) AndAlso f.Visible AndAlso (bReady Is Nothing OrElse bReady(f)) Then
+                                        If (sType = "" OrElse f.GetType.Name = sType AndAlso f Is Form.ActiveForm) AndAlso f.Visible AndAlso (bReady Is Nothing OrElse bReady(f)) Then
                                             oTimer.Dispose()
                                             aAction(f)
                                             Exit Sub
@@ -183,6 +184,7 @@ Public Class MapScreensTests
                                         Dim oAdd As frmMapAddLayer = CType(f, frmMapAddLayer)
                                         WhenShown("DialogForm", Sub(d) UserInput.SaveAs(d, Path.Combine(msFolder, "Districts.shp"), "Open"))
                                         oAdd.btnBrowse.PerformClick()
+                                        WaitFor(Function() Form.ActiveForm Is oAdd)
                                         oAdd.btnOk.PerformClick()
                                     End Sub)
         ClickTool(DI5_ToolBar.clsButton.ButtonTypes.ADDLAYER)
@@ -252,6 +254,7 @@ Public Class MapScreensTests
                                                CType(Ctl(f, "txtTheme"), TextBox).Text = ""
                                                WhenShown("Form", Sub(m) m.Close())
                                                CType(Ctl(f, "btnApply"), Button).PerformClick()
+                                               WaitFor(Function() Form.ActiveForm Is f)
                                                CType(Ctl(f, "btnCancel"), Button).PerformClick()
                                            End Sub)
                   moMap.btnThemeNew.PerformClick()
@@ -458,6 +461,7 @@ Public Class MapScreensTests
                                                  WaitFor(Function() bClosed)
                                              Next
                                              oCFL.cboCFL.Text = "Regions"
+                                             WaitFor(Function() Form.ActiveForm Is oCFL)
                                              oCFL.btnSave.PerformClick()
                                          End Sub)
                   Expand(moMap.xptbsFeatures)
