@@ -73,9 +73,15 @@ Public Class CancelTests
         End Using
     End Function
 
-    ''' <summary>The window named sName as it shows (waits up to a minute), or "".</summary>
+    ''' <summary>The window named sName as it shows (waits up to a minute), or "". xdotool's search
+    ''' stops with BadWindow when a window closes meanwhile (the splash), so it is run again.</summary>
     Private Shared Function Window(ByVal sName As String) As String
-        Return Run("timeout", "60 xdotool search --sync --onlyvisible --name """ & sName & """").Split(ControlChars.Lf)(0)
+        Dim dUntil As Date = Now.AddSeconds(60)
+        Dim sWindow As String
+        Do
+            sWindow = Run("timeout", "60 xdotool search --sync --onlyvisible --name """ & sName & """").Split(ControlChars.Lf)(0)
+        Loop Until sWindow <> "" OrElse Now > dUntil
+        Return sWindow
     End Function
 
     ''' <summary>Clicks (iTimes) a point of the main window; a negative y counts from its bottom,

@@ -48,9 +48,15 @@ Public Class ExitTests
         End Using
     End Function
 
-    ''' <summary>The window named sName as it shows (waits up to a minute), or "".</summary>
+    ''' <summary>The window named sName as it shows (waits up to a minute), or "". xdotool's search
+    ''' stops with BadWindow when a window closes meanwhile (the splash), so it is run again.</summary>
     Private Shared Function Window(ByVal sName As String) As String
-        Return Run("timeout", "60 xdotool search --sync --onlyvisible --name """ & sName & """")
+        Dim dUntil As Date = Now.AddSeconds(60)
+        Dim sWindow As String
+        Do
+            sWindow = Run("timeout", "60 xdotool search --sync --onlyvisible --name """ & sName & """")
+        Loop Until sWindow <> "" OrElse Now > dUntil
+        Return sWindow
     End Function
 
     ''' <summary>File > Exit, clicked on the main window, then the confirmation's sButton.</summary>
