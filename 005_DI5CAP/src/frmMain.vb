@@ -74,7 +74,7 @@ Partial Public Class frmMain : Inherits System.Windows.Forms.Form
             AppGeneral.goFrmMain.MaximizeBox = True
             ' shrink back to original size & move to left of screen
             Dim thisProc() As Process
-            thisProc = Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName)
+            thisProc = New Process() {Process.GetCurrentProcess}
             Win32Functions.SetWindowPos(thisProc(0).MainWindowHandle, Me.Handle, 0, 0, AppGeneral.giWidth, AppGeneral.giHeight, 36)
         End If
     End Sub
@@ -87,7 +87,7 @@ Partial Public Class frmMain : Inherits System.Windows.Forms.Form
         AppGeneral.goFrmMain.MaximizeBox = False
         ' reduce width of all MDI forms to 1/2 & slide over to right
         Dim thisProc() As Process
-        thisProc = Process.GetProcessesByName(Process.GetCurrentProcess.ProcessName)
+        thisProc = New Process() {Process.GetCurrentProcess}
         ' Left edge and width are both half the stored width, so with giWidth 1200 the window sits
         ' at x 600 with width 600. The height is unchanged.
         Win32Functions.SetWindowPos(thisProc(0).MainWindowHandle, Me.Handle, CInt(AppGeneral.giWidth / 2), 0, CInt(AppGeneral.giWidth / 2), AppGeneral.giHeight, 36)
@@ -137,7 +137,8 @@ Partial Public Class frmMain : Inherits System.Windows.Forms.Form
             AppGeneral.goDE_DB = New DI5_DB.DataBase(DBServerType.ACCESS, AppGeneral.gsTempDBFilepath, "<DB_PASSWORD>", "", "")
             sDBFilepath = AppGeneral.gsTempDBFilepath
             Dim PrefObj As New DI5_INIFile.DI5_IniFileReader(AppGeneral.gsDI5Path & "\pref.xml")
-            AppGeneral.gsAppLng = PrefObj.GetIniValue("language", "languagename")
+            ' Without preferences the language chosen at start is kept.
+            If System.IO.File.Exists(AppGeneral.gsDI5Path & "/pref.xml") Then AppGeneral.gsAppLng = PrefObj.GetIniValue("language", "languagename")
             If AppGeneral.gsAppLng.Length > 0 Then
                 ' A non-empty language name must contain "[". The code is the bracketed part with
                 ' brackets and spaces removed and "_" prefixed, so "English [en]" gives "_en".
@@ -235,7 +236,7 @@ Partial Public Class frmMain : Inherits System.Windows.Forms.Form
     Private Sub LoadReport()
         Dim ds As New DataSet
 
-        ' Any exception in this block ends in the empty Catch below, and no form is shown.
+        ' Any exception in this block is reported by the Catch below, and no form is shown.
         Try
             ds.ReadXml(AppGeneral.sXMLFilePath)
 
@@ -249,10 +250,8 @@ Partial Public Class frmMain : Inherits System.Windows.Forms.Form
             Else
                 If System.IO.File.Exists(AppGeneral.gsDI5Path & "/pref.xml") = False Then
                     AppGeneral.goGlobalColor = System.Drawing.Color.Black
-                    ' This leaves LoadReport entirely, so the saved report is not opened on this
-                    ' path.
-                    Exit Sub
-                End If
+                    ' Without preferences the report's own database info is still used.
+                Else
                 Dim PrefObj As New DI5_INIFile.DI5_IniFileReader(AppGeneral.gsDI5Path & "/pref.xml")
                 With PrefObj
                     ' A value that is not a Boolean or colour ends the load through the outer
@@ -269,6 +268,7 @@ Partial Public Class frmMain : Inherits System.Windows.Forms.Form
                     End If
 
                 End With
+                End If
 
                 AppGeneral.goUserSelection.DbName = ds.Tables("DatabaseInfo").Rows(0)("filename").ToString
                 AppGeneral.goUserSelection.SelectedDbName = ds.Tables("DatabaseInfo").Rows(0)("Selecteddbname").ToString
@@ -323,7 +323,8 @@ Partial Public Class frmMain : Inherits System.Windows.Forms.Form
 
 
             End If
-        Catch
+        Catch ex As Exception
+            AppGeneral.ShowErrorMessage(ex)
         End Try
     End Sub
     
@@ -395,12 +396,12 @@ Partial Public Class frmMain : Inherits System.Windows.Forms.Form
         ' This empty spring panel takes the spare width and pushes the date and time to the right.
         m_DATEPANEl.AutoSize = StatusBarPanelAutoSize.Spring
         ' The panel named for time shows the date, and the next panel shows the time. Minutes are
-        ' not zero-padded, so 9:05 shows as "9:5".
+        ' zero-padded, so 9:05 shows as "9:05".
         m_TimePanel.Text = Format(DateTime.Now, "yyyy.MM.dd")
         m_TimePanel.Alignment = HorizontalAlignment.Center
         m_TimePanel.Width = 80
 
-        m_NullPanel.Text = DateTime.Now.Hour.ToString & ":" & DateTime.Now.Minute.ToString
+        m_NullPanel.Text = DateTime.Now.Hour.ToString & ":" & DateTime.Now.Minute.ToString("00")
         m_NullPanel.Alignment = HorizontalAlignment.Center
         m_NullPanel.Width = 80
         ' Set the timer interval to one second.
