@@ -119,6 +119,7 @@ Public Class frmSelectDatabase
 					bret = ResetOfflineDBObjects()
 					mFilePath = Me.cmbFilePath.Text + "\" + Me.DI5_SelectionList.diprop_GetSelectedItems
 					gsLastSelectedFile = mFilePath
+					If Not bret Then mFilePath = ""
 				End If
 			Else
 				bret = ResetOnlineDBObjects()
@@ -177,6 +178,7 @@ Public Class frmSelectDatabase
                            bret = ResetOfflineDBObjects()
                            mFilePath = Me.cmbFilePath.Text + "\" + Me.DI5_SelectionList.diprop_GetSelectedItems
                            gsLastSelectedFile = mFilePath
+                           If Not bret Then mFilePath = ""
                        End If
                    Else
                        bret = ResetOnlineDBObjects()
@@ -308,7 +310,13 @@ Public Class frmSelectDatabase
 			If SelectedOnlineDb.ToLower <> gsDBFilepath.ToLower Then
 				MdiParent.Text = "CAP Report [" + SelectedOnlineDb + "]"
 				ClearSelections()
+				Dim odbPrev As DI5_DB.DataBase = goDE_DB
+				Dim sPrevPath As String = gsDBFilepath
 				ChangeDatabase(DBLocation.online, SelectedOnlineDb)
+				If goDE_DB Is odbPrev Then
+					gsDBFilepath = sPrevPath
+					Return False
+				End If
 				SavePrefrences(gsDI5Path)
 				gbMainDBChanged = True
 
@@ -527,6 +535,9 @@ Public Class frmSelectDatabase
                End If
            Catch ex As Exception
 			ShowErrorMessage(ex)
+			'revert
+			goDE_DB = odbTemp
+			Exit Sub
            Finally
                odsDatabaseName = Nothing
            End Try
