@@ -37,8 +37,12 @@ Public Class frmSource
             ' The navigation bar is disabled while loading, so the user cannot leave the step
             ' halfway through a reload.
             ucDI5NavigationBar.Enabled = False
-            FillList(True)
-            ucDI5NavigationBar.Enabled = True
+            Try
+                FillList(True)
+            Finally
+                ucDI5NavigationBar.Enabled = True
+                Me.Cursor = Cursors.Default
+            End Try
 
             ' Set only after a successful load, so a failed load is retried on the next
             ' activation.
@@ -228,9 +232,17 @@ Public Class frmSource
         End If
     End Sub
 
+    Private Sub ColorRecommendedSources()
+        For Each dgr As DataGridViewRow In DataGridView1.Rows
+            If dgr.Cells("RecommendedSource").Value.ToString().ToUpper() = "TRUE" Then
+                dgr.DefaultCellStyle.BackColor = goRSourceColor
+            End If
+        Next
+    End Sub
+
     ''' <summary>
     ''' Rows are recognised by the text "TRUE" in any case. Row colours live on grid rows and do not
-    ''' survive a re-sort, so this runs again after each sort.
+    ''' survive a re-sort, so the colours alone are applied again after each sort.
     ''' </summary>
     Public Sub ApplyColorToRecommendedSources()
         For Each dgr As DataGridViewRow In DataGridView1.Rows
@@ -396,9 +408,9 @@ Public Class frmSource
                 ' are.
                 If sMe.ChangeRequired = True Then
                     sourceData.DefaultView.Sort = report.capreport.SourceSorting
-                    ApplyColorToRecommendedSources()
+                    ColorRecommendedSources()
                 End If
-                sMe = Nothing
+                sMe.Dispose()
         End Select
     End Sub
 
@@ -420,9 +432,9 @@ Public Class frmSource
     ''' Grid column positions must match sourceData column positions.
     ''' </summary>
     Private Sub DataGridView1_ColumnHeaderMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles DataGridView1.ColumnHeaderMouseClick
-        If DataGridView1.Columns.Item(e.ColumnIndex).HeaderCell.SortGlyphDirection = SortOrder.Ascending Then
+        If DataGridView1.Columns.Item(e.ColumnIndex).HeaderCell.SortGlyphDirection = Windows.Forms.SortOrder.Ascending Then
             report.capreport.DataHelper.userSelection.Sort = sourceData.Columns.Item(e.ColumnIndex).ToString & " ASC"
-        Else
+        ElseIf DataGridView1.Columns.Item(e.ColumnIndex).HeaderCell.SortGlyphDirection = Windows.Forms.SortOrder.Descending Then
             report.capreport.DataHelper.userSelection.Sort = sourceData.Columns.Item(e.ColumnIndex).ToString & " DESC"
         End If
     End Sub
@@ -438,7 +450,7 @@ Public Class frmSource
     End Sub
 
     Private Sub DataGridView1_Sorted(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView1.Sorted
-        ApplyColorToRecommendedSources()
+        ColorRecommendedSources()
     End Sub
 #End Region
 
