@@ -19,6 +19,7 @@ Public Class frmTimeRange
     ''' </summary>
     Public mdts As New DataSet
     Public mTempTimeRanges As String = String.Empty
+    Private mbRangesSnapshotTaken As Boolean = False
     '===================================================================================
     Private Sub Frm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         '-----------------------------------------------------------------------------------
@@ -44,9 +45,12 @@ Public Class frmTimeRange
             Customizegrid()
             msLastFilePath = gsLastSelectedFile
         End If
-        ' Snapshot of the ranges when the form becomes active. Next and form selection compare
-        ' against it to decide whether to set gbDataChanged.
-        mTempTimeRanges = GetTimeperiodsInTimeRanges()
+        ' Snapshot of the ranges, taken again only after Next or form selection has compared
+        ' against it to decide whether to set gbDataChanged, not on every reactivation.
+        If Not mbRangesSnapshotTaken Then
+            mTempTimeRanges = GetTimeperiodsInTimeRanges()
+            mbRangesSnapshotTaken = True
+        End If
         Me.Cursor = Cursors.Default
     End Sub
     Private Sub Frm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -79,9 +83,10 @@ Public Class frmTimeRange
         '-----------------------------------------------------------------------------------
         If mTempTimeRanges <> GetTimeperiodsInTimeRanges() Then
             ' Compared before saving. AfterCellUpdate has already saved each edit, so this catches
-            ' any change made since activation.
+            ' any change made since the snapshot.
             gbDataChanged = True
         End If
+        mbRangesSnapshotTaken = False
         SaveSelectedTimeRanges()
         FindAndDisplayThisAppForm(GetNavigationForm(gsFormsArray, Me.Name, "NEXT"))
     End Sub
@@ -124,6 +129,7 @@ Public Class frmTimeRange
             If (mTempTimeRanges <> GetTimeperiodsInTimeRanges()) Then
                 gbDataChanged = True
             End If
+            mbRangesSnapshotTaken = False
             SaveSelectedTimeRanges()
             sFormName = checkFormToDisplay(sFormName)
             FindAndDisplayThisAppForm(sFormName)
@@ -309,9 +315,20 @@ Public Class frmTimeRange
             UltraGrid1.DisplayLayout.ValueLists.Clear()
         End If
         Dim tps As ValueList = UltraGrid1.DisplayLayout.ValueLists.Add("TimePeriods")
+        Dim alPeriods As New ArrayList
         'Populating the Value list
         For i As Integer = 1980 To 2015
             tps.ValueListItems.Add(i.ToString)
+            alPeriods.Add(i.ToString)
+        Next
+        ' Periods already present in the grid are added as well, so they stay selectable.
+        For Each drPeriod As DataRow In mdts.Tables(0).Rows
+            For j As Integer = 0 To 2
+                If drPeriod(j).ToString.Length > 0 AndAlso Not alPeriods.Contains(drPeriod(j).ToString) Then
+                    tps.ValueListItems.Add(drPeriod(j).ToString)
+                    alPeriods.Add(drPeriod(j).ToString)
+                End If
+            Next
         Next
         tps.SortStyle = ValueListSortStyle.Descending
     End Sub
@@ -434,8 +451,18 @@ Public Class frmTimeRange
         ' Splitting an empty string gives one empty element, so Length is 1 and not 0.
         Dim sTimeperiod() As String = report.capreport.getSelectedTimeperiodsWithOutQuotes().Split(CChar(","))
         Dim yr As String = String.Empty
-        ' Missing years are only added when the counts differ. Keys already present keep their
-        ' stored range, so a range the user edited survives the form being activated again.
+        ' Years no longer selected are removed first; missing years are then added when the counts
+        ' differ. Keys already present keep their stored range, so a range the user edited
+        ' survives the form being activated again.
+        Dim staleKeys As New ArrayList
+        For Each key As Object In gHTTimeRange.Keys
+            If Array.IndexOf(sTimeperiod, key.ToString()) < 0 Then
+                staleKeys.Add(key)
+            End If
+        Next
+        For Each key As Object In staleKeys
+            gHTTimeRange.Remove(key)
+        Next
         If sTimeperiod.Length <> gHTTimeRange.Count Then
             For I = 0 To sTimeperiod.Length - 1
                 If gHTTimeRange.ContainsKey(sTimeperiod(I)) = False Then
