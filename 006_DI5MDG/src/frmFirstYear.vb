@@ -220,6 +220,7 @@ Public Class frmFirstYear
                     ' A clone is added because a ListViewItem cannot belong to two ListViews at
                     ' once.
                     lstSel.Items.Add(lstItem.Clone)
+                    lstSel.ResumeLayout()
                 End If
             End With
         Next
@@ -370,7 +371,8 @@ Public Class frmFirstYear
         ' The user is adding items to the list control by the drag-and-drop
         ' operation. Add the items.
         Dim sic As ListView.SelectedListViewItemCollection = _
-        CType(e.Data.GetData(e.Data.GetFormats()(0), True), ListView.SelectedListViewItemCollection)
+        TryCast(e.Data.GetData(e.Data.GetFormats()(0), True), ListView.SelectedListViewItemCollection)
+        If sic Is Nothing Then Exit Sub
         ' Add the items to ListView items.
         For Each lit In sic
             StrItem = lit.SubItems.Item(0).Text
@@ -433,8 +435,8 @@ Public Class frmFirstYear
 
         report.mdgreport.FirstYear = ""
         For Each lstItem As ListViewItem In lstSel.Items
-            If report.mdgreport.FirstYear.ToString().Length > 0 Then
-                report.mdgreport.FirstYear = CInt(lstItem.Tag.ToString).ToString
+            If report.mdgreport.FirstYear.ToString().Length = 0 Then
+                report.mdgreport.FirstYear = lstItem.Text
             End If
         Next
 
@@ -467,6 +469,7 @@ Public Class frmFirstYear
                 ' The selected list holds at most one year, so each addition replaces the previous
                 ' one.
                 lstSel.Items.Clear()
+                report.mdgreport.FirstYear = ""
                 lstSel.Items.Add(lstItem)
             Else
                 lstAvl.Items.Add(lstItem)
@@ -475,7 +478,7 @@ Public Class frmFirstYear
             lstItem = Nothing
             If p_SelectedList Then
                 ' Val gives 0 for an empty FirstYear, so no leading comma is written. For example,
-                ' "2000" plus "2005" gives "2000,2005".
+                ' an empty FirstYear plus "2005" gives "2005".
                 If Val(report.mdgreport.FirstYear) > 0 Then
                     report.mdgreport.FirstYear = report.mdgreport.FirstYear + ","
 
