@@ -158,6 +158,7 @@ Public Class frmFirstYearRange
         Dim sTimePeriodRowSt, sTimePeriodRowEnd As String
         Dim Rowst, Rowend As DataRowView
 
+        If UltraGrid1.Rows.Count = 0 Then Exit Sub
         sTimePeriodRowSt = UltraGrid1.Rows(0).Cells(GetLngStringValue(xmlLanguageDoc, "FROM")).Text
         sTimePeriodRow = report.mdgreport.datahelper.GetTimeByPeriod(sTimePeriodRowSt)
         If sTimePeriodRow.Count > 0 Then
