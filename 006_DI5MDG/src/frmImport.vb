@@ -455,7 +455,7 @@ Partial Public Class frmImport
                                         Dim drv As DataRowView
                                         dv = report.mdgreport.datahelper.GetTimeByPeriod(CStr(dr(0)))
                                         For Each drv In dv
-                                            report.mdgreport.LastYearNid += drv("Timeperiod_Nid")
+                                            report.mdgreport.LastYearNid = CInt(drv("Timeperiod_Nid"))
                                         Next
                                         CType(goFrmMain.MdiChildren(6), frmLastYearRange).mdts.Tables(0).AcceptChanges()
                                     End If
