@@ -307,7 +307,7 @@ Public Class frmLastYearRange
             'second the other two columns show the start time and end time
             Dim YearArr() As String = AppGeneral.report.mdgreport.LastYear.Split(",")
             Dim kk As Integer = 0
-            For kk = 0 To YearArr.Length
+            For kk = 0 To YearArr.Length - 1
                 ' Skips empty entries such as the one after a trailing comma.
                 If YearArr(kk).Length Then
                     dtr = dtt.NewRow()
