@@ -95,6 +95,7 @@ Public Class frmRegion
 			lstSel.SuspendLayout()
 			lstSel.Items.Clear()
 			lstSel.Items.Add(li.Clone())
+			lstSel.ResumeLayout()
 		Next
 		AppGeneral.gbde_Selectionchange = True
 		ShowCount()
@@ -259,6 +260,7 @@ Public Class frmRegion
 
 			If p_SelectedList Then
 				lstSel.Items.Clear()
+				If p_NewSelections Then AppGeneral.goUserSelection.Areas = ""
 				lstSel.Items.Add(li)
 			Else
 				lstAvl.Items.Add(li)
@@ -266,8 +268,8 @@ Public Class frmRegion
 
 			li = Nothing
 
-			' The comma goes in only when Areas is non-empty. For example, "" becomes "12",
-			' then "12,34".
+			' The comma goes in only when Areas is non-empty. Areas was emptied with lstSel
+			' above, so "" becomes "12".
 			If p_SelectedList Then
 				If p_NewSelections Then
 					If AppGeneral.goUserSelection.Areas.Length > 0 Then
