@@ -269,6 +269,7 @@ Public Class frmSelectDatabase
                 MyBase.MdiParent.Text = "MDG Progress Assessment Report [" + SelectedOnlineDb + "]"
                 ClearSelections()
                 ChangeDatabase(DBLocation.online, SelectedOnlineDb)
+                If Not SelectedOnlineDb.ToLower = gsDBFilepath.ToLower Then Return False
                 SavePrefrences(gsDI5Path)
                 gbMainDBChanged = True
                 Return True
@@ -471,11 +472,13 @@ Public Class frmSelectDatabase
             End If
         Catch ex As Exception
             ShowErrorMessage(ex)
+            goDE_DB = goTempDBObject
+            Return
         Finally
             If tblDatabase IsNot Nothing Then tblDatabase.Dispose()
             tblDatabase = Nothing
         End Try
-        ' This is set after the Try block, so it runs even when the query above raised an error.
+        ' This is set after the Try block and is skipped when the query above raised an error.
         gsDBFilepath = sTempDBFilePath
 
     End Sub
