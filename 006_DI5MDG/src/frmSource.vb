@@ -54,9 +54,9 @@ Public Class frmSource
             ' Remembering the file here lets the next activation skip the reload.
             msLastFilePath = AppGeneral.gsLastSelectedFile
         End If
-        ' This runs on every activation, so recommended rows are recoloured and, outside a saved
-        ' report, ticked again even when the grid was not reloaded.
-        ApplyColorToRecommendedSources()
+        ' This runs on every activation, so recommended rows are recoloured even when the grid
+        ' was not reloaded. Ticks are left as the user set them.
+        ColorRecommendedRows()
         Me.Cursor = Cursors.Default
     End Sub
 
@@ -303,6 +303,17 @@ Public Class frmSource
         End Try
     End Sub
 
+    Private Sub ColorRecommendedRows()
+        Try
+            For Each row As DataGridViewRow In DataGridView1.Rows
+                If row.Cells("RecommendedSource").Value.ToString.ToUpper = "TRUE" Then
+                    row.DefaultCellStyle.BackColor = AppGeneral.goRSourceColor
+                End If
+            Next
+        Catch
+        End Try
+    End Sub
+
 #End Region
 
 
@@ -481,6 +492,7 @@ Public Class frmSource
                             sourceData.DefaultView.Sort = CType(AppGeneral.report.mdgreport, DI5_CustomReport.Report).SourceSorting
                             ApplyColorToRecommendedSources()
                         End If
+                        miForm.Dispose()
                         miForm = Nothing
                 End Select
         End Select
