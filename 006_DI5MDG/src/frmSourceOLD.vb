@@ -179,13 +179,13 @@ Public Class frmSourceOLD
             For Each oLVItem In lstAvl.CheckedItems
                 If oLVItem.Checked Then
                     ' Name holds IUSNID, time period, area name and source name in that order. So
-                    ' index 1 is the time period and index 2 the area, and the stored key is
-                    ' IUSNID#TimePeriod#Area with the source name as value.
+                    ' index 1 is the time period; the area and source come from subitems 4 and 1,
+                    ' and the stored key is IUSNID#TimePeriod#Area with the source name as value.
                     strSource = oLVItem.Name.ToString.Split(",")
                     sItem = strSource(0) 'IUSNID
                     sArea = strSource(1)
-                    sTimePeriod = strSource(2)
-                    sSource_Val = strSource(3) 'Source Data
+                    sTimePeriod = oLVItem.SubItems(4).Text
+                    sSource_Val = oLVItem.SubItems(1).Text 'Source Data
 
                     Try
                         gALGIDsWithTimePeriodAndSource.Add(oLVItem.Tag.ToString) 'these IDS are needed for automatic source generation 
@@ -419,8 +419,8 @@ Public Class frmSourceOLD
                 lviAvail = New ListViewItem
                 lviAvail.Text = ""
 
-                ' SaveSelectedValue splits this Name on commas. Its four fields must keep this
-                ' order and must not contain commas themselves.
+                ' SaveSelectedValue splits this Name on commas and reads its first two fields, so
+                ' IUSNID and time period must come first and must not contain commas themselves.
                 lviAvail.Name = drv("IUSNID").ToString() & "," & drv("TimePeriod").ToString & "," & drv("Area_Name").ToString & "," & drv("IC_Name").ToString
 
                 ' Everything before the last "#" (Data_Nid) is matched against saved report rows.
