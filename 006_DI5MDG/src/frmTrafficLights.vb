@@ -348,7 +348,7 @@ Public Class frmTrafficLights
             counter = 0
             ' Each caption becomes one row; the caption decides the default flags and colour, with
             ' at most one flag True. No Data has all four False.
-            For counter = 0 To avalues.Length
+            For counter = 0 To avalues.Length - 1
                 If avalues(counter).Length <> 0 Then
                     oDataRow = otestnumbers.NewRow
                     oDataRow("Caption") = avalues(counter)
