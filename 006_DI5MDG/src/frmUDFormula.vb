@@ -34,6 +34,7 @@ Public Class frmUDFormula
     ''' Rebuilt from the file on every read, so it holds no state between calls.
     ''' </summary>
     Dim mdts As DataSet
+    Private moTP As New ToolTip
 
     Private Sub Frm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         goFrmMain.ResetMDIForm()
@@ -131,7 +132,7 @@ Public Class frmUDFormula
         ucDI5NavigationBar.diprop_BackText = GetLngStringValue(xmlLanguageDoc, "BACK")
         ucDI5NavigationBar.diprop_FinishText = GetLngStringValue(xmlLanguageDoc, "FINISH")
 
-        Dim oTP As New ToolTip
+        Dim oTP As ToolTip = moTP
         With oTP
             .SetToolTip(btnSave, GetLngStringValue(xmlLanguageDoc, "SAVE"))
         End With
@@ -630,7 +631,7 @@ Public Class frmUDFormula
         Try
             If IsXMLAvailable() Then
                 If chkApplyToAll.Checked Then
-                    For Each lvwitem As ListViewItem In lvwIndicatorsOrIUS.Items
+                    For Each lvwitem As ListViewItem In lvwIndicatorsOrIUS.SelectedItems
                         If AppGeneral.report.mdgreport.datahelper.userSelection.ShowIUS Then
                             ' The Gid is wrapped in single quotes, the same quoted-list form that
                             ' LoadSelectionsFromSavedReport builds for GetIndicatorByGid.
@@ -650,11 +651,11 @@ Public Class frmUDFormula
                         End If
                     Next
                 End If
+                gbDataChanged = True
             End If
-        Catch
+        Catch ex As Exception
+            MessageBox.Show("Error in btnSave_Click().." & ex.ToString, "MDG Progress Report")
         End Try
-        ' Set whether or not the save went through, because the Catch above absorbs any error.
-        gbDataChanged = True
         Me.Cursor = Cursors.Default
     End Sub
 
@@ -796,8 +797,9 @@ Public Class frmUDFormula
     ''' <returns></returns>
     ''' <remarks></remarks>
     Private Function CheckFormulaAvailable()
-        ' The formula file must already exist, because this method reads it without calling
-        ' IsXMLAvailable.
+        ' The formula file is made through IsXMLAvailable before it is read. A first call may
+        ' only create the Data folder, so a second call creates the file.
+        If Not IsXMLAvailable() AndAlso Not IsXMLAvailable() Then Return False
         Dim bSucess As Boolean = True
         lvwIndicatorsOrIUS.BackColor = Color.White
         Dim aryCurRows() As DataRow
