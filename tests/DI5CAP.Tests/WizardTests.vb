@@ -441,4 +441,22 @@ Public Class WizardTests
         Assert.Null(AppGeneral.goDE_DB)
     End Sub
 
+    <Fact>
+    Public Sub C2_DatabaseThatFailsItsCheckIsCheckedAgainWhenAStepIsPickedAgain()
+        ' The sample database without its language table: it is listed, but its check fails.
+        Dim sFile As String = Path.Combine(msFolder, "Data", "NoLanguage.mdb")
+        File.Copy(Path.Combine(msFolder, "Data", "DevInfo.mdb"), sFile)
+        Using oDB As New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, sFile, "", "", "")
+            oDB.ExecuteNonQuery("DROP TABLE UT_Language")
+        End Using
+        StartWizard()
+        Dim oStep As frmSelectDatabase = WizardStep(Of frmSelectDatabase)(0)
+        oStep.DI5_SelectionList.diprop_SetSelectedItems = "NoLanguage.mdb"
+        For i As Integer = 1 To 2
+            AnswerDialog(Sub(oMessage) oMessage.Close())
+            PickStep(oStep.uc_DI5_NavigationBar1, "frmIndicator")
+            Assert.Same(oStep, AppGeneral.goFrmMain.ActiveMdiChild)
+        Next
+    End Sub
+
 End Class
