@@ -425,6 +425,7 @@ Public Class frmTimePeriod
         ' file is loaded.
         If gsLastSelectedFile <> msLastFilePath Then
             lstSel.Items.Clear()
+            msTimeperiods = ""
         End If
         lstSel.FullRowSelect = True
         lstSel.HideSelection = False
