@@ -479,7 +479,7 @@ Public Class frmTimePeriod
             Dim drv As DataRowView
             Dim key As DI5_CustomReport.Timeperiod
             For Each drv In dv
-                AddToList(True, drv("Timeperiod_Nid").ToString, drv("Timeperiod").ToString, True)
+                AddToList(True, drv("Timeperiod").ToString, drv("Timeperiod").ToString, True)
             Next
             ' Replaces the one-year ranges that AddToList just created with the report's stored
             ' from/to pairs.
