@@ -205,6 +205,7 @@ Public Class frmRegion
         Dim drv As DataRowView
         DV = report.capreport.DataHelper.GetAreaDistinct(CType(report.capreport, DI5_CustomReport.Report).getSelectedAreaNids)
         ' Only the last row's Area_ID is kept.
+        msAreaParentId = ""
         For Each drv In DV
             msAreaParentId = drv("Area_ID")
         Next
@@ -214,6 +215,7 @@ Public Class frmRegion
         Dim DV As DataView
         Dim drv As DataRowView
         DV = report.capreport.DataHelper.getAreaByID(msAreaParentId)
+        msAreaParentAreaLevel = ""
         For Each drv In DV
             msAreaParentAreaLevel = drv("Area_Level")
         Next
