@@ -464,6 +464,7 @@ Public Class frmRegion
             Bool = IIf(objTN.ForeColor.Equals(goGlobalColor), True, False)
             AreaID = objTN.SubItems(1).Text
             AreaLevel = objTN.SubItems(2).Text
+            tooltip = objTN.Name
             AddToList(True, nid, AreaName, Bool, AreaID, AreaLevel, , , tooltip)
         Next
 
