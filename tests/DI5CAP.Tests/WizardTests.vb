@@ -459,4 +459,30 @@ Public Class WizardTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub C9_AnUntickedRecommendedSourceStaysUntickedAfterASort()
+        StartWizard()
+        WalkTo(6)
+        Dim oSource As frmSource = WizardStep(Of frmSource)(6)
+        ' North's recommended (NSO) source unticked, then the sources sorted by Source in the sort dialog.
+        Dim sNid As String = ""
+        For Each oRow As DataGridViewRow In oSource.DataGridView1.Rows
+            If CStr(oRow.Cells("Area_Name").Value) = "North" AndAlso CStr(oRow.Cells("IC_Name").Value).StartsWith("NSO") Then
+                Tick(oRow.Cells(0), False)
+                sNid = CStr(oRow.Cells("DATA_NID").Value)
+            End If
+        Next
+        AnswerDialog(Sub(oDialog)
+                         For Each oItem As ListViewItem In oDialog.Controls.OfType(Of ListView)().Single().Items
+                             oItem.Checked = (oItem.Tag.ToString = "IC_Name")
+                         Next
+                         oDialog.AcceptButton.PerformClick()
+                     End Sub)
+        oSource.ucDI5ToolBar.Controls.OfType(Of ToolStrip)().Single().Items("Sort").PerformClick()
+        Assert.Equal("IC_Name ASC", CType(oSource.DataGridView1.DataSource, DataView).Sort)
+        For Each oRow As DataGridViewRow In oSource.DataGridView1.Rows
+            If CStr(oRow.Cells("DATA_NID").Value) = sNid Then Assert.False(CBool(oRow.Cells(0).Value))
+        Next
+    End Sub
+
 End Class
