@@ -485,4 +485,33 @@ Public Class WizardTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub C7_AYearPickedForTheFileBeforeIsPickedAgainAfterAnotherFile()
+        File.Copy(Path.Combine(msFolder, "Data", "DevInfo.mdb"), Path.Combine(msFolder, "Data", "DevInfo2.mdb"))
+        StartWizard()
+        WalkTo(5)
+        ' Back at the first step the copy of the database is opened, and its steps are taken again.
+        PickStep(WizardStep(Of frmTimeRange)(5).ucDI5NavigationBar, "frmSelectDatabase")
+        Dim oStep As frmSelectDatabase = WizardStep(Of frmSelectDatabase)(0)
+        oStep.DI5_SelectionList.diprop_SetSelectedItems = "DevInfo2.mdb"
+        PickStep(oStep.uc_DI5_NavigationBar1, "frmIndicator")
+        Assert.EndsWith("DevInfo2.mdb", AppGeneral.gsLastSelectedFile)
+        PickStep(WizardStep(Of frmIndicator)(1).ucDI5NavigationBar, "frmArea")
+        Dim oArea As frmArea = WizardStep(Of frmArea)(2)
+        Highlight(oArea.lstAvl, "North")
+        oArea.btnAvlSelHighlighted.PerformClick()
+        Press(oArea.ucDI5NavigationBar, "btnNext")
+        Dim oRegion As frmRegion = WizardStep(Of frmRegion)(3)
+        Highlight(oRegion.lstAvl, "Utopia")
+        oRegion.btnAvlSelHighlighted.PerformClick()
+        Press(oRegion.ucDI5NavigationBar, "btnNext")
+        Dim oTime As frmTimePeriod = WizardStep(Of frmTimePeriod)(4)
+        Assert.Same(oTime, AppGeneral.goFrmMain.ActiveMdiChild)
+        Assert.Equal(0, oTime.lstSel.Items.Count)
+        ' 2007, picked for the file before, picked for this one.
+        Highlight(oTime.lstAvl, "2007")
+        oTime.btnAvlSelHighlighted.PerformClick()
+        Assert.Equal(New String() {"2007"}, oTime.lstSel.Items.Cast(Of ListViewItem).Select(Function(o) o.Text).ToArray)
+    End Sub
+
 End Class
