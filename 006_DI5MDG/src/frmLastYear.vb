@@ -179,6 +179,7 @@ Public Class frmLastYear
                     ' A ListViewItem cannot belong to two ListViews at once, so a clone is added
                     ' and the original stays in lstAvl.
                     .Items.Add(Sel.Clone)
+                    lstSel.ResumeLayout()
                 End If
             End With
         Next
