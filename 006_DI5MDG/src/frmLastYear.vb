@@ -196,6 +196,7 @@ Public Class frmLastYear
         For Each Sel In lstSel.SelectedItems
             Sel.Remove()
         Next
+        UpdateUserSelectionsForLastYear()
         ShowCount()
         gbde_Selectionchange = True
     End Sub
