@@ -375,9 +375,9 @@ Public Class frmLastYear
             _ListItem.Text = p_TimePeriod
 
             If p_SelectedList Then
-                ' Clearing first keeps at most one selected year. LastYear is still appended with
-                ' a comma below; FillList trims trailing commas on reload.
+                ' Clearing first keeps at most one selected year, and LastYear with it.
                 lstSel.Items.Clear()
+                report.mdgreport.LastYear = ""
                 lstSel.Items.Add(_ListItem)
             Else
                 lstAvl.Items.Add(_ListItem)
