@@ -440,4 +440,29 @@ Public Class WizardTests
         Assert.Empty(Directory.GetFiles(gsTempFldrPath))
     End Sub
 
+    <Fact>
+    Public Sub G05_FirstYear_DraggedAgain_IsSelectedAgain()
+        Start()
+        OpenSampleDatabase()
+        PickAreas()
+        PickIndicators()
+        Dim f As frmFirstYear = CType(goFormsArray(3), frmFirstYear)
+        ' 2000, then 2005, then 2000 again dragged from the available list onto the selected one.
+        For Each sYear As String In New String() {"2000", "2005", "2000"}
+            Dim o As ListViewItem = f.lstAvl.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = sYear)
+            o.EnsureVisible()
+            Dim p1 As Drawing.Point = f.lstAvl.PointToScreen(New Drawing.Point(o.Bounds.X + 5, o.Bounds.Y + o.Bounds.Height \ 2))
+            Dim p2 As Drawing.Point = f.lstSel.PointToScreen(New Drawing.Point(50, 50))
+            ' The mouse moves in steps while the program handles its events, as a hand would.
+            Dim oMouse As Diagnostics.Process = Diagnostics.Process.Start("xdotool", "mousemove " & p1.X & " " & p1.Y & " mousedown 1 sleep 0.3 mousemove " & (p1.X + 40) & " " & p1.Y & " sleep 0.3 mousemove " & p2.X & " " & p2.Y & " sleep 0.3 mouseup 1")
+            Do Until oMouse.HasExited
+                Application.DoEvents()
+            Loop
+            Application.DoEvents()
+        Next
+
+        Assert.Equal("2000", f.lstSel.Items.Cast(Of ListViewItem)().Single().Text)
+        Assert.Equal("2000", report.mdgreport.FirstYear)
+    End Sub
+
 End Class
