@@ -465,4 +465,25 @@ Public Class WizardTests
         Assert.Equal("2000", report.mdgreport.FirstYear)
     End Sub
 
+    <Fact>
+    Public Sub G07_LastYear_RemovedByDoubleClick_IsNoLongerInTheReport()
+        Start()
+        OpenSampleDatabase()
+        PickAreas()
+        PickIndicators()
+        Dim fFirst As frmFirstYear = CType(goFormsArray(3), frmFirstYear)
+        PickYear(fFirst.lstAvl, "1990", fFirst.btnAvlSelHighlighted, "frmFirstYearRange")
+        GoTo_("frmLastYear")
+        Dim fLast As frmLastYear = CType(goFormsArray(5), frmLastYear)
+        PickYear(fLast.lstAvl, "2007", fLast.btnAvlSelHighlighted, "frmLastYearRange")
+        GoTo_("frmLastYear")
+        ClickItem(fLast.lstSel.Items(0), 2)
+        Assert.Empty(fLast.lstSel.Items)
+        ' With no latest year the step list keeps the user on this step.
+        GoTo_("frmLastYearRange")
+
+        Assert.Equal("", report.mdgreport.LastYear)
+        Assert.Equal(5, giCurrentFormIndex)
+    End Sub
+
 End Class
