@@ -539,7 +539,7 @@ Public Class frmIndicator
             .SetToolTip(Me.btnClearAll, GetLngStringValue(oLanguageDom, "REMOVEALL"))
             .SetToolTip(Me.btnDvdown, GetLngStringValue(oLanguageDom, "MOVEDOWN"))
             .SetToolTip(Me.btnDVUp, GetLngStringValue(oLanguageDom, "MOVEUP"))
-            .SetToolTip(Me.btnDVUp, GetLngStringValue(oLanguageDom, "SHOWIUS"))
+            .SetToolTip(Me.btnIUS, GetLngStringValue(oLanguageDom, "SHOWIUS"))
 
 
         End With
