@@ -1316,7 +1316,10 @@ Public Class frmIndicator
         Dim item2 As ListViewItem
         Dim i As Integer = 0
         Dim j As Integer = 0
-        For Each item2 In lstSel.SelectedItems
+        Dim selItems(lstSel.SelectedItems.Count - 1) As ListViewItem
+        lstSel.SelectedItems.CopyTo(selItems, 0)
+        Array.Reverse(selItems)
+        For Each item2 In selItems
             curIndex = lstSel.Items.IndexOf(item2)
             If curIndex < lstSel.Items.Count - 1 Then
                 Dim item As ListViewItem = lstSel.Items(curIndex)
