@@ -149,7 +149,12 @@ Partial Public Class frmMDGReport
             ret = report.mdgreport.FillExcel(DI5_CustomReport.Report.ReportFormat.DFID, gsAppPath & "\bin\temp\", oLanguageDoc, dsFromxsl, sXMLFilePath)
 
             ' An empty path means no workbook was produced, so nothing is embedded.
-            If ret.Length = 0 Then Exit Sub
+            If ret.Length = 0 Then
+                Me.Cursor = Cursors.Default
+                swf_new.Visible = False
+                EnableButtons()
+                Exit Sub
+            End If
 
             ' Excel's window is reparented into fraExcel so the workbook shows inside this form.
             moExcel = New clsExcel(True)
