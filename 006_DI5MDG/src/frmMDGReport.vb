@@ -181,10 +181,11 @@ Partial Public Class frmMDGReport
 
             swf_new.Visible = False
             EnableButtons()
-        Catch
+        Catch ex As Exception
             Me.Cursor = Cursors.Default
             swf_new.Visible = False
             EnableButtons()
+            ShowErrorMessage(ex)
         End Try
     End Sub
 
