@@ -5,6 +5,7 @@ Imports DI5_MessageBox
 Partial Public Class frmMDGReport
     Dim msLastFilePath As String = ""
     Dim msReportName As String
+    Dim moToolTip As New System.Windows.Forms.ToolTip
     Private Sub Frm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
 
         goFrmMain.ResetMDIForm()
@@ -94,7 +95,7 @@ Partial Public Class frmMDGReport
         iRel = Math.Abs(CInt(gbRTL))
 
         'Help Tooltips
-        tt = New System.Windows.Forms.ToolTip()
+        tt = moToolTip
 
         With tt
             .SetToolTip(Me.btnSaveReport, GetLngStringValue(oLanguageDoc, "SAVEREPORT"))
