@@ -486,4 +486,32 @@ Public Class WizardTests
         Assert.Equal(5, giCurrentFormIndex)
     End Sub
 
+    <Fact>
+    Public Sub G09_ApplyToAll_KeepsTheOtherIndicatorsFormulas()
+        Start()
+        OpenSampleDatabase()
+        PickAreas()
+        ' The IUS of Education and of Health: two indicators in the formula step.
+        Dim fInd As frmIndicator = CType(goFormsArray(2), frmIndicator)
+        ClickNode(fInd.trvArea.Nodes(0).Nodes(0))
+        fInd.btnavltopselectall.PerformClick()
+        ClickNode(fInd.trvArea.Nodes(0).Nodes(1))
+        fInd.btnavltopselectall.PerformClick()
+        GoTo_("frmFirstYear")
+        PickYears()
+        Dim f As frmUDFormula = CType(goFormsArray(7), frmUDFormula)
+        Assert.Equal(2, f.lvwIndicatorsOrIUS.Items.Count)
+        f.lvwIndicatorsOrIUS.Items.Cast(Of ListViewItem)().Single(Function(o) o.Tag.ToString = "IND_NER").Selected = True
+        Application.DoEvents()
+        f.txtTRGT2015.Text = "77"
+        f.chkApplyToAll.Checked = True
+        f.btnSave.PerformClick()
+
+        Dim dsFormulas As New DataSet
+        dsFormulas.ReadXml(gsDI5Path & gsFormulaFilePath)
+        Dim lRows As List(Of DataRow) = dsFormulas.Tables(0).Rows.Cast(Of DataRow)().ToList()
+        Assert.True(lRows.Where(Function(r) r("Indicator_Gid").ToString = "IND_NER").All(Function(r) r("TRGT2015").ToString = "77"))
+        Assert.DoesNotContain(lRows, Function(r) r("Indicator_Gid").ToString <> "IND_NER" AndAlso r("TRGT2015").ToString = "77")
+    End Sub
+
 End Class
