@@ -934,6 +934,7 @@ Module AppGeneral
                     giTreeLevels = .TreeLevels
                 End With
             Catch ex As ApplicationException
+                ShowErrorMessage(ex)
             Catch ex As Exception
                 ShowErrorMessage(ex)
             End Try
