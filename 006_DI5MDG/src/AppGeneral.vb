@@ -1647,6 +1647,8 @@ CONT:
         oView = oDs.Tables(0).Copy.DefaultView
         oDs.Dispose()
         oDs = Nothing
+        oDB.Dispose()
+        oDB = Nothing
 
         Return oView
 
