@@ -1764,7 +1764,7 @@ CONT:
 
         ' Or evaluates both sides, so report.mdgreport is read here whenever a database file is
         ' set. report must be assigned by then.
-        If report.mdgreport.datahelper.userSelection.Areas.Length = 0 Or sFrmName = "frmDE_Area" Then
+        If report.mdgreport.datahelper.userSelection.Areas.Length = 0 Or sFrmName.ToLower = "frmde_area" Then
             Return "FrmDE_Area"
         End If
 
