@@ -514,4 +514,16 @@ Public Class WizardTests
         Assert.DoesNotContain(lRows, Function(r) r("Indicator_Gid").ToString <> "IND_NER" AndAlso r("TRGT2015").ToString = "77")
     End Sub
 
+    <Fact>
+    Public Sub G03_AreaStep_ReopensFromTheStepListAfterAreasAreChosen()
+        Start()
+        OpenSampleDatabase()
+        PickAreas()
+        Assert.Equal(2, giCurrentFormIndex)
+
+        GoTo_("FrmDE_Area")
+
+        Assert.Equal(1, giCurrentFormIndex)
+    End Sub
+
 End Class
