@@ -332,6 +332,7 @@ Partial Public Class FrmDE_Area
         ' Cancelling the dialog leaves both lists untouched.
         If Not oFrmAutoselect.Continue Then
             Me.Cursor = Cursors.Default
+            oFrmAutoselect.Dispose()
             Exit Sub
         Else
             oFrmAutoselect.Dispose()
