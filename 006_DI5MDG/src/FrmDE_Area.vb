@@ -349,6 +349,7 @@ Partial Public Class FrmDE_Area
             ' chosen in CmbLevel.
             oData = report.mdgreport.datahelper.GetAreaAutoSelect(CInt(trvArea.SelectedNode.Tag), Split(trvArea.SelectedNode.FullPath, "\").Length - 1, CInt(IIf(Me.CmbLevel.Text.ToLower = "-", 0, Me.CmbLevel.Text)), True, False, bIndicator, bTime, "")
             lstSel.Items.Clear()
+            report.mdgreport.datahelper.userSelection.Areas = ""
             bSelect = True
         ElseIf sbtnName = "btnAvlAutoSelect".ToLower Then
             ' lstAvl is filled only by AfterSelect, so a non-empty list means a tree node is
@@ -361,6 +362,7 @@ Partial Public Class FrmDE_Area
             ' offers for that node.
             oData = report.mdgreport.datahelper.GetAreaAutoSelect(CInt(trvArea.SelectedNode.Tag), Split(trvArea.SelectedNode.FullPath, "\").Length - 1, Split(trvArea.SelectedNode.FullPath, "\").Length, True, False, bIndicator, bTime, "")
             lstSel.Items.Clear()
+            report.mdgreport.datahelper.userSelection.Areas = ""
             bSelect = False
         End If
 
