@@ -709,8 +709,8 @@ Partial Public Class FrmDE_Area
         ' Any PAGEDIRECTION value other than "rtl", compared case-insensitively, turns RTL off.
         gbRTL = GetLngStringValue(oLanguageDoc, "PAGEDIRECTION").ToLower = "rtl"
         ' ActivateForm calls this after Activated has run ApplyUserPreferences, so this title
-        ' replaces "MDG - Area Entry".
-        Me.Text = GetLngStringValue(oLanguageDoc, "USERPREFRENCES")
+        ' keeps "MDG - Area Entry".
+        Me.Text = "MDG - Area Entry"
 
         iDirection = Math.Abs(CInt(gbRTL))
 
