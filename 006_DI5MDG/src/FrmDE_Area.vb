@@ -912,6 +912,7 @@ Partial Public Class FrmDE_Area
         For Each oRow In report.mdgreport.datahelper.getSelectedArea(report.mdgreport.datahelper.userSelection.Areas.TrimEnd(CChar(",")))
             Call AddToList(True, oRow("Area_Nid").ToString, oRow("Area_Name").ToString, CBool(oRow("Area_Global").ToString), oRow("Area_ID").ToString, CInt(oRow("Area_Level")), False, False, oRow("Area_GID").ToString)
         Next
+        UpdateUserSelectionsForArea()
         sSelectedArea = Nothing
 
         ' Count of the total selected areass 3.5 Change 14-MAY-2008
