@@ -526,4 +526,30 @@ Public Class WizardTests
         Assert.Equal(1, giCurrentFormIndex)
     End Sub
 
+    <Fact>
+    Public Sub G11_RecommendedSourceUnticked_StaysUntickedOnReturn()
+        Start()
+        OpenSampleDatabase()
+        PickAreas()
+        PickIndicators()
+        PickYears()
+        GoTo_("frmTrafficLights")
+        GoTo_("frmSource")
+        ' A recommended source, ticked at first, unticked with a click on its box.
+        Dim oGrid As DataGridView = CType(goFormsArray(9), frmSource).DataGridView1
+        Dim oRow As DataGridViewRow = oGrid.Rows.Cast(Of DataGridViewRow)().First(Function(r) CBool(r.Cells("checkboxvalue").Value))
+        Dim rCell As Drawing.Rectangle = oGrid.GetCellDisplayRectangle(0, oRow.Index, False)
+        Click(oGrid, New Drawing.Point(rCell.X + rCell.Width \ 2, rCell.Y + rCell.Height \ 2))
+        ' Another cell clicked, so the grid keeps the box's new value.
+        Dim rOther As Drawing.Rectangle = oGrid.GetCellDisplayRectangle(oGrid.Columns("IC_Name").Index, oRow.Index, False)
+        Click(oGrid, New Drawing.Point(rOther.X + 5, rOther.Y + rOther.Height \ 2))
+        Assert.False(CBool(oRow.Cells("checkboxvalue").Value))
+
+        GoTo_("frmTrafficLights")
+        GoTo_("frmSource")
+
+        Assert.Equal(9, giCurrentFormIndex)
+        Assert.False(CBool(oRow.Cells("checkboxvalue").Value))
+    End Sub
+
 End Class
