@@ -552,4 +552,21 @@ Public Class WizardTests
         Assert.False(CBool(oRow.Cells("checkboxvalue").Value))
     End Sub
 
+    <Fact>
+    Public Sub G03_AutoSelect_KeepsTheAreasAlreadySelected()
+        Start()
+        OpenSampleDatabase()
+        Dim f As FrmDE_Area = CType(goFormsArray(1), FrmDE_Area)
+        ClickNode(f.trvArea.Nodes(0).Nodes(0))
+        ClickItem(f.lstAvl.Items.Cast(Of ListViewItem)().First(Function(o) o.Text = "Central"), 2)
+        Assert.Equal(1, f.lstSel.Items.Count)
+
+        ClickNode(f.trvArea.Nodes(0).Nodes(0))
+        f.btntrautoselect.PerformClick()
+        Application.DoEvents()
+
+        Assert.Contains(f.lstSel.Items.Cast(Of ListViewItem)(), Function(o) o.Text = "Central")
+        Assert.Equal(f.lstSel.Items.Count, report.mdgreport.datahelper.userSelection.Areas.Split(","c).Length)
+    End Sub
+
 End Class
