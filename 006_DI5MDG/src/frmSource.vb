@@ -490,7 +490,7 @@ Public Class frmSource
                             ' Changing the view's sort resets the grid rows and drops their back
                             ' colour, so the colour is applied again.
                             sourceData.DefaultView.Sort = CType(AppGeneral.report.mdgreport, DI5_CustomReport.Report).SourceSorting
-                            ApplyColorToRecommendedSources()
+                            ColorRecommendedRows()
                         End If
                         miForm.Dispose()
                         miForm = Nothing
