@@ -471,12 +471,9 @@ Public Class WizardTests
         OpenSampleDatabase()
         PickAreas()
         PickIndicators()
-        Dim fFirst As frmFirstYear = CType(goFormsArray(3), frmFirstYear)
-        PickYear(fFirst.lstAvl, "1990", fFirst.btnAvlSelHighlighted, "frmFirstYearRange")
+        PickYears()
         GoTo_("frmLastYear")
         Dim fLast As frmLastYear = CType(goFormsArray(5), frmLastYear)
-        PickYear(fLast.lstAvl, "2007", fLast.btnAvlSelHighlighted, "frmLastYearRange")
-        GoTo_("frmLastYear")
         ClickItem(fLast.lstSel.Items(0), 2)
         Assert.Empty(fLast.lstSel.Items)
         ' With no latest year the step list keeps the user on this step.
