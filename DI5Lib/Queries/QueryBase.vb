@@ -431,8 +431,7 @@ Namespace Global.Galtario.Userinterface.Queries
             For Each drData As DataRow In dtData.Rows
                 If IsNumeric(drData("Data_Value")) Then drData("Value") = CDbl(drData("Data_Value"))
             Next
-            Dim oDV As New DataView(dtData, "Value IS NOT NULL", "Value " & IIf(p_OrderByDesc, "DESC", "ASC").ToString, DataViewRowState.CurrentRows)
-            Return oDV
+            Return New DataView(dtData, "Value IS NOT NULL", "Value " & IIf(p_OrderByDesc, "DESC", "ASC").ToString, DataViewRowState.CurrentRows)
         End Function
 
         ''' <summary>
