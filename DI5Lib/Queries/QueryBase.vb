@@ -92,7 +92,7 @@ Namespace Global.Galtario.Userinterface.Queries
             If p_DefaultFirst Then
                 sSQL &= " ORDER BY AvlDB_Default DESC, AvlDB_Name"
             End If
-            Using oDB As New DI5_DB.DataBase(CType(CInt(p_ServerType), DI5_DB.DBServerType), p_DbName, p_Password, p_DBSource, p_UserName)
+            Using oDB As New DI5_DB.DataBase(CType(p_ServerType, DI5_DB.DBServerType), p_DbName, p_Password, p_DBSource, p_UserName)
                 Return oDB.ExtractDataView(sSQL)
             End Using
         End Function
@@ -660,7 +660,7 @@ Namespace Global.Galtario.Userinterface.Queries
         Private Function GetDataTable(ByVal p_SQL As String, ByVal ParamArray p_Values() As Object) As DataTable
             Dim dtResult As New DataTable
             With moUserSelections
-                Using oDB As New DI5_DB.DataBase(CType(CInt(.ServerType), DI5_DB.DBServerType), .DbName, .Password, .DBSource, .UserName)
+                Using oDB As New DI5_DB.DataBase(CType(.ServerType, DI5_DB.DBServerType), .DbName, .Password, .DBSource, .UserName)
                     Using oCommand As Common.DbCommand = oDB.GetConnection().CreateCommand()
                         oCommand.CommandText = p_SQL
                         For iValue As Integer = 0 To p_Values.Length - 1
