@@ -7,7 +7,7 @@ Namespace Global.UtilityComp
     ''' </summary>
     Public Class GaltaRio
 
-        ''' <summary>The values given after the "/x " switches of the command line, in order.</summary>
+        ''' <summary>The values given after the one-letter switches of the command line ("/a &lt;folder&gt; /x &lt;file&gt;"), in order.</summary>
         Public Shared Function GetDACommandLineArgs(ByVal sCommandLine As String) As String()
             Dim oArgs As New List(Of String)
             Dim asParts() As String = Text.RegularExpressions.Regex.Split(" " & sCommandLine, "\s/[a-zA-Z]\s")
