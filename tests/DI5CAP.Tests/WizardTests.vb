@@ -205,7 +205,7 @@ Public Class WizardTests
 #End Region
 
     <Fact>
-    Public Sub C1_StartReadsSettingsLanguageAndShowsTheFirstStep()
+    Public Sub StartReadsSettingsLanguageAndShowsTheFirstStep()
         StartWizard()
         Assert.Equal(Path.Combine(msFolder, "Data").Replace("\", "/") & "/", AppGeneral.gsDataFldrpath.Replace("\", "/").Replace("//", "/"))
         Assert.False(String.IsNullOrEmpty(AppGeneral.gsFormsArray(8, 1)))
@@ -214,7 +214,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub C2_OfflineDatabaseStartsTheReport()
+    Public Sub OfflineDatabaseStartsTheReport()
         StartWizard()
         OpenSampleDatabase()
         Assert.NotNull(AppGeneral.report)
@@ -224,7 +224,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub C3_OnlineDatabaseOnMariaDBStartsTheReport()
+    Public Sub OnlineDatabaseOnMariaDBStartsTheReport()
         StartWizard()
         Dim oStep As frmSelectDatabase = WizardStep(Of frmSelectDatabase)(0)
         oStep.tabDE.SelectedIndex = 1
@@ -237,7 +237,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub C4_IndicatorWithRoundOffGoesToTheReport()
+    Public Sub IndicatorWithRoundOffGoesToTheReport()
         StartWizard()
         WalkTo(1)
         PickStep(WizardStep(Of frmIndicator)(1).ucDI5NavigationBar, "frmArea")
@@ -274,7 +274,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub C5_C8_AreaRegionTimePeriodAndRange()
+    Public Sub AreaRegionTimePeriodAndRange()
         StartWizard()
         WalkTo(5)
         Assert.Equal(1, AppGeneral.report.capreport.Region.Count)
@@ -286,7 +286,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub C5_AreaStepOfAFileWithOneAreaLevelListsEveryArea()
+    Public Sub AreaStepOfAFileWithOneAreaLevelListsEveryArea()
         ' A data file whose areas are all on level 1.
         Using oDB As New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, Path.Combine(msFolder, "Data", "DevInfo.mdb"), "", "", "")
             oDB.ExecuteNonQuery("DELETE FROM UT_Area_en WHERE Area_Level > 1")
@@ -301,7 +301,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub C9_SourcesTickTheRecommendedOnes()
+    Public Sub SourcesTickTheRecommendedOnes()
         StartWizard()
         WalkTo(6)
         Dim oGrid As DataGridView = WizardStep(Of frmSource)(6).DataGridView1
@@ -312,7 +312,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub C9_SortButtonSortsTheSourcesAsChosen()
+    Public Sub SortButtonSortsTheSourcesAsChosen()
         StartWizard()
         WalkTo(6)
         Dim oSource As frmSource = WizardStep(Of frmSource)(6)
@@ -328,7 +328,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub C10_ReportStepShowsTheWorkbookRoundedOff()
+    Public Sub ReportStepShowsTheWorkbookRoundedOff()
         StartWizard()
         WalkTo(7)
         Assert.Same(AppGeneral.goFormsArray(7), AppGeneral.goFrmMain.ActiveMdiChild)
@@ -336,7 +336,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub C11_C13_SavedSelectionsImportIntoTheCurrentStep()
+    Public Sub SavedSelectionsImportIntoTheCurrentStep()
         StartWizard()
         WalkTo(7)
         SaveSelectionsAs()
@@ -354,7 +354,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub C13_C8_SavedRangeImportsOverAPickInTheRangeStep()
+    Public Sub SavedRangeImportsOverAPickInTheRangeStep()
         StartWizard()
         WalkTo(5)
         Dim oRange As frmTimeRange = WizardStep(Of frmTimeRange)(5)
@@ -377,7 +377,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub C12_FinishSavesTheWorkbookToTheGallery_RebuiltAfterASourceChange()
+    Public Sub FinishSavesTheWorkbookToTheGallery_RebuiltAfterASourceChange()
         StartWizard()
         WalkTo(7)
         ' Back to the sources after the report: North's 2007 value from UNICEF (81.7) instead
@@ -403,7 +403,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub C14_SlashXOpensASavedReport()
+    Public Sub SlashXOpensASavedReport()
         StartWizard()
         WalkTo(7)
         SaveSelectionsAs()
@@ -424,7 +424,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub C15_AboutBoxAndExitCleanup()
+    Public Sub AboutBoxAndExitCleanup()
         StartWizard()
         Dim sName As String = ""
         AnswerDialog(Sub(oAbout)
@@ -442,7 +442,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub C2_DatabaseThatFailsItsCheckIsCheckedAgainWhenAStepIsPickedAgain()
+    Public Sub DatabaseThatFailsItsCheckIsCheckedAgainWhenAStepIsPickedAgain()
         ' The sample database without its language table: it is listed, but its check fails.
         Dim sFile As String = Path.Combine(msFolder, "Data", "NoLanguage.mdb")
         File.Copy(Path.Combine(msFolder, "Data", "DevInfo.mdb"), sFile)
@@ -460,7 +460,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub C9_AnUntickedRecommendedSourceStaysUntickedAfterASort()
+    Public Sub AnUntickedRecommendedSourceStaysUntickedAfterASort()
         StartWizard()
         WalkTo(6)
         Dim oSource As frmSource = WizardStep(Of frmSource)(6)
@@ -486,7 +486,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub C7_AYearPickedForTheFileBeforeIsPickedAgainAfterAnotherFile()
+    Public Sub AYearPickedForTheFileBeforeIsPickedAgainAfterAnotherFile()
         File.Copy(Path.Combine(msFolder, "Data", "DevInfo.mdb"), Path.Combine(msFolder, "Data", "DevInfo2.mdb"))
         StartWizard()
         WalkTo(5)

@@ -203,7 +203,7 @@ Public Class WizardTests
 #End Region
 
     <Fact>
-    Public Sub G01_Start_ShowsTheMainWindowAtTheDatabaseStep()
+    Public Sub Start_ShowsTheMainWindowAtTheDatabaseStep()
         Start()
 
         Assert.True(goFrmMain.IsMdiContainer)
@@ -215,7 +215,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub G02_OfflineDatabase_OpensTheAccessFile()
+    Public Sub OfflineDatabase_OpensTheAccessFile()
         Start()
         OpenSampleDatabase()
 
@@ -226,7 +226,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub G03_Areas_AreKeptInTheReport()
+    Public Sub Areas_AreKeptInTheReport()
         Start()
         OpenSampleDatabase()
         PickAreas()
@@ -236,7 +236,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub G04_Indicators_AreKeptAsIUS()
+    Public Sub Indicators_AreKeptAsIUS()
         Start()
         OpenSampleDatabase()
         PickAreas()
@@ -248,7 +248,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub G05_G06_BaselineYearAndRange()
+    Public Sub BaselineYearAndRange()
         Start()
         OpenSampleDatabase()
         PickAreas()
@@ -263,7 +263,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub G07_G08_LatestYearAndRange()
+    Public Sub LatestYearAndRange()
         Start()
         OpenSampleDatabase()
         PickAreas()
@@ -277,7 +277,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub G09_Formula_IsSavedToTheFileTheReportReads()
+    Public Sub Formula_IsSavedToTheFileTheReportReads()
         Start()
         OpenSampleDatabase()
         PickAreas()
@@ -295,7 +295,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub G10_G11_TrafficLightsAndRecommendedSources()
+    Public Sub TrafficLightsAndRecommendedSources()
         Start()
         OpenSampleDatabase()
         PickAreas()
@@ -313,7 +313,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub G11_SortButton_SortsTheSourcesAsChosen()
+    Public Sub SortButton_SortsTheSourcesAsChosen()
         Start()
         OpenSampleDatabase()
         PickAreas()
@@ -335,7 +335,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub G12_Report_ShowsTheMdgWorkbook()
+    Public Sub Report_ShowsTheMdgWorkbook()
         RunToReport()
 
         Assert.Equal(10, giCurrentFormIndex)
@@ -345,7 +345,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub G12_SelectedSources_ListEachFootnoteOnce()
+    Public Sub SelectedSources_ListEachFootnoteOnce()
         Start()
         OpenSampleDatabase()
         PickAreas()
@@ -373,7 +373,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub G13_G01_SavedSelections_ReopenAtTheReportStep()
+    Public Sub SavedSelections_ReopenAtTheReportStep()
         RunToReport()
         Dim sFile As String = SaveSelections("Tested")
         Assert.True(File.Exists(sFile))
@@ -387,7 +387,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub G14_Finish_SavesTheWorkbookToTheGallery_RebuiltAfterAnEarlierStepChanged()
+    Public Sub Finish_SavesTheWorkbookToTheGallery_RebuiltAfterAnEarlierStepChanged()
         RunToReport()
         Assert.False(String.IsNullOrEmpty(CStr(mxlBook.Worksheets(1).Range("B3").Value)))
         ' Back to the traffic lights after the report: the matrix no longer shows the numbers.
@@ -411,7 +411,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub G15_Import_FillsTheAreaStepFromSavedSelections()
+    Public Sub Import_FillsTheAreaStepFromSavedSelections()
         RunToReport()
         Dim sFile As String = SaveSelections("Imported")
         goFrmMain.Dispose()
@@ -429,7 +429,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub G16_Cancel_AsksFirst_AndCleanupEmptiesTheTempFolder()
+    Public Sub Cancel_AsksFirst_AndCleanupEmptiesTheTempFolder()
         Start()
         AnswerMessage("NO")
         ClickNav("CANCEL")
@@ -441,7 +441,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub G05_FirstYear_DraggedAgain_IsSelectedAgain()
+    Public Sub FirstYear_DraggedAgain_IsSelectedAgain()
         Start()
         OpenSampleDatabase()
         PickAreas()
@@ -466,7 +466,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub G07_LastYear_RemovedByDoubleClick_IsNoLongerInTheReport()
+    Public Sub LastYear_RemovedByDoubleClick_IsNoLongerInTheReport()
         Start()
         OpenSampleDatabase()
         PickAreas()
@@ -484,7 +484,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub G09_ApplyToAll_KeepsTheOtherIndicatorsFormulas()
+    Public Sub ApplyToAll_KeepsTheOtherIndicatorsFormulas()
         Start()
         OpenSampleDatabase()
         PickAreas()
@@ -512,7 +512,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub G03_AreaStep_ReopensFromTheStepListAfterAreasAreChosen()
+    Public Sub AreaStep_ReopensFromTheStepListAfterAreasAreChosen()
         Start()
         OpenSampleDatabase()
         PickAreas()
@@ -524,7 +524,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub G11_RecommendedSourceUnticked_StaysUntickedOnReturn()
+    Public Sub RecommendedSourceUnticked_StaysUntickedOnReturn()
         Start()
         OpenSampleDatabase()
         PickAreas()
@@ -550,7 +550,7 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub G03_AutoSelect_KeepsTheAreasAlreadySelected()
+    Public Sub AutoSelect_KeepsTheAreasAlreadySelected()
         Start()
         OpenSampleDatabase()
         Dim f As FrmDE_Area = CType(goFormsArray(1), FrmDE_Area)
