@@ -419,7 +419,7 @@ Public Class WizardTests
         Assert.True(AppGeneral.bIsSavedReport)
         Assert.Same(AppGeneral.goFormsArray(7), AppGeneral.goFrmMain.ActiveMdiChild)
         Assert.Equal("2007", CStr(AppGeneral.mxlApp.ActiveSheet.Range("B3").Value))
-        ' The saved round-off rounds North's 79.9, as in C10.
+        ' The saved round-off rounds North's 79.9, as in the report step.
         Assert.Equal("80", CStr(AppGeneral.mxlApp.ActiveSheet.Range("B6").Value))
     End Sub
 

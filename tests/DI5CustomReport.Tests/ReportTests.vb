@@ -4,7 +4,7 @@
 ''' </summary>
 Public Class ReportTests
 
-    ' R1: North has no net enrolment (total) for 2005, so the 2007 value stands in with its year.
+    ' North has no net enrolment (total) for 2005, so the 2007 value stands in with its year.
     <Fact>
     Public Sub CAPWorkbookHoldsValuesFallbackYearsAndRegionalData()
         Dim oReport As ReportWrapper = SelectCAP(OpenSample(DatabaseWithout("IUSNId=2 AND Area_NId=2 AND TimePeriod_NId=3")))
@@ -31,7 +31,7 @@ Public Class ReportTests
         Assert.Contains(Enumerable.Range(0, oData.LastRowNum + 1), Function(i) Text(oData, i, 1) = "2007" AndAlso Text(oData, i, 3) = "North" AndAlso Text(oData, i, 4) = "Net enrolment ratio in primary education" AndAlso Text(oData, i, 5) = "79.9")
     End Sub
 
-    ' R2: South has no 1990 poverty value, so its first year falls back to 2000 and its category
+    ' South has no 1990 poverty value, so its first year falls back to 2000 and its category
     ' changes; Central has no under-five mortality in the last year's range (No Data).
     <Fact>
     Public Sub MDGWorkbookHoldsCategoriesFromTheFormulaFile()
@@ -61,7 +61,7 @@ Public Class ReportTests
         Assert.Contains(Enumerable.Range(0, oData.LastRowNum + 1), Function(i) Text(oData, i, 1) = "First Year" AndAlso Text(oData, i, 2) = "2000" AndAlso Text(oData, i, 4) = "South" AndAlso Text(oData, i, 6) = "29.6")
     End Sub
 
-    ' R3: what is saved through the StandardReport.xml template loads back into a new report.
+    ' What is saved through the StandardReport.xml template loads back into a new report.
     <Fact>
     Public Sub SavedSelectionsLoadBack()
         Dim sDatabase As String = Path.Combine(OutFolder, "Data", "DevInfo.mdb")
@@ -99,7 +99,7 @@ Public Class ReportTests
             String.Join(",", oReport.Sources.Select(Function(s) s.Key & "=" & s.Value.IUSNid & "#" & s.Value.Timeperiod & "#" & s.Value.AreaName & "#" & s.Value.IcName))})
     End Function
 
-    ' R4: one row per source for each IUS, area and year (or the year it falls back to), the
+    ' One row per source for each IUS, area and year (or the year it falls back to), the
     ' recommended source ticked; the region's latest values follow.
     <Fact>
     Public Sub SourceDataViewOffersTheRecommendedSourceOfEachValue()

@@ -1,7 +1,7 @@
 <Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' The exit (M25) in a host of its own, since it ends the program: the program is started as a
+''' The exit in a host of its own, since it ends the program: the program is started as a
 ''' user starts it (its exe under Mono, from a folder of links to out/ with its own Pref.xml and
 ''' data) and ended through File > Exit, clicked with xdotool on the display of the test run.
 ''' </summary>

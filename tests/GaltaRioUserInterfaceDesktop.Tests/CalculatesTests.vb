@@ -1,5 +1,5 @@
 ''' <summary>
-''' The calculate wizards (job M18) on the sample database, opened from the data screen with the
+''' The calculate wizards on the sample database, opened from the data screen with the
 ''' enrolment data found from the home page, each saved as a new database whose values are read.
 ''' </summary>
 Public Class CalculatesTests

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The data view and its dialogs (jobs M8 to M13) and the database summary report (M23) on the
+''' The data view and its dialogs and the database summary report on the
 ''' sample database, with the data of a search from the home page as the program opens them.
 ''' </summary>
 Public Class DataViewTests

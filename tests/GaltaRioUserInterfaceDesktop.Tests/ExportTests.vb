@@ -1,7 +1,7 @@
 Imports System.Xml.Linq
 
 ''' <summary>
-''' Export and print (job M15) on the sample database: each format picked in the export dialog of a
+''' Export and print on the sample database: each format picked in the export dialog of a
 ''' screen that offers it, as a user picks it, and the file it writes.
 ''' </summary>
 Public Class ExportTests

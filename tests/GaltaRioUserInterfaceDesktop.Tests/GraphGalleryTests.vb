@@ -1,5 +1,5 @@
 ''' <summary>
-''' The graph wizard (job M17) and the gallery with its copy to PowerPoint (job M21) on the sample
+''' The graph wizard and the gallery with its copy to PowerPoint on the sample
 ''' database, started as the program starts, with the data of a search on the data screen.
 ''' </summary>
 Public Class GraphGalleryTests

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Properties (M22) and the Help menu (M24), through frmMain's menu items on the start of
+''' Properties and the Help menu, through frmMain's menu items on the start of
 ''' StartTests. The modal dialogs they open are answered from a timer, as a user clicks them; each
 ''' answer runs after the timer's tick, so a dialog it opens gets its own. (General Topics starts
 ''' the assistant from Application.StartupPath, here the test host's folder: run by hand.)

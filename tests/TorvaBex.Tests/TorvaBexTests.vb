@@ -2,7 +2,7 @@
 
 Public Class TorvaBexTests
 
-    ' T1: a data-set list built through the generated classes is saved and read back as written.
+    ' A data-set list built through the generated classes is saved and read back as written.
     <Fact>
     Public Sub DataSetList_SaveAndLoad_ReadsBackEveryMember()
         Dim oChild As New WELMENIX_DataSet()
@@ -49,7 +49,7 @@ Public Class TorvaBexTests
         End Try
     End Sub
 
-    ' T2: latitudes lie from -90 to 90 and longitudes from -180 to 180, bounds included; a value
+    ' Latitudes lie from -90 to 90 and longitudes from -180 to 180, bounds included; a value
     ' outside throws, also when a bounding box reads it from a document.
     <Fact>
     Public Sub RangeChecks_AcceptInsideAndBounds_RejectOutside()
