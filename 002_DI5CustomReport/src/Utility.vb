@@ -9,7 +9,6 @@ Imports DI5_Query
 Public Class Utility
 
 #Region "Language File"
-    'ND-6293
     Public Shared Function concatenateDelimiter(ByVal oldString As String, ByVal value As String, ByVal delimiter As String, Optional ByVal includeQuotes As Boolean = False) As String
         Dim concatenatedString As String = String.Empty
         Try

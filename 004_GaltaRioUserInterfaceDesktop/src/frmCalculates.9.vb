@@ -508,7 +508,6 @@ Partial Public Class frmCalculates
 		sht = Nothing
 		oFn = Nothing
 
-		'Ref # 11816 
 		If Not IsNothing(dtGetClassID) Then
 			dtGetClassID.Dispose()
 			dtGetClassID = Nothing

@@ -468,7 +468,7 @@ Partial Public Class frmData
         ' if the wizard throws.
         objThread = Threading.Thread.CurrentThread
         ccInfo = objThread.CurrentCulture()
-        Try 'Fix for the bug 174
+        Try
             objThread.CurrentCulture = New CultureInfo("en-US")
             objWhatSheet = New frmCalculates(CType(lstCalculate.SelectedValue, frmCalculates.WizardType))
             objWhatSheet.ShowDialog()

@@ -14,8 +14,6 @@ Partial Public Class frmData
 
 #Region " GLOBAL DECLARATIONS "
 
-    '09 sep 2013 for ticket id #949 
-    '09 sep 2013 for ticket id #949  end
     '/// Contains "IUSNId_Source_NId" & "RecmmddSrc or not"
 
 #End Region
@@ -158,9 +156,7 @@ Partial Public Class frmData
         ' a new bar that means 1, then 21, and from the 79th row on the bar stays at 100.
         iProgStart += 20
         goStatusBar.progressBar.Value = iProgStart
-        '9 Sep 2013 for ticket id #949 
         msDataNIds = ""
-        '9 Sep 2013 for ticket id #949 end
         Dim sSelectedDataNIds As String = ""
         ' NormalDeleted is a comma list of Data_NIds. Rows found in it start unselected and
         ' are collected again.

@@ -464,7 +464,6 @@ Partial Public Class frmData
                 ' SourceDeleted is cleared and rebuilt from the array without the re-added ID. For
                 ' example, "'3_7','4_7'" with p_ID "'3_7'" becomes "'4_7'".
                 goUserSelection.SourceDeleted = ""
-                ' fix for bugzilla:189
                 ' when adding item back from soource selected, remove it from SourceDeleted also
                 ' set the value at index of current item in l_SrcDeleted (array) to Nothing
                 l_SrcDeleted(Array.IndexOf(l_SrcDeleted, p_ID)) = Nothing

@@ -289,7 +289,6 @@ Partial Public Class frmGraphWizard
 
         DV = ExecuteMethod("AvailableDataView", New Object() {True})
 
-        'Changes for DI-IDI-0078 
         moStatusBar.progressBar1.Value = 1
         ' Builds one row per distinct Footnote_Nid and skips -1. Sno numbers the rows from 1
         ' and is the number placed beside cells. Ids 7, -1, 7, 3 give rows (1, 7) and (2, 3).
@@ -417,7 +416,6 @@ Partial Public Class frmGraphWizard
         ' Clears the sort so the array follows the row order GenerateSeriesData produced.
         DV1.Sort = ""
 
-        'changes for DI-IDI-0078
         aoSources = tb.MakeArrayUsingDataView(DV1, liWorkSourceRows, lFirstRow)
         moStatusBar.progressBar1.Value = 3
         ''  Fill First Sheet 'Table' with the Series Data

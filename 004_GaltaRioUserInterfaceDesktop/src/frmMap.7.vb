@@ -206,7 +206,6 @@ Partial Public Class frmMap
                         oTempLayer.ID = oLayer.ID & "_Buffer"
                         oTempLayer.BufferTargetLayerId = msBufferTargetId
                         oTempLayer.LayerName = msBufferName
-                        ' Bug:4375
                         oTempLayer.LayerPath = gsFldrStock & "Temp"
 
                         ' Removes at most one earlier layer with the same ID, compared
@@ -221,7 +220,6 @@ Partial Public Class frmMap
 
                         mo_Map.Layers.Add(oTempLayer)
 
-                        ' Bug:4375
                         Call Galtario.Userinterface.Mapping.ShapeFileReader.CreateShapeFile(oTempLayer, gsFldrStock & "Temp", oTempLayer.ID)
 
                         oTempLayer = Nothing
@@ -461,7 +459,6 @@ IgnoreAll:
         oTempLayer.ID = msBufferName
         oTempLayer.BufferTargetLayerId = msBufferTargetId
         oTempLayer.LayerName = msBufferName
-        ' Bug:4375
         oTempLayer.LayerPath = gsFldrStock & "Temp"
 
         For i As Integer = 0 To mo_Map.Layers.Count - 1
@@ -473,7 +470,6 @@ IgnoreAll:
 
         mo_Map.Layers.Add(oTempLayer)
 
-        ' Bug:4375
         Call Galtario.Userinterface.Mapping.ShapeFileReader.CreateShapeFile(oTempLayer, gsFldrStock & "Temp", oTempLayer.ID)
 
         oTempLayer = Nothing
@@ -688,9 +684,7 @@ IgnoreAll:
                 '/ Destroy identification window
                 If Not IsNothing(mo_frmMapIdentify) Then
                     mo_frmMapIdentify.Close()
-                    '<bug-3754>
                     Call mo_Map.ClearSelection()
-                    '</bug-3754>
                 End If
 
                 ' Assumes GetArea returns at least two elements. A Nothing second element

@@ -47,7 +47,7 @@ Partial Public Class frmTable1
             ' reached directly.
             If Not mbProcessedStep2 Then
                 InitiateStep2()
-            ElseIf mbReportApplyColor Then '----Bug fix 2048 - If Apply Color from report checked then open with Apply Color unchecked
+            ElseIf mbReportApplyColor Then '----If Apply Color from report checked then open with Apply Color unchecked
                 ' This runs only when Apply Color came from the report. The flag is inverted and
                 ' the range view rebuilt, then the checkbox takes the report's value and the flag
                 ' is cleared so this happens once.
@@ -129,7 +129,7 @@ Partial Public Class frmTable1
 
                 '2005.08.08
                 Dim sFldrStock As String = gsFldrStock
-                '2005.09.12: Refert # 11654 3.0 Excel Template: 
+                '2005.09.12: 3.0 Excel Template: 
                 ' Bug: Due to Access Memory Violation error, similar (same name) Excel file is being copied for all the Users. 
                 ' Solution: When opening template file for editing, append date and time stamp for making file unique
                 msDateTimeStamp = DateTime.Now.Day & DateTime.Now.Month & DateTime.Now.Year & DateTime.Now.TimeOfDay.Hours & DateTime.Now.TimeOfDay.Minutes & DateTime.Now.TimeOfDay.Seconds

@@ -14,13 +14,11 @@ Public Class frmArea
     Private mttToolTips As New ToolTip
 
     Private Sub Frm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
-        'CAP-33
         goFrmMain.ResetMDIForm()
 
         ' Keeps the navigation combo showing this step each time the form comes to the front.
         ucDI5NavigationBar.diprop_SelectedItem() = Name
 
-        'CAP-335
         Me.FormBorderStyle = Windows.Forms.FormBorderStyle.None
 
         ' Levels, lists and language are reloaded only when a different file has been selected
@@ -28,7 +26,7 @@ Public Class frmArea
         If Not (gsLastSelectedFile = msLastFilePath) Then
             ApplyUserPreferences()
 
-            'NCR 4528 fill Combobox and display the data
+            'fill Combobox and display the data
             fillCmbLevel()
             FillList()
 
@@ -63,7 +61,6 @@ Public Class frmArea
         ' step. Previous has no such check, so the user can step back with an empty selection.
         If lstSel.Items.Count = 0 Then
             ShowMsg(geMessageStrings.SELECT_AREA, , , True)
-            'NCR 4528
             ucDI5NavigationBar.diprop_SelectedItem() = Name
             Exit Sub
         End If
@@ -113,7 +110,6 @@ Public Class frmArea
             ' combo is reset to this step and the jump stops.
             If (sFormName = Name) And lstSel.Items.Count = 0 Then
                 ShowMsg(geMessageStrings.SELECT_AREA, , , True)
-                'NCR 4528
                 ucDI5NavigationBar.diprop_SelectedItem() = Name
                 Exit Sub
             End If
@@ -191,7 +187,7 @@ Public Class frmArea
         Dim strID, strAreaName, strAreaId, GID As String
         Dim bAreaGlobal As Boolean
         Dim iAreaLevel As Integer
-        'NCR 4538 initialize user selection
+        'initialize user selection
         report.capreport.DataHelper.UserSelection.Areas = ""
 
 
@@ -199,7 +195,6 @@ Public Class frmArea
         ' picked area. AddToList also empties lstSel before adding, so a pick replaces the
         ' selection instead of extending it.
         For Each liItem As ListViewItem In lstAvl.SelectedItems
-            'NCR 4537
             lstSel.SuspendLayout()
             lstSel.Items.Clear()
 
@@ -237,13 +232,13 @@ Public Class frmArea
     ''' designer width of 647 that is 323.5 - 3, rounded to 320.
     ''' </summary>
     Private Sub frmIndicator_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
-        'NCR 4572 - resize the listboxes
+        'resize the listboxes
         pnlAvl.Width = (Me.Width / 2) - 3
     End Sub
 
     ''' <summary>
     ''' Private Sub CmbLevel_SelectedIndexChanged
-    ''' NCR 4528 On changed, refill the list.
+    ''' On changed, refill the list.
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub CmbLevel_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmbLevel.SelectedIndexChanged
@@ -252,7 +247,7 @@ Public Class frmArea
 
     ''' <summary>
     ''' Private Sub SelClearHighlighted
-    ''' NCR 4528 call the clear button function
+    ''' call the clear button function
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub SelClearHighlighted(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelRemoveHighlighted.Click
@@ -429,7 +424,6 @@ Public Class frmArea
             lvitem.Tag = p_ID
             lvitem.Text = p_AreaName
             lvitem.Name = GID
-            'NCR 4552
             lvitem.ImageIndex = 0
             ' Sub items are read back by position: 1 is the area ID and 2 is the level.
             ' Add_Highlighted, lstSel_DragDrop and RemoveFromSelected rely on this order, and
@@ -466,7 +460,7 @@ Public Class frmArea
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub FillList()
-        'NCR 4537 to display appropriate sort order
+        'to display appropriate sort order
         Dim dvAreas As DataView
         Dim drvItem As DataRowView
         Dim lvi As ListViewItem
@@ -496,7 +490,7 @@ Public Class frmArea
         lstSel.MultiSelect = False
 
         If Not (gsLastSelectedFile = msLastFilePath) Then
-            'NCR 4778 to ensure no items are added
+            'to ensure no items are added
             lstSel.Items.Clear()
         End If
 
@@ -509,9 +503,8 @@ Public Class frmArea
         lstSel.Columns.Add(strAreaId, CInt(lstSel.Width / 3), HorizontalAlignment.Left)
         lstSel.Columns.Add(strAreaLevel, CInt(lstSel.Width / 3), HorizontalAlignment.Left)
 
-        'NCR 4528
         If CmbLevel.Text = "-" Then
-            iLevel = 0 'NCR "-"ShowAll
+            iLevel = 0 '"-"ShowAll
         Else
             iLevel = CmbLevel.Text
         End If
@@ -525,7 +518,7 @@ Public Class frmArea
             lvi.Text = drvItem("Area_Name").ToString
             lvi.Tag = drvItem("Area_NId").ToString
             lvi.Name = drvItem("Area_GId").ToString
-            'NCR 4552 for sub items
+            'for sub items
             If drvItem("Area_Global") = True Then
                 lvi.ForeColor = goGlobalColor
             End If
@@ -579,7 +572,7 @@ Public Class frmArea
 
     ''' <summary>
     '''  Private Sub fillCmbLevel
-    '''  NCR 4538 NCR 4528 fill the combobox with the level
+    '''  fill the combobox with the level
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub fillCmbLevel()
@@ -609,14 +602,13 @@ Public Class frmArea
 
     ''' <summary>
     '''  Public Sub RemoveFromSelected
-    '''  NCR 4538 
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub RemoveFromSelected(Optional ByVal bHighlighted As Boolean = True)
         Dim sID As String = ""
         If bHighlighted Then
             For Each liHighlight As ListViewItem In lstSel.SelectedItems
-                'NCR 4537 different string
+                'different string
                 If sID.Length = 0 Then
                     sID = liHighlight.SubItems.Item(1).Text
                 Else
@@ -629,7 +621,7 @@ Public Class frmArea
             UpdateUserSelectionsForArea()
 
         Else
-            'NCR 4537 to remove all can  directly clear all
+            'to remove all can  directly clear all
             report.capreport.DataHelper.UserSelection.Areas = ""
             lstSel.Items.Clear()
         End If
@@ -638,11 +630,10 @@ Public Class frmArea
 
     ''' <summary>
     '''  Private Sub UpdateUserSelectionsForArea
-    '''  Modified for task #3640 to populate area id's
+    '''  Modified to populate area id's
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub UpdateUserSelectionsForArea()
-        'NCR 4624
         report.capreport.DataHelper.UserSelection.Areas = ""
         ' Areas becomes the Tags of lstSel joined by commas in display order, for example "4,9".
         ' When the user leaves this step, lstSel is the source, not the earlier value of Areas.

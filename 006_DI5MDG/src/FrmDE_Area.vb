@@ -374,7 +374,6 @@ Partial Public Class FrmDE_Area
 
         gbde_Selectionchange = True
 
-        'Updated FOR BUG 26
         Call oData.Dispose()
         oData = Nothing
 

@@ -107,7 +107,7 @@ Public Class frmSelectDatabase
             Else
                 ResetSuccessful = ResetOnlineDBObjects()
                 gsLastSelectedFile = gsDBFilepath
-                'Bug913 Reset the selectedFilepath, so that when offline the database is asked to be selected
+                'Reset the selectedFilepath, so that when offline the database is asked to be selected
                 mFilePath = ""
             End If
 
@@ -369,7 +369,7 @@ Public Class frmSelectDatabase
         Dim NewDBFileName As String = ""
 
         ' With no file selected nothing is connected, and Process returns without a message.
-        If DI5_SelectionList.diprop_GetSelectedItems = "" Then  ' 12/21/04 bug# 365
+        If DI5_SelectionList.diprop_GetSelectedItems = "" Then
             Return False
         End If
         NewDBFileName = cmbFilePath.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems
