@@ -168,16 +168,16 @@ Partial Public Class frmGraphWizard
         Select Case DirectCast(sender, RadioButton).Name.ToLower
 
             Case "rbcolumn"
-                giChartType = 51
+                giChartType = eChartType.Graph_Column
 
             Case "rbbar"
-                giChartType = 57
+                giChartType = eChartType.Graph_Bar
 
             Case "rbline"
-                giChartType = 4
+                giChartType = eChartType.Graph_Line
 
             Case "rbpie"
-                giChartType = 5
+                giChartType = eChartType.Graph_Pie
 
         End Select
     End Sub

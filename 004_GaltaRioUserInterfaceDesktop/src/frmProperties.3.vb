@@ -596,11 +596,11 @@ Partial Public Class frmProperties
 			If lstvitem.Tag.ToString.StartsWith("MD_") Then
 				' MD_ and CLS_ items get image 2. These are the items whose first 20 pixels
 				' open the field dialog.
-				lstvitem.ImageIndex = 2
+				lstvitem.ImageIndex = IMG_SEMICHECKED
 			ElseIf lstvitem.Tag.ToString.StartsWith("CLS_") Then
-				lstvitem.ImageIndex = 2
+				lstvitem.ImageIndex = IMG_SEMICHECKED
 			Else
-				lstvitem.ImageIndex = 1
+				lstvitem.ImageIndex = IMG_CHECKED
 			End If
 			tLstVItem.Remove()
 		Next

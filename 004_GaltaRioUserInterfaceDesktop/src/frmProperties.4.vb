@@ -509,7 +509,7 @@ Partial Public Class frmProperties
                     ' For example, "MD_IND_Unit" followed by "MD_IND_Def" gives one item keyed
                     ' "MD_IND_" with Tag "MD_IND_Unit,Def".
                     oLvItem.Tag = "MD_IND_" & asViewCols(iCnt).Substring(7)
-                    oLvItem.ImageIndex = 2
+                    oLvItem.ImageIndex = IMG_SEMICHECKED
                 End If
 
 
@@ -522,7 +522,7 @@ Partial Public Class frmProperties
                     oLvItem = lstDVSel.Items.Add("MD_AREA_", sMDText & _
                             GetLngStringValue(GetLanguageFile, "AREA"), -1)
                     oLvItem.Tag = "MD_AREA_" & asViewCols(iCnt).Substring(8)
-                    oLvItem.ImageIndex = 2
+                    oLvItem.ImageIndex = IMG_SEMICHECKED
                 End If
             ElseIf gbSP2 And asViewCols(iCnt).ToString.StartsWith("MD_SRC_") Then
                 bMDSrcDone = True
@@ -532,7 +532,7 @@ Partial Public Class frmProperties
                     oLvItem = lstDVSel.Items.Add("MD_SRC_", sMDText & _
                             GetLngStringValue(GetLanguageFile, "SOURCECOMMON"), -1)
                     oLvItem.Tag = "MD_SRC_" & asViewCols(iCnt).Substring(7)
-                    oLvItem.ImageIndex = 2
+                    oLvItem.ImageIndex = IMG_SEMICHECKED
                 End If
 
             ElseIf gbSP2 And asViewCols(iCnt).ToString.StartsWith("CLS_SC_") Then
@@ -543,7 +543,7 @@ Partial Public Class frmProperties
                     oLvItem = lstDVSel.Items.Add("CLS_SC_", sCLSText & _
                         GetLngStringValue(GetLanguageFile, "SECTOR"), -1)
                     oLvItem.Tag = "CLS_SC_" & asViewCols(iCnt).Substring(7)
-                    oLvItem.ImageIndex = 2
+                    oLvItem.ImageIndex = IMG_SEMICHECKED
                 End If
             ElseIf gbSP2 And asViewCols(iCnt).ToString.StartsWith("CLS_GL_") Then
                 bCLS_GL_Done = True
@@ -553,7 +553,7 @@ Partial Public Class frmProperties
                     oLvItem = lstDVSel.Items.Add("CLS_GL_", sCLSText & _
                         GetLngStringValue(GetLanguageFile, "GOAL"), -1)
                     oLvItem.Tag = "CLS_GL_" & asViewCols(iCnt).Substring(7)
-                    oLvItem.ImageIndex = 2
+                    oLvItem.ImageIndex = IMG_SEMICHECKED
                 End If
 
             ElseIf gbSP2 And asViewCols(iCnt).ToString.StartsWith("CLS_CF_") Then
@@ -565,7 +565,7 @@ Partial Public Class frmProperties
                     oLvItem = lstDVSel.Items.Add("CLS_IT_", sCLSText & _
                         GetLngStringValue(GetLanguageFile, "INSTITUTION"), -1)
                     oLvItem.Tag = "CLS_IT_" & asViewCols(iCnt).Substring(7)
-                    oLvItem.ImageIndex = 2
+                    oLvItem.ImageIndex = IMG_SEMICHECKED
 
                 End If
             ElseIf gbSP2 And asViewCols(iCnt).ToString.StartsWith("CLS_TH_") Then
@@ -576,7 +576,7 @@ Partial Public Class frmProperties
                     oLvItem = lstDVSel.Items.Add("CLS_TH_", sCLSText & _
                         GetLngStringValue(GetLanguageFile, "THEME"), -1)
                     oLvItem.Tag = "CLS_TH_" & asViewCols(iCnt).Substring(7)
-                    oLvItem.ImageIndex = 2
+                    oLvItem.ImageIndex = IMG_SEMICHECKED
                 End If
             ElseIf gbSP2 And asViewCols(iCnt).ToString.StartsWith("CLS_SR_") Then
                 bCLS_SR_Done = True
@@ -586,7 +586,7 @@ Partial Public Class frmProperties
                     oLvItem = lstDVSel.Items.Add("CLS_SR_", sCLSText & _
                         GetLngStringValue(GetLanguageFile, "SOURCE"), -1)
                     oLvItem.Tag = "CLS_SR_" & asViewCols(iCnt).Substring(7)
-                    oLvItem.ImageIndex = 2
+                    oLvItem.ImageIndex = IMG_SEMICHECKED
                 End If
             ElseIf gbSP2 And asViewCols(iCnt).ToString.StartsWith("CLS_CV_") Then
                 bCLS_CV_Done = True
@@ -596,12 +596,12 @@ Partial Public Class frmProperties
                     oLvItem = lstDVSel.Items.Add("CLS_CV_", sCLSText & _
                         GetLngStringValue(GetLanguageFile, "CONVENTION"), -1)
                     oLvItem.Tag = "CLS_CV_" & asViewCols(iCnt).Substring(7)
-                    oLvItem.ImageIndex = 2
+                    oLvItem.ImageIndex = IMG_SEMICHECKED
                 End If
             Else
                 oLvItem = lstDVSel.Items.Add(GetFldLngName(asViewCols(iCnt)))
                 oLvItem.Tag = asViewCols(iCnt).ToString
-                oLvItem.ImageIndex = 1
+                oLvItem.ImageIndex = IMG_CHECKED
             End If
 
 

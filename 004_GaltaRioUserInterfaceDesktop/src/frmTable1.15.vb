@@ -183,11 +183,11 @@ Partial Public Class frmTable1
 
                 Dim strData As String = GetLngStringValue(xmlDoc, "DATA")
                 If strData.Length > 31 Then strData = strData.Substring(0, 31)
-                mxlBook.Sheets(2).Name = strData
+                mxlBook.Sheets(DATA_SHEET_INDEX).Name = strData
 
                 Dim strSourceCommon As String = GetLngStringValue(xmlDoc, "SOURCECOMMON")
                 If strSourceCommon.Length > 31 Then strSourceCommon = strSourceCommon.Substring(0, 31)
-                mxlBook.Sheets(3).Name = strSourceCommon
+                mxlBook.Sheets(SOURCE_SHEET_INDEX).Name = strSourceCommon
                 xmlDoc = Nothing
 
                 '----- End the modification of the sheet's name.

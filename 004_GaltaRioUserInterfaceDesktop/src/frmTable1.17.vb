@@ -217,7 +217,7 @@ Partial Public Class frmTable1
 
             ' The data block starts at row 3, and the range matches the array's shape. Example: an
             ' 11 x 9 array fills A3:I13.
-            oXlsSheet = mxlBook.Sheets(2)
+            oXlsSheet = mxlBook.Sheets(DATA_SHEET_INDEX)
             'Write Data sheet header and values...
             oXlsSheet.Range(oXlsSheet.Cells(3, 1), _
                                         oXlsSheet.Cells(dtDataView.Table.Rows.Count + 3, iColCount + 1)).Value = asValues
@@ -240,7 +240,7 @@ Partial Public Class frmTable1
         Try
             Dim oXlsSheet As Object
 
-            oXlsSheet = mxlBook.Sheets(3)
+            oXlsSheet = mxlBook.Sheets(SOURCE_SHEET_INDEX)
             'Write Sources sheet values...
             oXlsSheet.Range(oXlsSheet.Cells(1, 1), _
                                         oXlsSheet.Cells(ilRows, 3)).Value = asSources
