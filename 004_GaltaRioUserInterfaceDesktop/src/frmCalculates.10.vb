@@ -472,7 +472,7 @@ Partial Public Class frmCalculates
 		If Not IsNothing(dv) Then
 			For Each drvItem In dv
 				lviItemDF = New ListViewItem(drvItem("Indicator_Name").ToString())
-				lviItemDF.ImageIndex = 0
+				lviItemDF.ImageIndex = [Global].Icons_16x16.IMG_IDX_INDICATOR
 				If CBool(drvItem("Indicator_Global")) = True AndAlso [Global].gbShowGlobalColor = True Then lviItemDF.SubItems.Item(0).ForeColor = [Global].goGlobalColor
 				If mbShowSubgroup Then
 					' With subgroups shown, the tag joins both ids, for example "12_7".

@@ -284,7 +284,7 @@ Partial Public Class frmCalculates
                             Exit For
                         End If
                         oItem = New ListViewItem(oRowView("Indicator_Name").ToString)
-                        oItem.ImageIndex = 0
+                        oItem.ImageIndex = Icons_16x16.IMG_IDX_INDICATOR
                         ' Global items are shown in the global color only when that display
                         ' option is on. The indicator and the subgroup are colored separately.
                         If CBool(oRowView("Indicator_Global")) = True AndAlso gbShowGlobalColor Then

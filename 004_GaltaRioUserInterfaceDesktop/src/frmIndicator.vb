@@ -1341,7 +1341,7 @@ Public Class frmIndicator
             oListItem.UseItemStyleForSubItems = False
             ' this is used to store the tag value
             oListItem.Tag = p_ID
-            oListItem.ImageIndex = 0
+            oListItem.ImageIndex = Icons_16x16.IMG_IDX_INDICATOR
             oListItem.Text = p_IndicatorName
             ' The global flag survives only as a colour. When gbShowGlobalColor is off nothing
             ' is coloured, so items copied later through ForeColor comparisons come across as
