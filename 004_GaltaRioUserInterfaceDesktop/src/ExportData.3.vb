@@ -527,7 +527,7 @@ Partial Module ExportData
 
 
                     Dim cellLabel As Cell
-                    cellLabel = New Cell(New Phrase(CType(oListView.Columns(j).Text, String), TableCellsNormal))
+                    cellLabel = New Cell(New Phrase(oListView.Columns(j).Text, TableCellsNormal))
                     cellLabel.Header = True
                     cellLabel.VerticalAlignment = Element.ALIGN_TOP
                     cellLabel.BackgroundColor = iTextSharp.text.Color.GRAY
@@ -555,9 +555,9 @@ Partial Module ExportData
                         ' goGlobalColor in R, G and B. Alpha is ignored.
                         If subItem.ForeColor.R = goGlobalColor.R And subItem.ForeColor.G = goGlobalColor.G And subItem.ForeColor.B = goGlobalColor.B Then
 
-                            ncell = New Cell(New Phrase(CType(subItem.Text, String), fntMDNormal))
+                            ncell = New Cell(New Phrase(subItem.Text, fntMDNormal))
                         Else
-                            ncell = New Cell(New Phrase(CType(subItem.Text, String), Normal))
+                            ncell = New Cell(New Phrase(subItem.Text, Normal))
                         End If
 
                         tblData.AddCell(ncell)

@@ -298,7 +298,7 @@ Partial Public Class frmGraphWizard
             For iSubgroupInd = 0 To sSubGroups.Length - 1
                 ' A field is added only if it is still in lstAvl. FindItemByTag removes it
                 ' from there, so no field can land in both rows and columns.
-                If FindItemByTag(CType(sSubGroups(iSubgroupInd), String)) Then
+                If FindItemByTag(sSubGroups(iSubgroupInd)) Then
                     lstRows.Items.Add(GetLngStringValue(sLngDoc, sSubGroups(iSubgroupInd).ToUpper)).Tag = sSubGroups(iSubgroupInd)
                 End If
             Next
@@ -307,7 +307,7 @@ Partial Public Class frmGraphWizard
         If strColumns <> "" Then
             sArrLabel = Split(strColumns, ",")
             For iSubgroupInd = 0 To sArrLabel.Length - 1
-                If FindItemByTag(CType(sArrLabel(iSubgroupInd), String)) Then
+                If FindItemByTag(sArrLabel(iSubgroupInd)) Then
                     lstColumns.Items.Add(GetLngStringValue(sLngDoc, sArrLabel(iSubgroupInd).ToUpper)).Tag = sArrLabel(iSubgroupInd)
                 End If
             Next

@@ -16,7 +16,7 @@ Partial Public Class frmGraphWizard
                 fName = txtTitleFont.Font.Name
                 ' Font.Style is a flag set where Regular is 0, so each style, such as Italic
                 ' (2), is read from its own flag further down.
-                fStyle = CInt(CInt(txtTitleFont.Font.Style).ToString)
+                fStyle = CInt(txtTitleFont.Font.Style)
                 fSize = CInt(txtTitleFont.Font.Size)
                 fCBg = System.Drawing.ColorTranslator.ToHtml(txtTitleBGColor.BackColor)
                 fFCol = System.Drawing.ColorTranslator.ToHtml(txtTitleFColor.BackColor)
@@ -34,7 +34,7 @@ Partial Public Class frmGraphWizard
 
                 'Sub Title Font
                 fName = txtSTitleFont.Font.Name
-                fStyle = CInt(CInt(txtSTitleFont.Font.Style).ToString)
+                fStyle = CInt(txtSTitleFont.Font.Style)
                 fSize = CInt(txtSTitleFont.Font.Size)
                 fCBg = System.Drawing.ColorTranslator.ToHtml(txtSTitleBGColor.BackColor)
                 fFCol = System.Drawing.ColorTranslator.ToHtml(txtSTitleFColor.BackColor)
@@ -50,7 +50,7 @@ Partial Public Class frmGraphWizard
 
                 'Row Header Font
                 fName = txtRowHdrFont.Font.Name
-                fStyle = CInt(CInt(txtRowHdrFont.Font.Style).ToString)
+                fStyle = CInt(txtRowHdrFont.Font.Style)
                 fSize = CInt(txtRowHdrFont.Font.Size)
                 fCBg = System.Drawing.ColorTranslator.ToHtml(txtRowBGColor.BackColor)
                 fFCol = System.Drawing.ColorTranslator.ToHtml(txtRowHdrFColor.BackColor)
@@ -70,7 +70,7 @@ Partial Public Class frmGraphWizard
 
                 'Column Header Font
                 fName = txtColHdrFont.Font.Name
-                fStyle = CInt(CInt(txtColHdrFont.Font.Style).ToString)
+                fStyle = CInt(txtColHdrFont.Font.Style)
                 fSize = CInt(txtColHdrFont.Font.Size)
                 fCBg = System.Drawing.ColorTranslator.ToHtml(txtColBGColor.BackColor)
                 fFCol = System.Drawing.ColorTranslator.ToHtml(txtColHdrFColor.BackColor)
@@ -87,7 +87,7 @@ Partial Public Class frmGraphWizard
 
                 'Content Font
                 fName = txtContentFont.Font.Name
-                fStyle = CInt(CInt(txtContentFont.Font.Style).ToString)
+                fStyle = CInt(txtContentFont.Font.Style)
                 fSize = CInt(txtContentFont.Font.Size)
                 fCBg = System.Drawing.ColorTranslator.ToHtml(txtContentBGClr.BackColor)
                 fFCol = System.Drawing.ColorTranslator.ToHtml(txtContentFClr.BackColor)

@@ -169,7 +169,7 @@ Partial Public Class frmMap
 
 			' The name prefix tells CFL rows from feature rows, because both kinds of Tag can
 			' look numeric.
-			If ochk.Name.ToString.StartsWith("chkCFL") Then
+			If ochk.Name.StartsWith("chkCFL") Then
 				mo_Map.CFL.Item(CInt(ochk.Tag.ToString)).Visible = ochk.Checked
 			Else
 				Dim otheme As Theme = mo_Map.Themes.GetActiveTheme()
@@ -190,7 +190,7 @@ Partial Public Class frmMap
 			mb_Paint = False
 			SetMapImage()
 
-			If obtn.Name.ToString.StartsWith("btnCFL") Then
+			If obtn.Name.StartsWith("btnCFL") Then
 				With mo_Map
 					Dim ofrmCFL As New frmMapCFL(.CFL, CInt(obtn.Tag.ToString))
 					ofrmCFL.ShowDialog()
@@ -227,7 +227,7 @@ Partial Public Class frmMap
 
 			ms_ActiveLayerId = olbl.Tag.ToString
 
-			If olbl.Name.ToString.StartsWith("lblCFL") Then
+			If olbl.Name.StartsWith("lblCFL") Then
 				mi_ActiveLayer = CInt(olbl.Tag.ToString)
 				me_ActiveLayerType = LayerType.CFL
 			Else
@@ -244,7 +244,7 @@ Partial Public Class frmMap
 		' The context menu opens only after a row has been selected with a click.
 		If sender.GetType().Name = "Label" And mi_ActiveLayer > -1 And e.Button = MouseButtons.Right Then
 			Dim olbl As Label = CType(sender, Label)
-			If olbl.Name.ToString.StartsWith("lblCFL") Then
+			If olbl.Name.StartsWith("lblCFL") Then
 				' Custom feature layers support only delete; label, zoom and layer settings
 				' apply to feature layers only.
 				mnuLabelSettings.Enabled = False

@@ -747,7 +747,7 @@ Partial Public Class frmTable1
                     .Range(.Cells(lLastRow + 4, 2), .Cells(lLastRow + 4 + arrRangeColor.Length - 1, 2)).Font.Size = nudLegendFSize.Value
                     ' Style names are compared in lower case. "Regular" and any unknown name
                     ' leave the font style unchanged.
-                    Select Case cmbLegendFontStyle.Text.ToString.ToLower
+                    Select Case cmbLegendFontStyle.Text.ToLower
                         Case "Bold".ToLower
                             .Range(.Cells(lLastRow + 4, 2), .Cells(lLastRow + 4 + arrRangeColor.Length - 1, 2)).Font.Bold = True
                         Case "Italic".ToLower
@@ -797,7 +797,7 @@ Partial Public Class frmTable1
 
                         .Range(.Cells(lLastRow + 4, 1), .Cells(lLastRow + tblFootnotes.Rows.Count + 3 - iFootNoteRowCount, 1)).Value = arrStr
                         .Range(.Cells(lLastRow + 4, 1), .Cells(lLastRow + tblFootnotes.Rows.Count + 3 - iFootNoteRowCount, 2)).Font.Size = nudFootnotesFSize.Value
-                        Select Case cmbFootnotesFStyle.Text.ToString.ToLower
+                        Select Case cmbFootnotesFStyle.Text.ToLower
                             Case "Bold".ToLower
                                 .Range(.Cells(lLastRow + 4, 1), .Cells(lLastRow + tblFootnotes.Rows.Count + 3 - iFootNoteRowCount, 2)).Font.Bold = True
                             Case "Italic".ToLower
@@ -844,7 +844,7 @@ Partial Public Class frmTable1
 
                         .Range(.Cells(lLastRow + 4, 1), .Cells(lLastRow + tblNotes.Rows.Count + 3 - iFootNoteRowCount, 1)).Value = arrStr
                         .Range(.Cells(lLastRow + 4, 1), .Cells(lLastRow + tblNotes.Rows.Count + 3 - iFootNoteRowCount, 2)).Font.Size = nudNotesFSize.Value
-                        Select Case cmbNotesFStyle.Text.ToString.ToLower
+                        Select Case cmbNotesFStyle.Text.ToLower
                             Case "Bold".ToLower
                                 .Range(.Cells(lLastRow + 4, 1), .Cells(lLastRow + tblNotes.Rows.Count + 3 - iFootNoteRowCount, 2)).Font.Bold = True
                             Case "Italic".ToLower

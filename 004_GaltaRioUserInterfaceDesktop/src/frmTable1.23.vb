@@ -166,7 +166,7 @@ Partial Public Class frmTable1
                     For k = 0 To ArrTbl.GetUpperBound(0) - 1
                         For l = 0 To ArrTbl.GetUpperBound(1) - 1
                             arrNotes = Split(CType(ArrTbl(k + 1, l + 1), String), NOTES_DELIMITER)
-                            If IsNothing(arrNotes(0)) OrElse CType(arrNotes(0), String).ToString() = "NaN" Then
+                            If IsNothing(arrNotes(0)) OrElse arrNotes(0) = "NaN" Then
                                 ' With footnotes on, the blank was already written by the
                                 ' footnote loop.
                                 If chkFootnotes.Checked <> True Then

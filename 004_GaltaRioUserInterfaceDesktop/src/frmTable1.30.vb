@@ -155,7 +155,7 @@ Partial Public Class frmTable1
 					Else
 						msRangeTbl.Rows(iNewrow).Item(1) = e.NewValue
 						msRangeTbl.Rows(iNewrow).Item(0) = FormatNumber(e.NewValue, iDeci, , , TriState.False) & " - " & FormatNumber(dMye, iDeci, , , TriState.False)
-						msRangeTbl.Rows(iNewrow).Item(3) = moTable.GetIndRangeRowcount(CStr(cmbIndicator.Text), CDbl(e.NewValue), CDbl(dgrange.Rows(iNewrow).Cells(2).Text))
+						msRangeTbl.Rows(iNewrow).Item(3) = moTable.GetIndRangeRowcount(cmbIndicator.Text, CDbl(e.NewValue), CDbl(dgrange.Rows(iNewrow).Cells(2).Text))
 					End If
 
 				Case 2
@@ -166,7 +166,7 @@ Partial Public Class frmTable1
 					Else
 						msRangeTbl.Rows(iNewrow).Item(2) = e.NewValue
 						msRangeTbl.Rows(iNewrow).Item(0) = FormatNumber(dMys, iDeci, , , TriState.False) & " - " & FormatNumber(e.NewValue, iDeci, , , TriState.False)
-						msRangeTbl.Rows(iNewrow).Item(3) = moTable.GetIndRangeRowcount(CStr(cmbIndicator.Text), CDbl(dgrange.Rows(iNewrow).Cells(1).Text), CDbl(e.NewValue))
+						msRangeTbl.Rows(iNewrow).Item(3) = moTable.GetIndRangeRowcount(cmbIndicator.Text, CDbl(dgrange.Rows(iNewrow).Cells(1).Text), CDbl(e.NewValue))
 					End If
 					' Only a To edit redistributes the later rows, and only when column 11 of
 					' the stored range row is 2.
@@ -207,7 +207,7 @@ Partial Public Class frmTable1
 								msRangeTbl.Rows(iLoop).Item(2) = Math.Min(CDbl(msRangeTbl.Rows(iLoop).Item(1) + dStep), dMaxMin)
 							End If
 							msRangeTbl.Rows(iLoop).Item(0) = FormatNumber(msRangeTbl.Rows(iLoop).Item(1), iDeci, , , TriState.False) & " - " & FormatNumber(msRangeTbl.Rows(iLoop).Item(2), iDeci, , , TriState.False)
-							msRangeTbl.Rows(iLoop).Item(3) = moTable.GetIndRangeRowcount(CStr(cmbIndicator.Text), CDbl(msRangeTbl.Rows(iLoop).Item(1)), CDbl(msRangeTbl.Rows(iLoop).Item(2)))
+							msRangeTbl.Rows(iLoop).Item(3) = moTable.GetIndRangeRowcount(cmbIndicator.Text, CDbl(msRangeTbl.Rows(iLoop).Item(1)), CDbl(msRangeTbl.Rows(iLoop).Item(2)))
 						Next
 					End If
 			End Select

@@ -20,7 +20,7 @@ Partial Public Class frmTable1
                     .Name = cmbNotesFName.Text
                     ' The style name is matched case-insensitively; "Regular" leaves the font
                     ' flags as they are.
-                    Select Case cmbNotesFStyle.Text.ToString().ToLower()
+                    Select Case cmbNotesFStyle.Text.ToLower()
                         Case ("Bold").ToLower()
                             .Bold = True
                         Case ("Italic").ToLower()
@@ -31,7 +31,7 @@ Partial Public Class frmTable1
                         Case ("underline").ToLower()
                             .Underline = True
                     End Select
-                    If cmbNotesFStyle.Text.ToString().ToLower() = ("Bold").ToLower() Then .FontStyle = "Bold"
+                    If cmbNotesFStyle.Text.ToLower() = ("Bold").ToLower() Then .FontStyle = "Bold"
                     .Size = nudNotesFSize.Value
                     .OutlineFont = False
                     .Shadow = True
