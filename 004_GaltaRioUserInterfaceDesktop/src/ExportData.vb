@@ -138,9 +138,7 @@ Partial Friend Module ExportData
     ''' </summary>
     Private Function GetDateString(ByVal dDate As Object) As String
         If IsDate(dDate) Then
-            Dim sReturnStr As String
-            sReturnStr = dDate.Month & "/" & dDate.Day & "/" & dDate.Year
-            Return sReturnStr
+            Return dDate.Month & "/" & dDate.Day & "/" & dDate.Year
         Else
             Return "NULL"
         End If

@@ -1294,15 +1294,14 @@ Public Class frmArea
 
         'Set tooltip for buttons 
         If moToolTip Is Nothing Then moToolTip = New ToolTip()
-        Dim tol_Tooptip As ToolTip = moToolTip
 
-        tol_Tooptip.SetToolTip(cmdSelectAll, GetLngStringValue(XmlDocIni, "SELECTALL"))
-        tol_Tooptip.SetToolTip(btntrautoselect, GetLngStringValue(XmlDocIni, "AUTOSELECT"))
-        tol_Tooptip.SetToolTip(btnAvlTopSelectHighLighted, GetLngStringValue(XmlDocIni, "SELECTHIGHLIGHTED"))
-        tol_Tooptip.SetToolTip(btnavltopselectall, GetLngStringValue(XmlDocIni, "SELECTALL"))
-        tol_Tooptip.SetToolTip(btnAvlAutoSelect, GetLngStringValue(XmlDocIni, "AUTOSELECT"))
-        tol_Tooptip.SetToolTip(btnClearHighlighted, GetLngStringValue(XmlDocIni, "REMOVEHIGHLIGHTED"))
-        tol_Tooptip.SetToolTip(btnClearAll, GetLngStringValue(XmlDocIni, "REMOVEALL"))
+        moToolTip.SetToolTip(cmdSelectAll, GetLngStringValue(XmlDocIni, "SELECTALL"))
+        moToolTip.SetToolTip(btntrautoselect, GetLngStringValue(XmlDocIni, "AUTOSELECT"))
+        moToolTip.SetToolTip(btnAvlTopSelectHighLighted, GetLngStringValue(XmlDocIni, "SELECTHIGHLIGHTED"))
+        moToolTip.SetToolTip(btnavltopselectall, GetLngStringValue(XmlDocIni, "SELECTALL"))
+        moToolTip.SetToolTip(btnAvlAutoSelect, GetLngStringValue(XmlDocIni, "AUTOSELECT"))
+        moToolTip.SetToolTip(btnClearHighlighted, GetLngStringValue(XmlDocIni, "REMOVEHIGHLIGHTED"))
+        moToolTip.SetToolTip(btnClearAll, GetLngStringValue(XmlDocIni, "REMOVEALL"))
 
         XmlDocIni = Nothing
     End Sub

@@ -390,7 +390,6 @@ Partial Public Class frmMap
         bmpVectorImg = New Bitmap(16, 13)
         g = Graphics.FromImage(bmpVectorImg)
         Dim memStream As New MemoryStream()
-        Dim toolTip As ToolTip = oToolTip
 
         For j = 0 To _Legends.Count - 1
             oLeg = _Legends.Item(j)
@@ -446,7 +445,7 @@ Partial Public Class frmMap
                 ' Each legend set is shifted 20 px right per set index. For example, three sets
                 ' put swatches at 5, 25 and 45.
                 oLblColor.Left = 5 + (20 * _MultiLegendIndex)
-                toolTip.SetToolTip(oLblColor, _MultiLegendKey)
+                oToolTip.SetToolTip(oLblColor, _MultiLegendKey)
             End If
             ' This is the same 15 px row pitch and 2 px margin that SetThemeLegend uses for the
             ' panel height. The first row is at 17, below the title.

@@ -1524,9 +1524,7 @@ CheckMDSRC:
     ''' Example: Cote d'Ivoire becomes Cote d''Ivoire.
     ''' </summary>
     Private Function RemoveQuotes(ByVal sStrRem As String) As String
-        Dim sStr As String
-        sStr = Replace(sStrRem, "'", "''")
-        Return sStr
+        Return Replace(sStrRem, "'", "''")
     End Function
 
     ''' <summary>
