@@ -23,7 +23,7 @@ Partial Public Class frmCalculates : Inherits RTLForm
         Dim oAppBook As Object
         Dim lRow As Integer
         Dim lAppReportRow As Integer
-        Dim iOMin100 As Integer
+        Dim iAreaCounter As Integer
         Dim asData(,) As Object
         Dim asDbfData(,) As Object
         Dim strArrListAreaID As StringCollection
@@ -40,7 +40,7 @@ Partial Public Class frmCalculates : Inherits RTLForm
         Try
 
             Me.Cursor = Cursors.WaitCursor
-            iOMin100 = 0
+            iAreaCounter = 0
             strArrListAreaID = New StringCollection()
             SetLocalProgressbar(moStatusBar.progressBar, 1, 100)
 
@@ -104,10 +104,10 @@ Partial Public Class frmCalculates : Inherits RTLForm
             ' rows.
             lRow += 2
             For Each drv In dtv
-                ' Area ID and name are written only on the first row of each area. iOMin100 ends
+                ' Area ID and name are written only on the first row of each area. iAreaCounter ends
                 ' up as the number of distinct areas.
                 If sID <> drv.Item("Area_ID") Then
-                    iOMin100 += 1
+                    iAreaCounter += 1
                     sID = drv.Item("Area_ID")
                     asData(lRow, 0) = drv.Item("Area_ID")
                     asData(lRow, 1) = drv.Item("Area_Name")
@@ -138,7 +138,7 @@ Partial Public Class frmCalculates : Inherits RTLForm
             ' A blank row goes before each area group in the log. The size covers the header, one
             ' row per area and one per data row. For example, 3 areas with 5 rows use indices up
             ' to 8 within a bound of 9.
-            ReDim asDbfData(dtv.Count - 1 + iOMin100 + 2, 8)
+            ReDim asDbfData(dtv.Count - 1 + iAreaCounter + 2, 8)
             asDbfData(0, 0) = msLangugeString.AREAID ' "Area_ID"
             asDbfData(0, 1) = msLangugeString.AREANAME 'Area_Name
             asDbfData(0, 2) = msLangugeString.INDICATOR 'Indicator_Name

@@ -169,10 +169,10 @@ Partial  Public Class frmExportOptions
         Me.chkIndicator.RightToLeft = CType(iRTL, RightToLeft)
         Me.chkTime.RightToLeft = CType(iRTL, RightToLeft)
         Me.chkArea.RightToLeft = CType(iRTL, RightToLeft)
-        Dim ocEnglishToolTip As New System.Windows.Forms.ToolTip
-        ocEnglishToolTip.SetToolTip(Me.cmdCancel, GetLngStringValue(xmlLang, "CANCEL"))
-        ocEnglishToolTip.SetToolTip(Me.cmdOK, GetLngStringValue(xmlLang, "OK"))
-        ocEnglishToolTip = Nothing
+        Dim oToolTip As New System.Windows.Forms.ToolTip
+        oToolTip.SetToolTip(Me.cmdCancel, GetLngStringValue(xmlLang, "CANCEL"))
+        oToolTip.SetToolTip(Me.cmdOK, GetLngStringValue(xmlLang, "OK"))
+        oToolTip = Nothing
         Me.Text = GetLngStringValue(xmlLang, "EXPORTTO")
         Me.radCSV.Text = GetLngStringValue(xmlLang, "CSV")
         Me.radHTML.Text = GetLngStringValue(xmlLang, "HTML")

@@ -1486,7 +1486,7 @@ Public Class frmMain
     ''' </summary>
     Private Sub mnuGenTopics_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuGenTopics.Click
         Dim fIsDxAssistantClosed As Boolean = False
-        Dim giDAW As Integer
+        Dim iAssistantWidth As Integer
 
         If IsNothing(goDXA_Process) Then fIsDxAssistantClosed = True
         If Not IsNothing(goDXA_Process) Then
@@ -1494,9 +1494,9 @@ Public Class frmMain
         End If
         If fIsDxAssistantClosed Then
             If SystemInformation.PrimaryMonitorSize.Width > 1024 Then
-                giDAW = giDX_FrmWidth * 4 / 10
+                iAssistantWidth = giDX_FrmWidth * 4 / 10
             Else
-                giDAW = giDX_FrmWidth * 3 / 10
+                iAssistantWidth = giDX_FrmWidth * 3 / 10
             End If
 
             Dim sDirectory As String = System.Windows.Forms.Application.StartupPath
@@ -1530,7 +1530,7 @@ Public Class frmMain
 
             If Not IsNothing(goDXA_Process) Then
                 If Not goDXA_Process.HasExited Then
-                    Win32Functions.SetWindowPos(goDXA_Process.MainWindowHandle, Me.Handle, giDX_FrmWidth - giDAW, 0, giDAW, giDX_FrmHeight, 36)
+                    Win32Functions.SetWindowPos(goDXA_Process.MainWindowHandle, Me.Handle, giDX_FrmWidth - iAssistantWidth, 0, iAssistantWidth, giDX_FrmHeight, 36)
                 End If
             End If
         End If

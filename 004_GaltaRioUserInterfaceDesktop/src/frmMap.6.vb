@@ -297,7 +297,7 @@ Partial Public Class frmMap
         Me.DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.SelectShape) = False
         Me.DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.LabelNudging) = False
 
-        Dim mo_OldCursor As Cursor = mo_ToolCursor
+        Dim oOldCursor As Cursor = mo_ToolCursor
         Select Case meMapAction
             Case MapAction.Pointer
                 Me.DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.Pointer) = True
@@ -341,7 +341,7 @@ Partial Public Class frmMap
                 Me.picMap.Cursor = mo_ToolCursor
 
         End Select
-        If mo_OldCursor IsNot Nothing AndAlso mo_OldCursor IsNot mo_ToolCursor Then mo_OldCursor.Dispose()
+        If oOldCursor IsNot Nothing AndAlso oOldCursor IsNot mo_ToolCursor Then oOldCursor.Dispose()
     End Sub
 
 End Class

@@ -285,8 +285,8 @@ Partial Public Class frmProperties
 		Try
 			' The font is built only to test that this name, size and style combination can be
 			' created. On failure, all three controls return to the saved values.
-			Dim tesFont As New Font(cmbFontName.Text, Convert.ToSingle(cmbFontSize1.Value), CType(cmbFontStyle.SelectedValue, System.Drawing.FontStyle))
-			tesFont.Dispose()
+			Dim oTestFont As New Font(cmbFontName.Text, Convert.ToSingle(cmbFontSize1.Value), CType(cmbFontStyle.SelectedValue, System.Drawing.FontStyle))
+			oTestFont.Dispose()
 
 		Catch ex As Exception
 			ShowMsg(MessageStrings.Invalid_selections, frmMessage.Msg_IconType.mICritical, frmMessage.Msg_ButtonType.mOK, True, Nothing)
