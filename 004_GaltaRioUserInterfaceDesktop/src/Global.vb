@@ -13,7 +13,7 @@ Public Module [Global]
 #Region " Enums "
 
     ''' <summary>
-    ''' Window messages sent to the DI Assistant (001) for the screen shown; the numbers are the
+    ''' Window messages sent to the DI Assistant for the screen shown; the numbers are the
     ''' ones the assistant's frmHelp.WndProc takes.
     ''' </summary>
     Public Enum ASSISTANT_TYPE
