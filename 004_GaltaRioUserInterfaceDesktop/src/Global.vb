@@ -778,7 +778,7 @@ Public Module [Global]
     End Function
 
     Public Sub ShowErrorMessage(ByVal ex As Exception)
-        ShowMsg(MessageStrings.APPLICATION_ERROR, frmMessage.Msg_IconType.Icon_Error, frmMessage.Msg_ButtonType.OK, False, ex)
+        ShowMsg(MessageStrings.APPLICATION_ERROR, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, False, ex)
     End Sub
 
     ''' <summary>Plays the chosen sound file (Sounds folder of the stock) unless sound is muted.</summary>

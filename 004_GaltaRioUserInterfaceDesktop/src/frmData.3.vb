@@ -365,7 +365,7 @@ Partial Public Class frmData
                                     End If
                                     IO.File.Copy(sBackupFile, sExportFileName)
                                 Catch oEx As IO.IOException
-                                    ShowMsg(MessageStrings.File_In_Use, DI5_MessageBox.frmMessage.Msg_IconType.Error_Message, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+                                    ShowMsg(MessageStrings.File_In_Use, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                                 End Try
                             End If
 
@@ -508,7 +508,7 @@ Partial Public Class frmData
 
                 Else
                     dgdata.Select()
-                    ShowMsg(MessageStrings.No_records_found, DI5_MessageBox.frmMessage.Msg_IconType.Error_Message, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+                    ShowMsg(MessageStrings.No_records_found, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 End If
 
                 DI5_ToolBar1.diprop_SearchValue = sTempSearch

@@ -59,7 +59,7 @@ Partial Public Class frmGraphWizard
                         ' drop.
                         sIndIndex = sIndIndex & lstSelectedItemsView.IndexOf(oItem) & ","
 
-                        ShowMsg(MessageStrings.Invalid_selections, DI5_MessageBox.frmMessage.Msg_IconType.ErrorIcon, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, MsgBoxResult.OK)
+                        ShowMsg(MessageStrings.Invalid_selections, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, MsgBoxResult.OK)
                     Else
                         lstrSelItems.Items.Add(oItem.Text).Tag = oItem.Tag
                     End If
@@ -288,7 +288,7 @@ Partial Public Class frmGraphWizard
 
             If cmbTemplate.Text = GetLngStringValue(GetLanguageFile, "NONE") Then
                 If txtSelTemplate.Text.Length <= 0 Then
-                    ShowMsg(MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.InformationIcon)
+                    ShowMsg(MessageStrings.Enter_FileName, DI5_MessageBox.frmMessage.Msg_IconType.Information)
                     Exit Sub
                 End If
                 ' gsFldrStock must end with a path separator. The path differs from
@@ -653,7 +653,7 @@ Partial Public Class frmGraphWizard
             Return True
 
         Catch ex As Exception
-            ShowMsg(MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.WarningIcon, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, MsgBoxResult.OK)
+            ShowMsg(MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, MsgBoxResult.OK)
             Return False
         End Try
 

@@ -127,7 +127,7 @@ Public Class frmMain
     Private Sub frmMain_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         ' Application.Exit in ExitApplication closes this window again: that close is not asked twice.
         If mbExiting Then Exit Sub
-        If ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.Icon_Information, _
+        If ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.Information, _
         frmMessage.Msg_ButtonType.Button_YesNo) = frmMessage.Msg_Buttons.Button_OK Then
             ClearMapFolder()
             If Not IsNothing(goDXA_Process) Then
@@ -222,7 +222,7 @@ Public Class frmMain
                 ' period or area selected. Answering No stays on the current page.
                 If goFrmMain.ActiveMdiChild.Name.ToLower <> "frmdata" Then
                     If goUserSelection.Indicators.Length = 0 OrElse goUserSelection.Time.Length = 0 OrElse goUserSelection.Areas.Length = 0 Then
-                        If ShowMsg(MessageStrings.Select_Where_data_exists, frmMessage.Msg_IconType.Icon_Information, _
+                        If ShowMsg(MessageStrings.Select_Where_data_exists, frmMessage.Msg_IconType.Information, _
                             frmMessage.Msg_ButtonType.Button_YesNo) = frmMessage.Msg_Buttons.Button_No Then
                             Exit Sub
                         End If
@@ -429,7 +429,7 @@ Public Class frmMain
                 Case 4  'Information
                     oFrm.ShowInformation()
                 Case 5  'Show Count
-                    ShowMsg(oFrm.ShowCount(True), frmMessage.Msg_IconType.Icon_Error, frmMessage.Msg_ButtonType.Button_Ok, False)
+                    ShowMsg(oFrm.ShowCount(True), frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.Button_Ok, False)
             End Select
         End If
     End Sub
@@ -476,7 +476,7 @@ Public Class frmMain
                 Case 3  'Information
                     oFrm.ShowInformation()
                 Case 4  'Show Count
-                    ShowMsg(oListView.Items.Count, frmMessage.Msg_IconType.Icon_Error, frmMessage.Msg_ButtonType.Button_Ok, False)
+                    ShowMsg(oListView.Items.Count, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.Button_Ok, False)
             End Select
         End If
     End Sub
@@ -1203,7 +1203,7 @@ Public Class frmMain
             Try
                 Dim oProcess As Process = UtilityComp.GaltaRio.StartShell(oStart)
             Catch ex As Exception
-                ShowMsg(MessageStrings.Invalid_file_format, frmMessage.Msg_IconType.Icon_Error, _
+                ShowMsg(MessageStrings.Invalid_file_format, frmMessage.Msg_IconType.Error, _
                         frmMessage.Msg_ButtonType.Button_Ok)
             End Try
         End If
@@ -1466,7 +1466,7 @@ Public Class frmMain
                 oProcess.StartInfo.WindowStyle = ProcessWindowStyle.Maximized
                 UtilityComp.GaltaRio.StartShell(oProcess.StartInfo)
             Else
-                ShowMsg(MessageStrings.No_records_found, frmMessage.Msg_IconType.Icon_Error, frmMessage.Msg_ButtonType.Button_YesNo)
+                ShowMsg(MessageStrings.No_records_found, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.Button_YesNo)
             End If
         Catch ex As Exception
             ShowErrorMessage(ex)

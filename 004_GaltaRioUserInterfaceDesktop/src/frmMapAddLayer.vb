@@ -383,7 +383,7 @@ Partial Public Class frmMapAddLayer
                 ' A file that fails to load shows a message, but the remaining items are still
                 ' added.
                 If IsNothing(oLayer) Then
-                    ShowMsg(MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Critical, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+                    ShowMsg(MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Else
                     ' Plain point, line and polygon types are switched to their image
                     ' variants. Other types are left unchanged.

@@ -21,11 +21,11 @@ Public Class frmSelectDBOnline
     Private Sub btnTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTest.Click
         Cursor = Cursors.WaitCursor
         If IsNothing(ConnectDB(GetDBType(), txtServerName.Text, txtDBName.Text, txtUserName.Text, txtPassword.Text, txtPort.Text)) Then
-            ShowMsg(MessageStrings.Connection_Failed, frmMessage.Msg_IconType.IconError, frmMessage.Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Connection_Failed, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
             mbConnectionFailed = True
         Else
             If Me.mbSaving = False Then
-                ShowMsg(MessageStrings.Connection_Success, frmMessage.Msg_IconType.IconInfo, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                ShowMsg(MessageStrings.Connection_Success, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
             End If
             mbConnectionFailed = False
         End If
@@ -40,7 +40,7 @@ Public Class frmSelectDBOnline
         
         'Check for empty Connection name
         If txtConnectionName.Text.Trim.Length = 0 Then
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.IconStop, frmMessage.Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
             txtConnectionName.Focus()
             Return
         End If
@@ -50,7 +50,7 @@ Public Class frmSelectDBOnline
         For Each sKey In iniReader.AllKeysInSection("onlinedb")
             If InStr(1, sKey, ".connection_name") > 0 Then
                 If iniReader.GetIniValue("onlinedb", sKey).ToLower = txtConnectionName.Text.ToLower Then
-                    ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.IconStop, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                    ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
                     txtConnectionName.Focus()
                     txtConnectionName.SelectAll()
                     Return

@@ -187,7 +187,7 @@ Partial Public Class frmTable1
 			End If
 			Return True
 		Catch ex As Exception
-			ShowMsg(MessageStrings.Invalid_file_format, frmMessage.Msg_IconType.Error_Renamed, frmMessage.Msg_ButtonType.OK, True, Nothing)
+			ShowMsg(MessageStrings.Invalid_file_format, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
 			Return False
 		End Try
 

@@ -628,7 +628,7 @@ Partial Public Class frmTable1
         Catch ex As Exception
             ' Any exception from reading or applying the file ends here. The method returns
             ' False and closes the form, but IniFile and gbReport are still reset below.
-            ShowMsg(MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Critical, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             bFinalPass = False
             Me.Close()
         End Try

@@ -258,10 +258,10 @@ Partial Public Class frmTable1
 	Private Function CheckTableDataLimits() As Boolean
 		' More than 5000 rows or no rows at all shows a message and returns False.
 		If goDataView.Rows.Count > 5000 Then
-			ShowMsg(MessageStrings.Too_Many_Selections, frmMessage.Msg_IconType.INFORMATION, frmMessage.Msg_ButtonType.OK, True, Nothing)
+			ShowMsg(MessageStrings.Too_Many_Selections, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
 			Return False
 		ElseIf goDataView.Rows.Count = 0 Then
-			ShowMsg(MessageStrings.No_records_found, frmMessage.Msg_IconType.INFORMATION, frmMessage.Msg_ButtonType.OK, True, Nothing)
+			ShowMsg(MessageStrings.No_records_found, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
 			Return False
 		End If
 		Return True

@@ -1150,7 +1150,7 @@ Module AppGeneral
         End With
     End Sub
     Public Sub ShowErrorMessage(ByVal ex As Exception)
-        Call ShowMsg(geMessageStrings.APPLICATION_ERROR, Msg_IconType.Alert, Msg_ButtonType.Ok, False, ex)
+        Call ShowMsg(geMessageStrings.APPLICATION_ERROR, Msg_IconType.Error, Msg_ButtonType.Ok, False, ex)
     End Sub
     ''' <summary>
     ''' Language-based messages use the key "MSG_" plus the enum number, so PATH_NOT_FOUND looks up

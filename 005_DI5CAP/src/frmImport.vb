@@ -84,7 +84,7 @@ Public Class frmImport
         ' An empty selection leaves the dialog open so the user can choose a file.
         If Me.DI5_SelectionList1.diprop_GetSelectedItems = "" Then
             ShowMsg(geMessageStrings.ENTRY_CANNOT_BE_BLANK, _
-                    DI5_MessageBox.frmMessage.Msg_IconType.mInformation, _
+                    DI5_MessageBox.frmMessage.Msg_IconType.Information, _
                     DI5_MessageBox.frmMessage.Msg_ButtonType.mOkOnly, True, Nothing)
             Exit Sub
         End If

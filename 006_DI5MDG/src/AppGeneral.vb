@@ -467,7 +467,7 @@ Module AppGeneral
             End If
 
             If gsDI5Path = "" Then
-                ShowMsg(geMessageStrings.PATH_NOT_FOUND, DI5_MessageBox.frmMessage.Msg_IconType.MsgInformation, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgOK)
+                ShowMsg(geMessageStrings.PATH_NOT_FOUND, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgOK)
                 Exit Sub
             End If
             If gsAppLng.Length = 0 Then
@@ -883,7 +883,7 @@ Module AppGeneral
         End If
 
         If ShowMsg(geMessageStrings.CONFIRM_TO_EXIT, _
-           DI5_MessageBox.frmMessage.Msg_IconType.MsgQuestion, _
+           DI5_MessageBox.frmMessage.Msg_IconType.Question, _
            DI5_MessageBox.frmMessage.Msg_ButtonType.MsgYesNoCancel _
            ) = DI5_MessageBox.frmMessage.Msg_Buttons.MsgYes Then
             goFrmMain.Cursor = System.Windows.Forms.Cursors.WaitCursor
@@ -1100,7 +1100,7 @@ Module AppGeneral
     Public Function DE_bCheckDatabase() As Boolean
         DE_bCheckDatabase = True
         If goDE_DB Is Nothing Then
-            ShowMsg(geMessageStrings.SELECT_DATABASE, DI5_MessageBox.frmMessage.Msg_IconType.MsgInformation, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgOK)
+            ShowMsg(geMessageStrings.SELECT_DATABASE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgOK)
             Return False
         End If
     End Function
@@ -1382,11 +1382,11 @@ Module AppGeneral
     '******************************************************************************/
     Public Sub ShowErrorMessage(ByVal ex As Exception)
         ShowMsg(geMessageStrings.APPLICATION_ERROR, _
-                DI5_MessageBox.frmMessage.Msg_IconType.MsgCriticalError, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgOK, False, ex)
+                DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgOK, False, ex)
     End Sub
 
     Public Function ShowMsg(ByVal eMessageString As geMessageStrings, _
-                   Optional ByVal eIconType As DI5_MessageBox.frmMessage.Msg_IconType = DI5_MessageBox.frmMessage.Msg_IconType.MsgInformation, _
+                   Optional ByVal eIconType As DI5_MessageBox.frmMessage.Msg_IconType = DI5_MessageBox.frmMessage.Msg_IconType.Information, _
                    Optional ByVal eButtonType As DI5_MessageBox.frmMessage.Msg_ButtonType = DI5_MessageBox.frmMessage.Msg_ButtonType.MsgYesNoCancel, _
                    Optional ByVal bLngBased As Boolean = True, _
                    Optional ByVal ex As Exception = Nothing) As DI5_MessageBox.frmMessage.Msg_Buttons

@@ -528,7 +528,7 @@ Partial Public Class FrmDE_Area
         If lstSel.Items.Count = 0 Then
             ' Next requires at least one selected area, while Previous saves even an empty
             ' selection.
-            ShowMsg(geMessageStrings.SELECT_AREA, frmMessage.Msg_IconType.MsgInformation, frmMessage.Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(geMessageStrings.SELECT_AREA, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
             Exit Sub
         Else
             saveSelectedAreas(getSelecteddNids())
@@ -569,7 +569,7 @@ Partial Public Class FrmDE_Area
             sFormName = checkFormToDisplay(sFormName)
 
             If sFormName = Me.Name And lstSel.Items.Count = 0 Then
-                ShowMsg(geMessageStrings.SELECT_AREA, frmMessage.Msg_IconType.MsgInformation, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                ShowMsg(geMessageStrings.SELECT_AREA, frmMessage.Msg_IconType.Information, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 ucDI5NavigationBar.diprop_SelectedItem = Me.Name
             Else
                 If CBool(Not (msTempAreas = report.mdgreport.getSelectedAreaNames())) Then

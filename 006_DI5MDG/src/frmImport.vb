@@ -108,7 +108,7 @@ Partial Public Class frmImport
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         ' An empty selection keeps the dialog open.
         If DI5_SelectionList1.diprop_GetSelectedItems = "" Then
-            ShowMsg(geMessageStrings.ENTRY_CANNOT_BE_BLANK, DI5_MessageBox.frmMessage.Msg_IconType.ICONQUESTION, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
+            ShowMsg(geMessageStrings.ENTRY_CANNOT_BE_BLANK, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Exit Sub
         End If
         ' Import swallows its own errors, so the dialog always closes after an attempt.

@@ -168,7 +168,7 @@ Partial Public Class frmMDGReport
             Try
                 mxlBook = mxlApp.Workbooks.Open(ret)
             Catch
-                ShowMsg(geMessageStrings.APPLICATION_ERROR, frmMessage.Msg_IconType.ErrorNoSend, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                ShowMsg(geMessageStrings.APPLICATION_ERROR, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
             End Try
 
             ''Visualization
@@ -279,7 +279,7 @@ Partial Public Class frmMDGReport
             ' An existing MDG_<name>.xml is never overwritten, so a new name is needed. For
             ' example, "Annual" saves as MDG_Annual.xml.
             If System.IO.File.Exists(gsFldrReports & "\MDG_" & obj.sFileName & ".xml") Then
-                ShowMsg(geMessageStrings.ENTRY_ALREADY_EXISTS, frmMessage.Msg_IconType.ErrorNoSend, frmMessage.Msg_ButtonType.OK, True, Nothing)
+                ShowMsg(geMessageStrings.ENTRY_ALREADY_EXISTS, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
             Else
 
                 Dim ds As DataSet = New DataSet()

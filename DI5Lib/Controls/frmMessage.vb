@@ -15,57 +15,12 @@ Namespace Global.DI5_MessageBox
         Implements IDisposable
 
 #Region "Enums"
-        ''' <summary>The icon shown beside the text. Spellings with one meaning share one value.</summary>
+        ''' <summary>The icon shown beside the text.</summary>
         Public Enum Msg_IconType
             Information = 0
-            eInformation = 0
-            InformationIcon = 0
-            Icon_Information = 0
-            IconInfo = 0
-            IT_INFO = 0
-            mInformation = 0
-            msgIconInformation = 0
-            Msg_Icon_Information = 0
-            MsgInformation = 0
-            Msg_Information = 0
             [Error] = 1
-            Error_Renamed = 1
-            ErrorIcon = 1
-            Error_Message = 1
-            ErrorNoSend = 1
-            IconError = 1
-            IconStop = 1
-            Icon_Error = 1
-            IT_ERROR = 1
-            Message_Icon_Error = 1
-            mIconError = 1
-            msgIconError = 1
-            MsgIcon_Error = 1
-            Msg_ERROR = 1
-            OKOnly_IconError = 1
-            Critical = 1
-            DI_CRITICAL = 1
-            mICritical = 1
-            MsgCriticalError = 1
-            Alert = 1
             Warning = 2
-            WarningIcon = 2
-            IT_WARNING = 2
-            MsgIconWarning = 2
-            Msg_Warning = 2
-            Exclamation = 2
-            DI_EXCLAMATION = 2
-            MsgICON_EXCLAMATION = 2
-            Msg_Exclam = 2
-            Msg_Exclamation = 2
-            Msg_Icon_Exclamation = 2
             Question = 3
-            ICONQUESTION = 3
-            mIQuestion = 3
-            MsgIcon_Question = 3
-            MsgQuestion = 3
-            Msg_Query = 3
-            MSG_QUESTION = 3
         End Enum
 
         ''' <summary>The set of buttons shown. Spellings with one meaning share one value.</summary>
