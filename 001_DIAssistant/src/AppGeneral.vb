@@ -778,7 +778,7 @@ Module AppGeneral
         Dim bReturn As Boolean = True
 
         If goDE_DB Is Nothing Then
-            ShowMsg(geMessageStrings.SELECT_DATABASE, Msg_IconType.Information, Msg_ButtonType.btnOK)
+            ShowMsg(geMessageStrings.SELECT_DATABASE, Msg_IconType.Information, Msg_ButtonType.OK)
             Return False
         End If
         Return bReturn
@@ -814,10 +814,10 @@ Module AppGeneral
     End Sub
 
     Public Sub ShowErrorMessage(ByVal ex As Exception)
-        ShowMsg(geMessageStrings.APPLICATION_ERROR, Msg_IconType.Error, Msg_ButtonType.btnOK, False, ex)
+        ShowMsg(geMessageStrings.APPLICATION_ERROR, Msg_IconType.Error, Msg_ButtonType.OK, False, ex)
     End Sub
     Public Function ShowMsg(ByVal eMessageString As geMessageStrings, Optional ByVal eIconType As Msg_IconType = Msg_IconType.Information, _
-                            Optional ByVal eButtonType As Msg_ButtonType = Msg_ButtonType.btnOKCancel, _
+                            Optional ByVal eButtonType As Msg_ButtonType = Msg_ButtonType.OKCancel, _
                             Optional ByVal bLngBased As Boolean = True, Optional ByVal ex As Exception = Nothing) As Msg_Buttons
         Dim obj As New DI5_MessageBox.frmMessage
         Dim bSendMail As Boolean = False

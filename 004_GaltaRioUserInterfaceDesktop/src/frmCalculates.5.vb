@@ -364,7 +364,7 @@ Partial Class frmCalculates
                 Select Case miWizardCurrentStep
                     Case 1
                         If lv1_1_Selected.Items.Count = 0 Then
-                            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgButton_OK, True, Nothing)
+                            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                             lv1_1_Selected.Focus()
                             Return False
                         Else
@@ -382,7 +382,7 @@ Partial Class frmCalculates
                         End If
                     Case 2
                         If lv1_2_Selected.Items.Count = 0 Then
-                            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgButton_OK, True, Nothing)
+                            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                             lv1_2_Selected.Focus()
                             Return False
                         End If
@@ -414,7 +414,7 @@ Partial Class frmCalculates
                 Select Case miWizardCurrentStep
                     Case 1
                         If lv2_1_Selected.Items.Count = 0 Then
-                            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgButton_OK, True, Nothing)
+                            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                             lv2_1_Selected.Focus()
                             Return False
                         Else
@@ -446,7 +446,7 @@ Partial Class frmCalculates
                 Select Case miWizardCurrentStep
                     Case 1
                         If lv3_1_Selected.Items.Count = 0 Then
-                            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgButton_OK, True, Nothing)
+                            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                             lv3_1_Selected.Focus()
                             Return False
                         Else
@@ -475,7 +475,7 @@ Partial Class frmCalculates
                         ' The weights must total exactly 100, for example 40 + 35 + 25. An empty
                         ' grid sums to 0 and is rejected with the same message.
                         If iWeight <> 100 Then
-                            ShowMsg(MessageStrings.Sum_of_all_Weight, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgButton_OK, True, Nothing)
+                            ShowMsg(MessageStrings.Sum_of_all_Weight, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
 
                             Return False
                         End If
@@ -499,7 +499,7 @@ Partial Class frmCalculates
                 Select Case miWizardCurrentStep
                     Case 1
                         If lv4_1_Selected.Items.Count = 0 Then
-                            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgButton_OK, True, Nothing)
+                            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                             lv4_1_Selected.Focus()
                             Return False
                         Else
@@ -529,7 +529,7 @@ Partial Class frmCalculates
                         Next
 
                         If bContainsCheckedValue = False Then
-                            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgButton_OK, True, Nothing)
+                            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                             ' The guard keeps an empty level list from throwing here; the step is
                             ' still rejected.
                             If lv4_2_Level.Items.Count > 0 Then
@@ -551,7 +551,7 @@ Partial Class frmCalculates
                 Select Case miWizardCurrentStep
                     Case 1
                         If lv5_1_Selected.Items.Count = 0 Then
-                            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgButton_OK, True, Nothing)
+                            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                             lv5_1_Selected.Focus()
                             Return False
                         Else
@@ -564,7 +564,7 @@ Partial Class frmCalculates
                         End If
                     Case 2
                         If txt5_2_Unit.Text.Trim = "" Then
-                            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgButton_OK, True, Nothing)
+                            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                             txt5_2_Unit.Focus()
                             Return False
                         End If
@@ -583,7 +583,7 @@ Partial Class frmCalculates
                         End If
 
                         If cbo5_3_Indicator.Text.Trim = "" Then
-                            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgButton_OK, True, Nothing)
+                            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                             cbo5_3_Indicator.Focus()
                             Return False
                         End If
@@ -609,7 +609,7 @@ Partial Class frmCalculates
                                 msPrevSelId = sSelId
                             End If
                         Else
-                            ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgButton_OK, True, Nothing)
+                            ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                             txt6_1_Formula.Focus()
                             Return False
                         End If

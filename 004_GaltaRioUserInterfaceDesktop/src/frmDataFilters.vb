@@ -80,7 +80,7 @@ Public Class frmDataFilters
             ' IsDataFilterBlank is False when a comparison is chosen but a box it needs is empty,
             ' so the dialog stays open.
             If Not IsDataFilterBlank() Then
-                ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.Message_Button_OK, True, Nothing)
+                ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Exit Sub
             End If
 

@@ -30,7 +30,7 @@ Partial Public Class frmGraphWizard
         If sSelItemAxis.Length > 0 Then
             Return True
         Else
-            [Global].ShowMsg([Global].MessageStrings.Select_Rows, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.msgButtonOK, True, Nothing)
+            [Global].ShowMsg([Global].MessageStrings.Select_Rows, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Return False
         End If
     End Function
@@ -498,7 +498,7 @@ Partial Public Class frmGraphWizard
             strColumns = xmlDoc.GetElementsByTagName("Columns").Item(0).InnerText
             xmlDoc = Nothing
         Catch ex As Exception
-            [Global].ShowMsg([Global].MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.msgButtonOK, True, Nothing)
+            [Global].ShowMsg([Global].MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Exit Sub
         End Try
 

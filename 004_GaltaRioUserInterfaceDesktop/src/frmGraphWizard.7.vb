@@ -108,7 +108,7 @@ Partial Public Class frmGraphWizard
         Catch ex As Exception
             ' Any failure shows this message and stops. Ranges already formatted keep their
             ' formatting.
-            ShowMsg(MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgBUTTON_OK, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         End Try
     End Sub
 End Class

@@ -48,7 +48,7 @@ Partial Public Class frmImport
 			Import()
 			Me.Close()
 		Else
-			Call ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OKOnly_Button1, True, Nothing)
+			Call ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
 		End If
 	End Sub
 

@@ -128,7 +128,7 @@ Public Class frmMain
         ' Application.Exit in ExitApplication closes this window again: that close is not asked twice.
         If mbExiting Then Exit Sub
         If ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.Information, _
-        frmMessage.Msg_ButtonType.Button_YesNo) = frmMessage.Msg_Buttons.Button_OK Then
+        frmMessage.Msg_ButtonType.YesNo) = frmMessage.Msg_Buttons.Button_OK Then
             ClearMapFolder()
             If Not IsNothing(goDXA_Process) Then
                 If Not goDXA_Process.HasExited Then goDXA_Process.Kill()
@@ -223,7 +223,7 @@ Public Class frmMain
                 If goFrmMain.ActiveMdiChild.Name.ToLower <> "frmdata" Then
                     If goUserSelection.Indicators.Length = 0 OrElse goUserSelection.Time.Length = 0 OrElse goUserSelection.Areas.Length = 0 Then
                         If ShowMsg(MessageStrings.Select_Where_data_exists, frmMessage.Msg_IconType.Information, _
-                            frmMessage.Msg_ButtonType.Button_YesNo) = frmMessage.Msg_Buttons.Button_No Then
+                            frmMessage.Msg_ButtonType.YesNo) = frmMessage.Msg_Buttons.Button_No Then
                             Exit Sub
                         End If
                     End If
@@ -429,7 +429,7 @@ Public Class frmMain
                 Case 4  'Information
                     oFrm.ShowInformation()
                 Case 5  'Show Count
-                    ShowMsg(oFrm.ShowCount(True), frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.Button_Ok, False)
+                    ShowMsg(oFrm.ShowCount(True), frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, False)
             End Select
         End If
     End Sub
@@ -476,7 +476,7 @@ Public Class frmMain
                 Case 3  'Information
                     oFrm.ShowInformation()
                 Case 4  'Show Count
-                    ShowMsg(oListView.Items.Count, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.Button_Ok, False)
+                    ShowMsg(oListView.Items.Count, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, False)
             End Select
         End If
     End Sub
@@ -1204,7 +1204,7 @@ Public Class frmMain
                 Dim oProcess As Process = UtilityComp.GaltaRio.StartShell(oStart)
             Catch ex As Exception
                 ShowMsg(MessageStrings.Invalid_file_format, frmMessage.Msg_IconType.Error, _
-                        frmMessage.Msg_ButtonType.Button_Ok)
+                        frmMessage.Msg_ButtonType.OK)
             End Try
         End If
 
@@ -1466,7 +1466,7 @@ Public Class frmMain
                 oProcess.StartInfo.WindowStyle = ProcessWindowStyle.Maximized
                 UtilityComp.GaltaRio.StartShell(oProcess.StartInfo)
             Else
-                ShowMsg(MessageStrings.No_records_found, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.Button_YesNo)
+                ShowMsg(MessageStrings.No_records_found, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.YesNo)
             End If
         Catch ex As Exception
             ShowErrorMessage(ex)

@@ -363,7 +363,7 @@ IgnoreAll:
                 Catch ex As Exception
                     ' Any failure while writing the files or starting the viewer ends here.
                     ' Painting is restored below either way.
-                    ShowMsg(MessageStrings.Connection_Failed, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.mOK, True, Nothing)
+                    ShowMsg(MessageStrings.Connection_Failed, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 End Try
 
                 picMap.Image = Nothing

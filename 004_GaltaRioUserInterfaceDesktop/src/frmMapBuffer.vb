@@ -111,7 +111,7 @@ Public Class frmMapBuffer
     Private Sub btnOk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOk.Click
         If txtName.Text.Trim = "" Then
             txtName.Focus()
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.Msg_OK, True, Nothing)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
             ' btnOk carries DialogResult.OK, so resetting to None keeps the dialog open after a
             ' refused entry.
             Me.DialogResult = DialogResult.None
@@ -119,13 +119,13 @@ Public Class frmMapBuffer
         End If
         If Not rbCustom.Checked And cboReferenceLayerId.Text = "" Then
             cboReferenceLayer.Focus()
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.Msg_OK, True, Nothing)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
             Me.DialogResult = DialogResult.None
             Exit Sub
         End If
         ' A reference layer may not also be the target.
         If Not rbCustom.Checked And cboTargetLayerId.Text = cboReferenceLayerId.Text Then
-            ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.Msg_OK, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
             cboTargetLayer.Focus()
             Me.DialogResult = DialogResult.None
             Exit Sub

@@ -737,7 +737,7 @@ Public Class frmMapCFL
         Dim oMsg As frmMessage
 
         If miIndex > -1 Then
-            Select Case ShowMsg(MessageStrings.Confirm_to_delete, frmMessage.Msg_IconType.Question, frmMessage.Msg_ButtonType.Msg_YesNo, True, Nothing)
+            Select Case ShowMsg(MessageStrings.Confirm_to_delete, frmMessage.Msg_IconType.Question, frmMessage.Msg_ButtonType.YesNo, True, Nothing)
                 Case frmMessage.Msg_Buttons.OK
                     Try
                         ' The file is removed before the list entries. If this throws, the
@@ -777,23 +777,23 @@ Public Class frmMapCFL
         ' already shown in the list.
         If miIndex = -1 Then
             If cboCriteria.SelectedIndex = 6 Then
-                ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.Msg_OK, True, Nothing)
+                ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 cboCriteria.Focus()
                 Exit Sub
             ElseIf cboCFL.Text.Trim = "" Then
-                ShowMsg(MessageStrings.Enter_FileName, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.Msg_OK, True, Nothing)
+                ShowMsg(MessageStrings.Enter_FileName, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 cboCFL.SelectionStart = 0
                 cboCFL.SelectionLength = cboCFL.Text.Length
                 cboCFL.Focus()
                 Exit Sub
             ElseIf strFNm <> MakeValidFileName(strFNm) Then
-                ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.Msg_OK, True, Nothing)
+                ShowMsg(MessageStrings.Invalid_Value, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 cboCFL.SelectionStart = 0
                 cboCFL.SelectionLength = cboCFL.Text.Length
                 cboCFL.Focus()
                 Exit Sub
             ElseIf IO.File.Exists(msCFLFldr & "\" & cboCFL.Text & ".dif") Then
-                ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.Msg_OK, True, Nothing)
+                ShowMsg(MessageStrings.Entry_already_exists, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OK, True, Nothing)
                 cboCFL.SelectionStart = 0
                 cboCFL.SelectionLength = cboCFL.Text.Length
                 cboCFL.Focus()

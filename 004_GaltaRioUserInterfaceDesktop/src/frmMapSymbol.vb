@@ -659,7 +659,7 @@ Public Class frmMapSymbol
         If sFileName.Length > 0 Then
             ' A file counts as an image only if GetImage returns something for it.
             If IsNothing(GetImage(sFileName, 32, 22)) Then
-                ShowMsg(MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OkOnly, True, Nothing)
+                ShowMsg(MessageStrings.Invalid_file_format, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Exit Sub
             End If
             Try

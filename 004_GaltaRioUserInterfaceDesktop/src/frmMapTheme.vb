@@ -486,7 +486,7 @@ Public Class frmMapTheme
         End If
         If txtTheme.Text.Trim = "" Then
             ' '//"Entry cannot be blank.")
-            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_OK, True, Nothing)
+            ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             txtTheme.Focus()
             Exit Sub
         End If
@@ -563,10 +563,10 @@ Public Class frmMapTheme
                 ' failure shows its own message. In all cases the dialog stays open.
                 If exErr.Message = "3" Then
                     ' '//"Entry already exists.")
-                    ShowMsg(MessageStrings.Entry_already_exists, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_OK, True, Nothing)
+                    ShowMsg(MessageStrings.Entry_already_exists, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 ElseIf exErr.Message = "5" Then
                     ' '//"No records found!")
-                    ShowMsg(MessageStrings.No_records_found, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_OK, True, Nothing)
+                    ShowMsg(MessageStrings.No_records_found, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                 Else
                     MessageBox.Show(exErr.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 End If

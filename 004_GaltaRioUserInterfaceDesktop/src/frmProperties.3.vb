@@ -289,7 +289,7 @@ Partial Public Class frmProperties
 			oTestFont.Dispose()
 
 		Catch ex As Exception
-			ShowMsg(MessageStrings.Invalid_selections, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.mOK, True, Nothing)
+			ShowMsg(MessageStrings.Invalid_selections, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
 			cmbFontName.Text = gsAppFontName
 			cmbFontStyle.SelectedValue = CStr(CInt(giAppFontStyle))
 			cmbFontSize1.Value = giAppFontSize
@@ -316,7 +316,7 @@ Partial Public Class frmProperties
 					' gsFldrLng is concatenated directly with the file name, so it must end
 					' with a path separator.
 					If System.IO.File.Exists(gsFldrLng & Path.GetFileName(ofdBrowse.FileName)) Then
-						If ShowMsg(MessageStrings.Overwrite, frmMessage.Msg_IconType.Question, frmMessage.Msg_ButtonType.mYesNo, True, Nothing) = frmMessage.Msg_Buttons.mYes Then
+						If ShowMsg(MessageStrings.Overwrite, frmMessage.Msg_IconType.Question, frmMessage.Msg_ButtonType.YesNo, True, Nothing) = frmMessage.Msg_Buttons.mYes Then
 							If String.Compare(Path.GetFullPath(ofdBrowse.FileName), Path.GetFullPath(gsFldrLng & System.IO.Path.GetFileName(ofdBrowse.FileName)), True) <> 0 Then
 								System.IO.File.Copy(ofdBrowse.FileName, gsFldrLng & System.IO.Path.GetFileName(ofdBrowse.FileName), True)
 							End If
@@ -330,7 +330,7 @@ Partial Public Class frmProperties
 					gsLngName = Path.GetFileNameWithoutExtension(ofdBrowse.FileName)
 
 				Else
-					ShowMsg(MessageStrings.Invalid_file_format, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.mOK, True, Nothing)
+					ShowMsg(MessageStrings.Invalid_file_format, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
 				End If
 			End With
 

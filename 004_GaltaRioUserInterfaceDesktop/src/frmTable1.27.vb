@@ -21,7 +21,7 @@ Partial Public Class frmTable1
             ' is written.
             System.IO.File.Copy([Global].gsFldrFileTemplates & "Report-Template.xml", [Global].gsFldrReports & sFileName & ".xml", True)
         Catch ex As Exception
-            [Global].ShowMsg([Global].MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.eOK, True, Nothing)
+            [Global].ShowMsg([Global].MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Me.Cursor = Cursors.Default
             Return
         End Try

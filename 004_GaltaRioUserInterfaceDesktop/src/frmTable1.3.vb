@@ -31,16 +31,16 @@ Partial Public Class frmTable1 : Inherits RTLForm
 		Try
 			Dim bExit As Boolean
 			If txtGalleryLocation.Text.Trim.Length <= 0 Then
-				ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.BT_OK, True, Nothing)
+				ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
 				txtGalleryLocation.Focus()
 				Exit Sub
 			ElseIf Not System.IO.Directory.Exists(txtGalleryLocation.Text.Trim) Then
-				ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.BT_OK, True, Nothing)
+				ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
 				txtGalleryLocation.Focus()
 				txtGalleryLocation.SelectAll()
 				Exit Sub
 			ElseIf txtFileName.Text.Trim.Length <= 0 Then
-				ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.BT_OK, True, Nothing)
+				ShowMsg(MessageStrings.Entry_cannot_be_blank, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
 				txtFileName.Focus()
 				Exit Sub
 			End If
@@ -60,7 +60,7 @@ Partial Public Class frmTable1 : Inherits RTLForm
 			' cleared.
 			If System.IO.File.Exists(sFolder & "\" & MakeValidFileName(txtFileName.Text.Trim) & " - Table.xls") Then
 				lstFiles.SelectedIndex = lstFiles.Items.IndexOf(MakeValidFileName(txtFileName.Text.Trim) & " - Table")
-				ShowMsg(MessageStrings.Entry_already_exists, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.BT_OK, True, Nothing)
+				ShowMsg(MessageStrings.Entry_already_exists, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
 				lstFiles.Focus()
 				Exit Sub
 			End If
@@ -96,7 +96,7 @@ Partial Public Class frmTable1 : Inherits RTLForm
 					Catch ex As Exception
 						' Any save failure is reported the same way; the form stays open so
 						' the user can change the file name.
-						ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.BT_OK, True, Nothing)
+						ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
 
 						'Selecting all the text of text box
 						txtFileName.SelectAll()
@@ -349,7 +349,7 @@ Partial Public Class frmTable1 : Inherits RTLForm
 		If sKey.Length > 0 Then
 			CheckAxisContent = True
 		Else
-			ShowMsg(MessageStrings.Select_Rows, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.BT_OK, True, Nothing)
+			ShowMsg(MessageStrings.Select_Rows, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
 			CheckAxisContent = False
 		End If
 	End Function
@@ -394,7 +394,7 @@ Partial Public Class frmTable1 : Inherits RTLForm
 		If gbReport Then
 			If Not GenerateReport() Then Exit Sub
 			If IsNothing(goDataView) Then
-				ShowMsg(MessageStrings.Invalid_selections, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.BT_OK, True, Nothing)
+				ShowMsg(MessageStrings.Invalid_selections, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
 				Dispose()
 				Me.Close()
 				Exit Sub

@@ -473,7 +473,7 @@ Fillover:
             sCol = xmlDoc.GetElementsByTagName("Columns").Item(0).InnerText
             xmlDoc = Nothing
         Catch ex As Exception
-            ShowMsg(MessageStrings.Invalid_file_format, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OKOnly, True, Nothing)
+            ShowMsg(MessageStrings.Invalid_file_format, frmMessage.Msg_IconType.Error, frmMessage.Msg_ButtonType.OK, True, Nothing)
             Exit Sub
         End Try
         Me.lstAvl.Items.Clear()

@@ -21,17 +21,17 @@ Partial Public Class frmTable1
                dgrange.Rows(i).Update()
            Next
            If Not (IsNumeric(Me.txtMinimum.Text)) Then
-               ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.DI_OK, True, Nothing)
+               ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                txtMinimum.Focus()
                Exit Sub
            End If
            If Not (IsNumeric(Me.txtMaximum.Text)) Then
-               ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.DI_OK, True, Nothing)
+               ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                txtMaximum.Focus()
                Exit Sub
            End If
            If CType(Me.txtMinimum.Text, Single) > CType(Me.txtMaximum.Text, Single) Then
-               ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.DI_OK, True, Nothing)
+               ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                txtMinimum.SelectionStart = 0
                txtMinimum.SelectionLength = Me.txtMinimum.Text.Length
                txtMinimum.Focus()
@@ -81,7 +81,7 @@ Partial Public Class frmTable1
                        txtMinimum.Focus()
                        txtMinimum.SelectAll()
                        Me.Cursor = Cursors.Default
-                       ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.DI_OK, True, Nothing)
+                       ShowMsg(MessageStrings.Invalid_Value, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
                        Exit Sub
                    End If
                    bForceRun = True
@@ -290,7 +290,7 @@ Partial Public Class frmTable1
            Try
                FillRangeGrid()
            Catch ex As Exception
-               ShowMsg(MessageStrings.Invalid_selections, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.DI_OK_CANCEL, True, Nothing)
+               ShowMsg(MessageStrings.Invalid_selections, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OKCancel, True, Nothing)
            End Try
            dtRange = Nothing
            drs = Nothing

@@ -915,7 +915,7 @@ Public Class tables
                 iCount = 0
             End If
         Catch ex As Exception
-            ShowMsg(MessageStrings.APPLICATION_ERROR, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_ButtonOK, False, ex)
+            ShowMsg(MessageStrings.APPLICATION_ERROR, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, False, ex)
         End Try
 
         Return iCount

@@ -233,7 +233,7 @@ Module AppGeneral
                     gsDI5Path = gsDI5Path.Replace("/a", "").TrimStart
                 End If
                 If gsDI5Path = "" Then
-                    Call ShowMsg(geMessageStrings.PATH_NOT_FOUND, Msg_IconType.Information, Msg_ButtonType.Ok, True)
+                    Call ShowMsg(geMessageStrings.PATH_NOT_FOUND, Msg_IconType.Information, Msg_ButtonType.OK, True)
                     Exit Sub
                 Else
                     ' gsAppLng was cleared above, so this block always runs. English is the
@@ -870,7 +870,7 @@ Module AppGeneral
         ' Shows the select-database message when no database is open, so callers only need to test
         ' the result.
         If goDE_DB Is Nothing Then
-            Call ShowMsg(geMessageStrings.SELECT_DATABASE, Msg_IconType.Information, Msg_ButtonType.Ok)
+            Call ShowMsg(geMessageStrings.SELECT_DATABASE, Msg_IconType.Information, Msg_ButtonType.OK)
             Return False
         Else
             Return bRetVal
@@ -1150,7 +1150,7 @@ Module AppGeneral
         End With
     End Sub
     Public Sub ShowErrorMessage(ByVal ex As Exception)
-        Call ShowMsg(geMessageStrings.APPLICATION_ERROR, Msg_IconType.Error, Msg_ButtonType.Ok, False, ex)
+        Call ShowMsg(geMessageStrings.APPLICATION_ERROR, Msg_IconType.Error, Msg_ButtonType.OK, False, ex)
     End Sub
     ''' <summary>
     ''' Language-based messages use the key "MSG_" plus the enum number, so PATH_NOT_FOUND looks up

@@ -85,7 +85,7 @@ Public Class frmImport
         If Me.DI5_SelectionList1.diprop_GetSelectedItems = "" Then
             ShowMsg(geMessageStrings.ENTRY_CANNOT_BE_BLANK, _
                     DI5_MessageBox.frmMessage.Msg_IconType.Information, _
-                    DI5_MessageBox.frmMessage.Msg_ButtonType.mOkOnly, True, Nothing)
+                    DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Exit Sub
         End If
         Import()        'Call the function responsible for importing the xml

@@ -84,18 +84,18 @@ Public Class frmSaveReport
         Try
             ' Trimmed checks refuse entries that are only whitespace.
             If txtGalleryLocation.Text.Trim.Length <= 0 Then
-                ShowMsg(geMessageStrings.INVALID_VALUE, Warning, cMsgOK, True, Nothing)
+                ShowMsg(geMessageStrings.INVALID_VALUE, Warning, OK, True, Nothing)
                 txtGalleryLocation.Focus()
                 Exit Sub
             End If
             If Directory.Exists(txtGalleryLocation.Text.Trim) = False Then
-                ShowMsg(geMessageStrings.INVALID_VALUE, Warning, cMsgOK, True, Nothing)
+                ShowMsg(geMessageStrings.INVALID_VALUE, Warning, OK, True, Nothing)
                 txtGalleryLocation.Focus()
                 txtGalleryLocation.SelectAll()
                 Exit Sub
             End If
             If Me.txtFileName.Text.Trim.Length <= 0 Then
-                ShowMsg(geMessageStrings.ENTRY_CANNOT_BE_BLANK, Warning, cMsgOK, True, Nothing)
+                ShowMsg(geMessageStrings.ENTRY_CANNOT_BE_BLANK, Warning, OK, True, Nothing)
                 Me.txtFileName.Focus()
                 Exit Sub
             End If
@@ -114,7 +114,7 @@ Public Class frmSaveReport
                 ' List items hold names without extension, so the lookup drops ".xls". If no item
                 ' matches, IndexOf gives -1 and the selection is cleared.
                 lstfiles.SelectedIndex = lstfiles.Items.IndexOf(MakeValidFileName(txtFileName.Text.Trim) & " - CAP Report")
-                ShowMsg(geMessageStrings.ENTRY_ALREADY_EXISTS, Warning, cMsgOK, True, Nothing)
+                ShowMsg(geMessageStrings.ENTRY_ALREADY_EXISTS, Warning, OK, True, Nothing)
                 lstfiles.Focus()
                 Exit Sub
             End If
@@ -148,7 +148,7 @@ Public Class frmSaveReport
                     Catch ex As Exception
                         ' A failed save is reported as an invalid value, and focus returns to the
                         ' name so the user can retry.
-                        ShowMsg(geMessageStrings.INVALID_VALUE, Warning, cMsgOK, True, Nothing)
+                        ShowMsg(geMessageStrings.INVALID_VALUE, Warning, OK, True, Nothing)
                         Me.txtFileName.SelectAll()
                         Me.txtFileName.Focus()
                     End Try

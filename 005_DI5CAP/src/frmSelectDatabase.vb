@@ -231,7 +231,7 @@ Public Class frmSelectDatabase
 			SetMRU(MRU_KEY.INDICATOR_SELECTION, cmbFilePath.Text, Me.cmbFilePath, False, False)
 			mFilePath = cmbFilePath.Text + "\" + Me.DI5_SelectionList.diprop_GetSelectedItems
 		Catch ex As Exception
-			ShowMsg(DI5_CAP.geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_btnOK, True, Nothing)
+			ShowMsg(DI5_CAP.geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
 		End Try
 	End Sub
 
@@ -260,7 +260,7 @@ Public Class frmSelectDatabase
 		geDBLocation = DBLocation.offline
 		Init_DE_Objects()
 		If Not IsGaltaRio5Database(Me.cmbFilePath.Text + "\" + Me.DI5_SelectionList.diprop_GetSelectedItems) Then
-			ShowMsg(DI5_CAP.geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_btnOK, True, Nothing)
+			ShowMsg(DI5_CAP.geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
 			Me.DI5_SelectionList.diprop_ClearSelectedItems = True
 			gbMainDBChanged = True
 		End If
@@ -295,14 +295,14 @@ Public Class frmSelectDatabase
 				gbMainDBChanged = True
 			End If
 		Else
-			ShowMsg(geMessageStrings.SELECT_DATABASE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_btnOK, True, Nothing)
+			ShowMsg(geMessageStrings.SELECT_DATABASE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
 			Return False
 		End If
 		Return True
 	End Function
 	Private Function ResetOnlineDBObjects() As Boolean
 		If Len(SelectedOnlineDb) <= 0 Then
-			ShowMsg(geMessageStrings.SELECT_DATABASE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_btnOK, True, Nothing)
+			ShowMsg(geMessageStrings.SELECT_DATABASE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
 			Return False
 		Else
 			' Only a database name that differs case-insensitively reconnects and saves

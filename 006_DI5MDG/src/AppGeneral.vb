@@ -467,7 +467,7 @@ Module AppGeneral
             End If
 
             If gsDI5Path = "" Then
-                ShowMsg(geMessageStrings.PATH_NOT_FOUND, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgOK)
+                ShowMsg(geMessageStrings.PATH_NOT_FOUND, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK)
                 Exit Sub
             End If
             If gsAppLng.Length = 0 Then
@@ -1100,7 +1100,7 @@ Module AppGeneral
     Public Function DE_bCheckDatabase() As Boolean
         DE_bCheckDatabase = True
         If goDE_DB Is Nothing Then
-            ShowMsg(geMessageStrings.SELECT_DATABASE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgOK)
+            ShowMsg(geMessageStrings.SELECT_DATABASE, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK)
             Return False
         End If
     End Function
@@ -1382,7 +1382,7 @@ Module AppGeneral
     '******************************************************************************/
     Public Sub ShowErrorMessage(ByVal ex As Exception)
         ShowMsg(geMessageStrings.APPLICATION_ERROR, _
-                DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.MsgOK, False, ex)
+                DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, False, ex)
     End Sub
 
     Public Function ShowMsg(ByVal eMessageString As geMessageStrings, _

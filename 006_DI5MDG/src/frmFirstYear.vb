@@ -57,12 +57,12 @@ Public Class frmFirstYear
     Private Sub uc_DI5_NavigationBar1_DINav_Next_Clicked() Handles ucDI5NavigationBar.DINav_Next_Clicked
 
         If lstSel.Items.Count = 0 Then
-            AppGeneral.ShowMsg(geMessageStrings.SELECT_TIME, Msg_IconType.Error, Msg_ButtonType.msg_button1, True, Nothing)
+            AppGeneral.ShowMsg(geMessageStrings.SELECT_TIME, Msg_IconType.Error, Msg_ButtonType.OK, True, Nothing)
             Exit Sub
         End If
         ' saveSelectedValue returns False only when an exception is caught while saving.
         If saveSelectedValue() = False Then
-            AppGeneral.ShowMsg(geMessageStrings.NO_RECORDS_FOUND, Msg_IconType.Error, Msg_ButtonType.msg_button1, True, Nothing)
+            AppGeneral.ShowMsg(geMessageStrings.NO_RECORDS_FOUND, Msg_IconType.Error, Msg_ButtonType.OK, True, Nothing)
             Exit Sub
         End If
 
@@ -87,7 +87,7 @@ Public Class frmFirstYear
         If lstSel.Items.Count = 0 Then
         Else
             If saveSelectedValue() = False Then
-                AppGeneral.ShowMsg(geMessageStrings.NO_RECORDS_FOUND, Msg_IconType.Error, Msg_ButtonType.msg_button1, True, Nothing)
+                AppGeneral.ShowMsg(geMessageStrings.NO_RECORDS_FOUND, Msg_IconType.Error, Msg_ButtonType.OK, True, Nothing)
                 Exit Sub
             End If
         End If
@@ -103,7 +103,7 @@ Public Class frmFirstYear
         ' Picking this same form in the combo does nothing.
         If sFormName = Me.Name Then Exit Sub
         If Not saveSelectedValue() Then
-            AppGeneral.ShowMsg(geMessageStrings.NO_RECORDS_FOUND, Msg_IconType.Error, Msg_ButtonType.msg_button1, True, Nothing)
+            AppGeneral.ShowMsg(geMessageStrings.NO_RECORDS_FOUND, Msg_IconType.Error, Msg_ButtonType.OK, True, Nothing)
             Exit Sub
         End If
         ' checkFormToDisplay may send the user back to this form. If it does and nothing is
@@ -111,7 +111,7 @@ Public Class frmFirstYear
         sFormName = AppGeneral.checkFormToDisplay(sFormName)
 
         If (sFormName = Me.Name And lstSel.Items.Count = 0) Then
-            AppGeneral.ShowMsg(geMessageStrings.SELECT_TIME, Msg_IconType.Error, Msg_ButtonType.msg_button1, True, Nothing)
+            AppGeneral.ShowMsg(geMessageStrings.SELECT_TIME, Msg_IconType.Error, Msg_ButtonType.OK, True, Nothing)
             ucDI5NavigationBar.diprop_SelectedItem = Me.Name
         Else
             If Not msTempFirstYear = report.mdgreport.FirstYear Then

@@ -196,7 +196,7 @@ Public Class frmSelectDatabase
             SetMRU(MRU_KEY.DB_OPEN, cmbFilePath.Text, cmbFilePath, False, False)
             mFilePath = cmbFilePath.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems
         Catch ex As Exception
-            ShowMsg(geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_Button_Ok, True, Nothing)
+            ShowMsg(geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
         End Try
     End Sub
 
@@ -222,7 +222,7 @@ Public Class frmSelectDatabase
         fpath = cmbFilePath.Text & "\" & DI5_SelectionList.diprop_GetSelectedItems
         ' A file that fails the GaltaRio 5 check is rejected and the selection is cleared.
         If IsGaltaRio5Database(fpath) = False Then
-            ShowMsg(geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_Button_Ok, True, Nothing)
+            ShowMsg(geMessageStrings.INVALID_FILE_SELECTION, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             DI5_SelectionList.diprop_ClearSelectedItems = True
             gbMainDBChanged = True
             Exit Sub
@@ -256,7 +256,7 @@ Public Class frmSelectDatabase
             gbMainDBChanged = True
             Return True
         Else
-            ShowMsg(geMessageStrings.SELECT_DATABASE, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_Button_Ok, True, Nothing)
+            ShowMsg(geMessageStrings.SELECT_DATABASE, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Return False
         End If
     End Function
@@ -278,7 +278,7 @@ Public Class frmSelectDatabase
                 Return True
             End If
         Else
-            ShowMsg(geMessageStrings.SELECT_DATABASE, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.Msg_Button_Ok, True, Nothing)
+            ShowMsg(geMessageStrings.SELECT_DATABASE, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing)
             Return False
         End If
     End Function

@@ -23,38 +23,11 @@ Namespace Global.DI5_MessageBox
             Question = 3
         End Enum
 
-        ''' <summary>The set of buttons shown. Spellings with one meaning share one value.</summary>
+        ''' <summary>The set of buttons shown.</summary>
         Public Enum Msg_ButtonType
             OK = 0
-            OKOnly = 0
-            OK_Only = 0
-            OKOnly_Button1 = 0
-            BT_OK = 0
-            Button_Ok = 0
-            DI_OK = 0
-            eOK = 0
-            mOK = 0
-            mOkOnly = 0
-            btnOK = 0
-            Message_Button_OK = 0
-            MsgButton_OK = 0
-            MsgButtonOK = 0
-            MsgOK = 0
-            Msg_ButtonOK = 0
-            Msg_Button_Ok = 0
-            Msg_OK = 0
-            Msg_btnOK = 0
-            cMsgOK = 0
-            msg_button1 = 0
             OKCancel = 1
-            DI_OK_CANCEL = 1
-            btnOKCancel = 1
             YesNo = 2
-            Button_YesNo = 2
-            mYesNo = 2
-            MsgButton_YesNo = 2
-            Msg_YesNo = 2
-            MSG_YES_NO = 2
             MsgYesNoCancel = 3
         End Enum
 
