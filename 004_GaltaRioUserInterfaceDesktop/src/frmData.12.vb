@@ -98,7 +98,7 @@ Partial Public Class frmData
                 ' before them. The reset inside runs only when the message returns OK, but the
                 ' method exits either way.
                 If (sDataNIDs.Length = 0) Then
-                    If ([Global].ShowMsg([Global].MessageStrings.No_records_found, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.ResultOK) Then
+                    If ([Global].ShowMsg([Global].MessageStrings.No_records_found, DI5_MessageBox.frmMessage.Msg_IconType.Warning, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Button1) Then
                         dgdata.ContextMenu = Nothing
                         ' Clone keeps the columns but no rows, so the grid stays laid out and
                         ' empty. DataSource must already be a DataTable for the cast.

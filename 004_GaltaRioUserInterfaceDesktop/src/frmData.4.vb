@@ -113,7 +113,7 @@ Partial Public Class frmData
         If IsNothing(vTempDataView) = True OrElse vTempDataView.Count = 0 Then
             dgdata.ContextMenu = Nothing
             dgdata.Select()
-            If ShowMsg(MessageStrings.No_records_found, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.OK Then
+            If ShowMsg(MessageStrings.No_records_found, DI5_MessageBox.frmMessage.Msg_IconType.Information, DI5_MessageBox.frmMessage.Msg_ButtonType.OK, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Button1 Then
                 ClearFilterAndDataNid(True, False)
             End If
         Else

@@ -180,7 +180,7 @@ Public Class frmGallery
         If trvFolders.SelectedNode.ImageIndex = eImageListIndexes.CLOSE_FOLDER Then Exit Sub
 
         'Check the user has selected to DELETE?
-        If ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.pbYes Then
+        If ShowMsg(MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Button1 Then
             sFileName = trvFolders.SelectedNode.Tag
 
             'Close any open workbooks (if this one is opened)

@@ -106,7 +106,7 @@ Public Class frmHome
         If Replace(CType(sender, Label).Name.ToLower, "lbl", "frm") = "frmdata" Then
             If goUserSelection.Indicators.Length = 0 OrElse goUserSelection.Time.Length = 0 OrElse goUserSelection.Areas.Length = 0 Then
                 ' OK on the warning cancels navigation; Cancel goes on to the data page anyway.
-                If ShowMsg(MessageStrings.Select_Where_data_exists, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OKCancel, True, Nothing) = frmMessage.Msg_Buttons.OK Then
+                If ShowMsg(MessageStrings.Select_Where_data_exists, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OKCancel, True, Nothing) = frmMessage.Msg_Buttons.Button1 Then
                     Exit Sub
                 End If
             End If
@@ -289,7 +289,7 @@ Public Class frmHome
                     'check if there's indicator selection in case of data
                     If goUserSelection.Indicators.Length = 0 OrElse goUserSelection.Time.Length = 0 OrElse goUserSelection.Areas.Length = 0 Then
                         ' As on the label path, OK cancels and Cancel still opens the data page.
-                        If ShowMsg(MessageStrings.Select_Where_data_exists, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OKCancel, True, Nothing) = frmMessage.Msg_Buttons.OK Then
+                        If ShowMsg(MessageStrings.Select_Where_data_exists, frmMessage.Msg_IconType.Warning, frmMessage.Msg_ButtonType.OKCancel, True, Nothing) = frmMessage.Msg_Buttons.Button1 Then
                             Exit Sub
                         End If
                     End If

@@ -128,7 +128,7 @@ Public Class frmMain
         ' Application.Exit in ExitApplication closes this window again: that close is not asked twice.
         If mbExiting Then Exit Sub
         If ShowMsg(MessageStrings.Confirm_to_exit, frmMessage.Msg_IconType.Information, _
-        frmMessage.Msg_ButtonType.YesNo) = frmMessage.Msg_Buttons.Button_OK Then
+        frmMessage.Msg_ButtonType.YesNo) = frmMessage.Msg_Buttons.Button1 Then
             ClearMapFolder()
             If Not IsNothing(goDXA_Process) Then
                 If Not goDXA_Process.HasExited Then goDXA_Process.Kill()
@@ -223,7 +223,7 @@ Public Class frmMain
                 If goFrmMain.ActiveMdiChild.Name.ToLower <> "frmdata" Then
                     If goUserSelection.Indicators.Length = 0 OrElse goUserSelection.Time.Length = 0 OrElse goUserSelection.Areas.Length = 0 Then
                         If ShowMsg(MessageStrings.Select_Where_data_exists, frmMessage.Msg_IconType.Information, _
-                            frmMessage.Msg_ButtonType.YesNo) = frmMessage.Msg_Buttons.Button_No Then
+                            frmMessage.Msg_ButtonType.YesNo) = frmMessage.Msg_Buttons.Button2 Then
                             Exit Sub
                         End If
                     End If

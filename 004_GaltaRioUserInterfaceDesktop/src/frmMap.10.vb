@@ -581,7 +581,7 @@ Partial Public Class frmMap
 	End Sub
 	Private Sub mnuDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDelete.Click
 		If me_ActiveLayerType = LayerType.CFL Then
-			If [Global].ShowMsg([Global].MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Yes Then
+			If [Global].ShowMsg([Global].MessageStrings.Confirm_to_delete, DI5_MessageBox.frmMessage.Msg_IconType.Question, DI5_MessageBox.frmMessage.Msg_ButtonType.YesNo, True, Nothing) = DI5_MessageBox.frmMessage.Msg_Buttons.Button1 Then
 				Try
 					' If the file delete throws, RemoveAt is skipped and the layer stays in
 					' the list; the exception is dropped.

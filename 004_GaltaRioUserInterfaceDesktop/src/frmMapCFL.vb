@@ -738,7 +738,7 @@ Public Class frmMapCFL
 
         If miIndex > -1 Then
             Select Case ShowMsg(MessageStrings.Confirm_to_delete, frmMessage.Msg_IconType.Question, frmMessage.Msg_ButtonType.YesNo, True, Nothing)
-                Case frmMessage.Msg_Buttons.OK
+                Case frmMessage.Msg_Buttons.Button1
                     Try
                         ' The file is removed before the list entries. If this throws, the
                         ' collection and list are left as they were.

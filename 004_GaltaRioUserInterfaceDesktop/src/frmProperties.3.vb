@@ -316,7 +316,7 @@ Partial Public Class frmProperties
 					' gsFldrLng is concatenated directly with the file name, so it must end
 					' with a path separator.
 					If System.IO.File.Exists(gsFldrLng & Path.GetFileName(ofdBrowse.FileName)) Then
-						If ShowMsg(MessageStrings.Overwrite, frmMessage.Msg_IconType.Question, frmMessage.Msg_ButtonType.YesNo, True, Nothing) = frmMessage.Msg_Buttons.mYes Then
+						If ShowMsg(MessageStrings.Overwrite, frmMessage.Msg_IconType.Question, frmMessage.Msg_ButtonType.YesNo, True, Nothing) = frmMessage.Msg_Buttons.Button1 Then
 							If String.Compare(Path.GetFullPath(ofdBrowse.FileName), Path.GetFullPath(gsFldrLng & System.IO.Path.GetFileName(ofdBrowse.FileName)), True) <> 0 Then
 								System.IO.File.Copy(ofdBrowse.FileName, gsFldrLng & System.IO.Path.GetFileName(ofdBrowse.FileName), True)
 							End If

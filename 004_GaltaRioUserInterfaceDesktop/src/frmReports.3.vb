@@ -41,7 +41,7 @@ Partial Public Class frmReports
                             ' The file is copied under its own name, so a definition with the
                             ' same name is replaced only after the user agrees.
                             If File.Exists([Global].gsFldrReports & Path.GetFileName(.FileName)) Then
-                                If [Global].ShowMsg([Global].MessageStrings.Overwrite, Msg_IconType.Question, Msg_ButtonType.YesNo, True, Nothing) = Msg_Buttons.btnYes Then
+                                If [Global].ShowMsg([Global].MessageStrings.Overwrite, Msg_IconType.Question, Msg_ButtonType.YesNo, True, Nothing) = Msg_Buttons.Button1 Then
                                     If String.Compare(Path.GetFullPath(.FileName), Path.GetFullPath([Global].gsFldrReports & Path.GetFileName(.FileName)), True) <> 0 Then
                                         File.Copy(.FileName, [Global].gsFldrReports & Path.GetFileName(.FileName), True)
                                     End If
@@ -70,7 +70,7 @@ Partial Public Class frmReports
                     ' nothing is copied.
                     If .SelectedPath.Length > 0 Then
                         If File.Exists(.SelectedPath & "\" & lstReports.SelectedItem & ".xml") Then
-                            If [Global].ShowMsg([Global].MessageStrings.Overwrite, Msg_IconType.Question, Msg_ButtonType.YesNo, True, Nothing) = Msg_Buttons.btnYes Then
+                            If [Global].ShowMsg([Global].MessageStrings.Overwrite, Msg_IconType.Question, Msg_ButtonType.YesNo, True, Nothing) = Msg_Buttons.Button1 Then
                                 If String.Compare(Path.GetFullPath([Global].gsFldrReports & lstReports.SelectedItem & ".xml"), Path.GetFullPath(.SelectedPath & "\" & lstReports.SelectedItem & ".xml"), True) <> 0 Then
                                     File.Copy([Global].gsFldrReports & lstReports.SelectedItem & ".xml", .SelectedPath & "\" & lstReports.SelectedItem & ".xml", True)
                                 End If
@@ -84,7 +84,7 @@ Partial Public Class frmReports
                 If RtlTCReports.SelectedIndex = 0 Then
                     If lstReports.SelectedItems.Count = 0 Then Exit Sub
 
-                    If [Global].ShowMsg([Global].MessageStrings.Confirm_to_delete, Msg_IconType.Question, Msg_ButtonType.YesNo, True, Nothing) = Msg_Buttons.btnYes Then
+                    If [Global].ShowMsg([Global].MessageStrings.Confirm_to_delete, Msg_IconType.Question, Msg_ButtonType.YesNo, True, Nothing) = Msg_Buttons.Button1 Then
                         ' The list is refilled even if the file was already gone, so stale
                         ' entries drop out.
                         If File.Exists([Global].gsFldrReports & lstReports.SelectedItem & ".xml") Then File.Delete([Global].gsFldrReports & lstReports.SelectedItem & ".xml")

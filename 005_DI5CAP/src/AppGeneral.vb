@@ -620,7 +620,7 @@ Module AppGeneral
             End If
             Return True
         Else
-            If ShowMsg(geMessageStrings.CONFIRM_TO_EXIT, Msg_IconType.Question, Msg_ButtonType.YesNo) = Msg_Buttons.Yes Then
+            If ShowMsg(geMessageStrings.CONFIRM_TO_EXIT, Msg_IconType.Question, Msg_ButtonType.YesNo) = Msg_Buttons.Button1 Then
                 goFrmMain.Cursor = Cursors.WaitCursor
                 If moExcel IsNot Nothing Then
                     moExcel.Close()

@@ -885,7 +885,7 @@ Module AppGeneral
         If ShowMsg(geMessageStrings.CONFIRM_TO_EXIT, _
            DI5_MessageBox.frmMessage.Msg_IconType.Question, _
            DI5_MessageBox.frmMessage.Msg_ButtonType.MsgYesNoCancel _
-           ) = DI5_MessageBox.frmMessage.Msg_Buttons.MsgYes Then
+           ) = DI5_MessageBox.frmMessage.Msg_Buttons.Button1 Then
             goFrmMain.Cursor = System.Windows.Forms.Cursors.WaitCursor
             CloseObjects()
             Call ClearTempFolder()

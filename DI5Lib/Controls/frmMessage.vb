@@ -35,16 +35,7 @@ Namespace Global.DI5_MessageBox
         Public Enum Msg_Buttons
             None = 0
             Button1 = 1
-            OK = 1
-            Yes = 1
-            Button_OK = 1
-            ResultOK = 1
-            MsgYes = 1
-            btnYes = 1
-            mYes = 1
-            pbYes = 1
             Button2 = 2
-            Button_No = 2
             Button3 = 3
         End Enum
 #End Region

@@ -36,14 +36,14 @@ Public Class MessageBoxTests
     <Fact>
     Public Sub EachButtonReturnsItsPosition()
         Dim asCaptions() As String = Nothing
-        Assert.Equal(frmMessage.Msg_Buttons.Yes, Press(frmMessage.Msg_ButtonType.YesNo, "btn1", asCaptions))
+        Assert.Equal(frmMessage.Msg_Buttons.Button1, Press(frmMessage.Msg_ButtonType.YesNo, "btn1", asCaptions))
         Assert.Equal(New String() {"Oui", "Non"}, asCaptions)
-        Assert.Equal(frmMessage.Msg_Buttons.Button_No, Press(frmMessage.Msg_ButtonType.YesNo, "btn2", asCaptions))
-        Assert.Equal(frmMessage.Msg_Buttons.OK, Press(frmMessage.Msg_ButtonType.OKCancel, "btn1", asCaptions))
+        Assert.Equal(frmMessage.Msg_Buttons.Button2, Press(frmMessage.Msg_ButtonType.YesNo, "btn2", asCaptions))
+        Assert.Equal(frmMessage.Msg_Buttons.Button1, Press(frmMessage.Msg_ButtonType.OKCancel, "btn1", asCaptions))
         Assert.Equal(frmMessage.Msg_Buttons.Button2, Press(frmMessage.Msg_ButtonType.OKCancel, "btn2", asCaptions))
         Assert.Equal(frmMessage.Msg_Buttons.Button3, Press(frmMessage.Msg_ButtonType.MsgYesNoCancel, "btn3", asCaptions))
         Assert.Equal(New String() {"Oui", "Non", "Cancel"}, asCaptions)
-        Assert.Equal(frmMessage.Msg_Buttons.ResultOK, Press(frmMessage.Msg_ButtonType.OK, "btn1", asCaptions))
+        Assert.Equal(frmMessage.Msg_Buttons.Button1, Press(frmMessage.Msg_ButtonType.OK, "btn1", asCaptions))
         Assert.Equal(New String() {"OK"}, asCaptions)
     End Sub
 
