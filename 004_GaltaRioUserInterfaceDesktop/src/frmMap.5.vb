@@ -504,7 +504,7 @@ Partial Public Class frmMap
                    ' Templates are stored as "<name>.pref" in the stock Map folder. An existing
                    ' name is refused, not overwritten.
                    If System.IO.File.Exists(gsFldrStock & "Map\" & .sFileName & ".pref") Then
-                       ShowMsg(MessageStrings.Entry_already_exists, CType(4, DI5_MessageBox.frmMessage.Msg_IconType), CType(1, DI5_MessageBox.frmMessage.Msg_ButtonType), True, Nothing)
+                       ShowMsg(MessageStrings.Entry_already_exists, CType(4, DI5_MessageBox.frmMessage.Msg_IconType), DI5_MessageBox.frmMessage.Msg_ButtonType.OKCancel, True, Nothing)
                    Else
                        SavePref(.sFileName)
                        SetFontItems()

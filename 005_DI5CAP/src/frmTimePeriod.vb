@@ -45,12 +45,12 @@ Public Class frmTimePeriod
     Private Sub uc_DI5_NavigationBar1_DINav_Next_Clicked() Handles ucDI5NavigationBar.DINav_Next_Clicked
         ' Moving forward requires at least one selected year.
         If lstSel.Items.Count = 0 Then
-            ShowMsg(geMessageStrings.SELECT_TIME, CType(1, DI5_MessageBox.frmMessage.Msg_IconType), CType(1, DI5_MessageBox.frmMessage.Msg_ButtonType), True, Nothing)
+            ShowMsg(geMessageStrings.SELECT_TIME, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OKCancel, True, Nothing)
             ucDI5NavigationBar.diprop_SelectedItem = Me.Name
             Return
         End If
         If SaveSelectedTimeperiods() = False Then
-            ShowMsg(geMessageStrings.NO_RECORDS_FOUND, CType(1, DI5_MessageBox.frmMessage.Msg_IconType), CType(1, DI5_MessageBox.frmMessage.Msg_ButtonType), True, Nothing)
+            ShowMsg(geMessageStrings.NO_RECORDS_FOUND, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OKCancel, True, Nothing)
             Return
         End If
         ' Marks the data as changed only if the saved years differ from the snapshot taken when
@@ -72,7 +72,7 @@ Public Class frmTimePeriod
         ' saved years.
         If lstSel.Items.Count <> 0 Then
             If SaveSelectedTimeperiods() = False Then
-                ShowMsg(geMessageStrings.NO_RECORDS_FOUND, CType(1, DI5_MessageBox.frmMessage.Msg_IconType), CType(1, DI5_MessageBox.frmMessage.Msg_ButtonType), True, Nothing)
+                ShowMsg(geMessageStrings.NO_RECORDS_FOUND, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OKCancel, True, Nothing)
                 Return
             End If
         End If
@@ -89,13 +89,13 @@ Public Class frmTimePeriod
             ' An empty selected list makes this save return False, so navigation stops here with
             ' NO_RECORDS_FOUND.
             If SaveSelectedTimeperiods() = False Then
-                ShowMsg(geMessageStrings.NO_RECORDS_FOUND, CType(1, DI5_MessageBox.frmMessage.Msg_IconType), CType(1, DI5_MessageBox.frmMessage.Msg_ButtonType), True, Nothing)
+                ShowMsg(geMessageStrings.NO_RECORDS_FOUND, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OKCancel, True, Nothing)
                 Return
             End If
             sForm = checkFormToDisplay(sFormName)
 
             If sForm = Me.Name And lstSel.Items.Count = 0 Then
-                ShowMsg(geMessageStrings.SELECT_AREA, CType(1, DI5_MessageBox.frmMessage.Msg_IconType), CType(1, DI5_MessageBox.frmMessage.Msg_ButtonType), True, Nothing)
+                ShowMsg(geMessageStrings.SELECT_AREA, DI5_MessageBox.frmMessage.Msg_IconType.Error, DI5_MessageBox.frmMessage.Msg_ButtonType.OKCancel, True, Nothing)
                 ucDI5NavigationBar.diprop_SelectedItem = Me.Name
                 Exit Sub
             End If
