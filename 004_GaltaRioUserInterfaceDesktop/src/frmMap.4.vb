@@ -33,10 +33,10 @@ Partial Public Class frmMap
             .ShowCellToolTips = False
         End With
 
-        ' Point and Size columns are only offered for GeoRelatedColor themes, and only when the
+        ' Point and Size columns are only offered for Color themes, and only when the
         ' map has at least one point layer.
         Dim lb_ContainsPointLayer As Boolean
-        If _Theme.Type = Mapping.ThemeType.GeoRelatedColor AndAlso Not IsNothing(mo_Map) Then
+        If _Theme.Type = Mapping.ThemeType.Color AndAlso Not IsNothing(mo_Map) Then
             For Each lo_Layer As Mapping.Layer In mo_Map.Layers
                 If lo_Layer.LayerType = Mapping.ShapeType.Point Then
                     lb_ContainsPointLayer = True : Exit For
@@ -54,15 +54,15 @@ Partial Public Class frmMap
         ' Polygon themes add a Polygon column, and a point layer adds Point and Size.
         Dim li_ColTotal As Integer
         Select Case _Theme.Type
-            Case Galtario.Userinterface.Mapping.ThemeType.GeoRelatedColor
+            Case Galtario.Userinterface.Mapping.ThemeType.Color
                 If lb_ContainsPointLayer Then
                     li_ColTotal = 4 + li_ColCount + 2
                 Else
                     li_ColTotal = 4 + li_ColCount
                 End If
-            Case Galtario.Userinterface.Mapping.ThemeType.GeoRelatedColorPolygon : li_ColTotal = 5 + li_ColCount
-            Case Galtario.Userinterface.Mapping.ThemeType.SymbolTheme : li_ColTotal = 4 + li_ColCount
-            Case Galtario.Userinterface.Mapping.ThemeType.LabelTheme : li_ColTotal = 4 + li_ColCount
+            Case Galtario.Userinterface.Mapping.ThemeType.Hatch : li_ColTotal = 5 + li_ColCount
+            Case Galtario.Userinterface.Mapping.ThemeType.Symbol : li_ColTotal = 4 + li_ColCount
+            Case Galtario.Userinterface.Mapping.ThemeType.Label : li_ColTotal = 4 + li_ColCount
         End Select
 
         ' The Range column keeps 150 pixels plus any remainder, and the rest is shared equally.
@@ -156,11 +156,11 @@ Partial Public Class frmMap
             Dim lo_Column10 As New DataGridViewTextBoxColumn
             With lo_Column10
                 .Name = "Color"
-                If _Theme.Type = Mapping.ThemeType.GeoRelatedColor Or _Theme.Type = Mapping.ThemeType.GeoRelatedColorPolygon Then
+                If _Theme.Type = Mapping.ThemeType.Color Or _Theme.Type = Mapping.ThemeType.Hatch Then
                     .HeaderText = [Global].GetLngStringValue(lo_XMLD, "COLOR")
-                ElseIf _Theme.Type = Mapping.ThemeType.SymbolTheme Then
+                ElseIf _Theme.Type = Mapping.ThemeType.Symbol Then
                     .HeaderText = [Global].GetLngStringValue(lo_XMLD, "ADVMAP_SYMBOL")
-                ElseIf _Theme.Type = Mapping.ThemeType.LabelTheme Then
+                ElseIf _Theme.Type = Mapping.ThemeType.Label Then
                     .HeaderText = [Global].GetLngStringValue(lo_XMLD, "LABEL")
                 End If
                 .HeaderCell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
@@ -174,7 +174,7 @@ Partial Public Class frmMap
 
             dgvColorLegend.Columns.Add(lo_Column10)
         End If
-        If _Theme.Type = Mapping.ThemeType.GeoRelatedColorPolygon Then
+        If _Theme.Type = Mapping.ThemeType.Hatch Then
             Dim lo_ColumnPolygon As New DataGridViewTextBoxColumn
             With lo_ColumnPolygon
                 .Name = "Polygon"
@@ -579,7 +579,7 @@ Partial Public Class frmMap
             End If
 
             Select Case lo_Theme.Type
-            Case Galtario.Userinterface.Mapping.ThemeType.GeoRelatedColor, Galtario.Userinterface.Mapping.ThemeType.GeoRelatedColorPolygon
+            Case Galtario.Userinterface.Mapping.ThemeType.Color, Galtario.Userinterface.Mapping.ThemeType.Hatch
                 Select Case Me.dgvColorLegend.Columns.Item(e.ColumnIndex).Name
                     Case "Color"
                         ' In multi-legend mode the column's Tag is the key into MultiLegendCol.
@@ -628,7 +628,7 @@ Partial Public Class frmMap
                         Me.cboMarkerStyle.Focus()
 
                 End Select
-            Case Galtario.Userinterface.Mapping.ThemeType.SymbolTheme
+            Case Galtario.Userinterface.Mapping.ThemeType.Symbol
                 Select Case Me.dgvColorLegend.Columns.Item(e.ColumnIndex).Name
                     Case "Color"
                         If lo_Theme.MultiLegend Then
@@ -639,7 +639,7 @@ Partial Public Class frmMap
                         lfrmMapSymbol.Dispose()
                         lfrmMapSymbol = Nothing
                 End Select
-            Case Galtario.Userinterface.Mapping.ThemeType.LabelTheme
+            Case Galtario.Userinterface.Mapping.ThemeType.Label
                 Select Case Me.dgvColorLegend.Columns.Item(e.ColumnIndex).Name
                     Case "Color"
                         If lo_Theme.MultiLegend Then

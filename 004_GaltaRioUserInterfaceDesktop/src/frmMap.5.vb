@@ -458,10 +458,10 @@ Partial Public Class frmMap
                objFont = CType(.Item("5"), UserSettings.Settings).Font
                bColor = CType(.Item("5"), UserSettings.Settings).FontColor
                For Each x As Theme In mo_Map.Themes
-                   ' Label fonts are applied only when a UniqueValues theme exists. They then go
+                   ' Label fonts are applied only when a Color theme exists. They then go
                    ' to that theme, to every layer whose ShapeType is at or below Polyline, and
                    ' to each modified label on those layers.
-                   If x.Type = ThemeType.UniqueValues Then
+                   If x.Type = ThemeType.Color Then
                        x.LabelFont = objFont
                        x.LabelColor = bColor
                        For Each lyr As Layer In mo_Map.Layers

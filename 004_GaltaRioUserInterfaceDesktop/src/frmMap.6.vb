@@ -124,18 +124,18 @@ Partial Public Class frmMap
                 Case 1 : mo_Map.SubtitleFont = mo_Font
                 Case 2 : mo_Map.DisclaimerFont = mo_Font
                 Case 3
-                    ' Legend title fonts go only to ByAttribute and ByScale themes. Other theme
+                    ' Legend title fonts go only to Color and Hatch themes. Other theme
                     ' types keep their own.
                     For Each mo_Theme As Theme In mo_Map.Themes
                         Select Case mo_Theme.Type
-                            Case Galtario.Userinterface.Mapping.ThemeType.ByAttribute, Galtario.Userinterface.Mapping.ThemeType.ByScale
+                            Case Galtario.Userinterface.Mapping.ThemeType.Color, Galtario.Userinterface.Mapping.ThemeType.Hatch
                                 mo_Theme.LegendFont = mo_Font
                         End Select
                     Next
                 Case 4
                     For Each mo_Theme As Theme In mo_Map.Themes
                         Select Case mo_Theme.Type
-                            Case Galtario.Userinterface.Mapping.ThemeType.ByAttribute, Galtario.Userinterface.Mapping.ThemeType.ByScale
+                            Case Galtario.Userinterface.Mapping.ThemeType.Color, Galtario.Userinterface.Mapping.ThemeType.Hatch
                                 mo_Theme.LegendBodyFont = mo_Font
                         End Select
                     Next
@@ -143,9 +143,9 @@ Partial Public Class frmMap
                     Dim mo_Layer As Layer
                     Dim ln As CustomLabel
                     For Each mo_Theme As Theme In mo_Map.Themes
-                        ' The label font is stored only on ByAttribute themes. Layers of all six
+                        ' The label font is stored only on Color themes. Layers of all six
                         ' point, polyline and polygon types, including ZM, also receive it.
-                        If mo_Theme.Type = Galtario.Userinterface.Mapping.ThemeType.ByAttribute Then mo_Theme.LabelFont = mo_Font
+                        If mo_Theme.Type = Galtario.Userinterface.Mapping.ThemeType.Color Then mo_Theme.LabelFont = mo_Font
                     Next
 
                         For Each mo_Layer In Me.mo_Map.Layers
@@ -196,7 +196,7 @@ Partial Public Class frmMap
                     Dim mo_Layer As Layer
                     Dim ln As CustomLabel
                     For Each mo_Theme As Theme In Me.mo_Map.Themes
-                        If mo_Theme.Type = Galtario.Userinterface.Mapping.ThemeType.ByAttribute Then
+                        If mo_Theme.Type = Galtario.Userinterface.Mapping.ThemeType.Color Then
                             mo_Theme.LabelColor = ClrDlg.Color
                         End If
                     Next

@@ -309,7 +309,7 @@ IgnoreAll:
                 ' The first visible area theme names the image layer. If there is none,
                 ' sMapName stays Nothing and the Name element is written empty.
                 For Each oMapTheme As Theme In mo_Map.Themes
-                    If oMapTheme.Type = ThemeType.Area And oMapTheme.Visible = True Then
+                    If oMapTheme.Type = ThemeType.Color And oMapTheme.Visible = True Then
                         sMapName = oMapTheme.Name
                         Exit For
                     End If

@@ -68,7 +68,7 @@ Partial Public Class frmMap
             oLblTheme = New Label
             oPnlLeg = New RTLPanel
             oPnlLeg.Mirrored = gbRTL
-            If oTheme.Type = Galtario.Userinterface.Mapping.ThemeType.Choropleth Then
+            If oTheme.Type = Galtario.Userinterface.Mapping.ThemeType.Color Then
                 ' Each RadioButton sits in its own theme panel, so WinForms' automatic grouping
                 ' does not uncheck the toggles of other themes.
                 oChkTheme = New RadioButton
@@ -115,13 +115,13 @@ Partial Public Class frmMap
 
 
             Select Case oTheme.Type
-                Case Galtario.Userinterface.Mapping.ThemeType.Choropleth, Galtario.Userinterface.Mapping.ThemeType.HatchTheme, Galtario.Userinterface.Mapping.ThemeType.SymbolTheme, Galtario.Userinterface.Mapping.ThemeType.LabelTheme
+                Case Galtario.Userinterface.Mapping.ThemeType.Color, Galtario.Userinterface.Mapping.ThemeType.Hatch, Galtario.Userinterface.Mapping.ThemeType.Symbol, Galtario.Userinterface.Mapping.ThemeType.Label
 
                     ' Each row is 15 px, with one row for the legend title plus one per legend
                     ' entry and a 2 px margin. For example, 4 legends give (4 + 1) * 15 + 2 = 77.
                     oPnlLeg.Height = ((oTheme.Legends.Count + 1) * 15) + defaultMargin
 
-                    If oTheme.Type = Galtario.Userinterface.Mapping.ThemeType.Choropleth Or oTheme.Type = Galtario.Userinterface.Mapping.ThemeType.HatchTheme Then
+                    If oTheme.Type = Galtario.Userinterface.Mapping.ThemeType.Color Or oTheme.Type = Galtario.Userinterface.Mapping.ThemeType.Hatch Then
                         ' Adds room for the border editor row, which only colour and hatch themes
                         ' get. 4 legends give 77 + 30 = 107.
                         oPnlLeg.Height = oPnlLeg.Height + 30
@@ -155,12 +155,12 @@ Partial Public Class frmMap
                     End If
 
                     Select Case oTheme.Type
-                        Case Galtario.Userinterface.Mapping.ThemeType.Choropleth, Galtario.Userinterface.Mapping.ThemeType.HatchTheme
-                            If oTheme.Type = Galtario.Userinterface.Mapping.ThemeType.Choropleth Then
+                        Case Galtario.Userinterface.Mapping.ThemeType.Color, Galtario.Userinterface.Mapping.ThemeType.Hatch
+                            If oTheme.Type = Galtario.Userinterface.Mapping.ThemeType.Color Then
                                 ' gsFldrMapImages must end with a path separator. Image.FromFile
                                 ' throws FileNotFoundException if the icon file is absent.
                                 oBtnTheme.BackgroundImage = Image.FromFile(gsFldrMapImages & "Theme" & "/Color.png")
-                            ElseIf oTheme.Type = Galtario.Userinterface.Mapping.ThemeType.HatchTheme Then
+                            ElseIf oTheme.Type = Galtario.Userinterface.Mapping.ThemeType.Hatch Then
                                 oBtnTheme.BackgroundImage = Image.FromFile(gsFldrMapImages & "Theme" & "/Hatch.png")
                             End If
                             ' Places the border row below the last legend row. With 4 legends the
@@ -237,9 +237,9 @@ Partial Public Class frmMap
                             End With
                             oPnlLeg.Controls.Add(nudBddrSize)
 
-                        Case Galtario.Userinterface.Mapping.ThemeType.SymbolTheme
+                        Case Galtario.Userinterface.Mapping.ThemeType.Symbol
                             oBtnTheme.BackgroundImage = Image.FromFile(gsFldrMapImages & "Theme" & "/Symbol.png")
-                        Case Galtario.Userinterface.Mapping.ThemeType.LabelTheme
+                        Case Galtario.Userinterface.Mapping.ThemeType.Label
                             oBtnTheme.BackgroundImage = Image.FromFile(gsFldrMapImages & "Theme" & "/Label.png")
                     End Select
 
@@ -283,7 +283,7 @@ Partial Public Class frmMap
                     oPnlLeg.Controls.Add(oLblLegendName)
                     oBtnTheme.BackgroundImage = Image.FromFile(gsFldrMapImages & "Theme" & "/DotDensity.png")
 
-                Case Galtario.Userinterface.Mapping.ThemeType.ChartTheme
+                Case Galtario.Userinterface.Mapping.ThemeType.Chart
                     iCount = 0
                     ' The first pass counts visible subgroups to size the panel. The second pass
                     ' lays out the rows and reuses iCount as the row counter.
@@ -398,7 +398,7 @@ Partial Public Class frmMap
             'Set for Remove_BRK_LEG
             oLblColor.Name = "lblColor" & j & IIf(_MultiLegendKey = "", "", ":" & _MultiLegendKey)
 
-            If _ThemeType = Galtario.Userinterface.Mapping.ThemeType.HatchTheme Then
+            If _ThemeType = Galtario.Userinterface.Mapping.ThemeType.Hatch Then
 
                 ' FillStyle is used as the HatchStyle, and a transparent background lets the label
                 ' behind show through.
@@ -414,7 +414,7 @@ Partial Public Class frmMap
                 Using oStreamImg As Image = Image.FromStream(memStream)
                     oLblColor.Image = New Bitmap(oStreamImg)
                 End Using
-            ElseIf _ThemeType = Galtario.Userinterface.Mapping.ThemeType.SymbolTheme Then
+            ElseIf _ThemeType = Galtario.Userinterface.Mapping.ThemeType.Symbol Then
                 g.Clear(Color.Transparent)
                 ' Falls back to drawing the marker character when no symbol image is set or the
                 ' file does not exist.
@@ -433,9 +433,9 @@ Partial Public Class frmMap
                 Using oStreamImg As Image = Image.FromStream(memStream)
                     oLblColor.Image = New Bitmap(oStreamImg)
                 End Using
-            ElseIf _ThemeType = Galtario.Userinterface.Mapping.ThemeType.LabelTheme Then
+            ElseIf _ThemeType = Galtario.Userinterface.Mapping.ThemeType.Label Then
                 oLblColor.BackColor = oLeg.Color
-            ElseIf _ThemeType = Galtario.Userinterface.Mapping.ThemeType.Choropleth Then
+            ElseIf _ThemeType = Galtario.Userinterface.Mapping.ThemeType.Color Then
                 oLblColor.BackColor = oLeg.Color
             End If
 

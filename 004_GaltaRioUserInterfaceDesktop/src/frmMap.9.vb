@@ -17,7 +17,7 @@ Partial Public Class frmMap
 
     ''' <summary>
     ''' One handler for the whole theme legend, dispatched on the sender's type name. Check boxes
-    ''' toggle a theme, radio buttons pick the shown Normal theme and panels toggle selection.
+    ''' toggle a theme, radio buttons pick the shown Color theme and panels toggle selection.
     ''' Buttons collapse or expand a panel, and labels edit border or legend colours.
     ''' </summary>
     Private Sub xptbsThemeLegend_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles xptbsThemeLegend.Click
@@ -51,12 +51,12 @@ Partial Public Class frmMap
 
             iThemeId = CType(oRadioButton.Name.Substring(8), Integer)
 
-            ' Only Normal themes are exclusive: all of them are hidden before the chosen one is
+            ' Only Color themes are exclusive: all of them are hidden before the chosen one is
             ' shown, while themes of other types keep their visibility.
             If (mo_Map.Insets.SelIndex = -1) Then
                 ' First unselect all active themes
                 For Each oTheme In mo_Map.Themes
-                    If (oTheme.Type = Mapping.ThemeType.Normal) Then
+                    If (oTheme.Type = Mapping.ThemeType.Color) Then
                         oTheme.Visible = False
                     End If
                 Next
@@ -151,7 +151,7 @@ Partial Public Class frmMap
 
                 Select Case oTheme.Type
 
-                    Case Mapping.ThemeType.Raster
+                    Case Mapping.ThemeType.Symbol
 
                         Try
                             ' *** 06 Aug 2007 09:13 ***
@@ -238,7 +238,7 @@ Partial Public Class frmMap
                             ' Do nothing
                         Else
 
-                            If oTheme.Type = Mapping.ThemeType.Normal Then
+                            If oTheme.Type = Mapping.ThemeType.Color Then
                                 ' *** 06 Aug 2007 09:13 ***
                                 If (sMultiLegendKey = "") Then
                                     oTheme.Legends(iLegendIndex).Color = Me.ClrDlg.Color
@@ -248,7 +248,7 @@ Partial Public Class frmMap
                                 ' *** 06 Aug 2007 09:13 ***
                                 oLabel.BackColor = Me.ClrDlg.Color
 
-                            ElseIf (oTheme.Type = Mapping.ThemeType.PolyHatching) Then
+                            ElseIf (oTheme.Type = Mapping.ThemeType.Hatch) Then
                                 ' *** 06 Aug 2007 09:13 ***
                                 If (sMultiLegendKey = "") Then
                                     oLegend = oTheme.Legends(iLegendIndex)
@@ -278,7 +278,7 @@ Partial Public Class frmMap
 
                                 oHatchBrush.Dispose()
 
-                            ElseIf oTheme.Type = Mapping.ThemeType.SubGroup Then
+                            ElseIf oTheme.Type = Mapping.ThemeType.Chart Then
                                 ' SubgroupFillStyle holds one HTML colour string per legend index.
                                 ' A colour of 255, 128, 0 with no colour name is stored as
                                 ' "#FF8000".

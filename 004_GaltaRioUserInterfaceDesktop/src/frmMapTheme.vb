@@ -102,17 +102,17 @@ Public Class frmMapTheme
         Else
             mo_Theme = mo_Map.Themes(mi_ThemeIndex)
             Select Case mo_Theme.Type
-                Case Galtario.Userinterface.Mapping.ThemeType.theme_Color
+                Case Galtario.Userinterface.Mapping.ThemeType.Color
                     rbColor.Checked = True
-                Case Galtario.Userinterface.Mapping.ThemeType.theme_Hatch
+                Case Galtario.Userinterface.Mapping.ThemeType.Hatch
                     rbHatch.Checked = True
-                Case Galtario.Userinterface.Mapping.ThemeType.theme_Density
+                Case Galtario.Userinterface.Mapping.ThemeType.DotDensity
                     rbDotDensity.Checked = True
-                Case Galtario.Userinterface.Mapping.ThemeType.theme_Chart
+                Case Galtario.Userinterface.Mapping.ThemeType.Chart
                     rbChart.Checked = True
-                Case Galtario.Userinterface.Mapping.ThemeType.theme_Symbol
+                Case Galtario.Userinterface.Mapping.ThemeType.Symbol
                     rbSymbol.Checked = True
-                Case Galtario.Userinterface.Mapping.ThemeType.theme_Label
+                Case Galtario.Userinterface.Mapping.ThemeType.Label
                     rbLabel.Checked = True
             End Select
             cboIndicator.SelectedIndex = ms_Indicator.IndexOf(mo_Theme.IndicatorNId(0))
@@ -467,22 +467,22 @@ Public Class frmMapTheme
         Dim lenTheme As Galtario.Userinterface.Mapping.ThemeType
         mb_Apply = False
         If rbColor.Checked Then
-            lenTheme = Galtario.Userinterface.Mapping.ThemeType.theme_Color
+            lenTheme = Galtario.Userinterface.Mapping.ThemeType.Color
         End If
         If rbHatch.Checked Then
-            lenTheme = Galtario.Userinterface.Mapping.ThemeType.theme_Hatch
+            lenTheme = Galtario.Userinterface.Mapping.ThemeType.Hatch
         End If
         If rbDotDensity.Checked Then
-            lenTheme = Galtario.Userinterface.Mapping.ThemeType.theme_Density
+            lenTheme = Galtario.Userinterface.Mapping.ThemeType.DotDensity
         End If
         If rbChart.Checked Then
-            lenTheme = Galtario.Userinterface.Mapping.ThemeType.theme_Chart
+            lenTheme = Galtario.Userinterface.Mapping.ThemeType.Chart
         End If
         If rbSymbol.Checked Then
-            lenTheme = Galtario.Userinterface.Mapping.ThemeType.theme_Symbol
+            lenTheme = Galtario.Userinterface.Mapping.ThemeType.Symbol
         End If
         If rbLabel.Checked Then
-            lenTheme = Galtario.Userinterface.Mapping.ThemeType.theme_Label
+            lenTheme = Galtario.Userinterface.Mapping.ThemeType.Label
         End If
         If txtTheme.Text.Trim = "" Then
             ' '//"Entry cannot be blank.")
@@ -498,7 +498,7 @@ Public Class frmMapTheme
             Or ms_Subgroup(cboSubgroup.SelectedIndex) <> mo_Theme.SubgroupNId(0) Or lenTheme <> mo_Theme.Type)) Then
 
             Dim lsSubgroupNid As String = ""
-            If lenTheme = Galtario.Userinterface.Mapping.ThemeType.theme_Chart Then
+            If lenTheme = Galtario.Userinterface.Mapping.ThemeType.Chart Then
                 lsSubgroupNid = "-1"
             Else
                 ' With more than one subgroup the last item is "All", saved as "-1".
@@ -518,7 +518,7 @@ Public Class frmMapTheme
                 If mi_ThemeIndex = -1 Then
                     mo_Theme = mo_Map.CreateTheme(ms_Indicator(cboIndicator.SelectedIndex), ms_Unit(cboUnit.SelectedIndex), lsSubgroupNid, lenTheme, -1)
                 Else
-                    If lenTheme = Galtario.Userinterface.Mapping.ThemeType.theme_Color And mo_Map.Themes(mi_ThemeIndex).Type <> Galtario.Userinterface.Mapping.ThemeType.theme_Color Then
+                    If lenTheme = Galtario.Userinterface.Mapping.ThemeType.Color And mo_Map.Themes(mi_ThemeIndex).Type <> Galtario.Userinterface.Mapping.ThemeType.Color Then
                         mo_Map.Themes.RemoveAt(mi_ThemeIndex)
                         mo_Theme = mo_Map.CreateTheme(ms_Indicator(cboIndicator.SelectedIndex), ms_Unit(cboUnit.SelectedIndex), lsSubgroupNid, lenTheme, -1)
                         ' ModifiedThemeIndex reports 0 after a switch to a color theme.
@@ -536,7 +536,7 @@ Public Class frmMapTheme
                         ' The last color theme in the list wins. If no color theme is visible,
                         ' that one is made visible.
                         For liIndex As Integer = 0 To mo_Map.Themes.Count - 1
-                            If mo_Map.Themes(liIndex).Type = Galtario.Userinterface.Mapping.ThemeType.theme_Color Then
+                            If mo_Map.Themes(liIndex).Type = Galtario.Userinterface.Mapping.ThemeType.Color Then
                                 liColorThemeIndex = liIndex
                                 If mo_Map.Themes(liIndex).Visible = True Then
                                     lbColorThemeExist = True
@@ -549,7 +549,7 @@ Public Class frmMapTheme
 
                         ' A non-color theme ahead of the color theme is moved to the color theme's
                         ' position, and ModifiedThemeIndex follows it.
-                        If mo_Map.Themes(mi_ThemeIndex).Type <> Galtario.Userinterface.Mapping.ThemeType.theme_Color And liColorThemeIndex <> -1 AndAlso mi_ThemeIndex < liColorThemeIndex Then
+                        If mo_Map.Themes(mi_ThemeIndex).Type <> Galtario.Userinterface.Mapping.ThemeType.Color And liColorThemeIndex <> -1 AndAlso mi_ThemeIndex < liColorThemeIndex Then
                             '' Current color theme is not at modified theme
                             mo_Map.Themes.Move(mi_ThemeIndex, liColorThemeIndex)
                             mi_ThemeIndex = liColorThemeIndex

@@ -1,37 +1,13 @@
 Namespace Global.Galtario.Userinterface.Mapping
 
-    ''' <summary>
-    ''' The six kinds of theme. The map screens call them under several names; names that mean the
-    ''' same kind share one value.
-    ''' </summary>
+    ''' <summary>The six kinds of theme.</summary>
     Public Enum ThemeType
         Color = 0
-        GeoRelatedColor = 0
-        Choropleth = 0
-        Normal = 0
-        ByAttribute = 0
-        UniqueValues = 0
-        Area = 0
-        theme_Color = 0
         Hatch = 1
-        GeoRelatedColorPolygon = 1
-        HatchTheme = 1
-        PolyHatching = 1
-        ByScale = 1
-        theme_Hatch = 1
         Symbol = 2
-        SymbolTheme = 2
-        Raster = 2
-        theme_Symbol = 2
         Label = 3
-        LabelTheme = 3
-        theme_Label = 3
         DotDensity = 4
-        theme_Density = 4
         Chart = 5
-        ChartTheme = 5
-        SubGroup = 5
-        theme_Chart = 5
     End Enum
 
     ''' <summary>
