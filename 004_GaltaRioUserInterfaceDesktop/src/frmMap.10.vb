@@ -131,11 +131,11 @@ Partial Public Class frmMap
 			AddHandler obtn.Click, AddressOf xptbsFeatures_Click
 
 			Select Case olayer.LayerType
-				Case ShapeType.Point, ShapeType.MultiPoint, ShapeType.ChartLayer
+				Case ShapeType.Point, ShapeType.PointCustom, ShapeType.PointFeature
 					obtn.BackgroundImage = Image.FromFile([Global].gsFldrMapImages & "Layer/Point_Custom.gif")
-				Case ShapeType.Polyline, ShapeType.PolylineZ, ShapeType.Polyline_Vector
+				Case ShapeType.Polyline, ShapeType.PolyLineCustom, ShapeType.PolyLineFeature
 					obtn.BackgroundImage = Image.FromFile([Global].gsFldrMapImages & "Layer/Line_Custom.gif")
-				Case ShapeType.Polygon, ShapeType.Polygon_Vector, ShapeType.SimplePolygon_Vector
+				Case ShapeType.Polygon, ShapeType.PolygonCustom, ShapeType.PolygonFeature
 					obtn.BackgroundImage = Image.FromFile([Global].gsFldrMapImages & "Layer/Polygon_Custom.gif")
 			End Select
 

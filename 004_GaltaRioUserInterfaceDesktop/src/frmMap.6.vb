@@ -144,18 +144,18 @@ Partial Public Class frmMap
                     Dim ln As CustomLabel
                     For Each mo_Theme As Theme In mo_Map.Themes
                         ' The label font is stored only on Color themes. Layers of all six
-                        ' point, polyline and polygon types, including ZM, also receive it.
+                        ' point, polyline and polygon types, plain and feature, also receive it.
                         If mo_Theme.Type = Galtario.Userinterface.Mapping.ThemeType.Color Then mo_Theme.LabelFont = mo_Font
                     Next
 
                         For Each mo_Layer In Me.mo_Map.Layers
                             Select Case mo_Layer.LayerType
-                                Case ShapeType.PointMap, _
-                                     ShapeType.PolyLineMap, _
-                                     ShapeType.PolygonMap, _
-                                     ShapeType.PolyLineZMMap, _
-                                     ShapeType.PolygonZMMap, _
-                                     ShapeType.PointZMMap
+                                Case ShapeType.Point, _
+                                     ShapeType.PolyLine, _
+                                     ShapeType.Polygon, _
+                                     ShapeType.PolyLineFeature, _
+                                     ShapeType.PolygonFeature, _
+                                     ShapeType.PointFeature
                                     mo_Layer.LabelFont = mo_Font
                                     ' Labels held in ModifiedLabels carry their own font, so each
                                     ' one is given the new font as well as the layer.
@@ -203,12 +203,12 @@ Partial Public Class frmMap
 
                         For Each mo_Layer In Me.mo_Map.Layers
                             Select Case mo_Layer.LayerType
-                                Case ShapeType.PointMap, _
-                                     ShapeType.PolyLineMap, _
-                                     ShapeType.PolygonMap, _
-                                     ShapeType.PolyLineZMMap, _
-                                     ShapeType.PolygonZMMap, _
-                                     ShapeType.PointZMMap
+                                Case ShapeType.Point, _
+                                     ShapeType.PolyLine, _
+                                     ShapeType.Polygon, _
+                                     ShapeType.PolyLineFeature, _
+                                     ShapeType.PolygonFeature, _
+                                     ShapeType.PointFeature
                                     mo_Layer.LabelColor = ClrDlg.Color
                                     Dim iCustomLabel As IDictionaryEnumerator = mo_Layer.ModifiedLabels.GetEnumerator
                                     While iCustomLabel.MoveNext

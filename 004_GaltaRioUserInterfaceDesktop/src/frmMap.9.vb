@@ -381,8 +381,8 @@ Partial Public Class frmMap
 
             Select Case oLayer.LayerType
 
-                Case Mapping.ShapeType.MIF, Mapping.ShapeType.shp, Mapping.ShapeType.TAB _
-                    , Mapping.ShapeType.MIFCustom, Mapping.ShapeType.shpCustom, Mapping.ShapeType.TABCustom, Mapping.ShapeType.Image
+                Case Mapping.ShapeType.Point, Mapping.ShapeType.PolyLine, Mapping.ShapeType.Polygon _
+                    , Mapping.ShapeType.PointCustom, Mapping.ShapeType.PolyLineCustom, Mapping.ShapeType.PolygonCustom, Mapping.ShapeType.Image
 
                     Dim oCheckbox As New CheckBox
 
@@ -391,13 +391,13 @@ Partial Public Class frmMap
                     ' Base layers show the active theme's per-layer visibility when a theme is
                     ' active; custom and image layers always show the layer's own flag.
                     Select Case oLayer.LayerType
-                        Case Mapping.ShapeType.MIF, Mapping.ShapeType.shp, Mapping.ShapeType.TAB
+                        Case Mapping.ShapeType.Point, Mapping.ShapeType.PolyLine, Mapping.ShapeType.Polygon
                             If Not IsNothing(oActiveTheme) Then
                                 oCheckbox.Checked = oActiveTheme.LayerVisibility(oLayer.Id)
                             Else
                                 oCheckbox.Checked = oLayer.Visible
                             End If
-                        Case Mapping.ShapeType.MIFCustom, Mapping.ShapeType.shpCustom, Mapping.ShapeType.TABCustom, Mapping.ShapeType.Image
+                        Case Mapping.ShapeType.PointCustom, Mapping.ShapeType.PolyLineCustom, Mapping.ShapeType.PolygonCustom, Mapping.ShapeType.Image
                             oCheckbox.Checked = oLayer.Visible
                     End Select
 
@@ -462,7 +462,7 @@ Partial Public Class frmMap
 
                     Select Case oLayer.LayerType
 
-                        Case Mapping.ShapeType.MIF, Mapping.ShapeType.shp, Mapping.ShapeType.TAB
+                        Case Mapping.ShapeType.Point, Mapping.ShapeType.PolyLine, Mapping.ShapeType.Polygon
 
                             ' Base layers get a disabled button and an empty Tag.
                             ' xptbsLayers_Click opens layer settings only for a non-empty Tag,
@@ -484,20 +484,20 @@ Partial Public Class frmMap
                     End Select
 
                     Select Case oLayer.LayerType
-                        Case Mapping.ShapeType.MIF
+                        Case Mapping.ShapeType.Point
                             ' Image.FromFile throws when an icon file is missing. The legend is
                             ' then left empty, because the cleared task box gets the panel only at
                             ' the end.
                             oButton.BackgroundImage = System.Drawing.Image.FromFile(gsFldrMapImages & "Layer/Point.gif")
-                        Case Mapping.ShapeType.MIFCustom
+                        Case Mapping.ShapeType.PointCustom
                             oButton.BackgroundImage = System.Drawing.Image.FromFile(gsFldrMapImages & "Layer/Point_Custom.gif")
-                        Case Mapping.ShapeType.shp
+                        Case Mapping.ShapeType.PolyLine
                             oButton.BackgroundImage = System.Drawing.Image.FromFile(gsFldrMapImages & "Layer/Line.gif")
-                        Case Mapping.ShapeType.shpCustom
+                        Case Mapping.ShapeType.PolyLineCustom
                             oButton.BackgroundImage = System.Drawing.Image.FromFile(gsFldrMapImages & "Layer/Line_Custom.gif")
-                        Case Mapping.ShapeType.TAB
+                        Case Mapping.ShapeType.Polygon
                             oButton.BackgroundImage = System.Drawing.Image.FromFile(gsFldrMapImages & "Layer/Polygon.gif")
-                        Case Mapping.ShapeType.TABCustom, Mapping.ShapeType.Image
+                        Case Mapping.ShapeType.PolygonCustom, Mapping.ShapeType.Image
                             oButton.BackgroundImage = System.Drawing.Image.FromFile(gsFldrMapImages & "Layer/Polygon_Custom.gif")
                     End Select
 
@@ -546,13 +546,13 @@ Partial Public Class frmMap
             Dim oCheckBox As CheckBox = CType(sender, CheckBox)
 
             Try
-                ' Base, feature and annotation layers also record their visibility in the active
+                ' Base and feature layers also record their visibility in the active
                 ' theme, if there is one. The layer's own Visible flag is set for every type. Tag
                 ' holds the layer id, so the lookup is by id.
                 Select Case mo_Map.Layers.item(oCheckBox.Tag.ToString()).LayerType
 
                     ' *** DI0063 (08 Sep 2006 09:14 am): ***
-                    Case Mapping.ShapeType.Annotation, Mapping.ShapeType.MIF, Mapping.ShapeType.MIFFeature, Mapping.ShapeType.shp, Mapping.ShapeType.shpFeature, Mapping.ShapeType.TAB
+                    Case Mapping.ShapeType.PolygonFeature, Mapping.ShapeType.Point, Mapping.ShapeType.PointFeature, Mapping.ShapeType.PolyLine, Mapping.ShapeType.PolyLineFeature, Mapping.ShapeType.Polygon
 
                         oTheme = mo_Map.Themes.GetActiveTheme
 
@@ -612,11 +612,11 @@ Partial Public Class frmMap
             ' *** DI0063 (08 Sep 2006 09:14 am): ***
             Select Case oLayer.LayerType
 
-                Case Mapping.ShapeType.MIF, Mapping.ShapeType.shp, Mapping.ShapeType.TAB
+                Case Mapping.ShapeType.Point, Mapping.ShapeType.PolyLine, Mapping.ShapeType.Polygon
 
                     Me.me_ActiveLayerType = LayerType.BaseLayer
 
-                Case Mapping.ShapeType.MIFCustom, Mapping.ShapeType.shpCustom, Mapping.ShapeType.TABCustom, Mapping.ShapeType.Image
+                Case Mapping.ShapeType.PointCustom, Mapping.ShapeType.PolyLineCustom, Mapping.ShapeType.PolygonCustom, Mapping.ShapeType.Image
 
                     Me.me_ActiveLayerType = LayerType.CustomLayer
 
@@ -645,7 +645,7 @@ Partial Public Class frmMap
 
                 ' Base layers can be labelled and zoomed to, but not changed or deleted. Custom
                 ' and image layers allow every item.
-                Case Mapping.ShapeType.MIF, Mapping.ShapeType.shp, Mapping.ShapeType.TAB
+                Case Mapping.ShapeType.Point, Mapping.ShapeType.PolyLine, Mapping.ShapeType.Polygon
 
                     Me.mnuLabelSettings.Enabled = True
 
@@ -653,7 +653,7 @@ Partial Public Class frmMap
                     Me.mnuDelete.Enabled = False
                     Me.mnuZoomToLayer.Enabled = True
 
-                Case Mapping.ShapeType.MIFCustom, Mapping.ShapeType.shpCustom, Mapping.ShapeType.TABCustom, Mapping.ShapeType.Image
+                Case Mapping.ShapeType.PointCustom, Mapping.ShapeType.PolyLineCustom, Mapping.ShapeType.PolygonCustom, Mapping.ShapeType.Image
 
                     Me.mnuLabelSettings.Enabled = True
 

@@ -112,7 +112,7 @@ Partial Public Class frmMapAddLayer
         Dim oLayer As Layer
         For Each oLayer In moMap.Layers
             Select Case oLayer.LayerType
-                Case Mapping.ShapeType.lPointLayer, Mapping.ShapeType.lLineLayer, Mapping.ShapeType.lPolygonLayer
+                Case Mapping.ShapeType.Point, Mapping.ShapeType.PolyLine, Mapping.ShapeType.Polygon
                     cboBaseLayer.Items.Add(oLayer.ID)
             End Select
         Next
@@ -301,11 +301,11 @@ Partial Public Class frmMapAddLayer
                 oShapeInfo = Mapping.ShapeFileReader.GetShapeInfoEx(oItem.Tag, oItem.Text)
 
                 Select Case oShapeInfo.ShapeType
-                    Case Mapping.ShapeType.lPointLayer
+                    Case Mapping.ShapeType.Point
                         oItem.ImageIndex = 0
-                    Case Mapping.ShapeType.lLineLayer
+                    Case Mapping.ShapeType.PolyLine
                         oItem.ImageIndex = 1
-                    Case Mapping.ShapeType.lPolygonLayer
+                    Case Mapping.ShapeType.Polygon
                         oItem.ImageIndex = 2
                 End Select
 
@@ -388,12 +388,12 @@ Partial Public Class frmMapAddLayer
                     ' Plain point, line and polygon types are switched to their image
                     ' variants. Other types are left unchanged.
                     Select Case oLayer.LayerType
-                        Case Mapping.ShapeType.lPointLayer
-                            oLayer.LayerType = Mapping.ShapeType.lImagePointLayer
-                        Case Mapping.ShapeType.lLineLayer
-                            oLayer.LayerType = Mapping.ShapeType.lImageLineLayer
-                        Case Mapping.ShapeType.lPolygonLayer
-                            oLayer.LayerType = Mapping.ShapeType.lImagePolygonLayer
+                        Case Mapping.ShapeType.Point
+                            oLayer.LayerType = Mapping.ShapeType.PointCustom
+                        Case Mapping.ShapeType.PolyLine
+                            oLayer.LayerType = Mapping.ShapeType.PolyLineCustom
+                        Case Mapping.ShapeType.Polygon
+                            oLayer.LayerType = Mapping.ShapeType.PolygonCustom
                     End Select
 
                     oLayer.BorderColor = Color.Black

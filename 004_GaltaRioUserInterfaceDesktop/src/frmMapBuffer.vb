@@ -32,20 +32,20 @@ Public Class frmMapBuffer
         cboTargetLayer.Items.Clear()
         cboTargetLayerId.Items.Clear()
         For Each oLayer In moMap.Layers
-            ' Polygon, polyline and surface layers can be reference or target; raster, circle and
-            ' arc only reference; coordinate and point layers only target.
+            ' Polygon layers can be reference or target; line layers only reference; point layers
+            ' only target.
             Select Case oLayer.LayerType
-                Case Mapping.ShapeType.stPolygonLayer, Mapping.ShapeType.stPolylineLayer, Mapping.ShapeType.stSurface     ' Polygon, Polyline, surface
+                Case Mapping.ShapeType.Polygon, Mapping.ShapeType.PolygonFeature, Mapping.ShapeType.PolygonCustom
                     cboReferenceLayer.Items.Add(oLayer.LayerName)
                     ' Every name added needs its ID added to the hidden list in the same order, so
                     ' the indexes match.
                     cboReferenceLayerId.Items.Add(oLayer.ID)
                     cboTargetLayer.Items.Add(oLayer.LayerName)
                     cboTargetLayerId.Items.Add(oLayer.ID)
-                Case Mapping.ShapeType.stRasterImage, Mapping.ShapeType.stCircleLayer, Mapping.ShapeType.stArc   ' Raster, circle, Arc
+                Case Mapping.ShapeType.PolyLineFeature, Mapping.ShapeType.PolyLineCustom, Mapping.ShapeType.PolyLine
                     cboReferenceLayer.Items.Add(oLayer.LayerName)
                     cboReferenceLayerId.Items.Add(oLayer.ID)
-                Case Mapping.ShapeType.stPolylineCordinate, Mapping.ShapeType.stPolygonCordinate, Mapping.ShapeType.stPointLayer   ' path creator, polygon creator, point Layer
+                Case Mapping.ShapeType.PointCustom, Mapping.ShapeType.PointFeature, Mapping.ShapeType.Point
                     cboTargetLayer.Items.Add(oLayer.LayerName)
                     cboTargetLayerId.Items.Add(oLayer.ID)
             End Select

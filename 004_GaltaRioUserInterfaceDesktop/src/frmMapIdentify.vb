@@ -73,7 +73,7 @@ Public Class frmMapIdentify : Inherits RTLForm
       Me.lvIdentify.Items.AddRange(New ListViewItem() {lviewAreaId, lviewAreaName, lviewIndicator, _
                                  lviewUnit, lviewSubg, lviewTime, lviewData})
 
-      If oLayer.LayerType = ShapeType.cBuffer And Not IsNothing(oTheme) Then
+      If oLayer.LayerType = ShapeType.PolygonBuffer And Not IsNothing(oTheme) Then
 
          Dim pPath As New Drawing2D.GraphicsPath
          Dim pPoints(0) As PointF
@@ -116,7 +116,7 @@ Public Class frmMapIdentify : Inherits RTLForm
             For Each oTargetLayer In moMap.Layers
                ie = oTargetLayer.Records.GetEnumerator
                Select Case oTargetLayer.LayerType
-                  Case ShapeType.cText, ShapeType.cTheme, ShapeType.cPoint
+                  Case ShapeType.Point, ShapeType.PointCustom, ShapeType.PointFeature
                      Do While ie.MoveNext
 
                         pShape = ie.Value
@@ -134,7 +134,7 @@ Public Class frmMapIdentify : Inherits RTLForm
                            total += 1
                         End If
                      Loop
-                  Case ShapeType.cRectangle, ShapeType.cPolygon, ShapeType.cEllipse
+                  Case ShapeType.PolygonCustom, ShapeType.Polygon, ShapeType.PolygonFeature
                      Dim rgn2 As Region
 
                      ' This Graphics is used only to measure region bounds for the emptiness
@@ -179,7 +179,7 @@ Public Class frmMapIdentify : Inherits RTLForm
             oTargetLayer = moMap.Layers.Item(oLayer.BufferTargetLayerId)
             ie = oTargetLayer.Records.GetEnumerator
             Select Case oTargetLayer.LayerType
-               Case ShapeType.cText, ShapeType.cTheme, ShapeType.cPoint
+               Case ShapeType.Point, ShapeType.PointCustom, ShapeType.PointFeature
                   Do While ie.MoveNext
 
                      pShape = ie.Value
@@ -195,7 +195,7 @@ Public Class frmMapIdentify : Inherits RTLForm
                         total += 1
                      End If
                   Loop
-               Case ShapeType.cRectangle, ShapeType.cPolygon, ShapeType.cEllipse
+               Case ShapeType.PolygonCustom, ShapeType.Polygon, ShapeType.PolygonFeature
                   Dim rgn2 As Region
 
                   Dim g As Graphics = CreateGraphics()

@@ -768,12 +768,12 @@ Public Class frmMapLabel
                 ' come from the dialog.
                 For Each oLayer In mo_Map.Layers
                     Select Case oLayer.LayerType
-                        Case Galtario.Userinterface.Mapping.ShapeType.Attribute _
-                            , Galtario.Userinterface.Mapping.ShapeType.Offset _
+                        Case Galtario.Userinterface.Mapping.ShapeType.PointFeature _
+                            , Galtario.Userinterface.Mapping.ShapeType.PolygonFeature _
                             , Galtario.Userinterface.Mapping.ShapeType.Point _
                             , Galtario.Userinterface.Mapping.ShapeType.Polygon _
                             , Galtario.Userinterface.Mapping.ShapeType.PolyLine _
-                            , Galtario.Userinterface.Mapping.ShapeType.Text
+                            , Galtario.Userinterface.Mapping.ShapeType.PolyLineFeature
 
                             With oLayer
                                 .LabelVisible = oTheme.LabelVisible
@@ -893,14 +893,14 @@ Public Class frmMapLabel
                                 .LeaderStyle = CType(cboLeaderStyle.SelectedIndex, Drawing2D.DashStyle)
                                 .LeaderWidth = CInt(nudLeaderSize.Value)
                                 Select Case oLayer.LayerType
-                                    Case Galtario.Userinterface.Mapping.ShapeType.PolyLine, Galtario.Userinterface.Mapping.ShapeType.Text
-                                        ' PolyLine and Text layers build the caption with the
+                                    Case Galtario.Userinterface.Mapping.ShapeType.PolyLine, Galtario.Userinterface.Mapping.ShapeType.PolyLineFeature
+                                        ' Line and line feature layers build the caption with the
                                         ' active theme, and the other listed types pass Nothing.
                                         ' Any other layer type skips this, and the new label's
                                         ' existing Caption is measured instead.
                                         .Caption = mo_Map.GetLabel(oLayer, oShape, mo_Map.Themes.GetActiveTheme, Nothing, Nothing)
-                                    Case Galtario.Userinterface.Mapping.ShapeType.Attribute, Galtario.Userinterface.Mapping.ShapeType.Point, _
-                                    Galtario.Userinterface.Mapping.ShapeType.Polygon, Galtario.Userinterface.Mapping.ShapeType.Offset
+                                    Case Galtario.Userinterface.Mapping.ShapeType.PointFeature, Galtario.Userinterface.Mapping.ShapeType.Point, _
+                                    Galtario.Userinterface.Mapping.ShapeType.Polygon, Galtario.Userinterface.Mapping.ShapeType.PolygonFeature
                                         .Caption = mo_Map.GetLabel(oLayer, oShape, Nothing, Nothing, Nothing)
                                 End Select
 

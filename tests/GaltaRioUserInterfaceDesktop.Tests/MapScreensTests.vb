@@ -367,7 +367,7 @@ Public Class MapScreensTests
                   AddDistricts()
                   Dim oLayer As Galtario.Userinterface.Mapping.Layer = Map.Layers(Map.Layers.Count - 1)
                   Assert.Equal("Districts", oLayer.ID)
-                  Assert.Equal(Galtario.Userinterface.Mapping.ShapeType.lImagePolygonLayer, oLayer.LayerType)
+                  Assert.Equal(Galtario.Userinterface.Mapping.ShapeType.PolygonCustom, oLayer.LayerType)
                   Assert.NotEmpty(moMap.xptbsLayers.Controls.Find("lblLayer2", True))
                   ' The theme colours the provinces, not the layer added over them.
                   Using bmp As New System.Drawing.Bitmap(Map.Width, Map.Height), g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(bmp)
