@@ -563,7 +563,7 @@ Partial Public Class frmMap
 
                 Case Galtario.Userinterface.Mapping.ThemeType.Symbol
                     For i = 0 To .Legends.Count - 1
-                        .Legends(i).MarkerType = Galtario.Userinterface.Mapping.MarkerStyle.Font
+                        .Legends(i).MarkerType = Galtario.Userinterface.Mapping.MarkerStyle.Custom
                         .Legends(i).MarkerSize = 10
                         .Legends(i).MarkerFont = New System.Drawing.Font("Webdings", 10)
                         ' Marker characters run A, B, C… by break position: break 0 is Chr(65)

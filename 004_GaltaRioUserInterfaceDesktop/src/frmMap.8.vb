@@ -249,19 +249,19 @@ Partial Public Class frmMap
                     oLblDot = New Label
 
                     Select Case oTheme.DotStyle
-                        Case Galtario.Userinterface.Mapping.MarkerStyle.VEctorMarker
+                        Case Galtario.Userinterface.Mapping.MarkerStyle.Circle
                             oLblDot.Font = New Font("Webdings", oTheme.DotSize, FontStyle.Regular)
                             oLblDot.Text = "="
-                        Case Galtario.Userinterface.Mapping.MarkerStyle.BirdMarker
+                        Case Galtario.Userinterface.Mapping.MarkerStyle.Square
                             oLblDot.Font = New Font("Webdings", oTheme.DotSize, FontStyle.Regular)
                             oLblDot.Text = "<"
-                        Case Galtario.Userinterface.Mapping.MarkerStyle.PictureMarker
+                        Case Galtario.Userinterface.Mapping.MarkerStyle.Triangle
                             oLblDot.Font = New Font("Webdings", oTheme.DotSize, FontStyle.Regular)
                             oLblDot.Text = "5"
-                        Case Galtario.Userinterface.Mapping.MarkerStyle.TrueTypeMarker
+                        Case Galtario.Userinterface.Mapping.MarkerStyle.Cross
                             oLblDot.Font = New Font("Arial", oTheme.DotSize, FontStyle.Regular)
                             oLblDot.Text = "+"
-                        Case Galtario.Userinterface.Mapping.MarkerStyle.UnicodeMarkers
+                        Case Galtario.Userinterface.Mapping.MarkerStyle.Custom
                             oLblDot.Font = oTheme.DotFont
                             oLblDot.Text = oTheme.DotChar
                     End Select

@@ -381,7 +381,7 @@ Public Class frmMapSymbol
                     With moLegend
                         .SymbolImage = ""
                         .Color = lblSymbolPreview.ForeColor
-                        .MarkerType = Galtario.Userinterface.Mapping.MarkerStyle.CharMarker
+                        .MarkerType = Galtario.Userinterface.Mapping.MarkerStyle.Custom
                         .MarkerSize = lblSymbolPreview.Font.Size
                         .MarkerFont = lblSymbolPreview.Font
                         ' With no character chosen, colour, size and font are still stored, but

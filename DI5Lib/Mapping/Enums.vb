@@ -43,17 +43,10 @@ Namespace Global.Galtario.Userinterface.Mapping
     ''' <summary>Point marker: circle, square, triangle, cross or a character of a font.</summary>
     Public Enum MarkerStyle
         Circle = 0
-        VEctorMarker = 0
         Square = 1
-        BirdMarker = 1
         Triangle = 2
-        PictureMarker = 2
         Cross = 3
-        TrueTypeMarker = 3
         Custom = 4
-        UnicodeMarkers = 4
-        Font = 4
-        CharMarker = 4
     End Enum
 
     ''' <summary>Polygon fill: 0 to 52 are the hatch styles of System.Drawing.Drawing2D.HatchStyle.</summary>

@@ -225,7 +225,7 @@ Namespace Global.Galtario.Userinterface.Mapping
                                 If oImage IsNot Nothing Then
                                     g.DrawImage(oImage, p.X - oFeature.SymbolSize / 2.0F, p.Y - oFeature.SymbolSize / 2.0F, oFeature.SymbolSize, oFeature.SymbolSize)
                                 Else
-                                    DrawMarker(g, MarkerStyle.Font, oFeature.SymbolColor, oFeature.SymbolSize, p, oFeature.SymbolFont, oFeature.SymbolChar)
+                                    DrawMarker(g, MarkerStyle.Custom, oFeature.SymbolColor, oFeature.SymbolSize, p, oFeature.SymbolFont, oFeature.SymbolChar)
                                 End If
                             End If
                             If oFeature.LabelSet Then

@@ -576,7 +576,7 @@ Public Class MapScreensTests
                   UserInput.Click(moMap.dgvColorLegend, Middle(moMap.dgvColorLegend.GetCellDisplayRectangle(moMap.dgvColorLegend.Columns("Color").Index, 0, False)))
                   WaitFor(Function() Map.Themes(Map.Themes.Count - 1).Legends(0).MarkerChar = "#"c)
                   Dim oLegend As Galtario.Userinterface.Mapping.Legend = Map.Themes(Map.Themes.Count - 1).Legends(0)
-                  Assert.Equal(Galtario.Userinterface.Mapping.MarkerStyle.CharMarker, oLegend.MarkerType)
+                  Assert.Equal(Galtario.Userinterface.Mapping.MarkerStyle.Custom, oLegend.MarkerType)
                   Assert.Equal("#"c, oLegend.MarkerChar)
               End Sub)
     End Sub
