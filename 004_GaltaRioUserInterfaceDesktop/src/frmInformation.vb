@@ -416,7 +416,7 @@ Public Class frmInformation
         moMap.Layers.AddShapeFile(Path.GetDirectoryName(sMapFileName), Path.GetFileNameWithoutExtension(sMapFileName))
         With moMap.Layers.Item(0)
             ' Clear fill, white colour and no labels draw the area as an outline only.
-            .FillStyle = FillStyle.Clear
+            .FillStyle = FillStyle.Transparent
             .LayerType = ShapeType.Polygon
             .LabelVisible = False
             .FillColor = Color.White

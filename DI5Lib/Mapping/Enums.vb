@@ -53,7 +53,6 @@ Namespace Global.Galtario.Userinterface.Mapping
     Public Enum FillStyle
         Solid = 100
         Transparent = 101
-        Clear = 101
     End Enum
 
     ''' <summary>A custom buffer is drawn around single points or along a line.</summary>
