@@ -37,10 +37,10 @@ Partial Public Class frmMap
 
                 Me.Cursor = Cursors.WaitCursor
 
-                ' The area-level tag is passed for labels only when MapLabels is checked and an
+                ' The area-level tag is passed for labels only when SHOWBYAREA is checked and an
                 ' area-level tab above index 1 is selected. Otherwise that argument is omitted.
                 Using g As System.Drawing.Graphics = picMap.CreateGraphics
-                    If DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.MapLabels) And tcAreaLevel.SelectedIndex > 1 Then
+                    If DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.SHOWBYAREA) And tcAreaLevel.SelectedIndex > 1 Then
                         mo_Map.DrawMap(tcTimePeriod.TabPages(i).Tag, tcAreaLevel.TabPages(tcAreaLevel.SelectedIndex).Tag, , g, tcTimePeriod.Visible)
                     Else
                         mo_Map.DrawMap(tcTimePeriod.TabPages(i).Tag, , , g, tcTimePeriod.Visible)
@@ -60,7 +60,7 @@ Partial Public Class frmMap
             Me.Cursor = Cursors.WaitCursor
 
             Using g As System.Drawing.Graphics = picMap.CreateGraphics
-                If DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.MapLabels) And tcAreaLevel.SelectedIndex > 1 Then
+                If DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.SHOWBYAREA) And tcAreaLevel.SelectedIndex > 1 Then
                     mo_Map.DrawMap(tcTimePeriod.TabPages(iTab).Tag, tcAreaLevel.TabPages(tcAreaLevel.SelectedIndex).Tag, , g, tcTimePeriod.Visible)
                 Else
                     mo_Map.DrawMap(tcTimePeriod.TabPages(iTab).Tag, , , g, tcTimePeriod.Visible)

@@ -555,8 +555,8 @@ Partial Public Class frmMap
                 Case Galtario.Userinterface.Mapping.ThemeType.Color
                     ' For colour themes, rebuilding also unchecks the theme load/save toolbar
                     ' buttons and collapses the time/area tabs to zero height.
-                    DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.btnThemeLoad) = False
-                    DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.btnThemeSave) = False
+                    DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.SHOWBYTIME) = False
+                    DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.SHOWBYAREA) = False
                     tcTimePeriod.Visible = False
                     tcAreaLevel.Visible = False
                     pnlTimeArea.Height = 0

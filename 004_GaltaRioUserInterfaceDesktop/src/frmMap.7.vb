@@ -91,15 +91,15 @@ Partial Public Class frmMap
                 If Not IsNothing(oTheme) Then
                     ' The Label check state drives the active theme, every layer and every
                     ' custom label, so nudged labels hide along with the rest.
-                    oTheme.LabelVisible = DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Label)
+                    oTheme.LabelVisible = DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.LABELS)
                 End If
                 For Each oLayer As Galtario.Userinterface.Mapping.Layer In mo_Map.Layers
-                    oLayer.LabelVisible = DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Label)
+                    oLayer.LabelVisible = DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.LABELS)
 
                     oLabelEnum = oLayer.ModifiedLabels.GetEnumerator()
                     While oLabelEnum.MoveNext()
                         oCustLabel = oLabelEnum.Value
-                        oCustLabel.Visible = DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Label)
+                        oCustLabel.Visible = DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.LABELS)
                     End While
                 Next
                 oLabelEnum = Nothing
@@ -145,7 +145,7 @@ Partial Public Class frmMap
                 mb_Paint = False
                 SetMapImage()
 
-                Dim oAddLayer As New frmMapAddLayer(mo_Map, picMap, mb_Paint, DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Label))
+                Dim oAddLayer As New frmMapAddLayer(mo_Map, picMap, mb_Paint, DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.LABELS))
                 oAddLayer.BaseLayer = False
                 oAddLayer.ShowDialog()
 
@@ -370,11 +370,11 @@ IgnoreAll:
                 mb_Paint = True
                 picMap.Refresh()
             Case 21 'Time period
-                If DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Panel_TimePeriod) Then
+                If DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.SHOWBYTIME) Then
                     tcTimePeriod.Visible = True
                     mbTimePeriod = True
 
-                    If DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Panel_AreaLevel) Then
+                    If DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.SHOWBYAREA) Then
                         ' The strip panel is 24 pixels per visible tab row: 48 for both, 24
                         ' for one, 0 for none.
                         pnlTimeArea.Height = 48
@@ -384,7 +384,7 @@ IgnoreAll:
                 Else
                     tcTimePeriod.Visible = False
                     mbTimePeriod = False
-                    If DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Panel_AreaLevel) Then
+                    If DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.SHOWBYAREA) Then
                         pnlTimeArea.Height = 24
                     Else
                         pnlTimeArea.Height = 0
@@ -397,11 +397,11 @@ IgnoreAll:
                 Call tcTimePeriod_Click(Nothing, Nothing)
 
             Case 22 'Area Level
-                If DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Panel_AreaLevel) Then
+                If DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.SHOWBYAREA) Then
                     tcAreaLevel.Visible = True
                     mbAreaLevel = True
 
-                    If DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Panel_TimePeriod) Then
+                    If DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.SHOWBYTIME) Then
                         pnlTimeArea.Height = 48
                     Else
                         pnlTimeArea.Height = 24
@@ -409,7 +409,7 @@ IgnoreAll:
                 Else
                     tcAreaLevel.Visible = False
                     mbAreaLevel = False
-                    If DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Panel_TimePeriod) Then
+                    If DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.SHOWBYTIME) Then
                         pnlTimeArea.Height = 24
                     Else
                         pnlTimeArea.Height = 0
@@ -420,7 +420,7 @@ IgnoreAll:
                 Call tcAreaLevel_Click(Nothing, Nothing)
 
             Case 23 ' Maximize form
-                If DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Window_Maximize) Then
+                If DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.FULLSCREEN) Then
                     WindowState = FormWindowState.Maximized
                 Else
                     WindowState = FormWindowState.Normal

@@ -9,8 +9,7 @@ Namespace Global.DI5_ToolBar
         ''' <summary>
         ''' The buttons a tool bar can hold. The first twelve are the data entry bar's buttons in bar
         ''' order, so for that bar a button's value is also its location (Sort 6, the dock button 7,
-        ''' Import 9). The map screen names some of its bar's buttons in two ways; both names of
-        ''' one button share its value (Label is LABELS, Panel_TimePeriod and Animation SHOWBYTIME, ...).
+        ''' Import 9).
         ''' </summary>
         Public Enum ButtonTypes
             Open = 0
@@ -28,7 +27,6 @@ Namespace Global.DI5_ToolBar
             Add = 12
             ADDLAYER = 13
             ADDTOINSET = 14
-            Animation = SHOWBYTIME
             App_AdvancedSearch = 16
             App_DockHorizontal = 17
             App_DockToolbar = 18
@@ -45,8 +43,6 @@ Namespace Global.DI5_ToolBar
             App_ZoomIn = 29
             App_ZoomOut = 30
             BoxView = 31
-            btnThemeLoad = SHOWBYTIME
-            btnThemeSave = SHOWBYAREA
             BUFFER = 34
             CHANGEBASELAYER = 35
             Classify = 36
@@ -114,13 +110,10 @@ Namespace Global.DI5_ToolBar
             Info = 98
             INFORMATION = 99
             INIFileProperty = 100
-            Label = LABELS
             LABELNUDGE = 102
-            LabelNudging = LABELNUDGE
             LABELS = 104
             legend = 105
             Map = 106
-            MapLabels = SHOWBYAREA
             Map_EditLegend = 108
             Meta = 109
             Meta_IUS = 110
@@ -137,17 +130,13 @@ Namespace Global.DI5_ToolBar
             Options = 121
             Options_ShowLabels = 122
             PAN = 123
-            Panel_AreaLevel = SHOWBYAREA
-            Panel_TimePeriod = SHOWBYTIME
             Paste_Special = 126
-            Pointer = [Select]
             Print = 128
             Refresh = 129
             Remove = 130
             REMOVEHIGHLIGHTED = 131
             Search = 132
             [Select] = 133
-            SelectShape = SELECTTOHIGHLIGHT
             SELECTTOHIGHLIGHT = 135
             SHOWBYAREA = 136
             SHOWBYTIME = 137
@@ -166,13 +155,11 @@ Namespace Global.DI5_ToolBar
             Undo_Toggle = 150
             User_NewFolder_AddNote = 151
             Window_Close = 152
-            Window_Maximize = FULLSCREEN
             WORLDWIND = 154
             ZOOMIN = 155
             ZOOMIN_RUBBER = 156
             ZOOMOUT = 157
             ZOOMTOHIGHLIGHT = 158
-            ZoomToRectangle = ZOOMIN_RUBBER
         End Enum
 
         Public ButtonType As ButtonTypes

@@ -62,7 +62,7 @@ Public Class ToolBarTests
     End Sub
 
     <Fact>
-    Public Sub MapBarButtonsAreReadUnderTheMapScreensOtherNamesAndItsShowButtonsStayPressed()
+    Public Sub MapBarShowButtonsStayPressed()
         Dim oBar As New DI5_ToolBar.DI5_ToolBar
         oBar.diprop_BarType = DI5_ToolBar.DI5_ToolBar.ToolBarType.TextOnly
         For Each eButton In New clsButton.ButtonTypes() {clsButton.ButtonTypes.Select, clsButton.ButtonTypes.SHOWBYAREA, clsButton.ButtonTypes.FULLSCREEN}
@@ -70,14 +70,14 @@ Public Class ToolBarTests
         Next
         oBar.diMet_LoadToolBarButtons()
         Assert.Equal(2, Click(oBar, clsButton.ButtonTypes.SHOWBYAREA))
-        Assert.True(oBar.diprop_Checked(clsButton.ButtonTypes.Panel_AreaLevel))
-        Assert.True(oBar.Checked(clsButton.ButtonTypes.MapLabels))
+        Assert.True(oBar.diprop_Checked(clsButton.ButtonTypes.SHOWBYAREA))
+        Assert.True(oBar.Checked(clsButton.ButtonTypes.SHOWBYAREA))
         For Each bPressed As Boolean In New Boolean() {True, False}
             Click(oBar, clsButton.ButtonTypes.FULLSCREEN)
-            Assert.Equal(bPressed, oBar.diprop_Checked(clsButton.ButtonTypes.Window_Maximize))
+            Assert.Equal(bPressed, oBar.diprop_Checked(clsButton.ButtonTypes.FULLSCREEN))
         Next
-        ' The map screen presses its pointer button as Pointer.
-        oBar.Checked(clsButton.ButtonTypes.Pointer) = True
+        ' The map screen presses its pointer button from code.
+        oBar.Checked(clsButton.ButtonTypes.Select) = True
         Assert.True(CType(oBar.tsBar.Items(0), ToolStripButton).Checked)
     End Sub
 
