@@ -483,7 +483,7 @@ Partial Public Class frmMap
 				' A specific time period is used only when animation is on and a real period
 				' tab (index > 1) is selected; otherwise -1 is passed.
 				Using g As System.Drawing.Graphics = Me.picMap.CreateGraphics
-					If DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.SHOWBYTIME) And tcTimePeriod.SelectedIndex > 1 Then
+					If DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.SHOWBYTIME) And tcTimePeriod.SelectedIndex > 1 Then
 						mo_Map.DrawMap(tcTimePeriod.TabPages(tcTimePeriod.SelectedIndex).Tag, tcAreaLevel.TabPages(i).Tag, "", g, tcTimePeriod.Visible)
 					Else
 						mo_Map.DrawMap(-1, tcAreaLevel.TabPages(i).Tag, "", g, True)
@@ -497,7 +497,7 @@ Partial Public Class frmMap
 
 
 			Using g As System.Drawing.Graphics = Me.picMap.CreateGraphics
-				If DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.SHOWBYTIME) And tcTimePeriod.SelectedIndex > 1 Then
+				If DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.SHOWBYTIME) And tcTimePeriod.SelectedIndex > 1 Then
 					mo_Map.DrawMap(tcTimePeriod.TabPages(tcTimePeriod.SelectedIndex).Tag, tcAreaLevel.TabPages(iAreaLevelSel).Tag, "", g, tcTimePeriod.Visible)
 				Else
 					mo_Map.DrawMap(-1, tcAreaLevel.TabPages(iAreaLevelSel).Tag, "", g, True)

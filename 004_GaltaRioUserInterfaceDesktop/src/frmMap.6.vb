@@ -288,55 +288,55 @@ Partial Public Class frmMap
     ''' matching no case leaves all of them unchecked and the cursor unchanged.
     ''' </summary>
     Private Sub ResetMapActionButton()
-        Me.DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.Select) = False
-        Me.DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.ZOOMIN_RUBBER) = False
-        Me.DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.ZoomIn) = False
-        Me.DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.ZoomOut) = False
-        Me.DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.Pan) = False
-        Me.DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.Information) = False
-        Me.DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.SELECTTOHIGHLIGHT) = False
-        Me.DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.LABELNUDGE) = False
+        Me.DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Select) = False
+        Me.DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.ZOOMIN_RUBBER) = False
+        Me.DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.ZoomIn) = False
+        Me.DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.ZoomOut) = False
+        Me.DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Pan) = False
+        Me.DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Information) = False
+        Me.DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.SELECTTOHIGHLIGHT) = False
+        Me.DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.LABELNUDGE) = False
 
         Dim oOldCursor As Cursor = mo_ToolCursor
         Select Case meMapAction
             Case MapAction.Pointer
-                Me.DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.Select) = True
+                Me.DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Select) = True
                 Me.picMap.Cursor = Cursors.Default
 
             Case MapAction.ZoomToRectangle
-                Me.DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.ZOOMIN_RUBBER) = True
+                Me.DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.ZOOMIN_RUBBER) = True
                 ' The Cursor constructor throws if the file is not found in gsFldrMapImages.
                 mo_ToolCursor = New Cursor(gsFldrMapImages & "\Zoom_Rubber.CUR")
                 Me.picMap.Cursor = mo_ToolCursor
 
             Case MapAction.ZoomIn
-                Me.DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.ZoomIn) = True
+                Me.DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.ZoomIn) = True
                 mo_ToolCursor = New Cursor(gsFldrMapImages & "\Zoom_In.CUR")
                 Me.picMap.Cursor = mo_ToolCursor
 
             Case MapAction.ZoomOut
-                Me.DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.ZoomOut) = True
+                Me.DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.ZoomOut) = True
                 mo_ToolCursor = New Cursor(gsFldrMapImages & "\Zoom_Out.CUR")
                 Me.picMap.Cursor = mo_ToolCursor
 
             Case MapAction.Pan
-                Me.DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.Pan) = True
+                Me.DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Pan) = True
                 mo_ToolCursor = New Cursor(gsFldrMapImages & "\Pan_Up.cur")
                 Me.picMap.Cursor = mo_ToolCursor
 
             Case MapAction.Info
-                Me.DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.Information) = True
+                Me.DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.Information) = True
                 mo_ToolCursor = New Cursor(gsFldrMapImages & "\Information.CUR")
                 Me.picMap.Cursor = mo_ToolCursor
                 Me.picMap.Cursor = Cursors.Default
 
             Case MapAction.SelectShape
-                Me.DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.SELECTTOHIGHLIGHT) = True
+                Me.DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.SELECTTOHIGHLIGHT) = True
                 mo_ToolCursor = New Cursor(gsFldrMapImages & "\Select_To_Highlight.CUR")
                 Me.picMap.Cursor = mo_ToolCursor
 
             Case MapAction.LabelNudging
-                Me.DI5_ToolBar1.Checked(DI5_ToolBar.clsButton.ButtonTypes.LABELNUDGE) = True
+                Me.DI5_ToolBar1.diprop_Checked(DI5_ToolBar.clsButton.ButtonTypes.LABELNUDGE) = True
                 mo_ToolCursor = New Cursor(gsFldrMapImages & "\Label_Nudge.CUR")
                 Me.picMap.Cursor = mo_ToolCursor
 

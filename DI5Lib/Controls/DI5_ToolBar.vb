@@ -206,16 +206,6 @@ Namespace Global.DI5_ToolBar
                 If oItem IsNot Nothing Then oItem.Checked = value
             End Set
         End Property
-
-        ''' <summary>Whether a button is pressed (the map screen's name for diprop_Checked).</summary>
-        Public Property Checked(ByVal eButtonType As clsButton.ButtonTypes) As Boolean
-            Get
-                Return diprop_Checked(eButtonType)
-            End Get
-            Set(ByVal value As Boolean)
-                diprop_Checked(eButtonType) = value
-            End Set
-        End Property
 #End Region
 
 #Region "Methods"

@@ -71,13 +71,12 @@ Public Class ToolBarTests
         oBar.diMet_LoadToolBarButtons()
         Assert.Equal(2, Click(oBar, clsButton.ButtonTypes.SHOWBYAREA))
         Assert.True(oBar.diprop_Checked(clsButton.ButtonTypes.SHOWBYAREA))
-        Assert.True(oBar.Checked(clsButton.ButtonTypes.SHOWBYAREA))
         For Each bPressed As Boolean In New Boolean() {True, False}
             Click(oBar, clsButton.ButtonTypes.FULLSCREEN)
             Assert.Equal(bPressed, oBar.diprop_Checked(clsButton.ButtonTypes.FULLSCREEN))
         Next
         ' The map screen presses its pointer button from code.
-        oBar.Checked(clsButton.ButtonTypes.Select) = True
+        oBar.diprop_Checked(clsButton.ButtonTypes.Select) = True
         Assert.True(CType(oBar.tsBar.Items(0), ToolStripButton).Checked)
     End Sub
 
