@@ -286,8 +286,8 @@ Public Class frmFirstYear
     Private Sub ucDI5ToolBar_DI_ToolBar_Button_Clicked(ByVal iButtonLocation As Integer) Handles ucDI5ToolBar.DI_ToolBar_Button_Clicked
 
         Select Case iButtonLocation
-            ' Only SaveReport is handled here; other toolbar buttons are ignored.
-            Case DI5_ToolBar.DI5_ToolBar.ButtonLocation.SaveReport
+            ' Only Import is handled here; other toolbar buttons are ignored.
+            Case DI5_ToolBar.DI5_ToolBar.ButtonLocation.Import
                 Dim frmSaved As New frmImport
                 frmSaved.ShowDialog()
 

@@ -33,7 +33,6 @@ Namespace Global.DI5_ToolBar
             Dock = 7
             Export = 8
             Import = 9
-            SaveReport = 9
         End Enum
 
         Public Enum ToolButtons
