@@ -230,18 +230,18 @@ Partial Public Class frmReports
                     objIni = Nothing
                 End If
         End Select
-        ' After every action that reaches this point, the Indicator, Export and Delete buttons
+        ' After every action that reaches this point, the information, export and delete buttons
         ' follow whether the reports list still has items.
         With TLBRReports
-            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.INIFileProperty, True)
+            .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.diImportButton, True)
             If lstReports.Items.Count > 0 Then
-                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Indicator, True)
-                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export, True)
-                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete, True)
+                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.diInformationButton, True)
+                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.diExportButton, True)
+                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.diDeleteButton, True)
             Else
-                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Indicator, False)
-                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export, False)
-                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Delete, False)
+                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.diInformationButton, False)
+                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.diExportButton, False)
+                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.diDeleteButton, False)
             End If
             .diMet_LoadToolBarButtons()
         End With

@@ -401,7 +401,7 @@ Handles RtlTCReports.Selected
                 .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Note, False)
                 .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Help, False)
                 .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print, False)
-                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export, False)
+                .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.diExportButton, False)
                 .diMet_LoadToolBarButtons()
             End With
 
@@ -430,11 +430,11 @@ Handles RtlTCReports.Selected
                 If lstReports.Items.Count > 0 Then
                     .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Note, True)
                     .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print, True)
-                    .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export, True)
+                    .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.diExportButton, True)
                 Else
                     .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Note, False)
                     .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Print, False)
-                    .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Export, False)
+                    .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.diExportButton, False)
                 End If
                 .diMet_ButtonsEnable(DI5_ToolBar.clsButton.ButtonTypes.Help, True)
                 .diMet_LoadToolBarButtons()

@@ -77,11 +77,6 @@ Namespace Global.DI5_ToolBar
             clsButton.ButtonTypes.App_Info, clsButton.ButtonTypes.App_Ratio_Calc, _
             clsButton.ButtonTypes.LABELS, clsButton.ButtonTypes.SHOWBYTIME, clsButton.ButtonTypes.SHOWBYAREA, clsButton.ButtonTypes.FULLSCREEN}
 
-        ''' <summary>The reports bar's buttons under the other names its screen gives them.</summary>
-        Private Shared ReadOnly moReportsBar As New System.Collections.Generic.Dictionary(Of clsButton.ButtonTypes, clsButton.ButtonTypes) From { _
-            {clsButton.ButtonTypes.INIFileProperty, clsButton.ButtonTypes.diImportButton}, {clsButton.ButtonTypes.Export, clsButton.ButtonTypes.diExportButton}, _
-            {clsButton.ButtonTypes.Delete, clsButton.ButtonTypes.diDeleteButton}, {clsButton.ButtonTypes.Indicator, clsButton.ButtonTypes.diInformationButton}}
-
         ''' <summary>Buttons that search for the text in the search box.</summary>
         Private Shared ReadOnly maSearch() As clsButton.ButtonTypes = New clsButton.ButtonTypes() {clsButton.ButtonTypes.Search, clsButton.ButtonTypes.App_Search, clsButton.ButtonTypes.Tools_Search}
 
@@ -304,12 +299,10 @@ Namespace Global.DI5_ToolBar
         ''' <summary>
         ''' The button a type names on this bar. The button bar's slots stand where the data entry
         ''' bar's buttons do, so a data entry type names the button in its slot there (Sort the
-        ''' sort criteria button, Import the import button); on the reports bar INIFileProperty,
-        ''' Export, Delete and Indicator name its import, export, delete and information buttons.
+        ''' sort criteria button, Import the import button).
         ''' </summary>
         Private Function KindOf(ByVal eButtonType As clsButton.ButtonTypes) As clsButton.ButtonTypes
             If meBarType = ToolBarType.ButtonToolbar AndAlso eButtonType <= clsButton.ButtonTypes.DeleteRow Then Return maButtonBar(eButtonType)
-            If meBarType = ToolBarType.diToolBarReports AndAlso moReportsBar.ContainsKey(eButtonType) Then Return moReportsBar(eButtonType)
             Return eButtonType
         End Function
 
