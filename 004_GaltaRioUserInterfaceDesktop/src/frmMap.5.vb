@@ -117,7 +117,7 @@ Partial Public Class frmMap
                    ' The extension is always forced to .plf, e.g. "pal.txt" is saved as
                    ' "pal.plf". Any existing file of that name is deleted first.
                    If IO.File.Exists(strDir & "\" & strFileName & ".plf") Then IO.File.Delete(strDir & "\" & strFileName & ".plf")
-                   mo_Map.GetTheme(cboTheme.SelectedIndex).Save(strDir & "\" & strFileName & ".plf")
+                   mo_Map.Themes(cboTheme.SelectedIndex).Save(strDir & "\" & strFileName & ".plf")
                Catch ex As Exception
                    ShowErrorMessage(ex)
                End Try

@@ -29,7 +29,7 @@ Partial Public Class frmMap
                 picMap.Cursor = Cursors.Default
                 Call ResetMapActionButton()
             Case 2 ' Full extent
-                mo_Map.ZoomFullExtent()
+                mo_Map.SetFullExtent()
                 picMap.Refresh()
                 meMapAction = MapAction.Pointer
                 Call ResetMapActionButton()

@@ -329,10 +329,6 @@ Namespace Global.Galtario.Userinterface.Mapping
             oTheme.MissingCount = iMissing
         End Sub
 
-        Public Function GetTheme(ByVal iIndex As Integer) As Theme
-            Return Themes(iIndex)
-        End Function
-
         ''' <summary>Applies a saved legend file (.plf) to the theme at iIndex and returns it.</summary>
         Public Function GetTheme(ByVal sFile As String, ByVal iIndex As Integer, ByVal bColors As Boolean, ByVal bRanges As Boolean, ByVal bLabels As Boolean) As Theme
             Themes(iIndex).Load(sFile, bColors, bRanges, bLabels)
@@ -441,10 +437,6 @@ Namespace Global.Galtario.Userinterface.Mapping
                 bFirst = False
             Next
             If Not bFirst Then ZoomToExtent(moFullExtent)
-        End Sub
-
-        Public Sub ZoomFullExtent()
-            SetFullExtent()
         End Sub
 
         Public Sub ZoomToLayer(ByVal iIndex As Integer)
