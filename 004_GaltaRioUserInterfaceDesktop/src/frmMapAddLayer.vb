@@ -375,7 +375,7 @@ Partial Public Class frmMapAddLayer
         Else
             For Each oItem In lvSelected.Items
                 If oItem.Tag = "" Then
-                    oLayer = moMap.Layers.AddSpatialLayer(gsFldrStock & "Map\SpatialMaps", oItem.Text)
+                    oLayer = moMap.Layers.AddShapeFile(gsFldrStock & "Map\SpatialMaps", oItem.Text)
                 Else
                     oLayer = moMap.Layers.AddShapeFile(CType(oItem.Tag, String), oItem.Text)
                 End If

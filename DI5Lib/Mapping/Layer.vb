@@ -99,11 +99,6 @@ Namespace Global.Galtario.Userinterface.Mapping
             Return oLayer
         End Function
 
-        ''' <summary>Adds a layer of the spatial-maps folder (the maps the database holds).</summary>
-        Public Function AddSpatialLayer(ByVal sSpatialFolder As String, ByVal sLayerName As String) As Layer
-            Return AddShapeFile(sSpatialFolder, sLayerName)
-        End Function
-
         Public Sub MoveUp(ByVal iIndex As Integer)
             Move(iIndex, iIndex + 1)
         End Sub

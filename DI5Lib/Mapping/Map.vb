@@ -205,7 +205,7 @@ Namespace Global.Galtario.Userinterface.Mapping
                     File.WriteAllBytes(sBase & ".dbf", CType(r("Layer_Dbf"), Byte()))
                 End If
                 If Layers.Item(sName) Is Nothing Then
-                    Dim oLayer As Layer = Layers.AddSpatialLayer(sFolder, sName)
+                    Dim oLayer As Layer = Layers.AddShapeFile(sFolder, sName)
                     If oLayer IsNot Nothing Then oLayer.AreaLevel = CInt(r("Area_Level"))
                 End If
             Next
