@@ -322,9 +322,9 @@ Partial Public Class frmGraphWizard
 
         If CInt(sFormName) = 1 Then
             ' Previous is enabled on every step except the first.
-            Me.NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Previous) = False
+            Me.NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Back) = False
         Else
-            Me.NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Previous) = True
+            Me.NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Back) = True
         End If
 
         ' On step 4 only Finish can be used. Every other step enables Next and disables

@@ -143,9 +143,9 @@ Partial Public Class frmTable1 : Inherits RTLForm
 
 		' sFormName is "1" to "7"; it is converted to a number for this comparison.
 		If sFormName = 1 Then
-			NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.BT_Prev) = False
+			NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Back) = False
 		Else
-			NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.BT_Prev) = True
+			NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Back) = True
 		End If
 
 		If sFormName = 7 Then
@@ -159,11 +159,11 @@ Partial Public Class frmTable1 : Inherits RTLForm
 
 
 			' Step 7 is the only step where Finish is enabled and Next is disabled.
-			NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.BT_Finish) = True
-			NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.BT_Next) = False
+			NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = True
+			NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Next) = False
 		Else
-			NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.BT_Finish) = False
-			NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.BT_Next) = True
+			NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = False
+			NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Next) = True
 		End If
 
 		' Once step 1 has been filled, any change to the available, column or row lists marks
@@ -441,8 +441,8 @@ Partial Public Class frmTable1 : Inherits RTLForm
 		' Selecting an item raises FormSelection_Changed, which brings pnlStep6 forward and
 		' builds it.
 		NvBar.diprop_SelectedItem = 6
-		NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.BT_Prev) = True
-		NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.BT_Finish) = False
+		NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Back) = True
+		NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = False
 		PageFormatting()
 		LoadImages()
 		ScreenSettings()
@@ -471,16 +471,16 @@ Partial Public Class frmTable1 : Inherits RTLForm
 	End Sub
 
 	Private Sub EnableDisbleNavigationButtons()
-		NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.BT_Next) = True
+		NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Next) = True
 		If miPgNumber = 1 Then
-			NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.BT_Prev) = False
-			NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.BT_Finish) = False
+			NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Back) = False
+			NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = False
 		Else
-			NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.BT_Prev) = True
+			NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Back) = True
 		End If
 		If miPgNumber = 7 Then
-			NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.BT_Next) = False
-			NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.BT_Finish) = True
+			NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Next) = False
+			NvBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = True
 		End If
 
 	End Sub

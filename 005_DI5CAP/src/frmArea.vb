@@ -50,7 +50,7 @@ Public Class frmArea
     Private Sub Frm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ApplyUserPreferences()
         ' The Goto button stays disabled on this step.
-        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.GOTO_BUTTON) = False
+        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.GoTo) = False
         LoadToolbar(ucDI5ToolBar, False)
     End Sub
 

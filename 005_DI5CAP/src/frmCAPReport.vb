@@ -136,7 +136,7 @@ Public Class frmCAPReport
 
     Private Sub Frm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Show()
-        Me.ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.btnNEXT) = False
+        Me.ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Next) = False
     End Sub
 
     Private Sub frmCAPReport_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize

@@ -407,7 +407,7 @@ Partial Public Class frmIndicator
         End If
 
         ' The Next button is disabled after every activation.
-        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NextButton) = False
+        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Next) = False
 
     End Sub
     Friend Sub ApplyLanguageSettings()

@@ -34,7 +34,7 @@ Public Class frmSaveReport
         'User Preferences
         Call ApplyUserPreferences()
         'enabling buttons
-        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.bFinish) = True
+        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = True
         'applying language settings
         Call ApplyLanguageSettings()
         'disables all the toolbars on that form

@@ -35,7 +35,7 @@ Public Class frmTimePeriod
         ApplyUserPreferences()
 
         ' The Goto button stays disabled on this step.
-        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Goto_) = False
+        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.GoTo) = False
 
         ApplyLanguageSettings()
         LoadToolbar(ucDI5ToolBar, False)

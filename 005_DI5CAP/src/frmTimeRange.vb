@@ -65,7 +65,7 @@ Public Class frmTimeRange
         Trace.WriteLine(CStr(Now) & ":" & FN_FILE_GRIDRANGE & ":" & "Form_Load", TRACELEVEL2_LOW)
 
         ' Goto stays disabled on this step.
-        ucDI5NavigationBar.diprop_EnableButton(ButtonType.NavBar_Goto) = False
+        ucDI5NavigationBar.diprop_EnableButton(ButtonType.GoTo) = False
         ApplyLanguageSettings()
         Trace.WriteLine(MN_LOAD_COMPLETED, TRACELEVEL2_LOW)
 

@@ -689,7 +689,7 @@ Partial Public Class FrmDE_Area
         Call uc_DI5_NavigationBar1_DINav_FormSelection_Changed(Me.Name)
 
         'Added on 17th June 2008 after the opening the form navigation does not proceed
-        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NextButton) = False
+        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Next) = False
     End Sub
 
     Friend Sub ApplyLanguageSettings()

@@ -39,7 +39,7 @@ Public Class frmFirstYear
 
         ' This step disables the Goto button; moving between steps goes through the form combo
         ' instead.
-        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.btn_GoTo) = False
+        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.GoTo) = False
 
         'load lines and columns
         FillList()

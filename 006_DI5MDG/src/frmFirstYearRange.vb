@@ -44,7 +44,7 @@ Public Class frmFirstYearRange
     Private Sub Frm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ApplyUserPreferences()
         ' Next starts disabled when the form loads. Nothing in this form turns it back on.
-        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT) = False
+        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Next) = False
         ApplyLanguageSettings()
         LoadToolbar(ucDI5ToolBar)
     End Sub

@@ -64,7 +64,7 @@ Public Class frmSelectDatabase
                 ' is not reset to offline below.
                 bCombofilled = True
                 Me.tabDE.SelectedIndex = 1
-                uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT) = False
+                uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Next) = False
                 'load the last selected online DB
                 Me.mFilePath = gsLastSelectedFile
                 DI5_SelectionList.Enabled = False
@@ -79,7 +79,7 @@ Public Class frmSelectDatabase
         geDBLocation = DBLocation.offline
         ' To fill offline combobox with MRU
         bCombofilled = True
-        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NEXT) = False
+        uc_DI5_NavigationBar1.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Next) = False
         If bIsSavedReport = True Then
             DI5_SelectionList.Enabled = False
             btnopen.Enabled = False

@@ -62,7 +62,7 @@ Public Class frmSource
 
     Private Sub Frm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ApplyUserPreferences()
-        Me.ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.GOTO) = False
+        Me.ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.GoTo) = False
         ApplyLanguageSettings()
         ' All toolbar buttons are disabled first, and only Import, Sort and Expand are re-enabled
         ' before the buttons are loaded.

@@ -37,7 +37,7 @@ Public Class frmSourceOLD
 
     Private Sub Frm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ApplyUserPreferences()
-        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.GotoButton) = False
+        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.GoTo) = False
         ApplyLanguageSettings()
 
         AppGeneral.DisableAllToolBarButtons(ucDI5ToolBar)

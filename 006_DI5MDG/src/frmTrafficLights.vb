@@ -53,7 +53,7 @@ Public Class frmTrafficLights
 
         ApplyUserPreferences()
         ' Next starts disabled on load.
-        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.btnNext) = False
+        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Next) = False
         ApplyLanguageSettings()
         LoadToolbar(ucDI5ToolBar, False)
 

@@ -56,7 +56,7 @@ Public Class frmUDFormula
         ApplyUserPreferences()
         ' Finish stays disabled on this step, so the wizard can only leave it through Next, Back,
         ' Cancel or the form list.
-        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.btnFinish) = False
+        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = False
         ApplyLanguageSettings()
         LoadToolbar(ucDI5ToolBar, False)
         InsertFunctionFields()

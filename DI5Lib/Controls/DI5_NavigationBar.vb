@@ -12,29 +12,13 @@ Namespace Global.DI5_NavigationBar
     Public Class DI5_NavigationBar
         Inherits UserControl
 
-        ''' <summary>The bar's buttons. Spellings with one meaning share one value.</summary>
+        ''' <summary>The bar's buttons.</summary>
         Public Enum ButtonType
             Cancel = 1
             Back = 2
-            Previous = 2
-            BT_Prev = 2
-            btnPrevious = 2
             [Next] = 3
-            NextButton = 3
-            NavNext = 3
-            BT_Next = 3
-            btnNext = 3
             [GoTo] = 4
-            Goto_ = 4
-            GotoButton = 4
-            GOTO_BUTTON = 4
-            btn_GoTo = 4
-            NavBar_Goto = 4
             Finish = 5
-            FinishButton = 5
-            BT_Finish = 5
-            btnFinish = 5
-            bFinish = 5
         End Enum
 
         Public Event DINav_Cancel_Clicked()

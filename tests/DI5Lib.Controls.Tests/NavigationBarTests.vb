@@ -65,13 +65,13 @@ Public Class NavigationBarTests
             Assert.Equal(New String() {"cancel", "back", "next", "finish"}, oRaised.ToArray)
 
             oRaised.Clear()
-            oBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.NextButton) = False
-            oBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.BT_Finish) = False
+            oBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Next) = False
+            oBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Finish) = False
             oBar.btnNext.PerformClick()
             oBar.btnFinish.PerformClick()
             Assert.Empty(oRaised)
             Assert.False(oBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Next))
-            Assert.True(oBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Previous))
+            Assert.True(oBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Back))
 
             ' Callers also name buttons by number: 3 is Next, 4 is Goto.
             oBar.diprop_EnableButton(3) = True
