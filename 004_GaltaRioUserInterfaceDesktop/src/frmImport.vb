@@ -65,24 +65,24 @@ Partial Public Class frmImport
 		Dim oXMlDoc As XmlDocument = GetLanguageFile()
 		With oUC_DI5SelectionList
 			'Set the captions
-			.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.AVL, GetLngStringValue(oXMlDoc, "Available"))
-			.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SEL, GetLngStringValue(oXMlDoc, "Selected"))
-			.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.FILES, GetLngStringValue(oXMlDoc, "Files"))
-			.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.REMOVE_ALL, GetLngStringValue(oXMlDoc, "Remove all"))
+			.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.AvailableItems, GetLngStringValue(oXMlDoc, "Available"))
+			.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectedItems, GetLngStringValue(oXMlDoc, "Selected"))
+			.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.Caption, GetLngStringValue(oXMlDoc, "Files"))
+			.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.btnRemoveAll, GetLngStringValue(oXMlDoc, "Remove all"))
 			' Falls back to a "#"-prefixed caption when the language file has no text for this
 			' key.
 			If GetLngStringValue(oXMlDoc, "REMOVEHIGHLIGHTED").Length = 0 Then
-				.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.REMOVEHIGHLIGHTED, "#Remove highlighted")
+				.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.btnRemove, "#Remove highlighted")
 			Else
-				.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.REMOVEHIGHLIGHTED, GetLngStringValue(oXMlDoc, "REMOVEHIGHLIGHTED"))
+				.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.btnRemove, GetLngStringValue(oXMlDoc, "REMOVEHIGHLIGHTED"))
 			End If
 
-			.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SELECT_ALL, GetLngStringValue(oXMlDoc, "Select all"))
+			.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.btnAddAll, GetLngStringValue(oXMlDoc, "Select all"))
 			' Same fallback as for REMOVEHIGHLIGHTED.
 			If GetLngStringValue(oXMlDoc, "SELECTHIGHLIGHTED").Length = 0 Then
-				.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SELECTHIGHLIGHTED, "#Select highlighted")
+				.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.btnAdd, "#Select highlighted")
 			Else
-				.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SELECTHIGHLIGHTED, GetLngStringValue(oXMlDoc, "SELECTHIGHLIGHTED"))
+				.dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.btnAdd, GetLngStringValue(oXMlDoc, "SELECTHIGHLIGHTED"))
 			End If
 			'Refresh Layout
 			.SetListsLayout()

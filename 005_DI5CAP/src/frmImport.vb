@@ -98,24 +98,24 @@ Public Class frmImport
     Public Sub SetSelectionList(ByVal oUC_DI5SelectionList As DI5_SelectionList.DI5_SelectionList)
         Dim xmlLngDoc As Xml.XmlDocument = GetLanguageFile("")
         With oUC_DI5SelectionList
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.mAvailable, GetLngStringValue(xmlLngDoc, "Available"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.mSelected, GetLngStringValue(xmlLngDoc, "Selected"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.mFiles, GetLngStringValue(xmlLngDoc, "Files"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.mRemoveAll, GetLngStringValue(xmlLngDoc, "Remove all"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.AvailableItems, GetLngStringValue(xmlLngDoc, "Available"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectedItems, GetLngStringValue(xmlLngDoc, "Selected"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.Caption, GetLngStringValue(xmlLngDoc, "Files"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.btnRemoveAll, GetLngStringValue(xmlLngDoc, "Remove all"))
 
             ' Only the two "highlighted" captions fall back to fixed text when the language file
             ' has no entry.
             If GetLngStringValue(xmlLngDoc, "REMOVEHIGHLIGHTED").Length = 0 Then
-                .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.mRemove, "#Remove highlighted")
+                .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.btnRemove, "#Remove highlighted")
             Else
-                .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.mRemove, GetLngStringValue(xmlLngDoc, "REMOVEHIGHLIGHTED"))
+                .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.btnRemove, GetLngStringValue(xmlLngDoc, "REMOVEHIGHLIGHTED"))
             End If
 
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.mSelectAll, GetLngStringValue(xmlLngDoc, "Select all"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.btnAddAll, GetLngStringValue(xmlLngDoc, "Select all"))
             If GetLngStringValue(xmlLngDoc, "SELECTHIGHLIGHTED").Length = 0 Then
-                .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.mSelect, "#Select highlighted")
+                .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.btnAdd, "#Select highlighted")
             Else
-                .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.mSelect, GetLngStringValue(xmlLngDoc, "SELECTHIGHLIGHTED"))
+                .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.btnAdd, GetLngStringValue(xmlLngDoc, "SELECTHIGHLIGHTED"))
             End If
 
             ' Layout is applied after all captions are set, so it sizes to the final text.

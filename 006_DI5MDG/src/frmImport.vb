@@ -144,9 +144,9 @@ Partial Public Class frmImport
         Dim xmlDoc As XmlDocument
         xmlDoc = GetLanguageFile("")
         With oUC_DI5SelectionList
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.AvailableListHeader, GetLngStringValue(xmlDoc, "Available"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectedListHeader, GetLngStringValue(xmlDoc, "Selected"))
-            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.AvailableListCount, GetLngStringValue(xmlDoc, "Files"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.AvailableItems, GetLngStringValue(xmlDoc, "Available"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.SelectedItems, GetLngStringValue(xmlDoc, "Selected"))
+            .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.Caption, GetLngStringValue(xmlDoc, "Files"))
             .dimet_SetCaptions(DI5_SelectionList.DI5_SelectionList.DI5_SelListCaptionFor.btnRemoveAll, GetLngStringValue(xmlDoc, "Remove all"))
             ' A missing language key returns an empty string, so a "#"-prefixed default
             ' caption is used instead.

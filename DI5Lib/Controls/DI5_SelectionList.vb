@@ -11,42 +11,15 @@ Namespace Global.DI5_SelectionList
     Public Class DI5_SelectionList
         Inherits UserControl
 
-        ''' <summary>The captions the control shows. Spellings with one meaning share one value.</summary>
+        ''' <summary>The captions the control shows.</summary>
         Public Enum DI5_SelListCaptionFor
             AvailableItems = 0
-            AvailableListHeader = 0
-            AVL = 0
-            lblAvailable = 0
-            mAvailable = 0
             SelectedItems = 1
-            SelectedListHeader = 1
-            SEL = 1
-            lblSelected = 1
-            mSelected = 1
             Caption = 2
-            AvailableListCount = 2
-            FILES = 2
-            lblFiles = 2
-            mFiles = 2
             btnRemoveAll = 3
-            REMOVE_ALL = 3
-            mRemoveAll = 3
-            btnAvailAll = 3
             btnRemove = 4
-            REMOVEHIGHLIGHTED = 4
-            btnRemoveHightLighted = 4
-            mRemove = 4
-            btnAvailHlt = 4
             btnAddAll = 5
-            SELECT_ALL = 5
-            btnSelectAll = 5
-            mSelectAll = 5
-            btnSelectedAll = 5
             btnAdd = 6
-            SELECTHIGHLIGHTED = 6
-            btnSelectHighlighted = 6
-            mSelect = 6
-            btnSelectedHlt = 6
         End Enum
 
         Public Event DoubleClickAVL()
