@@ -28,7 +28,7 @@ Partial Public Class frmData
 
     Private Sub frmData_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' set the filter to nothing so if the user goes back to the view page all the count will be displayed accurately
-        goUserSelection.FilterType = (CurrentFilterType.Nothing)
+        goUserSelection.FilterType = (CurrentFilterType.None)
         goUserSelection.Filters = ""
 
 

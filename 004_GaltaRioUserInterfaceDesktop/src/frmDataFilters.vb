@@ -112,7 +112,7 @@ Public Class frmDataFilters
             If chkMRD.Checked = True Then
                 goUserSelection.FilterType = CurrentFilterType.MostRecent
             Else
-                goUserSelection.FilterType = CurrentFilterType.Normal
+                goUserSelection.FilterType = CurrentFilterType.None
             End If
         End If
         ' NormalDeleted was set when the dialog opened and is now empty, since Reset clears it, so
@@ -136,7 +136,7 @@ Public Class frmDataFilters
     End Sub
 
     Private Sub btnReset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReset.Click
-        goUserSelection.FilterType = CurrentFilterType.Normal
+        goUserSelection.FilterType = CurrentFilterType.None
         goUserSelection.NormalDeleted = ""
         chkMRD.Checked = False
         goIUSFilters = Nothing

@@ -61,7 +61,7 @@ Handles btnOk.Click, lstReports.DoubleClick
             ' all area, all indicators, all data
             [Global].goUserSelection.Areas = ""
             [Global].goUserSelection.Time = ""
-            [Global].goUserSelection.FilterType = Galtario.Userinterface.Queries.CurrentFilterType.NoFilter
+            [Global].goUserSelection.FilterType = Galtario.Userinterface.Queries.CurrentFilterType.None
             [Global].goUserSelection.Filters = ""
             [Global].goUserSelection.NormalDeleted = ""
             [Global].goUserSelection.SourceDeleted = ""

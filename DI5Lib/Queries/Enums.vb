@@ -19,14 +19,10 @@ Namespace Global.Galtario.Userinterface.Queries
     End Enum
 
     ''' <summary>
-    ''' Filter state of the data view. None, Nothing, NoFilter and Normal all mean the view has no
-    ''' most-recent or condition filter.
+    ''' Filter state of the data view. None means the view has no most-recent or condition filter.
     ''' </summary>
     Public Enum CurrentFilterType
         None = 0
-        [Nothing] = 0
-        NoFilter = 0
-        Normal = 0
         MostRecent = 1
         Filter = 2
         DataView = 3

@@ -79,7 +79,7 @@ Public Class QueryBaseScreensTests
 
         oSelections.FilterType = CurrentFilterType.MostRecent
         Assert.Equal("2007,2007", Column(Execute(oQuery, "AvailableDataView_Fast", True), "TimePeriod"))
-        oSelections.FilterType = CurrentFilterType.Normal
+        oSelections.FilterType = CurrentFilterType.None
 
         oSelections.FilterBySource = True
         oSelections.SourceDeleted = "13"

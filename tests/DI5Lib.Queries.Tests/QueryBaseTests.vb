@@ -224,7 +224,7 @@ Public Class QueryBaseTests
         oSelections.Save()
         oSelections.ResetData()
         Assert.Equal("", oSelections.SourceDeleted)
-        Assert.Equal(CurrentFilterType.Normal, oSelections.FilterType)
+        Assert.Equal(CurrentFilterType.None, oSelections.FilterType)
         Assert.Equal("1,2", oSelections.Indicators)
 
         Dim oLoaded As UserSelections = UserSelections.Load(oSelections.StoragePath)
