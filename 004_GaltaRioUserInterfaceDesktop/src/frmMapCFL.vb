@@ -487,7 +487,7 @@ Public Class frmMapCFL
         Select Case eFeatureType
             Case Mapping.CustomFeature.FeatureField.iSource
                 If bDataView Then
-                    Return ExecuteMethod("Data_GetUniqueList", New Object() {Queries.SelectionType.itm_IndCommon})
+                    Return ExecuteMethod("Data_GetUniqueList", New Object() {Queries.SelectionType.Source})
                 Else
                     Return ExecuteMethod("SelectAllSource", New Object() {})
                 End If
@@ -501,21 +501,21 @@ Public Class frmMapCFL
 
             Case Mapping.CustomFeature.FeatureField.iIndicator
                 If bDataView Then
-                    Return ExecuteMethod("Data_GetUniqueList", New Object() {Queries.SelectionType.itm_Ind})
+                    Return ExecuteMethod("Data_GetUniqueList", New Object() {Queries.SelectionType.Indicator})
                 Else
                     Return ExecuteMethod("Indicator_GetDistinct", New Object() {"", True})
                 End If
 
             Case Mapping.CustomFeature.FeatureField.iUnit
                 If bDataView Then
-                    Return ExecuteMethod("Data_GetUniqueList", New Object() {Queries.SelectionType.itm_Unit})
+                    Return ExecuteMethod("Data_GetUniqueList", New Object() {Queries.SelectionType.Unit})
                 Else
                     Return ExecuteMethod("Unit_Get", New Object() {""})
                 End If
 
             Case Mapping.CustomFeature.FeatureField.iSubGroupVal
                 If bDataView Then
-                    Return ExecuteMethod("Data_GetUniqueList", New Object() {Queries.SelectionType.itm_SG})
+                    Return ExecuteMethod("Data_GetUniqueList", New Object() {Queries.SelectionType.Subgroup})
                 Else
                     Return ExecuteMethod("SG_Get", New Object() {""})
                 End If

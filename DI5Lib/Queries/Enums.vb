@@ -29,18 +29,13 @@ Namespace Global.Galtario.Userinterface.Queries
     End Enum
 
     ''' <summary>
-    ''' The list a unique-list or filter query returns. The itm_ names are the map's spellings of
-    ''' the same lists (itm_IndCommon is its source list).
+    ''' The list a unique-list or filter query returns.
     ''' </summary>
     Public Enum SelectionType
         Indicator = 0
-        itm_Ind = 0
         Unit = 1
-        itm_Unit = 1
         Subgroup = 2
-        itm_SG = 2
         Source = 3
-        itm_IndCommon = 3
         NormalSources = 4
         IUSList = 5
         IUList = 6
