@@ -904,12 +904,12 @@ Public Class frmArea
                 Case "lstavl"
                     If lstAvl.SelectedItems.Count > 0 Then
                         oFrmInfo = New frmInformation
-                        Call oFrmInfo.SetParams(InformationSheets.Area, -1, CInt(lstAvl.SelectedItems(0).Tag), -1, -1, True)
+                        Call oFrmInfo.SetParams(InformationSheets.AreaInfo, -1, CInt(lstAvl.SelectedItems(0).Tag), -1, -1, True)
                     End If
                 Case "lstsel"
                     If lstSel.SelectedItems.Count > 0 Then
                         oFrmInfo = New frmInformation
-                        Call oFrmInfo.SetParams(InformationSheets.Area, -1, CInt(lstSel.SelectedItems(0).Tag), -1, -1, True)
+                        Call oFrmInfo.SetParams(InformationSheets.AreaInfo, -1, CInt(lstSel.SelectedItems(0).Tag), -1, -1, True)
                     End If
             End Select
         End With

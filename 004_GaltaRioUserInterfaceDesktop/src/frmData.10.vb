@@ -516,17 +516,17 @@ Partial Public Class frmData
                     ' This is done only when the hide flag is off, since the tags then carry both
                     ' parts.
                     iSourceNID = CInt(Replace(Split(CType(lstSourceSel.SelectedItems.Item(0).Tag, String), "_")(1), "'", ""))
-                    ShowInformation(InformationSheets.Source)
+                    ShowInformation(InformationSheets.SourceInfo)
                 End If
             Case 2
                 If (lstUnitSel.SelectedItems.Count > 0 AndAlso mbUnitHideInd = False) Then
                     iIndNID = CInt(Replace(Split(CType(lstUnitSel.SelectedItems.Item(0).Tag, String), "_")(0), "'", ""))
-                    ShowInformation(InformationSheets.Indicator)
+                    ShowInformation(InformationSheets.IndicatorInfo)
                 End If
             Case 3
                 If (lstSubgrpSel.SelectedItems.Count > 0 AndAlso mbSGHideInd = False) Then
                     iIndNID = CInt(Replace(Split(CType(lstSubgrpSel.SelectedItems.Item(0).Tag, String), "_")(0), "'", ""))
-                    ShowInformation(InformationSheets.Indicator)
+                    ShowInformation(InformationSheets.IndicatorInfo)
                 End If
         End Select
         Me.Cursor = Cursors.Default

@@ -408,7 +408,7 @@ Partial Public Class frmData
                         If iIndNID = 0 AndAlso iAreaNID = 0 AndAlso iSourceNID = 0 Then
                             Exit Select
                         End If
-                        ShowInformation(Queries.InformationSheets.IUSN)
+                        ShowInformation(Queries.InformationSheets.MetaDataInfo)
                         Exit Select
 
                     Case 1
@@ -418,7 +418,7 @@ Partial Public Class frmData
                         If mbSrcHideIUS Then
                             ' With IUS hidden, the Tag holds the source NId by itself.
                             iSourceNID = CInt(lstSourceSel.SelectedItems(0).Tag)
-                            ShowInformation(Queries.InformationSheets.Source)
+                            ShowInformation(Queries.InformationSheets.SourceInfo)
                             Exit Select
                         Else
                             ' With IUS shown, the Tag is an underscore-separated string whose
@@ -426,7 +426,7 @@ Partial Public Class frmData
                             ' example, "'12'_'34'" gives 34. A Tag with no underscore makes index
                             ' 1 throw.
                             iSourceNID = CInt(Replace(Split(CType(lstSourceSel.SelectedItems(0).Tag, String), "_")(1), "'", ""))
-                            ShowInformation(Queries.InformationSheets.Source)
+                            ShowInformation(Queries.InformationSheets.SourceInfo)
                             Exit Select
                         End If
 
@@ -443,7 +443,7 @@ Partial Public Class frmData
                             ' The first underscore-separated field of the Tag is the indicator
                             ' NId, with single quotes removed. For example, "'5'_'9'" gives 5.
                             iIndNID = CInt(Replace(Split(CType(lstUnitSel.SelectedItems(0).Tag, String), "_")(0), "'", ""))
-                            ShowInformation(Queries.InformationSheets.Indicator)
+                            ShowInformation(Queries.InformationSheets.IndicatorInfo)
                             Exit Select
                         End If
 
@@ -456,7 +456,7 @@ Partial Public Class frmData
                             Exit Select
                         End If
                         iIndNID = CInt(Replace(Split(CType(lstSubgrpSel.SelectedItems(0).Tag, String), "_")(0), "'", ""))
-                        ShowInformation(Queries.InformationSheets.Indicator)
+                        ShowInformation(Queries.InformationSheets.IndicatorInfo)
                         Exit Select
 
                 End Select

@@ -370,7 +370,7 @@ Partial Public Class frmData
 
         ' The sheet opens if any one of the three ids is non-zero.
         If iIndNID <> 0 OrElse iAreaNID <> 0 OrElse iSourceNID <> 0 Then
-            ShowInformation(Galtario.Userinterface.Queries.InformationSheets.Indicator_Clasification)
+            ShowInformation(Galtario.Userinterface.Queries.InformationSheets.MetaDataInfo)
         End If
     End Sub
 

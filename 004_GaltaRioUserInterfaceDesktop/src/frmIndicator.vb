@@ -1831,7 +1831,7 @@ Public Class frmIndicator
                     ' Root nodes (-1) have no information sheet.
                     If oTVW.SelectedNode.Tag <> -1 Then
                         oInf = New frmInformation()
-                        oInf.SetParams(Queries.InformationSheets.Indicator, oTVW.SelectedNode.Tag,,,, True)
+                        oInf.SetParams(Queries.InformationSheets.IndicatorInfo, oTVW.SelectedNode.Tag,,,, True)
                     Else
                         Exit Sub
                     End If
@@ -1845,7 +1845,7 @@ Public Class frmIndicator
                         oInf = New frmInformation()
                         ' Source trees pass the tag in a different argument position from the
                         ' indicator trees.
-                        oInf.SetParams(Queries.InformationSheets.Source,,, tree.SelectedNode.Tag,, True)
+                        oInf.SetParams(Queries.InformationSheets.SourceInfo,,, tree.SelectedNode.Tag,, True)
                     Else
                         Exit Sub
                     End If
@@ -1858,14 +1858,14 @@ Public Class frmIndicator
                 ' first selected item.
                 If lstAvl.SelectedItems.Count Then
                     oInf = New frmInformation()
-                    oInf.SetParams(Queries.InformationSheets.Indicator, CInt(lstAvl.SelectedItems(0).Tag))
+                    oInf.SetParams(Queries.InformationSheets.IndicatorInfo, CInt(lstAvl.SelectedItems(0).Tag))
                 Else
                     Exit Sub
                 End If
             Case "lstsel"
                 If lstSel.SelectedItems.Count Then
                     oInf = New frmInformation()
-                    oInf.SetParams(Queries.InformationSheets.Indicator, CInt(lstSel.SelectedItems(0).Tag))
+                    oInf.SetParams(Queries.InformationSheets.IndicatorInfo, CInt(lstSel.SelectedItems(0).Tag))
                 Else
                     Exit Sub
                 End If

@@ -48,20 +48,14 @@ Namespace Global.Galtario.Userinterface.Queries
     End Enum
 
     ''' <summary>
-    ''' Information sheet shown by the information window. IndicatorInfo/Indicator,
-    ''' AreaInfo/Area and SourceInfo/Source are the same sheets; the data view's IUSN and
-    ''' Indicator_Clasification (a data row's indicator, area and source) are the MetaDataInfo sheet.
+    ''' Information sheet shown by the information window. MetaDataInfo shows a data row's
+    ''' indicator, area and source.
     ''' </summary>
     Public Enum InformationSheets
         IndicatorInfo = 0
-        Indicator = 0
         AreaInfo = 1
-        Area = 1
         SourceInfo = 2
-        Source = 2
         MetaDataInfo = 3
-        IUSN = 3
-        Indicator_Clasification = 3
     End Enum
 
 End Namespace

@@ -114,7 +114,7 @@ Public Class DataViewTests
     <Fact>
     Public Sub Information_ShowsTheIndicatorSheetThroughItsStylesheet()
         Dim oInfo As New frmInformation
-        oInfo.SetParams(Galtario.Userinterface.Queries.InformationSheets.Indicator, 1, -1, -1, -1, False)
+        oInfo.SetParams(Galtario.Userinterface.Queries.InformationSheets.IndicatorInfo, 1, -1, -1, -1, False)
         oInfo.Show()
         Assert.Contains("<html>", CStr(oInfo.WBInfo.Document))
         oInfo.Close()
