@@ -1788,7 +1788,7 @@ Partial Public Class CAPReport
             objDataRow("DataPrefix") = Me.DataHelper.userSelection.DataPrefix
             objDataRow("DefaultLanguage") = Me.DataHelper.userSelection.DefaultLanguage
             ' This is 0 for SQL Server and 1 for any other server type.
-            objDataRow("Dblocation") = IIf(Me.DataHelper.userSelection.ServerType = Galtario.Userinterface.Queries.DBServerType.SqlServer, 0, 1)
+            objDataRow("Dblocation") = IIf(Me.DataHelper.userSelection.ServerType = Galtario.Userinterface.Queries.DBServerType.SQL_Server, 0, 1)
             objDataRow("ConnectionName") = Me.OnlineConnectionName
             ReportDataSet.Tables("DatabaseInfo").Rows.Add(objDataRow)
 

@@ -56,7 +56,7 @@ Partial Module ExportData
 
 #Region " Set Version number "
 
-            dbSource = New DI5_DB.DataBase(DI5_DB.DBServerType.MSAccess, sTemplateFilePath, "<mdb-password>", "", "")
+            dbSource = New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, sTemplateFilePath, "<mdb-password>", "", "")
 
             ' Every table name below starts with this prefix, taken from the template's default
             ' database row plus "_".

@@ -67,7 +67,7 @@ Partial Public Class frmCalculates
 		Dim sPrefix As String
 
 
-		oDestDB = New DI5_DB.DataBase(DI5_DB.DBServerType.MSAccess, sDestDBPath, "<access-db-password>", "", "")
+		oDestDB = New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, sDestDBPath, "<access-db-password>", "", "")
 
 		' Table names are this prefix plus "_", the base name, and the language code appended
 		' with no separator.

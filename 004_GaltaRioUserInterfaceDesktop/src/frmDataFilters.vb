@@ -582,7 +582,7 @@ Public Class frmDataFilters
             Case DI5_DB.DBServerType.FOXPRO
                 ls_fieldname = p_FieldName
                 Return (ls_fieldname)
-            Case DI5_DB.DBServerType.MSSQLSERVER
+            Case DI5_DB.DBServerType.SQL_Server
                 ls_fieldname = p_FieldName
                 Return (ls_fieldname)
             Case DI5_DB.DBServerType.MYSQL

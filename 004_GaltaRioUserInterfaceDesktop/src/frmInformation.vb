@@ -744,7 +744,7 @@ Public Class frmInformation
                 oDataBase = New DI5_DB.DataBase(goUserSelection.ServerType, goUserSelection.DbName, goUserSelection.Password, goUserSelection.DBSource, goUserSelection.UserName)
             End If
 
-            If goUserSelection.ServerType = Queries.DBServerType.MySQL Then
+            If goUserSelection.ServerType = Queries.DBServerType.MYSQL Then
                 ' Only the table prefix is concatenated into the SQL, and both values are passed
                 ' as parameters.
                 oDataAdapter = New MySql.Data.MySqlClient.MySqlDataAdapter("SELECT Element_Icon,Icon_NId,Icon_Type,Element_NId,Icon_Dim_W,Icon_Dim_H  FROM " & goUserSelection.DataPrefix & "Icons where Element_Type = @ElementType and Element_NId = @ElementNId", oDataBase.GetConnection)

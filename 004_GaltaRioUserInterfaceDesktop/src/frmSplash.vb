@@ -114,7 +114,7 @@ Partial Public Class frmSplash
                     End If
                 Else
                     ' For Jet the check is only that the file exists; no connection is opened.
-                    If goUserSelection.ServerType = Galtario.UserInterface.Queries.DBServerType.Jet Then
+                    If goUserSelection.ServerType = Galtario.UserInterface.Queries.DBServerType.ACCESS Then
                         If File.Exists(goUserSelection.DbName) Then
                             bDBAvailable = True
                         End If
@@ -126,7 +126,7 @@ Partial Public Class frmSplash
                 End If
 
                 If bDBAvailable Then
-                    If goUserSelection.ServerType = Galtario.UserInterface.Queries.DBServerType.Jet Then
+                    If goUserSelection.ServerType = Galtario.UserInterface.Queries.DBServerType.ACCESS Then
                         ' Jet titles show only the file name, e.g. "C:\data\x.mdb" gives "x.mdb".
                         sDbName = Path.GetFileName(goUserSelection.DbName)
                     Else

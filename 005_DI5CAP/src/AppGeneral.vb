@@ -790,7 +790,7 @@ Module AppGeneral
         oPrefIniFileReader = Nothing
     End Sub
     ''' <summary>
-    ''' Type codes are 0 SYSADMIN, 2 Oracle, 3 MySQL and 4 PostgreSQL. Any other code, including 1,
+    ''' Type codes are 0 SQL Server, 2 Oracle, 3 MySQL and 4 PostgreSQL. Any other code, including 1,
     ''' returns Nothing, as does a constructor failure.
     ''' </summary>
     Public Function ConnectDB(ByVal iSelDBType As Integer, ByVal sServer As String, ByVal sDBName As String, _
@@ -799,7 +799,7 @@ Module AppGeneral
         Try
             Select Case iSelDBType
                 Case 0
-                    oDB = New DataBase(DI5_DB.DBServerType.SYSADMIN, sDBName, sPWD, sServer, sUID)
+                    oDB = New DataBase(DI5_DB.DBServerType.SQL_Server, sDBName, sPWD, sServer, sUID)
                 Case 2
                     oDB = New DataBase(DI5_DB.DBServerType.ORACLE, sDBName, sPWD, sServer, sUID)
                 Case 3

@@ -444,16 +444,16 @@ Public Class frmSelectDatabase
 			'set location to offline
 			geDBLocation = DBLocation.offline
 
-			goDE_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.SERVER_ACCESS, gsTempDBFilepath, "<ACCESS_DB_PASSWORD>", "", "")
+			goDE_DB = New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, gsTempDBFilepath, "<ACCESS_DB_PASSWORD>", "", "")
 			sDBFilepath = gsTempDBFilepath
 			goUserSelection.DbName = sDBName
 			goUserSelection.DBSource = ""
 			goUserSelection.UserName = "admin"
-			goUserSelection.ServerType = Galtario.Userinterface.Queries.DBServerType.SERVER_ACCESS
+			goUserSelection.ServerType = Galtario.Userinterface.Queries.DBServerType.ACCESS
 			goUserSelection.Password = "<ACCESS_DB_PASSWORD>"
 
 
-               Dim rdsMDB As DataView = Galtario.Userinterface.Queries.QueryBase.GetDataBases(CInt(Galtario.Userinterface.Queries.DBServerType.SERVER_ACCESS), goUserSelection.DbName, goUserSelection.Password, goUserSelection.DBSource, goUserSelection.UserName, True)
+               Dim rdsMDB As DataView = Galtario.Userinterface.Queries.QueryBase.GetDataBases(CInt(Galtario.Userinterface.Queries.DBServerType.ACCESS), goUserSelection.DbName, goUserSelection.Password, goUserSelection.DBSource, goUserSelection.UserName, True)
                Dim dr As DataRow
                ' Uses only the first row returned. An empty result throws here, outside the later
                ' Try.
@@ -498,7 +498,7 @@ Public Class frmSelectDatabase
 			sDBFilepath = sDBName
 			' data_type in pref.xml must be numeric, or CInt throws.
 			gsServerType = CType(CInt(xmlAppPrefrence.GetIniValue("onlinedb", "db" + Me.SelectedOnlineConn + ".data_type")), DI5_DB.DBServerType)
-			If (gsServerType = DI5_DB.DBServerType.SERVER_ORACLE) Then
+			If (gsServerType = DI5_DB.DBServerType.ORACLE) Then
 				gsPortNo = xmlAppPrefrence.GetIniValue("onlinedb", "db" + Me.SelectedOnlineConn + ".Port")
 				' Oracle sources get the port appended, so source "host" with port "1521"
 				' becomes "host:1521".

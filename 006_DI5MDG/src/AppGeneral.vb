@@ -1031,7 +1031,7 @@ Module AppGeneral
             ' 1 or any unlisted value leaves oDb as Nothing.
             Select Case iSelDBType
                 Case 0
-                    oDb = New DI5_DB.DataBase(DI5_DB.DBServerType.MSSQL, sDBName, sPWD, sServer, sUID)
+                    oDb = New DI5_DB.DataBase(DI5_DB.DBServerType.SQL_Server, sDBName, sPWD, sServer, sUID)
                 Case 2
                     oDb = New DI5_DB.DataBase(DI5_DB.DBServerType.MYSQL, sDBName, sPWD, sServer, sUID)
                 Case 3

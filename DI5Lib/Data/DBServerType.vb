@@ -4,24 +4,12 @@ Namespace Global.DI5_DB
     ''' Database server types. The values are stored as numbers (pref.xml servertype, the
     ''' onlinedb db&lt;n&gt;.data_type keys, DI5UI.xml db_server_types, saved report files), so
     ''' they must not be reordered: 0 SQL Server, 1 Access (file), 2 Oracle, 3 MySQL, 4 PostgreSQL.
-    ''' Spellings that mean the same server share one value.
     ''' </summary>
     Public Enum DBServerType
         SQL_Server = 0
-        SQLSERVER = 0
-        MSSQL = 0
-        MSSQLSERVER = 0
-        SQL_Server_OLE = 0
-        SYSADMIN = 0
         ACCESS = 1
-        MS_ACCESS = 1
-        MSAccess = 1
-        Jet = 1
-        SERVER_ACCESS = 1
         ORACLE = 2
-        SERVER_ORACLE = 2
         MYSQL = 3
-        MY_SQL = 3
         POSTGRES = 4
         IBMDB2 = 5
         ODBC = 6

@@ -44,7 +44,7 @@ Namespace Global.DI5_DB
                 Case DBServerType.POSTGRES
                     moConnection = New Npgsql.NpgsqlConnection("Host=" & sHost & ";" & If(sPort.Length > 0, "Port=" & sPort & ";", "") & _
                         "Database=" & sDatabase & ";Username=" & sUserName & ";Password=" & sPassword)
-                Case DBServerType.SQLSERVER
+                Case DBServerType.SQL_Server
                     moConnection = New SqlClient.SqlConnection("Data Source=" & sHost & If(sPort.Length > 0, "," & sPort, "") & _
                         ";Initial Catalog=" & sDatabase & ";User ID=" & sUserName & ";Password=" & sPassword)
                 Case Else

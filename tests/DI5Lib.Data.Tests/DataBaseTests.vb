@@ -7,7 +7,7 @@ Public Class DataBaseTests
     <Fact>
     Public Sub OpensSampleFileAndReadsDatabaseAndLanguage()
         Dim sFile As String = ScratchDatabase()
-        Using oDB As New DataBase(DBServerType.MS_ACCESS, sFile, "<DB_PASSWORD>", "", "")
+        Using oDB As New DataBase(DBServerType.ACCESS, sFile, "<DB_PASSWORD>", "", "")
             Dim oQueries As New DI5_DAQuery.Queries()
             Dim oRow As DataRow = oDB.ExecuteDataset(oQueries.DE_GetDatabase()).Tables(0).Rows(0)
             Assert.Equal("UT", oRow("AvlDB_Prefix").ToString())
@@ -23,7 +23,7 @@ Public Class DataBaseTests
     <Fact>
     Public Sub RewritesAccessSyntaxForTheFileStandIn()
         Dim sFile As String = ScratchDatabase()
-        Using oDB As New DataBase(DBServerType.MSAccess, sFile, "<access-db-password>", "", "")
+        Using oDB As New DataBase(DBServerType.ACCESS, sFile, "<access-db-password>", "", "")
             oDB.ExecuteNonQuery("INSERT INTO UT_Indicator_en (Indicator_Name,Indicator_GId,Indicator_Global) VALUES ('New','NEW_GID',FALSE) ")
             Dim iNId As Integer = CInt(oDB.ExecuteScalar("SELECT @@IDENTITY"))
             Assert.Equal("NEW_GID", oDB.ExecuteScalar("SELECT Indicator_GId FROM UT_Indicator_en WHERE Indicator_NId=" & iNId))

@@ -35,9 +35,9 @@ Public Class IniAndSettingsTests
         Assert.True(File.Exists(oLower.GetIniValue("database", "dbname")))
         Dim iStored As Integer = CInt(oLower.GetIniValue("database", "servertype"))
         Assert.Equal(iStored, CInt(DI5_DB.DBServerType.ACCESS))
-        Assert.Equal(iStored, CInt(Galtario.Userinterface.Queries.DBServerType.Jet))
+        Assert.Equal(iStored, CInt(Galtario.Userinterface.Queries.DBServerType.ACCESS))
         Assert.Equal(CInt(DI5_DB.DBServerType.MYSQL), CInt(oLower.GetIniValue("onlinedb", "db1.data_type")))
-        Assert.Equal(CInt(DI5_DB.DBServerType.MYSQL), CInt(Galtario.Userinterface.Queries.DBServerType.MySQL))
+        Assert.Equal(CInt(DI5_DB.DBServerType.MYSQL), CInt(Galtario.Userinterface.Queries.DBServerType.MYSQL))
     End Sub
 
     ' GetLngStringValue of the parts finds keys by GetElementById, which needs the DTD's ID.
