@@ -109,7 +109,6 @@ Public Module [Global]
     Public Enum Icons_16x16
         IMG_IDX_INDICATOR = 0
         IMG_IDX_REC_SRC = 1
-        SourceRecommended = 1
         IMG_IDX_SORT_ASC = 2
         IMG_IDX_SORT_DESC = 3
     End Enum

@@ -24,7 +24,7 @@ Partial Public Class frmData
         Dim lvwItem As ListViewItem
         For Each lvwItem In lstSourceAvl.Items
             ' Only items showing the recommended-source icon are moved.
-            If lvwItem.ImageIndex = Icons_16x16.SourceRecommended Then
+            If lvwItem.ImageIndex = Icons_16x16.IMG_IDX_REC_SRC Then
                 If goUserSelection.FilterBySource Then
                   ' In source-only mode the item carries just the source name, so the other column
                   ' arguments are blank.
