@@ -123,10 +123,10 @@ Partial Public Class frmCalculates
 			SetLabelPanel(oLabel, "SELECTED", lvSelected.Items.Count)
 			' Navigation button 3 is enabled only while the current selected list has items.
 			' SetSectorClassIUS reads Items(0) from that list.
-			DI5_NavBar.diprop_EnableButton(3) = True
+			DI5_NavBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Next) = True
 		Else
 			SetLabelPanel(oLabel, "SELECTED", "")
-			DI5_NavBar.diprop_EnableButton(3) = False
+			DI5_NavBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.Next) = False
 		End If
 	End Sub
 

@@ -53,7 +53,7 @@ Public Class frmSource
 
     Private Sub Frm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Call ApplyUserPreferences()
-        ucDI5NavigationBar.diprop_EnableButton(4) = False
+        ucDI5NavigationBar.diprop_EnableButton(DI5_NavigationBar.DI5_NavigationBar.ButtonType.GoTo) = False
         Call ApplyLanguageSettings()
 
         Call DisableAllToolBarButtons(ucDI5ToolBar)
