@@ -159,8 +159,7 @@ Public Class frmArea
         End If
 
         'tool tips.
-        Dim ttToolTips As ToolTip = mttToolTips
-        With ttToolTips
+        With mttToolTips
             .SetToolTip(btnAvlSelHighlighted, GetLngStringValue(xmlDoc, "SELECTHIGHLIGHTED"))
             .SetToolTip(btnSelRemoveHighlighted, GetLngStringValue(xmlDoc, "REMOVEHIGHLIGHTED"))
         End With

@@ -439,9 +439,8 @@ Partial Public Class frmIndicator
         If moToolTip Is Nothing Then
             moToolTip = New ToolTip()
         End If
-        Dim oToolTip As ToolTip = moToolTip
 
-        With oToolTip
+        With moToolTip
             .SetToolTip(cmdSelectAll, AppGeneral.GetLngStringValue(xmlDocLng, "SELECTALL"))
             .SetToolTip(btnIUS, AppGeneral.GetLngStringValue(xmlDocLng, "SHOW_IUS"))
 

@@ -120,8 +120,7 @@ Public Class frmRegion
             mbImagesRotated = gbRTL
         End If
 
-        Dim toolTips As ToolTip = mttToolTips
-        With toolTips
+        With mttToolTips
             .SetToolTip(btnAvlSelHighlighted, GetLngStringValue(XnDoc, "SELECTHIGHLIGHTED"))
             .SetToolTip(btnSelRemoveHighlighted, GetLngStringValue(XnDoc, "REMOVEHIGHLIGHTED"))
         End With
