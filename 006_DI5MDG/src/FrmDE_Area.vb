@@ -740,8 +740,7 @@ Partial Public Class FrmDE_Area
         ' Set ToolTip- This is used in the tooltip of buttons
         ' *******************************************************************************************
         If moToolTip Is Nothing Then moToolTip = New System.Windows.Forms.ToolTip
-        Dim oToolTip As System.Windows.Forms.ToolTip = moToolTip
-        With oToolTip
+        With moToolTip
             .SetToolTip(Me.cmdSelectAll, GetLngStringValue(oLanguageDoc, "SELECTALL"))
             .SetToolTip(Me.btntrautoselect, GetLngStringValue(oLanguageDoc, "AUTOSELECT"))
 

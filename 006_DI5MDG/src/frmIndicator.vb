@@ -529,8 +529,7 @@ Public Class frmIndicator
 
         End If
         If moToolTip Is Nothing Then moToolTip = New ToolTip
-        Dim oToolTip As ToolTip = moToolTip
-        With oToolTip
+        With moToolTip
 
             .SetToolTip(Me.cmdSelectAll, GetLngStringValue(oLanguageDom, "SELECTALL"))
             .SetToolTip(Me.btnAvlTopSelectHighLighted, GetLngStringValue(oLanguageDom, "SELECTHIGHLIGHTED"))

@@ -85,7 +85,6 @@ Partial Public Class frmMDGReport
 
     Private Sub ApplyLanguageSettings()
         Dim oLanguageDoc As Xml.XmlDocument = GetLanguageFile("")
-        Dim tt As System.Windows.Forms.ToolTip
         Dim iRel As Integer
 
         gbRTL = (GetLngStringValue(oLanguageDoc, "PAGEDIRECTION").ToLower = "rtl")
@@ -95,9 +94,8 @@ Partial Public Class frmMDGReport
         iRel = Math.Abs(CInt(gbRTL))
 
         'Help Tooltips
-        tt = moToolTip
 
-        With tt
+        With moToolTip
             .SetToolTip(Me.btnSaveReport, GetLngStringValue(oLanguageDoc, "SAVEREPORT"))
         End With
 

@@ -132,8 +132,7 @@ Public Class frmUDFormula
         ucDI5NavigationBar.diprop_BackText = GetLngStringValue(xmlLanguageDoc, "BACK")
         ucDI5NavigationBar.diprop_FinishText = GetLngStringValue(xmlLanguageDoc, "FINISH")
 
-        Dim oTP As ToolTip = moTP
-        With oTP
+        With moTP
             .SetToolTip(btnSave, GetLngStringValue(xmlLanguageDoc, "SAVE"))
         End With
 
