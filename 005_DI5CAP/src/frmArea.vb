@@ -42,7 +42,7 @@ Public Class frmArea
             ' This is the baseline for the navigation handlers. gbDataChanged is set when the
             ' selected area names differ from the ones present right after this load, not from the
             ' previous visit.
-            msTempAreas = CType(report.capreport, DI5_CustomReport.Report).getSelectedAreaNames
+            msTempAreas = report.capreport.getSelectedAreaNames
         End If
         Me.Cursor = Cursors.Default
     End Sub
@@ -70,7 +70,7 @@ Public Class frmArea
         report.capreport.SaveSelectedAreas(getSelectedNids)
         UpdateUserSelectionsForArea()
         '5627 if min 1 data changed
-        If Not (msTempAreas = CType(report.capreport, DI5_CustomReport.Report).getSelectedAreaNames) Then
+        If Not (msTempAreas = report.capreport.getSelectedAreaNames) Then
             gbDataChanged = True
         End If
 
@@ -85,7 +85,7 @@ Public Class frmArea
         report.capreport.SaveSelectedAreas(getSelectedNids)
         UpdateUserSelectionsForArea()
         '5627 if min 1 data changed
-        If Not (msTempAreas = CType(report.capreport, DI5_CustomReport.Report).getSelectedAreaNames) Then
+        If Not (msTempAreas = report.capreport.getSelectedAreaNames) Then
             gbDataChanged = True
         End If
 
@@ -100,7 +100,7 @@ Public Class frmArea
             report.capreport.SaveSelectedAreas(getSelectedNids)
             UpdateUserSelectionsForArea()
             '5627 if min 1 data changed
-            If Not (msTempAreas = CType(report.capreport, DI5_CustomReport.Report).getSelectedAreaNames) Then
+            If Not (msTempAreas = report.capreport.getSelectedAreaNames) Then
                 gbDataChanged = True
             End If
 
@@ -530,7 +530,7 @@ Public Class frmArea
         Next
 
         If bIsSavedReport And Not (gsLastSelectedFile = msLastFilePath) Then
-            If (CType(report.capreport, DI5_CustomReport.Report)).Areas.Count > 0 Then
+            If report.capreport.Areas.Count > 0 Then
                 AddSelections()
             End If
         End If

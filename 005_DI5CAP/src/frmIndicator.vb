@@ -92,7 +92,7 @@ Partial Public Class frmIndicator
             Me.msLastFilePath = gsLastSelectedFile
             ' Snapshot of the selected IDs at load time. The navigation handlers compare against
             ' it after SaveSelectedValue and set gbDataChanged only when it differs.
-            Me.msTempIndicators = CType(report.capreport, DI5_CustomReport.Report).getSelectedIUSNids(report.capreport.DataHelper)
+            Me.msTempIndicators = report.capreport.getSelectedIUSNids(report.capreport.DataHelper)
         End If
 
         Me.Cursor = Cursors.Default
@@ -296,7 +296,7 @@ Partial Public Class frmIndicator
         ' the IDs the report now holds.
         Me.SaveSelectedValue()
 
-        If Me.msTempIndicators <> CType(report.capreport, DI5_CustomReport.Report).getSelectedIUSNids(report.capreport.DataHelper) Then
+        If Me.msTempIndicators <> report.capreport.getSelectedIUSNids(report.capreport.DataHelper) Then
             gbDataChanged = True
         End If
 
@@ -308,7 +308,7 @@ Partial Public Class frmIndicator
     Private Sub uc_DI5_NavigationBar1_DINav_Previous_Clicked() Handles ucDI5NavigationBar.DINav_Previous_Clicked
         Me.SaveSelectedValue()
 
-        If Me.msTempIndicators <> CType(report.capreport, DI5_CustomReport.Report).getSelectedIUSNids(report.capreport.DataHelper) Then
+        If Me.msTempIndicators <> report.capreport.getSelectedIUSNids(report.capreport.DataHelper) Then
             gbDataChanged = True
         End If
 
@@ -331,7 +331,7 @@ Partial Public Class frmIndicator
             End If
 
 
-            If Me.msTempIndicators <> CType(report.capreport, DI5_CustomReport.Report).getSelectedIUSNids(report.capreport.DataHelper) Then
+            If Me.msTempIndicators <> report.capreport.getSelectedIUSNids(report.capreport.DataHelper) Then
                 gbDataChanged = True
             End If
 
@@ -1449,7 +1449,7 @@ Partial Public Class frmIndicator
             Dim iCounter As Integer
 
             ' Save Selected Indicators list
-            CType(report.capreport, DI5_CustomReport.Report).IndicatorsOrIUS.Clear()
+            report.capreport.IndicatorsOrIUS.Clear()
             ' Rounding values are keyed by the row's NID. Rows with an empty rounding cell get no
             ' entry.
             report.capreport.IndicatorNidWithRoundOff = New Collections.Hashtable()

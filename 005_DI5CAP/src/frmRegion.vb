@@ -202,7 +202,7 @@ Public Class frmRegion
     Private Sub getSelectedParentNid()
         Dim DV As DataView
         Dim drv As DataRowView
-        DV = report.capreport.DataHelper.GetAreaDistinct(CType(report.capreport, DI5_CustomReport.Report).getSelectedAreaNids)
+        DV = report.capreport.DataHelper.GetAreaDistinct(report.capreport.getSelectedAreaNids)
         ' Only the last row's Area_ID is kept.
         msAreaParentId = ""
         For Each drv In DV

@@ -24,7 +24,7 @@ Public Class frmSaveReport
         'apply user preferences
         Call ApplyUserPreferences()
         txtGalleryLocation.Text = gsFldrGall
-        txtFileName.Text = CType(report.capreport, DI5_CustomReport.Report).getSelectedAreaNames()
+        txtFileName.Text = report.capreport.getSelectedAreaNames()
         msLastFilePath = gsLastSelectedFile
         InitiateStep7()
 
