@@ -24,7 +24,7 @@ Public Class frmSaveReport
         'apply user preferences
         Call ApplyUserPreferences()
         txtGalleryLocation.Text = gsFldrGall
-        txtFileName.Text = CType(report.mdgreport, DI5_CustomReport.Report).getSelectedAreaNames()
+        txtFileName.Text = report.mdgreport.getSelectedAreaNames()
         msLastFilePath = gsLastSelectedFile
         InitiateStep7()
 

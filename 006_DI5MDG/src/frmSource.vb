@@ -200,7 +200,7 @@ Public Class frmSource
             ' The list is rebuilt with exactly two entries: the first year and the last year, each
             ' with its start and end date range. An exception is swallowed, so a failure can leave
             ' it empty or holding only the first year.
-            CType(AppGeneral.report.mdgreport, DI5_CustomReport.Report).Timeperiods.Clear()
+            AppGeneral.report.mdgreport.Timeperiods.Clear()
             Dim tp1 As New Timeperiod(AppGeneral.report.mdgreport.FirstYearNid, AppGeneral.report.mdgreport.FirstYear)
             Dim tp1Start As New Timeperiod(AppGeneral.report.mdgreport.FirstYearStartDateNid, AppGeneral.report.mdgreport.FirstYearStartDate)
             Dim tp1End As New Timeperiod(AppGeneral.report.mdgreport.FirstYearEndDateNid, AppGeneral.report.mdgreport.FirstYearEndDate)
@@ -211,8 +211,8 @@ Public Class frmSource
             Dim tp2End As New Timeperiod(AppGeneral.report.mdgreport.LastYearEndDateNid, AppGeneral.report.mdgreport.LastYearEndDate)
             Dim tp2TimeRange As New TimeRange(tp2Start, tp2End)
 
-            CType(AppGeneral.report.mdgreport, DI5_CustomReport.Report).Timeperiods.Add(tp1, tp1TimeRange)
-            CType(AppGeneral.report.mdgreport, DI5_CustomReport.Report).Timeperiods.Add(tp2, tp2TimeRange)
+            AppGeneral.report.mdgreport.Timeperiods.Add(tp1, tp1TimeRange)
+            AppGeneral.report.mdgreport.Timeperiods.Add(tp2, tp2TimeRange)
         Catch ex As Exception
 
         End Try
@@ -230,7 +230,7 @@ Public Class frmSource
     Private Sub SaveSelectedValue()
         ' The report's source list is rebuilt from the ticks at the moment of leaving, so sources
         ' unticked since the last save do not carry over.
-        CType(AppGeneral.report.mdgreport, DI5_CustomReport.Report).Sources.Clear()
+        AppGeneral.report.mdgreport.Sources.Clear()
 
         Dim sAreaGIDVal As String, sAreaIdVal As String, sDataVal As String
         Dim iDataNid As Integer = 0
@@ -268,7 +268,7 @@ Public Class frmSource
 
                     Dim objSource As New Source(iIUSNid, sIUSGID, sAreaNameVal, sAreaID, sAreaGID, sTimePeriodVal, sSourceNameVal, iDataNid, sDataVal, bIsRecommendedSource)
                     ' Sources are keyed by Data_Nid.
-                    CType(AppGeneral.report.mdgreport, DI5_CustomReport.Report).Sources.Add(iDataNid, objSource)
+                    AppGeneral.report.mdgreport.Sources.Add(iDataNid, objSource)
                 End If
 
             End If
@@ -340,14 +340,14 @@ Public Class frmSource
         sourceData = AppGeneral.report.mdgreport.SourceDataView.Table
         ' The default order is used only when the report has no sort yet. The same string is
         ' applied to userSelection, so both stay in one order.
-        If CType(AppGeneral.report.mdgreport, DI5_CustomReport.Report).SourceSorting.Length = 0 Then
-            CType(AppGeneral.report.mdgreport, DI5_CustomReport.Report).SourceSorting = "Area_Name ASC,Indicator_Name ASC,Unit_Name ASC,Subgroup_Val ASC,TimePeriod ASC,IC_Name ASC"
+        If AppGeneral.report.mdgreport.SourceSorting.Length = 0 Then
+            AppGeneral.report.mdgreport.SourceSorting = "Area_Name ASC,Indicator_Name ASC,Unit_Name ASC,Subgroup_Val ASC,TimePeriod ASC,IC_Name ASC"
         End If
         'the default view is set everytime to the sort order
-        sourceData.DefaultView.Sort = CType(AppGeneral.report.mdgreport, DI5_CustomReport.Report).SourceSorting
+        sourceData.DefaultView.Sort = AppGeneral.report.mdgreport.SourceSorting
 
 
-        AppGeneral.report.mdgreport.datahelper.userSelection.Sort = CType(AppGeneral.report.mdgreport, DI5_CustomReport.Report).SourceSorting
+        AppGeneral.report.mdgreport.datahelper.userSelection.Sort = AppGeneral.report.mdgreport.SourceSorting
 
         DataGridView1.DataSource = sourceData.DefaultView
 
@@ -489,7 +489,7 @@ Public Class frmSource
                         If miForm.ChangeRequired Then
                             ' Changing the view's sort resets the grid rows and drops their back
                             ' colour, so the colour is applied again.
-                            sourceData.DefaultView.Sort = CType(AppGeneral.report.mdgreport, DI5_CustomReport.Report).SourceSorting
+                            sourceData.DefaultView.Sort = AppGeneral.report.mdgreport.SourceSorting
                             ColorRecommendedRows()
                         End If
                         miForm.Dispose()
