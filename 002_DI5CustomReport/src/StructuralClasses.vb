@@ -62,7 +62,7 @@ Public Class DIException
     End Sub
     Public Shared Sub WriteToLog(ByVal logFile As String, ByVal exception As Exception)
         Dim sline As String = String.Empty
-        sline = DateTime.Now.ToShortDateString.ToString & " " & DateTime.Now.ToLongTimeString.ToString & " ==> "
+        sline = DateTime.Now.ToShortDateString & " " & DateTime.Now.ToLongTimeString & " ==> "
         ' The StreamWriter is opened in append mode, so each exception is added after the
         ' earlier entries.
         Dim log As New IO.StreamWriter(logFile, True)
