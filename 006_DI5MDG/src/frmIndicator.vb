@@ -1167,7 +1167,7 @@ Public Class frmIndicator
 
 
                     Dim Gid As String = dr("Indicator_Gid").ToString()
-                    iusNids = dr("Indicator_Gid").ToString().ToString.Split("|")
+                    iusNids = dr("Indicator_Gid").ToString().Split("|")
                     indNid = iusNids(0).Trim()
                     unitNid = iusNids(2).Trim()
                     spNid = iusNids(4).Trim()
