@@ -144,11 +144,11 @@ Public Class frmDataSort
 
                 ' Image 10 marks DESC and 9 marks ASC. The icon and subitem 1 must change
                 ' together because the sort string is built from the subitem text.
-                If lstSortSel.SelectedItems(0).ImageIndex = 10 Then
-                    lstSortSel.SelectedItems(0).ImageIndex = 9
+                If lstSortSel.SelectedItems(0).ImageIndex = Icons_16x16.IMG_IDX_SORT_DESC Then
+                    lstSortSel.SelectedItems(0).ImageIndex = Icons_16x16.IMG_IDX_SORT_ASC
                     lstSortSel.SelectedItems(0).SubItems(1).Text = "ASC"
                 Else
-                    lstSortSel.SelectedItems(0).ImageIndex = 10
+                    lstSortSel.SelectedItems(0).ImageIndex = Icons_16x16.IMG_IDX_SORT_DESC
                     lstSortSel.SelectedItems(0).SubItems(1).Text = "DESC"
                 End If
 
@@ -232,8 +232,8 @@ Public Class frmDataSort
         btnSortRemove.Image = System.Drawing.Image.FromFile(gsFldrCommonImages & "clear_highlighted.png")
         btnSortRemoveAll.Image = System.Drawing.Image.FromFile(gsFldrCommonImages & "clear_all.png")
 
-        btnSortDown.Image = goFrmMain.imgLst_16x16.Images(12)
-        btnSortUp.Image = goFrmMain.imgLst_16x16.Images(11)
+        btnSortDown.Image = goFrmMain.imgLst_16x16.Images(Icons_16x16.IMG_IDX_BUT_DOWN)
+        btnSortUp.Image = goFrmMain.imgLst_16x16.Images(Icons_16x16.IMG_IDX_BUT_UP)
 
         ' A 180 degree rotation turns the select and clear arrows to face the mirrored layout.
         If gbRTL Then
