@@ -166,7 +166,6 @@ Public Class frmDataSort
     Private Sub btnSortUp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSortUp.Click
         Dim liLstLoop As ListViewItem
         Dim i As Integer
-        Dim int2 As Integer
 
         For Each liLstLoop In lstSortSel.SelectedItems
             i = lstSortSel.Items.IndexOf(liLstLoop)
@@ -182,13 +181,11 @@ Public Class frmDataSort
 
         liLstLoop = Nothing
         i = 0
-        int2 = 0
     End Sub
 
     Private Sub btnSortDown_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSortDown.Click
         Dim liLstLoop As ListViewItem
         Dim i As Integer
-        Dim x As Integer
         For Each liLstLoop In lstSortSel.SelectedItems
             i = lstSortSel.Items.IndexOf(liLstLoop)
             If i < lstSortSel.Items.Count - 1 Then
@@ -204,7 +201,6 @@ Public Class frmDataSort
 
         liLstLoop = Nothing
         i = 0
-        x = 0
     End Sub
 
     Private Sub ShowSortCount()
@@ -329,7 +325,6 @@ Public Class frmDataSort
         Dim sSelLine() As String
         Dim i As Integer
         Dim x As Integer
-        Dim oDVRow As DataRowView
         Dim oLanguage As XmlDocument
 
         ' Setup runs only once. Once the available list holds items, later calls change
@@ -383,7 +378,6 @@ Public Class frmDataSort
 
         UpdateSortString()
         Call ShowSortCount()
-        oDVRow = Nothing
         oLanguage = Nothing
     End Sub
 
