@@ -60,8 +60,6 @@ Public Class frmCAPReport
     Private Sub LoadReport()
         Dim lvReturnFileName As String = String.Empty
         Dim xeLang As Xml.XmlDocument = GetLanguageFile("")
-        Dim loShopCluster As Object
-        loShopCluster = New DataSet()
         Try
             If ((moExcel IsNot Nothing)) Then
                 Try
