@@ -373,20 +373,20 @@ Public Class frmTimePeriod
                 End If
             End If
         End If
-        Dim andselectiontimerangeto As String = ""
+        Dim sRangeYear As String = ""
         If blnadd Then
             iTempItem = New ListViewItem
             iTempItem.Tag = p_TimePeriodNID
             iTempItem.Text = p_TimePeriod
             If p_SelectedList Then
                 lstSel.Items.Add(iTempItem)
-                andselectiontimerangeto = iTempItem.Text
+                sRangeYear = iTempItem.Text
 
                 If gHTTimeRange.ContainsKey(iTempItem.Text) = False Then
-                    andselectiontimerangeto = iTempItem.Text
+                    sRangeYear = iTempItem.Text
                     ' A new year gets a one-year range keyed by its text, e.g. "1995" maps to
                     ' "1995,1995".
-                    gHTTimeRange.Add(iTempItem.Text, andselectiontimerangeto + "," + andselectiontimerangeto)
+                    gHTTimeRange.Add(iTempItem.Text, sRangeYear + "," + sRangeYear)
                 End If
             Else
                 lstAvl.Items.Add(iTempItem)
