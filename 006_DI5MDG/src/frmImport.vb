@@ -275,10 +275,10 @@ Partial Public Class frmImport
                         Dim drv As DataRowView
                         Dim loDr() As DataRow
 
-                        Dim sIstionmdg As String
+                        Dim sIUSGid As String
                         Dim strDec As String
                         Dim ligszc As String 'Indicator unit subgroup
-                        Dim aligszc() As String
+                        Dim sIUSGidParts() As String
                         Dim sIndicatorNid As String
                         Dim sIndicatorGId As String
                         Dim sUnitGid As String
@@ -290,22 +290,22 @@ Partial Public Class frmImport
                             ' the rest.
                             Try
                                 ' Get indicator id
-                                sIstionmdg = dr("IndicatorGID")
+                                sIUSGid = dr("IndicatorGID")
                                 ' Get decimal
                                 strDec = dr("Decimal")
                                 'Check IUS
-                                If sIstionmdg.Contains("||") Then
+                                If sIUSGid.Contains("||") Then
                                     If report.mdgreport.datahelper.userSelection.ShowIUS Then
-                                        ligszc = sIstionmdg
+                                        ligszc = sIUSGid
                                         ' The split is on a single pipe, so "IND1 || UNIT1 ||
                                         ' SG1" gives {"IND1 ", "", " UNIT1 ", "", " SG1"}. The
                                         ' parts are at indexes 0, 2 and 4 and are trimmed. A
                                         ' value with fewer than five parts throws, and the
                                         ' per-row Catch skips that row.
-                                        aligszc = ligszc.Split("|"c)
-                                        sIndicatorGId = aligszc(0).Trim()
-                                        sUnitGid = aligszc(2).Trim()
-                                        ssugroupvalGid = aligszc(4).Trim()
+                                        sIUSGidParts = ligszc.Split("|"c)
+                                        sIndicatorGId = sIUSGidParts(0).Trim()
+                                        sUnitGid = sIUSGidParts(2).Trim()
+                                        ssugroupvalGid = sIUSGidParts(4).Trim()
 
                                         ' The key is rebuilt with the standard " || " spacing,
                                         ' whatever the spacing in the file.
@@ -321,11 +321,11 @@ Partial Public Class frmImport
                                     Else
                                         ' With IUS display off, only the indicator is added,
                                         ' keyed by its GID, with unit and subgroup left blank.
-                                        ligszc = sIstionmdg
-                                        aligszc = ligszc.Split("|"c)
-                                        sIndicatorGId = aligszc(0).Trim()
-                                        sUnitGid = aligszc(2).Trim()
-                                        ssugroupvalGid = aligszc(4).Trim()
+                                        ligszc = sIUSGid
+                                        sIUSGidParts = ligszc.Split("|"c)
+                                        sIndicatorGId = sIUSGidParts(0).Trim()
+                                        sUnitGid = sIUSGidParts(2).Trim()
+                                        ssugroupvalGid = sIUSGidParts(4).Trim()
                                         dvIndicator = report.mdgreport.datahelper.GetIndicatorByGid("'" & sIndicatorGId & "'")
                                         For Each drv In dvIndicator
                                             CType(goFrmMain.MdiChildren(2), frmIndicator).AddToList(True, sIndicatorGId, CStr(drv("Indicator_Name")), CBool(IIf(CBool(drv("Indicator_Global")), True, False)), "", False, "", False, True, False, CStr(drv("Indicator_Nid")))
