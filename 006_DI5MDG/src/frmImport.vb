@@ -277,7 +277,6 @@ Partial Public Class frmImport
 
                         Dim sIUSGid As String
                         Dim strDec As String
-                        Dim ligszc As String 'Indicator unit subgroup
                         Dim sIUSGidParts() As String
                         Dim sIndicatorNid As String
                         Dim sIndicatorGId As String
@@ -296,13 +295,12 @@ Partial Public Class frmImport
                                 'Check IUS
                                 If sIUSGid.Contains("||") Then
                                     If report.mdgreport.datahelper.userSelection.ShowIUS Then
-                                        ligszc = sIUSGid
                                         ' The split is on a single pipe, so "IND1 || UNIT1 ||
                                         ' SG1" gives {"IND1 ", "", " UNIT1 ", "", " SG1"}. The
                                         ' parts are at indexes 0, 2 and 4 and are trimmed. A
                                         ' value with fewer than five parts throws, and the
                                         ' per-row Catch skips that row.
-                                        sIUSGidParts = ligszc.Split("|"c)
+                                        sIUSGidParts = sIUSGid.Split("|"c)
                                         sIndicatorGId = sIUSGidParts(0).Trim()
                                         sUnitGid = sIUSGidParts(2).Trim()
                                         ssugroupvalGid = sIUSGidParts(4).Trim()
@@ -321,8 +319,7 @@ Partial Public Class frmImport
                                     Else
                                         ' With IUS display off, only the indicator is added,
                                         ' keyed by its GID, with unit and subgroup left blank.
-                                        ligszc = sIUSGid
-                                        sIUSGidParts = ligszc.Split("|"c)
+                                        sIUSGidParts = sIUSGid.Split("|"c)
                                         sIndicatorGId = sIUSGidParts(0).Trim()
                                         sUnitGid = sIUSGidParts(2).Trim()
                                         ssugroupvalGid = sIUSGidParts(4).Trim()
