@@ -32,7 +32,7 @@ Public Class CAPAllSourcesSheet
         Dim flag As Boolean
 
         Dim rowChartDic As New Hashtable()
-        Dim trIndex, colIndex, colIFoot, i, k, substartC, suTrA, yearIndex, subcolumns1, labelCol As Integer
+        Dim trIndex, colIndex, colIFoot, i, k, substartC, sheetRow, yearIndex, subcolumns1, labelCol As Integer
 
         Dim footnoteIndex As Integer
         Dim footnoteHash As New Hashtable()
@@ -44,7 +44,7 @@ Public Class CAPAllSourcesSheet
         substartC = 5
         yearIndex = 2
         colIFoot = 1
-        suTrA = 3
+        sheetRow = 3
         labelCol = 1
         subcolumns1 = 2
 
@@ -154,7 +154,7 @@ Public Class CAPAllSourcesSheet
             For yearIndex = 0 To tp_word.Length() - 1
                 ' Split always returns at least one entry, so country rows always start at row
                 ' 4, below the assessment label in row 3.
-                suTrA = 4
+                sheetRow = 4
                 If tp_word(yearIndex).Length <> 0 AndAlso Array.IndexOf(tp_word, tp_word(yearIndex)) = yearIndex Then
                     sheet.Cells(2, colIFoot).Value = tp_word(yearIndex)
                     sheet.Cells(2, colIFoot).ColumnWidth = 15
@@ -213,24 +213,24 @@ Public Class CAPAllSourcesSheet
                     If saveitem <> countrynidArray(2) Then
 
 
-                        ' A failure here skips the heading without advancing suTrA, so the
+                        ' A failure here skips the heading without advancing sheetRow, so the
                         ' indicator row takes its place.
                         Try
-                            Utility.InsertValue(sheet, sheet.Range(suTrA, labelCol), _
-                                                sheet.Range(suTrA, labelCol).Value + countrynidArray(0).ToString(), 8, False, False)
+                            Utility.InsertValue(sheet, sheet.Range(sheetRow, labelCol), _
+                                                sheet.Range(sheetRow, labelCol).Value + countrynidArray(0).ToString(), 8, False, False)
 
-                            Utility.InsertValue(sheet, sheet.Range(suTrA, labelCol + 1), _
-                                                sheet.Range(suTrA, labelCol + 1).Value + countrynidArray(2).ToString(), 8, True, False)
+                            Utility.InsertValue(sheet, sheet.Range(sheetRow, labelCol + 1), _
+                                                sheet.Range(sheetRow, labelCol + 1).Value + countrynidArray(2).ToString(), 8, True, False)
 
-                            sheet.Range(suTrA, labelCol, suTrA, labelCol).ColumnWidth = 70
+                            sheet.Range(sheetRow, labelCol, sheetRow, labelCol).ColumnWidth = 70
 
                             ' The heading colour band spans at least to column 13.
-                            Utility.FormatCellColor(sheet, sheet.Range(suTrA, labelCol, suTrA, labelCol + IIf(colIFoot > 13, colIFoot, 13)))
-                            sheet.Range(suTrA, labelCol + 2, suTrA, labelCol + rowColDic.Count + 1).WrapText = True
-                            sheet.Range(suTrA, labelCol + 2, suTrA, labelCol + rowColDic.Count + 1).HorizontalAlignment = 6
+                            Utility.FormatCellColor(sheet, sheet.Range(sheetRow, labelCol, sheetRow, labelCol + IIf(colIFoot > 13, colIFoot, 13)))
+                            sheet.Range(sheetRow, labelCol + 2, sheetRow, labelCol + rowColDic.Count + 1).WrapText = True
+                            sheet.Range(sheetRow, labelCol + 2, sheetRow, labelCol + rowColDic.Count + 1).HorizontalAlignment = 6
 
                             saveitem = countrynidArray(2).ToString()
-                            suTrA = suTrA + 1
+                            sheetRow = sheetRow + 1
                         Catch
                         End Try
 
@@ -367,18 +367,18 @@ Public Class CAPAllSourcesSheet
                                         Catch
                                         End Try
 
-                                        Utility.InsertValue(sheet, sheet.Range(suTrA, rowColDic(tp_word(yearIndex))), ls_datavalue, 8, False, False)
+                                        Utility.InsertValue(sheet, sheet.Range(sheetRow, rowColDic(tp_word(yearIndex))), ls_datavalue, 8, False, False)
 
-                                        Utility.InsertValue(sheet, sheet.Range(suTrA, rowColDic(tp_word(yearIndex)) + 1), foot, 8, False, False)
+                                        Utility.InsertValue(sheet, sheet.Range(sheetRow, rowColDic(tp_word(yearIndex)) + 1), foot, 8, False, False)
 
                                         ' Every period with data overwrites the Source cell,
                                         ' so the source of the last such period is the one
                                         ' kept.
-                                        Utility.InsertValue(sheet, sheet.Range(suTrA, rowColDic("Source")), ls_upperboundnid, 8, False, False)
+                                        Utility.InsertValue(sheet, sheet.Range(sheetRow, rowColDic("Source")), ls_upperboundnid, 8, False, False)
                                         subcolumns1 += 1
 
                                         Try
-                                            Utility.makeCellValueSuperScript(sheet, suTrA, rowColDic(tp_word(yearIndex)) + 1)
+                                            Utility.makeCellValueSuperScript(sheet, sheetRow, rowColDic(tp_word(yearIndex)) + 1)
                                         Catch
                                         End Try
 
@@ -393,39 +393,39 @@ Public Class CAPAllSourcesSheet
                                         'Enter the Data Value in the corresponding Column at the specific Row
                                         If foot.Length() = 0 Then
 
-                                            Utility.InsertValue(sheet, sheet.Range(suTrA, rowColDic(tp_word(yearIndex))), ls_datavalue, 8, False, False)
+                                            Utility.InsertValue(sheet, sheet.Range(sheetRow, rowColDic(tp_word(yearIndex))), ls_datavalue, 8, False, False)
 
-                                            Utility.InsertValue(sheet, sheet.Range(suTrA, rowColDic("Source")), ls_upperboundnid, 8, False, False)
+                                            Utility.InsertValue(sheet, sheet.Range(sheetRow, rowColDic("Source")), ls_upperboundnid, 8, False, False)
                                             subcolumns1 += 1
 
                                         Else
 
 
-                                            sheet.Cells(suTrA, rowColDic(tp_word(yearIndex))).NumberFormat = "@" 'string
+                                            sheet.Cells(sheetRow, rowColDic(tp_word(yearIndex))).NumberFormat = "@" 'string
 
-                                            Utility.InsertValue(sheet, sheet.Range(suTrA, rowColDic(tp_word(yearIndex))), ls_datavalue, 8, False, False)
+                                            Utility.InsertValue(sheet, sheet.Range(sheetRow, rowColDic(tp_word(yearIndex))), ls_datavalue, 8, False, False)
 
-                                            Utility.InsertValue(sheet, sheet.Range(suTrA, rowColDic(tp_word(yearIndex)) + 1), foot, 8, False, False)
+                                            Utility.InsertValue(sheet, sheet.Range(sheetRow, rowColDic(tp_word(yearIndex)) + 1), foot, 8, False, False)
 
-                                            Utility.InsertValue(sheet, sheet.Range(suTrA, rowColDic("Source")), ls_upperboundnid, 8, False, False)
-                                            Utility.makeCellValueSuperScript(sheet, suTrA, rowColDic(tp_word(yearIndex)) + 1)
+                                            Utility.InsertValue(sheet, sheet.Range(sheetRow, rowColDic("Source")), ls_upperboundnid, 8, False, False)
+                                            Utility.makeCellValueSuperScript(sheet, sheetRow, rowColDic(tp_word(yearIndex)) + 1)
                                             subcolumns1 += 1
                                         End If
 
                                     End If
 
-                                    sheet.Range(suTrA, rowColDic(tp_word(yearIndex)), suTrA, rowColDic(tp_word(yearIndex))).HorizontalAlignment = 3
+                                    sheet.Range(sheetRow, rowColDic(tp_word(yearIndex)), sheetRow, rowColDic(tp_word(yearIndex))).HorizontalAlignment = 3
 
-                                    Utility.FormatFont(sheet.Range(suTrA, rowColDic(tp_word(yearIndex))), False, 8, False)
+                                    Utility.FormatFont(sheet.Range(sheetRow, rowColDic(tp_word(yearIndex))), False, 8, False)
 
                                     flag = True
 
                                     If flag = True Then
-                                        sheet.Cells(suTrA, labelCol).Value = " " + tempstring + " (" + Unitname + " " + sub_group + ")"
-                                        sheet.Cells(suTrA, labelCol).HorizontalAlignment = 1
+                                        sheet.Cells(sheetRow, labelCol).Value = " " + tempstring + " (" + Unitname + " " + sub_group + ")"
+                                        sheet.Cells(sheetRow, labelCol).HorizontalAlignment = 1
 
 
-                                        Utility.FormatFont(sheet.Range(suTrA, labelCol), False, 8, False)
+                                        Utility.FormatFont(sheet.Range(sheetRow, labelCol), False, 8, False)
                                         ' Marks the row as labelled and holding a value. This
                                         ' controls whether the regional source is written and
                                         ' whether the row advances.
@@ -444,7 +444,7 @@ Public Class CAPAllSourcesSheet
 
                     Next
 
-                    Utility.FormatFont(sheet.Range(suTrA, rowColDic(ls_timeperiod)), False, 8, False)
+                    Utility.FormatFont(sheet.Range(sheetRow, rowColDic(ls_timeperiod)), False, 8, False)
                     Try
                         rowChartDic.Add(Goal_Name + IUSN_Nid, Goal_Name + IUSN_Nid)
                     Catch
@@ -459,9 +459,9 @@ Public Class CAPAllSourcesSheet
 
                         ' Labels rows that have regional data but no country value.
                         If isRegionalIndex = False Then
-                            sheet.Cells(suTrA, labelCol).Value = " " + tempstring + " (" + Unitname + " " + sub_group + ")"
-                            sheet.Cells(suTrA, labelCol).HorizontalAlignment = 1
-                            Utility.FormatFont(sheet.Range(suTrA, labelCol), False, 8, False)
+                            sheet.Cells(sheetRow, labelCol).Value = " " + tempstring + " (" + Unitname + " " + sub_group + ")"
+                            sheet.Cells(sheetRow, labelCol).HorizontalAlignment = 1
+                            Utility.FormatFont(sheet.Range(sheetRow, labelCol), False, 8, False)
                         End If
 
 
@@ -542,15 +542,15 @@ Public Class CAPAllSourcesSheet
                             End If
 
 
-                            Utility.InsertValue(sheet, sheet.Range(suTrA, rowColDic("LatestData")), ls_datavalue, 8, False, False)
-                            sheet.Range(suTrA, rowColDic("LatestData"), suTrA, rowColDic("LatestData")).HorizontalAlignment = 3
+                            Utility.InsertValue(sheet, sheet.Range(sheetRow, rowColDic("LatestData")), ls_datavalue, 8, False, False)
+                            sheet.Range(sheetRow, rowColDic("LatestData"), sheetRow, rowColDic("LatestData")).HorizontalAlignment = 3
 
-                            Utility.InsertValue(sheet, sheet.Range(suTrA, rowColDic("LatestData") + 1), ls_regionperiod, 8, False, False)
-                            Utility.makeCellValueSuperScript(sheet, suTrA, rowColDic("LatestData") + 1)
+                            Utility.InsertValue(sheet, sheet.Range(sheetRow, rowColDic("LatestData") + 1), ls_regionperiod, 8, False, False)
+                            Utility.makeCellValueSuperScript(sheet, sheetRow, rowColDic("LatestData") + 1)
                             ' The regional source is written only when no country value set
                             ' one, so the country source takes precedence.
                             If isRegionalIndex = False Then
-                                Utility.InsertValue(sheet, sheet.Range(suTrA, rowColDic("Source")), ls_upperboundnid, 8, False, False)
+                                Utility.InsertValue(sheet, sheet.Range(sheetRow, rowColDic("Source")), ls_upperboundnid, 8, False, False)
                             End If
 
                             isRegionalIndex = True
@@ -562,7 +562,7 @@ Public Class CAPAllSourcesSheet
                     ' The row advances only when something was written; otherwise the next
                     ' indicator reuses and overwrites it.
                     If isRegionalIndex = True Then
-                        suTrA = suTrA + 1
+                        sheetRow = sheetRow + 1
                     End If
 
 
@@ -595,9 +595,9 @@ Public Class CAPAllSourcesSheet
             End Try
 
             'Construct and store the footnotes
-            suTrA = suTrA + 3 ' two lines spaces
-            Utility.InsertValue(sheet, sheet.Range(suTrA, 0), "Footnotes", 8, True, False)
-            suTrA = suTrA + 1
+            sheetRow = sheetRow + 3 ' two lines spaces
+            Utility.InsertValue(sheet, sheet.Range(sheetRow, 0), "Footnotes", 8, True, False)
+            sheetRow = sheetRow + 1
             Dim prevfootnote As String = ""
 
             ' The footnote list is written only when there were data rows.
@@ -607,9 +607,9 @@ Public Class CAPAllSourcesSheet
                 For k = 0 To arraylistFootnote.Count - 1
 
                     'SET the values of the footnote
-                    Utility.InsertValue(sheet, sheet.Range(suTrA, 0), footnoteHash(arraylistFootnote(k).ToString), 8, False, False)
-                    sheet.Range(suTrA, 0, suTrA, 0).Font.Color = System.Drawing.ColorTranslator.FromHtml("DarkGray")
-                    suTrA += 1
+                    Utility.InsertValue(sheet, sheet.Range(sheetRow, 0), footnoteHash(arraylistFootnote(k).ToString), 8, False, False)
+                    sheet.Range(sheetRow, 0, sheetRow, 0).Font.Color = System.Drawing.ColorTranslator.FromHtml("DarkGray")
+                    sheetRow += 1
 
                 Next
 
