@@ -166,7 +166,7 @@ Partial Public Class CAPReport
         Dim footnoteNids As Hashtable = New Hashtable()
         Dim htblForTimeRanges As Hashtable = New Hashtable()
         Dim timeperiodDataNids As String = String.Empty
-        Dim foodnoteNumber As Integer
+        Dim footnoteNumber As Integer
         Dim sIndicatorNid As String
         Dim sIndicatorName As String
         Dim sDataValue As String
@@ -247,7 +247,7 @@ Partial Public Class CAPReport
         Catch
         End Try
 
-        foodnoteNumber = 1
+        footnoteNumber = 1
         footnoteNids.Clear()
         Try
             ' This sorts by column positions 10, 11, 1, 6 and 5 of the CAP_GetDataView result,
@@ -453,11 +453,11 @@ Partial Public Class CAPReport
                                                     Dim DVFootnoteTexts As DataView = Me.DataHelper.GetFootnote(footNoteNid)
 
                                                     For Each dvFoot As DataRowView In DVFootnoteTexts
-                                                        footnoteNids.Add(dvFoot("FootNote_Nid").ToString, foodnoteNumber.ToString + "." + dvFoot("FootNote").ToString)
+                                                        footnoteNids.Add(dvFoot("FootNote_Nid").ToString, footnoteNumber.ToString + "." + dvFoot("FootNote").ToString)
                                                         'Adding footnote to an array to display all the footnote inside CAP report
                                                         arlFootnotes.Add(dvFoot("FootNote_Nid").ToString)
                                                         footnoteString = GetFootNote(footNoteNid, DVFootNotes)
-                                                        foodnoteNumber = foodnoteNumber + 1
+                                                        footnoteNumber = footnoteNumber + 1
                                                     Next
                                                 Else
                                                     footnoteString = GetFootNote(footNoteNid, DVFootNotes)
@@ -614,9 +614,9 @@ Partial Public Class CAPReport
                                             Dim DVFootnoteTexts As DataView = Me.DataHelper.GetFootnote(footnote_for_region)
                                             For Each dvFoot As DataRowView In DVFootnoteTexts
                                                 footnoteText_for_Region = dvFoot("FootNote").ToString
-                                                footnoteNids.Add(dvFoot("FootNote_Nid").ToString, foodnoteNumber.ToString + "." + dvFoot("FootNote").ToString)
+                                                footnoteNids.Add(dvFoot("FootNote_Nid").ToString, footnoteNumber.ToString + "." + dvFoot("FootNote").ToString)
                                                 arlFootnotes.Add(dvFoot("FootNote_Nid").ToString)
-                                                foodnoteNumber = foodnoteNumber + 1
+                                                footnoteNumber = footnoteNumber + 1
                                             Next
                                         End If
                                         Try
