@@ -555,8 +555,7 @@ Module AppGeneral
 
     Public Function RemoveQuotes(ByVal sItem As String) As String
         ' Single quotes are doubled for use inside SQL string literals: "it's" becomes "it''s".
-        Dim s As String = sItem.Replace("'", "''")
-        Return s
+        Return sItem.Replace("'", "''")
     End Function
     Public Sub GetRTL()
 
@@ -775,13 +774,12 @@ Module AppGeneral
     End Function
 
     Public Function DE_bCheckDatabase() As Boolean
-        Dim bReturn As Boolean = True
 
         If goDE_DB Is Nothing Then
             ShowMsg(geMessageStrings.SELECT_DATABASE, Msg_IconType.Information, Msg_ButtonType.OK)
             Return False
         End If
-        Return bReturn
+        Return True
     End Function
 
     Public Sub Init_DE_Objects()
