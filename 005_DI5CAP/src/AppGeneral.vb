@@ -367,8 +367,7 @@ Module AppGeneral
 
     Public Function RemoveQuotes(ByVal sItem As String) As String
         ' Doubles single quotes for use inside a SQL string literal, e.g. it's becomes it''s.
-        Dim sValue As String = sItem.Replace("'", "''")
-        Return sValue
+        Return sItem.Replace("'", "''")
     End Function
     ''' <summary>
     ''' Reads a value under HKEY_LOCAL_MACHINE into sKeyVal. A missing value yields Chr(0), which
@@ -866,14 +865,13 @@ Module AppGeneral
     ' Date    : 1st September 2003
     ' PURPOSE : Returns True if databases is initalized else 
     Public Function DE_bCheckDatabase() As Boolean
-        Dim bRetVal As Boolean = True
         ' Shows the select-database message when no database is open, so callers only need to test
         ' the result.
         If goDE_DB Is Nothing Then
             Call ShowMsg(geMessageStrings.SELECT_DATABASE, Msg_IconType.Information, Msg_ButtonType.OK)
             Return False
         Else
-            Return bRetVal
+            Return True
         End If
     End Function
 

@@ -412,7 +412,6 @@ Public Class frmSelectDatabase
 #Region "Connect Database & Ready DataType Arrays"
 
 	Private Function ConnectDatabase() As Boolean
-		Dim bret As Boolean = True
 		Dim sDbFilename As String = ""
 		' Nothing selected means no connection is attempted.
 		If Me.DI5_SelectionList.diprop_GetSelectedItems = "" Then
@@ -428,7 +427,7 @@ Public Class frmSelectDatabase
            ChangeDatabase(DBLocation.offline, Trim(gsTempDBFilepath))
 
 
-		Return bret
+		Return True
 
 	End Function
 
