@@ -598,10 +598,7 @@ Module AppGeneral
     ''' filter.
     ''' </summary>
     Public Function RemoveQuotes(ByVal sItem As String) As String
-        Dim sitm As String
-        sitm = sItem.Replace("'", "''")
-
-        Return sitm
+        Return sItem.Replace("'", "''")
     End Function
 
     ' gets values from HKLM section of registry 

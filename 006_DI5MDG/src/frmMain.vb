@@ -102,17 +102,14 @@ Partial Public Class frmMain : Inherits System.Windows.Forms.Form
     End Sub
 
     Private Function ConnectDatabase(ByVal spath As String) As Boolean
-        Dim bSuccess As Boolean = True
-        Dim sTempDBFilepath As String = ""
-        sTempDBFilepath = spath
         Cursor = Cursors.WaitCursor
 
         'save file path for temp connection in case user cancels out of open dialog so that original db is not left in limbo
-        AppGeneral.gsTempDBFilepath = sTempDBFilepath
+        AppGeneral.gsTempDBFilepath = spath
         ' The path is trimmed before use, and only the offline branch of ChangeDatabase reads it.
         ChangeDatabase(AppGeneral.DBLocation.offline, Trim(AppGeneral.gsTempDBFilepath))
 
-        Return bSuccess
+        Return True
     End Function
     
     Private Sub ChangeDatabase(ByVal eLocation As AppGeneral.DBLocation, ByVal sDBName As String)

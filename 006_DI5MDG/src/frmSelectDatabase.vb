@@ -365,7 +365,6 @@ Public Class frmSelectDatabase
     End Sub
 
     Private Function ConnectDatabase() As Boolean
-        Dim bConnectSuccess As Boolean = True
         Dim NewDBFileName As String = ""
 
         ' With no file selected nothing is connected, and Process returns without a message.
@@ -380,7 +379,7 @@ Public Class frmSelectDatabase
             ChangeDatabase(DBLocation.offline, Trim(gsTempDBFilepath))
         End If
 
-        Return bConnectSuccess
+        Return True
     End Function
 
     Private Sub ChangeDatabase(ByVal eLocation As DBLocation, ByVal sDBName As String)
