@@ -307,13 +307,13 @@ Public Class frmArea
 
         ' Expects the SelectedListViewItemCollection that lstAvl_ItemDrag passes to DoDragDrop,
         ' and reads it by the first format the payload offers.
-        Dim sColletcion As ListView.SelectedListViewItemCollection = TryCast(e.Data.GetData(e.Data.GetFormats()(0), True), ListView.SelectedListViewItemCollection)
-        If sColletcion Is Nothing Then
+        Dim oDraggedItems As ListView.SelectedListViewItemCollection = TryCast(e.Data.GetData(e.Data.GetFormats()(0), True), ListView.SelectedListViewItemCollection)
+        If oDraggedItems Is Nothing Then
             Exit Sub
         End If
         report.capreport.DataHelper.UserSelection.Areas = ""
 
-        For Each liItem As ListViewItem In sColletcion
+        For Each liItem As ListViewItem In oDraggedItems
             strID = liItem.Tag.ToString
             strAreaName = liItem.SubItems(0).Text
             bAreaGlobal = IIf(liItem.ForeColor.Equals(goGlobalColor), True, False)
