@@ -311,7 +311,7 @@ Public Class frmRegion
         Dim adoAreaObj As DataView
         Dim rstAreaObj As DataRowView
         Dim colHeaderString As String = "Area Name"
-        Dim colTowHeaderString As String = "Area ID"
+        Dim colTwoHeaderString As String = "Area ID"
         Dim colThreeHeaderString As String = "Area Level"
         Me.Cursor = Cursors.WaitCursor
 
@@ -336,11 +336,11 @@ Public Class frmRegion
 
         'Create column headers
         lstAvl.Columns.Add(colHeaderString, CInt(lstAvl.Width / 3), HorizontalAlignment.Left)
-        lstAvl.Columns.Add(colTowHeaderString, CInt(lstAvl.Width / 3), HorizontalAlignment.Left)
+        lstAvl.Columns.Add(colTwoHeaderString, CInt(lstAvl.Width / 3), HorizontalAlignment.Left)
         lstAvl.Columns.Add(colThreeHeaderString, CInt(lstAvl.Width / 3), HorizontalAlignment.Left)
 
         lstSel.Columns.Add(colHeaderString, CInt(lstSel.Width / 3), HorizontalAlignment.Left)
-        lstSel.Columns.Add(colTowHeaderString, CInt(lstSel.Width / 3), HorizontalAlignment.Left)
+        lstSel.Columns.Add(colTwoHeaderString, CInt(lstSel.Width / 3), HorizontalAlignment.Left)
         lstSel.Columns.Add(colThreeHeaderString, CInt(lstSel.Width / 3), HorizontalAlignment.Left)
         Dim hierLevel As Integer
         'check to see if someone left the level blank or used a (-)
