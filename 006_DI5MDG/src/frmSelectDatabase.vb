@@ -311,8 +311,8 @@ Public Class frmSelectDatabase
 
             tabDE.Mirrored = gbRTL
         End If
-        Dim tldip As New ToolTip
-        With tldip
+        Dim oToolTip As New ToolTip
+        With oToolTip
             .SetToolTip(btnopen, GetLngStringValue(oXmlDoc, "BROWSE"))
         End With
 
