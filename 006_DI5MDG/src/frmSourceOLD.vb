@@ -536,8 +536,8 @@ Public Class frmSourceOLD
             Dim strArray As String()
             If dsSourceSelected.Tables.Contains("IUSTimeperiodSource") Then
 
-                Dim drTeamp As DataRow
-                For Each drTeamp In dsSourceSelected.Tables("IUSTimeperiodSource").Rows
+                Dim drSaved As DataRow
+                For Each drSaved In dsSourceSelected.Tables("IUSTimeperiodSource").Rows
                     Dim indexLastOccur As Integer
                     Dim lviAvailtemp As ListViewItem
                     For Each lviAvailtemp In lstAvl.Items
@@ -547,9 +547,9 @@ Public Class frmSourceOLD
                         indexLastOccur = CType(lviAvailtemp.Tag(), String).LastIndexOf("#")
                         'Trimming the string to generate a match
                         sItem = CType(lviAvailtemp.Tag(), String).Substring(0, indexLastOccur)
-                        If sItem = drTeamp.Item("IndicatorGid").ToString & "#" & drTeamp.Item("UnitGid").ToString & _
-                        "#" & drTeamp.Item("SubgroupGid").ToString & "#" & drTeamp.Item("Area").ToString & "#" & _
-                        drTeamp.Item("TimePeriod").ToString & "#" & drTeamp.Item("Source").ToString Then
+                        If sItem = drSaved.Item("IndicatorGid").ToString & "#" & drSaved.Item("UnitGid").ToString & _
+                        "#" & drSaved.Item("SubgroupGid").ToString & "#" & drSaved.Item("Area").ToString & "#" & _
+                        drSaved.Item("TimePeriod").ToString & "#" & drSaved.Item("Source").ToString Then
                             lviAvailtemp.Checked = True
                             ' Only the first list row matching a saved row is checked.
                             Exit For
