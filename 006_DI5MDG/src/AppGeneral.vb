@@ -1396,12 +1396,10 @@ Module AppGeneral
         bShowEmail = False
 
         Dim sFinalMsg As String
-        Dim sEAppName As String
 
         oFrmMsg.StartPosition = FormStartPosition.CenterScreen
         Dim oXMLDoc As System.Xml.XmlDocument = GetLanguageFile()
-        sEAppName = APP_NAME
-        oFrmMsg.Text = sEAppName
+        oFrmMsg.Text = APP_NAME
 
         ' APPLICATION_ERROR builds its text from ex, so ex must be given, and only this message
         ' shows the email button. With bLngBased False, any other message shows its number as
