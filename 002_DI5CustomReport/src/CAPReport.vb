@@ -1778,7 +1778,7 @@ Partial Public Class CAPReport
 
             ReportDataSet.Tables("DatabaseInfo").Rows.Clear()
             objDataRow = ReportDataSet.Tables("DatabaseInfo").NewRow
-            objDataRow("Filename") = CType(Me.DataHelper.userSelection.DbName, String)
+            objDataRow("Filename") = Me.DataHelper.userSelection.DbName
             objDataRow("Databasename") = Me.DataHelper.userSelection.SelectedDbName
             objDataRow("SelectedDBName") = Me.DataHelper.userSelection.SelectedDbName
             objDataRow("DBSource") = Me.DataHelper.userSelection.DBSource

@@ -1427,8 +1427,8 @@ Public Class MDGReport
                     value = value.Replace("0", ",False,")
                     value = value.Replace("1", ",True,")
                     value = value.Replace(",,", ",")
-                    value = CType(value, String).TrimEnd(",")
-                    value = CType(value, String).TrimStart(",")
+                    value = value.TrimEnd(",")
+                    value = value.TrimStart(",")
                     strValArr = Split(value, ",")
                     caption = localDataset.Tables("TrafficLights").Rows(cntTraffic)("Caption").ToString
                     number = localDataset.Tables("TrafficLights").Rows(cntTraffic)("Number").ToString
@@ -1923,8 +1923,8 @@ Public Class MDGReport
                     retunvalue = retunvalue.Replace("0", ",False,")
                     retunvalue = retunvalue.Replace("1", ",True,")
                     retunvalue = retunvalue.Replace(",,", ",")
-                    retunvalue = CType(retunvalue, String).TrimEnd(",")
-                    retunvalue = CType(retunvalue, String).TrimStart(",")
+                    retunvalue = retunvalue.TrimEnd(",")
+                    retunvalue = retunvalue.TrimStart(",")
                     trafficVals = Split(retunvalue, ",")
                     captions = localDataset.Tables("TrafficLights").Rows(cnt)("Caption").ToString
                     number = localDataset.Tables("TrafficLights").Rows(cnt)("Number").ToString
