@@ -204,7 +204,7 @@ Partial Public Class CAPReport
         Dim dictTimeperiods As DictionaryEntry
         TimeperiodsWithQuotes = ""
         For Each tempDE2 As DictionaryEntry In htblForTimeRanges
-            dictTimeperiods = CType(tempDE2, DictionaryEntry)
+            dictTimeperiods = tempDE2
             TimeperiodsWithQuotes = Utility.concatenateDelimiter(TimeperiodsWithQuotes, CType(dictTimeperiods.Value, String), ",", False)
         Next
         ' DVData holds only the selected areas and drives the main sheet. DVDataForArea adds
@@ -1279,7 +1279,7 @@ Partial Public Class CAPReport
             TimeperiodsWithQuotes = ""
             Dim de As DictionaryEntry
             For Each tempDE As DictionaryEntry In ht
-                de = CType(tempDE, DictionaryEntry)
+                de = tempDE
                 TimeperiodsWithQuotes = Utility.concatenateDelimiter(TimeperiodsWithQuotes, CType(de.Value, String), ",", False)
             Next
             strAreaCriteria = Me.getSelectedAreaNids()
