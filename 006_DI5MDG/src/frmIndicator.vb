@@ -666,9 +666,9 @@ Public Class frmIndicator
             End If
 
             If p_SelectedList Then
-                lstSel.Items.Add(CType(Item, System.Windows.Forms.ListViewItem))
+                lstSel.Items.Add(Item)
             Else
-                lstAvl.Items.Add(CType(Item, System.Windows.Forms.ListViewItem))
+                lstAvl.Items.Add(Item)
             End If
 
             Item = Nothing
@@ -984,8 +984,8 @@ Public Class frmIndicator
 
         Else
             ' i still holds the matching slot because the loop exited at the match.
-            m_TvwArray(CType(i, Integer)).Mirrored = gbRTL
-            m_TvwArray(CType(i, Integer)).BringToFront()
+            m_TvwArray(i).Mirrored = gbRTL
+            m_TvwArray(i).BringToFront()
         End If
 
     End Sub
