@@ -444,15 +444,13 @@ Module AppGeneral
         ' Priority is the GaltaRio data folder when it exists, then C:\GaltaRio, else the folder
         ' passed in. The return type is Object because none is declared.
         Dim sDefdir As String = sInitDir
-        Dim sRetVal As String
         If System.IO.Directory.Exists(gsDataFldrpath) Then
             sDefdir = gsDataFldrpath
         ElseIf IO.Directory.Exists("C:\GaltaRio") Then
             sDefdir = "C:\GaltaRio"
         End If
 
-        sRetVal = sDefdir
-        Return sRetVal
+        Return sDefdir
     End Function
     'DESC: to get the direction of language
     Public Sub GetRTL()
