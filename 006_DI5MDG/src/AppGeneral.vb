@@ -2318,10 +2318,8 @@ CONT:
     End Sub
     Public Function GetRange(ByVal sTimePeriodKey As String, ByVal FromHashtable As Hashtable) As String
 
-        Dim strrange As String
         If FromHashtable.ContainsKey(sTimePeriodKey) Then
-            strrange = FromHashtable(sTimePeriodKey)
-            Return strrange
+            Return FromHashtable(sTimePeriodKey)
         Else
             Return ""
         End If
