@@ -1,4 +1,4 @@
-' Stand-in: the older iTextSharp names that 004's PDF export (ExportData.3.vb) calls and that the
+' Stand-in: the older iTextSharp names that 004's PDF export (ExportData.Pdf.vb) calls and that the
 ' served package iTextSharp.LGPLv2.Core names otherwise. Color is the package's BaseColor, Table's
 ' WidthPercentage is the package's Table.Width (a percentage), and PageSize hands on the package's
 ' page sizes. All drawing and writing is done by the package.
