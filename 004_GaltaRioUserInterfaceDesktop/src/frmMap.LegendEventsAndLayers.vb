@@ -162,7 +162,7 @@ Partial Public Class frmMap
                             End If
                             ' *** 06 Aug 2007 09:13 ***
                             Dim oFrm As New frmMapSymbol(oLegend, frmMapSymbol.ObjectType.BreakLegend)
-                            ' *** DI0048 (16 Aug 2006 10:06 am): This form now sets the Symbol ***
+                            ' This form now sets the Symbol
                             oFrm.ShowDialog()
                             oFrm.Dispose()
                             oFrm = Nothing
@@ -551,7 +551,6 @@ Partial Public Class frmMap
                 ' holds the layer id, so the lookup is by id.
                 Select Case mo_Map.Layers.item(oCheckBox.Tag.ToString()).LayerType
 
-                    ' *** DI0063 (08 Sep 2006 09:14 am): ***
                     Case Mapping.ShapeType.PolygonFeature, Mapping.ShapeType.Point, Mapping.ShapeType.PointFeature, Mapping.ShapeType.PolyLine, Mapping.ShapeType.PolyLineFeature, Mapping.ShapeType.Polygon
 
                         oTheme = mo_Map.Themes.GetActiveTheme
@@ -576,7 +575,6 @@ Partial Public Class frmMap
             ' Only custom and image layers carry a non-empty Tag, so only they open the settings
             ' dialog.
             If Not CStr(oButton.Tag) = "" Then
-                ' *** DI0063 (08 Sep 2006 09:14 am): ***
                 Dim oForm As New frmMapLayerSetting(oButton.Tag.ToString(), mo_Map, picMap)
                 oForm.ShowDialog()
 
@@ -609,7 +607,6 @@ Partial Public Class frmMap
 
             Dim oLayer As Mapping.Layer
             oLayer = mo_Map.Layers.Item(Me.mi_ActiveLayer)
-            ' *** DI0063 (08 Sep 2006 09:14 am): ***
             Select Case oLayer.LayerType
 
                 Case Mapping.ShapeType.Point, Mapping.ShapeType.PolyLine, Mapping.ShapeType.Polygon
@@ -640,7 +637,6 @@ Partial Public Class frmMap
             Dim oLayer As Mapping.Layer
 
             oLayer = mo_Map.Layers.Item(Me.mi_ActiveLayer)
-            ' *** DI0063 (08 Sep 2006 09:14 am): ***
             Select Case oLayer.LayerType
 
                 ' Base layers can be labelled and zoomed to, but not changed or deleted. Custom
