@@ -1,5 +1,6 @@
 Imports SpreadsheetGear
 Imports System.Globalization
+Imports System.Runtime.Serialization
 Imports System.Threading
 Imports System.Xml
 Imports GaltaRio
@@ -140,6 +141,7 @@ Public Class MDGReport
             Try
                 fs = New IO.FileStream(p_FileName, IO.FileMode.Open)
                 Dim binFormatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
+                binFormatter.Binder = New ReportBinder
                 thisReport = DirectCast(binFormatter.Deserialize(fs), MDGReport)
                 fs.Flush()
             Finally
@@ -149,6 +151,67 @@ Public Class MDGReport
         End If
         Return thisReport
     End Function
+
+    ''' <summary>
+    ''' Binds only the types a report written by Save holds (and generic collections of them); any
+    ''' other type in the file throws SerializationException before it is built.
+    ''' </summary>
+    Private Class ReportBinder
+        Inherits SerializationBinder
+        Private Shared ReadOnly SavedTypes() As Type = {GetType(MDGReport), GetType(DataHelper), GetType(Formula), GetType(FormulaValues), _
+            GetType(DataSheet_MDG), GetType(GlobalObjects), GetType(TrafficLight), GetType(Area), GetType(IUS), GetType(Indicator), _
+            GetType(Unit), GetType(SubgroupVal), GetType(Source), GetType(Timeperiod), GetType(TimeRange), GetType(Queries.UserSelections), _
+            GetType(Queries.DBServerType), GetType(Queries.CurrentFilterType), GetType(Hashtable), GetType(Version), _
+            GetType(System.Drawing.Color), GetType(DataTable), GetType(DataSet), GetType(XmlDataSet)}
+        Private Shared ReadOnly SavedGenerics() As String = {"System.Collections.Generic.Dictionary`2", "System.Collections.Generic.KeyValuePair`2", _
+            "System.Collections.Generic.GenericEqualityComparer`1", "System.Collections.Generic.ObjectEqualityComparer`1"}
+
+        Public Overrides Function BindToType(ByVal assemblyName As String, ByVal typeName As String) As Type
+            Dim savedType As Type = Type.GetType(typeName & ", " & assemblyName)
+            If Not IsSaved(savedType) Then
+                Throw New SerializationException("A saved report does not hold the type " & typeName)
+            End If
+            ' The DataSet is read through XmlDataSet, which refuses the binary form.
+            If savedType Is GetType(DataSet) Then
+                Return GetType(XmlDataSet)
+            End If
+            Return savedType
+        End Function
+
+        Private Shared Function IsSaved(ByVal savedType As Type) As Boolean
+            If savedType Is Nothing Then
+                Return False
+            ElseIf savedType.IsArray Then
+                Return IsSaved(savedType.GetElementType)
+            ElseIf savedType.IsGenericType Then
+                Return savedType.Assembly Is GetType(Object).Assembly AndAlso Array.IndexOf(SavedGenerics, savedType.GetGenericTypeDefinition.FullName) >= 0 _
+                    AndAlso Array.TrueForAll(savedType.GetGenericArguments, AddressOf IsSaved)
+            End If
+            Return savedType.IsPrimitive OrElse savedType Is GetType(String) OrElse Array.IndexOf(SavedTypes, savedType) >= 0
+        End Function
+    End Class
+
+    ''' <summary>
+    ''' Save writes a DataSet in its XML form. The binary form (DataSet.RemotingFormat in the file)
+    ''' reads its tables with a BinaryFormatter of its own that has no binder, so it is refused.
+    ''' </summary>
+    <Serializable()> _
+    Private Class XmlDataSet
+        Inherits DataSet
+
+        Protected Sub New(ByVal info As SerializationInfo, ByVal context As StreamingContext)
+            MyBase.New(XmlFormOnly(info), context)
+        End Sub
+
+        Private Shared Function XmlFormOnly(ByVal info As SerializationInfo) As SerializationInfo
+            For Each entry As SerializationEntry In info
+                If entry.Name = "DataSet.RemotingFormat" Then
+                    Throw New SerializationException("A saved report holds its DataSet in XML form")
+                End If
+            Next
+            Return info
+        End Function
+    End Class
 
 
     Public Function AreaNidsAlreadyExists(ByVal areaNids As String) As Boolean

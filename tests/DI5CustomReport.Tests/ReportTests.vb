@@ -1,3 +1,6 @@
+Imports System.Runtime.Serialization
+Imports System.Runtime.Serialization.Formatters.Binary
+
 ''' <summary>
 ''' The selections are those of the example (CustomReportExample.Program): CAP for North with
 ''' Utopia as region, 2000/2005/2007; MDG for the five provinces, 1990 against 2007.
@@ -98,6 +101,34 @@ Public Class ReportTests
             String.Join(",", oReport.Timeperiods.Select(Function(t) t.Key.Value & ":" & t.Value.FromTimeperiod.Value & "-" & t.Value.ToTimeperiod.Value)), _
             String.Join(",", oReport.Sources.Select(Function(s) s.Key & "=" & s.Value.IUSNid & "#" & s.Value.Timeperiod & "#" & s.Value.AreaName & "#" & s.Value.IcName))})
     End Function
+
+    ' A report written by Save loads back, also once saved again from the loaded copy. A file that
+    ' holds another type, or the formula DataSet in its binary form, is refused.
+    <Fact>
+    Public Sub SavedReportLoadsBackAndOtherTypesAreRefused()
+        Dim oMDG As MDGReport = SelectMDG(OpenSample(Path.Combine(OutFolder, "Data", "DevInfo.mdb"))).mdgreport
+        Dim dsFormulas As New DataSet()
+        dsFormulas.ReadXml(Path.Combine(OutFolder, "Data", "TALMENEX_MDG_FORMULAS.xml"))
+        oMDG.FillExcel(Report.ReportFormat.DFID, TempFolder(), Language(), dsFormulas, "")
+        Dim sSaved As String = Path.Combine(TempFolder(), "MDG.rpt")
+        oMDG.Save(sSaved)
+        Dim oLoaded As MDGReport = MDGReport.Load(sSaved, Nothing)
+        Assert.Equal(Selections(oMDG), Selections(oLoaded))
+        oLoaded.Save(sSaved)
+        oLoaded = MDGReport.Load(sSaved, Nothing)
+        Assert.Equal(Selections(oMDG), Selections(oLoaded))
+        Assert.Equal(oMDG.dataSheet.DataArray.Cast(Of String), oLoaded.dataSheet.DataArray.Cast(Of String))
+
+        Dim sOther As String = Path.Combine(TempFolder(), "Other.rpt")
+        For Each oOther As Object In {New ArrayList From {"North"}, dsFormulas}
+            dsFormulas.RemotingFormat = SerializationFormat.Binary
+            Using oStream As New FileStream(sOther, FileMode.Create)
+                Dim oFormatter As New BinaryFormatter()
+                oFormatter.Serialize(oStream, oOther)
+            End Using
+            Assert.Throws(Of SerializationException)(Function() MDGReport.Load(sOther, Nothing))
+        Next
+    End Sub
 
     ' One row per source for each IUS, area and year (or the year it falls back to), the
     ' recommended source ticked; the region's latest values follow.
