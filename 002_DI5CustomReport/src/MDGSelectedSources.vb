@@ -49,8 +49,7 @@ Imports Microsoft.Office.Interop
         Dim footnotes As New Hashtable
         Dim counter1 As Integer = 0
 
-        ' Any exception ends the report silently, and the sheet keeps whatever was written
-        ' before it.
+        ' Any exception ends the sheet and is passed on to the caller.
         Try
 
             With sheet
@@ -192,7 +191,7 @@ Imports Microsoft.Office.Interop
 
             End With
         Catch ex As Exception
-
+            DIException.ThrowException(ex)
         End Try
 
     End Function
