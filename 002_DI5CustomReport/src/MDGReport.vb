@@ -192,8 +192,9 @@ Public Class MDGReport
     End Class
 
     ''' <summary>
-    ''' Save writes a DataSet in its XML form. The binary form (DataSet.RemotingFormat in the file)
-    ''' reads its tables with a BinaryFormatter of its own that has no binder, so it is refused.
+    ''' The formula DataSet is saved in the XML form ReadXml gives it. The binary form
+    ''' (DataSet.RemotingFormat in the file) reads its tables with a BinaryFormatter of its own that
+    ''' has no binder, so it is refused.
     ''' </summary>
     <Serializable()> _
     Private Class XmlDataSet
