@@ -448,7 +448,15 @@ Public Class frmSelectDatabase
             End If
             gsUserName = iniReader.GetIniValue("onlinedb", "db" & Me.SelectedOnlineConn & ".uid")
             gsPassword = iniReader.GetIniValue("onlinedb", "db" & Me.SelectedOnlineConn & ".pwd")
-            goDE_DB = New DI5_DB.DataBase(gsServerType, gsConnectionName, gsPassword, gsDBSource, gsUserName)
+            ' A server that refuses the connection (wrong password, server down) is reported like a
+            ' failed query below, and the database held before is kept.
+            Try
+                goDE_DB = New DI5_DB.DataBase(gsServerType, gsConnectionName, gsPassword, gsDBSource, gsUserName)
+            Catch ex As Exception
+                ShowErrorMessage(ex)
+                goDE_DB = goTempDBObject
+                Return
+            End Try
 
             goUserSelection.DbName = iniReader.GetIniValue("onlinedb", "db" & Me.SelectedOnlineConn & ".name")
             goUserSelection.DBSource = iniReader.GetIniValue("onlinedb", "db" & Me.SelectedOnlineConn & ".data_source")

@@ -226,6 +226,30 @@ Public Class WizardTests
     End Sub
 
     <Fact>
+    Public Sub OnlineDatabase_PasswordRefused_ShowsTheErrorAndStaysOnTheStep()
+        ' The sample server connection, its password changed to one the server refuses. The
+        ' online control reads Pref.xml, the step pref.xml.
+        Dim sPref As String = File.ReadAllText(Path.Combine(msFolder, "pref.xml")).Replace("""db1.pwd"" value=""devinfo""", """db1.pwd"" value=""not-the-password""")
+        File.WriteAllText(Path.Combine(msFolder, "pref.xml"), sPref)
+        File.WriteAllText(Path.Combine(msFolder, "Pref.xml"), sPref)
+        Start()
+        Dim f As frmSelectDatabase = CType(goFormsArray(0), frmSelectDatabase)
+        f.tabDE.SelectedIndex = 1
+        f.DI5_DBConnectOnline1.CmbOnlineText = "Sample (MariaDB)"
+        Dim bShown As Boolean = False
+        Answer(Of Form)(Sub(m)
+                            bShown = True
+                            m.Controls.OfType(Of Button)().First(Function(b) b.Text = GetLngStringValue(moLng, "OK")).PerformClick()
+                        End Sub, Function(m) m.Controls.ContainsKey("lblMessage"))
+        GoTo_("FrmDE_Area")
+
+        Assert.True(bShown)
+        Assert.Null(goDE_DB)
+        Assert.Equal(0, giCurrentFormIndex)
+        Assert.Equal("frmSelectDatabase", NavBar(f).diprop_SelectedItem)
+    End Sub
+
+    <Fact>
     Public Sub Areas_AreKeptInTheReport()
         Start()
         OpenSampleDatabase()
