@@ -197,8 +197,10 @@ Partial Public Class frmMap
 					ofrmCFL.Dispose()
 					ofrmCFL = Nothing
 				End With
-				' The CFL dialog may change the list, so the legend is rebuilt.
+				' The CFL dialog may change the list, so the legend is rebuilt and a selected
+				' custom feature layer, whose index may now be gone, is cleared.
 				SetFeatureLegend()
+				If me_ActiveLayerType = LayerType.CFL Then mi_ActiveLayer = -1
 			Else
 				Dim ofrmLayerSetting As New frmMapLayerSetting(obtn.Tag.ToString, mo_Map, picMap)
 				ofrmLayerSetting.ShowDialog()

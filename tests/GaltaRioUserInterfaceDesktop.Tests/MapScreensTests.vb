@@ -476,6 +476,37 @@ Public Class MapScreensTests
     End Sub
 
     <Fact>
+    Public Sub CustomFeatureLayer_SelectedOneDeletedInItsDialogThenMoveUp()
+        OnMap(Sub()
+                  Expand(moMap.xptbsFeatures)
+                  For Each sName As String In New String() {"Regions", "Zones"}
+                      WhenShown("frmMapCFL", Sub(f)
+                                                 CType(f, frmMapCFL).cboCFL.Text = sName
+                                                 CType(f, frmMapCFL).btnSave.PerformClick()
+                                             End Sub)
+                      Dim iCount As Integer = Map.CFL.Count
+                      UserInput.Click(moMap.tbFeatures, Middle(moMap.tbbCFL.Rectangle))
+                      WaitFor(Function() Map.CFL.Count > iCount)
+                  Next
+                  ' Zones selected, then deleted in the dialog of its row; Move Up has nothing selected to move.
+                  UserInput.Click(Ctl(moMap.xptbsFeatures, "lblCFL1"), New System.Drawing.Point(3, 3))
+                  WhenShown("frmMapCFL", Sub(f)
+                                             WhenShown("Form", Sub(m) CType(Ctl(m, "btn1"), Button).PerformClick())
+                                             CType(f, frmMapCFL).btnDelete.PerformClick()
+                                             WaitFor(Function() Form.ActiveForm Is f)
+                                             CType(f, frmMapCFL).btnCancel.PerformClick()
+                                         End Sub)
+                  Dim oButton As Control = Ctl(moMap.xptbsFeatures, "btnCFL1")
+                  UserInput.Click(oButton, Middle(oButton.ClientRectangle))
+                  WaitFor(Function() Map.CFL.Count = 1)
+                  Assert.Equal(1, Map.CFL.Count)
+                  UserInput.Click(moMap.tbFeatures, Middle(moMap.tbbFeatureUp.Rectangle))
+                  Assert.Equal("Regions.dif", CType(Map.CFL(0), Galtario.Userinterface.Mapping.CustomFeature).Name)
+                  Assert.Same(moMap, Form.ActiveForm)
+              End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Toolbar_LabelsShownThenHiddenAgain()
         OnMap(Sub()
                   For Each bShown As Boolean In New Boolean() {True, False}
