@@ -519,8 +519,10 @@ Public Class frmMapTheme
                     mo_Theme = mo_Map.CreateTheme(ms_Indicator(cboIndicator.SelectedIndex), ms_Unit(cboUnit.SelectedIndex), lsSubgroupNid, lenTheme, -1)
                 Else
                     If lenTheme = Galtario.Userinterface.Mapping.ThemeType.Color And mo_Map.Themes(mi_ThemeIndex).Type <> Galtario.Userinterface.Mapping.ThemeType.Color Then
-                        mo_Map.Themes.RemoveAt(mi_ThemeIndex)
+                        ' The new color theme is created at 0, which leaves the old one at
+                        ' mi_ThemeIndex + 1 for removal; if creation fails the old one is kept.
                         mo_Theme = mo_Map.CreateTheme(ms_Indicator(cboIndicator.SelectedIndex), ms_Unit(cboUnit.SelectedIndex), lsSubgroupNid, lenTheme, -1)
+                        mo_Map.Themes.RemoveAt(mi_ThemeIndex + 1)
                         ' ModifiedThemeIndex reports 0 after a switch to a color theme.
                         mi_ThemeIndex = 0
                     Else

@@ -264,6 +264,26 @@ Public Class MapScreensTests
     End Sub
 
     <Fact>
+    Public Sub Theme_HatchThemeEditedIntoAColourTheme()
+        OnMap(Sub()
+                  ClickStep("btnBack", 2)
+                  NewTheme("rbHatch")
+                  Dim oHatch As Galtario.Userinterface.Mapping.Theme = Map.Themes(1)
+                  WhenShown("frmMapTheme", Sub(f)
+                                               CType(Ctl(f, "rbColor"), RadioButton).Checked = True
+                                               CType(Ctl(f, "btnApply"), Button).PerformClick()
+                                           End Sub)
+                  moMap.btnThemeEdit.PerformClick()
+                  ' The new colour theme goes first, the first colour theme after it; the hatch theme is gone.
+                  Assert.Equal(2, Map.Themes.Count)
+                  Assert.Equal(-1, Map.Themes.IndexOf(oHatch))
+                  Assert.Equal(Galtario.Userinterface.Mapping.ThemeType.Color, Map.Themes(0).Type)
+                  Assert.Equal(Galtario.Userinterface.Mapping.ThemeType.Color, Map.Themes(1).Type)
+                  Assert.Equal(0, moMap.cboTheme.SelectedIndex)
+              End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Identify_ShowsTheAreaClicked()
         OnMap(Sub()
                   ClickTool(DI5_ToolBar.clsButton.ButtonTypes.INFORMATION)
