@@ -506,7 +506,15 @@ Public Class frmSelectDatabase
 			gsUserName = xmlAppPrefrence.GetIniValue("onlinedb", "db" + Me.SelectedOnlineConn + ".uid")
 			gsPassword = xmlAppPrefrence.GetIniValue("onlinedb", "db" + Me.SelectedOnlineConn + ".pwd")
 
-			goDE_DB = New DI5_DB.DataBase(gsServerType, gsConnectionName, gsPassword, gsDBSource, gsUserName)
+			' A server that refuses the connection (wrong password, server down) is reported like a
+			' failed query below, and the database held before is kept.
+			Try
+				goDE_DB = New DI5_DB.DataBase(gsServerType, gsConnectionName, gsPassword, gsDBSource, gsUserName)
+			Catch ex As Exception
+				ShowErrorMessage(ex)
+				goDE_DB = odbTemp
+				Exit Sub
+			End Try
 
 			goUserSelection.DbName = xmlAppPrefrence.GetIniValue("onlinedb", "db" + Me.SelectedOnlineConn + ".name")
 			goUserSelection.DBSource = xmlAppPrefrence.GetIniValue("onlinedb", "db" + Me.SelectedOnlineConn + ".data_source")

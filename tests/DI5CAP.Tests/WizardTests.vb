@@ -237,6 +237,30 @@ Public Class WizardTests
     End Sub
 
     <Fact>
+    Public Sub OnlineDatabaseWithARefusedPasswordShowsTheErrorAndStaysOnTheStep()
+        ' The sample server connection with a password the server refuses. The online control
+        ' reads Pref.xml, the step pref.xml.
+        For Each sName As String In New String() {"Pref.xml", "pref.xml"}
+            Dim sFile As String = Path.Combine(msFolder, sName)
+            File.WriteAllText(sFile, File.ReadAllText(sFile).Replace("""db1.pwd"" value=""devinfo""", """db1.pwd"" value=""not-the-password"""))
+        Next
+        StartWizard()
+        Dim oStep As frmSelectDatabase = WizardStep(Of frmSelectDatabase)(0)
+        oStep.tabDE.SelectedIndex = 1
+        oStep.DI5_DBConnectOnline1.CmbOnlineText = "Sample (MariaDB)"
+        Dim bShown As Boolean = False
+        AnswerDialog(Sub(oMessage)
+                         bShown = True
+                         oMessage.Close()
+                     End Sub)
+        PickStep(oStep.uc_DI5_NavigationBar1, "frmIndicator")
+        Assert.True(bShown)
+        Assert.Null(AppGeneral.goDE_DB)
+        Assert.Same(oStep, AppGeneral.goFrmMain.ActiveMdiChild)
+        Assert.Equal("frmSelectDatabase", oStep.uc_DI5_NavigationBar1.diprop_SelectedItem)
+    End Sub
+
+    <Fact>
     Public Sub IndicatorWithRoundOffGoesToTheReport()
         StartWizard()
         WalkTo(1)
