@@ -493,10 +493,13 @@ Partial Public Class frmCalculates
 					' in Subgroup, so that text must exactly match one subgroup entry.
 					' Array.IndexOf returns -1 when there is no match, and indexing with -1
 					' throws. Dates are written month-first inside # with the invariant
-					' culture, so 1 March 2005 becomes #03/01/2005# whatever the locale.
+					' culture, so 1 March 2005 becomes #03/01/2005# whatever the locale. A row whose
+					' IUS lookup found no row (0) is skipped like the rows above.
+					If iIUSNId(Array.IndexOf(moDESheetInfo.Subgroup, sSource)) = 0 Then Continue For
 					sError = "INSERT INTO " & sPrefix & "Data (IUSNId,TimePeriod_NId,Area_NId,Data_Value,Start_Date,End_Date," & IIf(sDenominator = "", "", "Data_Denominator,") & "FootNote_NId,Source_NId)" & " VALUES(" & iIUSNId(Array.IndexOf(moDESheetInfo.Subgroup, sSource)) & "," & iTimePeriodNId & "," & iAreaNId & ",'" & Replace(sFieldVal, "'", "''") & "',#" & dStartDate.ToString("MM/dd/yyyy", DateTimeFormatInfo.InvariantInfo) & "#,#" & dEndDate.ToString("MM/dd/yyyy", DateTimeFormatInfo.InvariantInfo) & "#," & sDenominator & iFNNId & "," & iSourceNId & ")"
 					oDestDB.ExecuteNonQuery(sError)
 				Else
+					If iIUSNId(0) = 0 Then Continue For
 					sError = "INSERT INTO " & sPrefix & "Data (IUSNId,TimePeriod_NId,Area_NId,Data_Value,Start_Date,End_Date," & IIf(sDenominator = "", "", "Data_Denominator,") & "FootNote_NId,Source_NId)" & " VALUES(" & iIUSNId(0) & "," & iTimePeriodNId & "," & iAreaNId & ",'" & Replace(sFieldVal, "'", "''") & "',#" & dStartDate.ToString("MM/dd/yyyy", DateTimeFormatInfo.InvariantInfo) & "#,#" & dEndDate.ToString("MM/dd/yyyy", DateTimeFormatInfo.InvariantInfo) & "#," & sDenominator & iFNNId & "," & iSourceNId & ")"
 					oDestDB.ExecuteNonQuery(sError)
 				End If

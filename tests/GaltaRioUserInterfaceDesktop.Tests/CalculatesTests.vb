@@ -74,6 +74,19 @@ Public Class CalculatesTests
         Return oValues
     End Function
 
+    ''' <summary>The data rows of the new database that belong to no indicator, unit and subgroup.</summary>
+    Private Function RowsWithoutIUS() As Integer
+        Using oDb As New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, msNewDB, "", "", "")
+            Return CInt(oDb.ExecuteScalar("SELECT COUNT(*) FROM UT_Data WHERE IUSNId NOT IN (SELECT IUSNId FROM UT_Indicator_Unit_Subgroup)"))
+        End Using
+    End Function
+
+    ''' <summary>The data of the search "Percent": enrolment (Total, Female, Male) and poverty (Total only).</summary>
+    Private Sub SelectPercentData()
+        Assert.True(LoadSearchResults("Percent"))
+        goFrmMain.ShowRequiredPage("frmData")
+    End Sub
+
     <Fact>
     Public Sub Percent_SavesTheNumeratorAsAPercentOfTheDenominator()
         Open(frmCalculates.WizardType.Percent)
@@ -101,6 +114,37 @@ Public Class CalculatesTests
         Dim oValues As Dictionary(Of String, List(Of Double)) = Finish("Out of school")
         Assert.Contains(45.0, oValues("UTO 1990 Total"))
         Assert.Contains(43.0, oValues("UTO 1990 Male"))
+    End Sub
+
+    <Fact>
+    Public Sub Percent_SavedUnderAnIndicatorWithoutThatSubgroupSavesNoRowWithoutIUS()
+        SelectPercentData()
+        Open(frmCalculates.WizardType.Percent)
+        Pick(moWizard.lv1_1_Available, "Net enrolment", "Female")
+        Click("btnNext")
+        Pick(moWizard.lv1_2_Available, "Net enrolment", "Total")
+        Click("btnNext")
+        ' Poverty, Percent and Female all exist, but poverty has no Female.
+        Target(moWizard.tv1_3_IC, moWizard.cbo1_3_Indicator, "Population below $1 a day")
+        Click("btnNext")
+        Click("btnNext")
+        Finish("Population below $1 a day")
+        Assert.Equal(0, RowsWithoutIUS())
+    End Sub
+
+    <Fact>
+    Public Sub HundredMinus_SavedUnderAnIndicatorWithOneOfTheSubgroupsSavesItsRowsOnly()
+        SelectPercentData()
+        Open(frmCalculates.WizardType.HundredMinus)
+        Pick(moWizard.lv2_1_Available, "Net enrolment")
+        Click("btnNext")
+        Target(moWizard.tv2_2_IC, moWizard.cbo2_2_Indicator, "Population below $1 a day")
+        Click("btnNext")
+        Click("btnNext")
+        ' Utopia 1990 Total: 100 - 54.7 beside poverty's own value; Female and Male rows have no IUS.
+        Dim oValues As Dictionary(Of String, List(Of Double)) = Finish("Population below $1 a day")
+        Assert.Contains(45.0, oValues("UTO 1990 Total"))
+        Assert.Equal(0, RowsWithoutIUS())
     End Sub
 
     <Fact>
