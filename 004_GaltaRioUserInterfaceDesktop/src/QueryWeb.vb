@@ -57,8 +57,8 @@ Public Class QueryWeb
         Return Me.BeginInvoke("QueryData", New Object() {MethodName, Attributes}, callback, asyncState)
     End Function
 
-    Public Function EndQueryData(ByVal asyncResult As System.IAsyncResult) As WebReturn
+    Public Function EndQueryData(ByVal asyncResult As System.IAsyncResult) As Galtario.Userinterface.Queries.WebReturn
         Dim results() As Object = Me.EndInvoke(asyncResult)
-        Return CType(results(0), WebReturn)
+        Return CType(results(0), Galtario.Userinterface.Queries.WebReturn)
     End Function
 End Class

@@ -151,6 +151,34 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub QueryWeb_AnAsynchronousQueryGivesTheServiceAnswer()
+        ' The query service (DI5UI.xml locations/web_service) on this machine, answering 42 records on 3 pages.
+        Dim oFree As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        oFree.Start()
+        Dim sUrl As String = "http://127.0.0.1:" & CType(oFree.LocalEndpoint, Net.IPEndPoint).Port & "/query/"
+        oFree.Stop()
+        Using oService As New Net.HttpListener
+            oService.Prefixes.Add(sUrl)
+            oService.Start()
+            oService.BeginGetContext(Sub(oAsync)
+                                         Dim oContext As Net.HttpListenerContext = oService.EndGetContext(oAsync)
+                                         Dim arrAnswer() As Byte = Text.Encoding.UTF8.GetBytes("<?xml version=""1.0"" encoding=""utf-8""?><soap:Envelope xmlns:soap=""http://schemas.xmlsoap.org/soap/envelope/""><soap:Body>" & _
+                                             "<QueryDataResponse xmlns=""http://tempuri.org/Galtario.Userinterface.WebService/IQuery""><QueryDataResult><PagingRequired>true</PagingRequired>" & _
+                                             "<RecordCount>42</RecordCount><TotalPages>3</TotalPages><TreeLevels>0</TreeLevels></QueryDataResult></QueryDataResponse></soap:Body></soap:Envelope>")
+                                         oContext.Response.ContentType = "text/xml; charset=utf-8"
+                                         oContext.Response.OutputStream.Write(arrAnswer, 0, arrAnswer.Length)
+                                         oContext.Response.Close()
+                                     End Sub, Nothing)
+            gsWebService = sUrl
+            ' Late bound, as this project has no reference to the SOAP client's base class.
+            Dim oQuery As Object = New QueryWeb
+            Dim oAnswer = oQuery.EndQueryData(oQuery.BeginQueryData("Data_GetFreeTextSearch", New Object() {"mortality"}, Nothing, Nothing))
+            Assert.Equal(42, oAnswer.RecordCount)
+            Assert.Equal(3, oAnswer.TotalPages)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Search_FromHomeSelectsTheDataFound()
         Assert.True(LoadSearchResults("mortality"))
         Assert.Equal("3", goUserSelection.Indicators)
