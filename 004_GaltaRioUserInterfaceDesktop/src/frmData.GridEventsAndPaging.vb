@@ -395,21 +395,16 @@ Partial Public Class frmData
 
         If msSortColumnName = "Selected" Then Exit Sub
 
-        ' For the four subgroup columns only the stored name changes to its subgroup_val_ form. No
-        ' requery runs here, and the next MouseDown resets the name.
+        ' The four subgroup columns are requeried below under their subgroup_val_ names.
         Select Case msSortColumnName.ToLower
             Case "subgroup_location"
                 msSortColumnName = "subgroup_val_location"
-                Exit Sub
             Case "subgroup_age"
                 msSortColumnName = "subgroup_val_age"
-                Exit Sub
             Case "subgroup_sex"
                 msSortColumnName = "subgroup_val_sex"
-                Exit Sub
             Case "subgroup_others"
                 msSortColumnName = "subgroup_val_others"
-                Exit Sub
         End Select
 
         ' md_ and cls_ columns are left to the grid's own sort and never requeried.
