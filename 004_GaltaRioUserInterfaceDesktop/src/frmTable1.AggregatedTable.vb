@@ -27,8 +27,7 @@ Partial Public Class frmTable1
     ''' <summary>
     ''' Returns the rows grouped by the chosen row field, with each group followed by its
     ''' subtotal row. A grand total row comes next, then a row with an empty first cell. The
-    ''' output has the input's columns only. Any exception is swallowed, and the function then
-    ''' returns Nothing.
+    ''' output has the input's columns only. Any exception is passed on to the caller.
     ''' </summary>
     Private Function GetAggregatedTable(ByRef _DVNoAggr As DataView, ByVal iRowNum As Integer) As DataView
 
@@ -106,8 +105,7 @@ Partial Public Class frmTable1
                 If NewDataChecks Then
                     ' The loop runs two columns past the copied ones to fill Area_Parent_NId
                     ' and Area_Level. They come from the first lookup row that matches the
-                    ' row's area. A row with no match raises, and the function then returns
-                    ' Nothing.
+                    ' row's area. A row with no match raises, and the error goes to the caller.
                     For iCol = 0 To iColumnCount + 1
                         If iCol >= iColumnCount Then
                             ' "&#44;" is the HTML entity for a comma, and it is turned back
@@ -345,7 +343,7 @@ Partial Public Class frmTable1
 
             Return DTAggr.DefaultView
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Function
