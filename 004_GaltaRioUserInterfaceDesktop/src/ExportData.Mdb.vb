@@ -166,7 +166,7 @@ Partial Module ExportData
                 ' before being put inside quotes.
                 sqlCommand = "INSERT INTO _Data (Data_NId, IUSNId, TimePeriod_NId, Area_NId, Data_Value,  Start_Date, End_Date, Data_Denominator, FootNote_NId, Source_NId,  Indicator_NId, Unit_NId, Subgroup_Val_NId) " & _
                              " VALUES (" & drvTemp("Data_NId") & ", " & drvTemp("IUSNId") & ", " & drvTemp("TimePeriod_NId") & ", " & _
-                             drvTemp("Area_NId") & ", '" & IIf(IsDBNull(drvTemp("Data_Value")), "NULL", RemoveQuotes(drvTemp("Data_Value"))) & "', " & _
+                             drvTemp("Area_NId") & ", " & If(IsDBNull(drvTemp("Data_Value")), "NULL", "'" & RemoveQuotes(drvTemp("Data_Value")) & "'") & ", " & _
                              IIf(IsDBNull(drvTemp("Start_Date")), "NULL", "#" & GetDateString(drvTemp("Start_Date")) & "#") & ", " & _
                              IIf(IsDBNull(drvTemp("End_Date")), "NULL", "#" & GetDateString(drvTemp("End_Date")) & "#") & ", " & _
                              IIf(IsDBNull(drvTemp("Data_Denominator")), "NULL", drvTemp("Data_Denominator")) & ", " & _
@@ -441,7 +441,7 @@ Partial Module ExportData
                                             ", '" & RemoveQuotes(drvTemp("Area_Name")) & "', " & _
                                             "'" & RemoveQuotes(drvTemp("Area_GId").ToString()) & "', " & _
                                             drvTemp("Area_Level") & ", '" & _
-                                            IIf(IsDBNull(drvTemp("Area_Map")), "", RemoveQuotes(drvTemp("Area_Map"))) & "', '" & _
+                                            If(IsDBNull(drvTemp("Area_Map")), "", RemoveQuotes(drvTemp("Area_Map"))) & "', '" & _
                                             RemoveQuotes(drvTemp("Area_Block").ToString()) & "', " & _
                                             drvTemp("Area_Global") & ")"
                     Catch ex As Exception

@@ -187,6 +187,30 @@ Public Class ExportTests
         End Using
     End Sub
 
+    ''' <summary>Runs sSQL on the open sample database (the copy the program reads).</summary>
+    Private Shared Sub ChangeSample(ByVal ParamArray asSQL As String())
+        Using oDb As New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, goUserSelection.DbName, "", "", "")
+            For Each sSQL As String In asSQL
+                oDb.ExecuteNonQuery(sSQL)
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Mdb_FromTheDataScreen_KeepsEmptyValuesEmpty()
+        ' A data value and an area's map name left empty (NULL) in the database.
+        ChangeSample("UPDATE UT_Data SET Data_Value = NULL WHERE Data_NId = 1", "UPDATE UT_Area_en SET Area_Map = NULL WHERE Area_NId = 2")
+        msSaveAs = Path.Combine(gsAppPath, "Exported.mdb")
+        Dim oData As frmData = DataScreen()
+        msFormat = "MDB"
+        ClickToolBar(oData.DI5_ToolBar1, "Export")
+        Using oDb As New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, msSaveAs, "", "", "")
+            Assert.Equal(CLng(CType(ExecuteMethod("AvailableDataView", True), DataView).Count), oDb.ExecuteScalar("SELECT COUNT(*) FROM UT_Data"))
+            Assert.Equal(1L, oDb.ExecuteScalar("SELECT COUNT(*) FROM UT_Data WHERE Data_NId = 1 AND Data_Value IS NULL"))
+            Assert.Equal("North", oDb.ExecuteScalar("SELECT Area_Name FROM UT_Area_en WHERE Area_NId = 2"))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Sdmx_FromTheIndicatorScreen_WritesTheObservationsOfTheSelectedIndicators()
         ' SDMX turned on in the copy's DI5UI.xml, which the start reads.
