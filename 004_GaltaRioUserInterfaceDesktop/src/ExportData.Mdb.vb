@@ -619,15 +619,20 @@ Partial Module ExportData
 
                             ' Get the new autonumber id
                             Dim iNewKey As Integer = dbSource.ExecuteScalar("SELECT @@Identity")
-                            ' Update all other tables with new layerNid
-                            dbSource.ExecuteNonQuery("UPDATE " & sMSAccessDBPrefix & "Area_Map Set Layer_NId = " & iNewKey & " WHERE Layer_NId=" & drvTemp("Layer_NId"))
-                            dbSource.ExecuteNonQuery("UPDATE " & sMSAccessDBPrefix & "Area_Map_Metadata" & sNewLanguage & " Set Layer_NId = " & iNewKey & " WHERE Layer_NId=" & drvTemp("Layer_NId"))
-                            dbSource.ExecuteNonQuery("UPDATE " & sMSAccessDBPrefix & "Element_XSLT" & " Set Element_NId = " & iNewKey & " WHERE Element_NId=" & drvTemp("Layer_NId") & " AND Element_Type='A'")
+                            ' Update all other tables with new layerNid, stored negated until every
+                            ' layer is in, so that a later layer whose source id equals the new id
+                            ' does not move these rows again
+                            dbSource.ExecuteNonQuery("UPDATE " & sMSAccessDBPrefix & "Area_Map Set Layer_NId = " & -iNewKey & " WHERE Layer_NId=" & drvTemp("Layer_NId"))
+                            dbSource.ExecuteNonQuery("UPDATE " & sMSAccessDBPrefix & "Area_Map_Metadata" & sNewLanguage & " Set Layer_NId = " & -iNewKey & " WHERE Layer_NId=" & drvTemp("Layer_NId"))
+                            dbSource.ExecuteNonQuery("UPDATE " & sMSAccessDBPrefix & "Element_XSLT" & " Set Element_NId = " & -iNewKey & " WHERE Element_NId=" & drvTemp("Layer_NId") & " AND Element_Type='A'")
 
                         Catch exp As Exception
                             ShowErrorMessage(exp)
                         End Try
                     Next
+                    dbSource.ExecuteNonQuery("UPDATE " & sMSAccessDBPrefix & "Area_Map Set Layer_NId = -Layer_NId WHERE Layer_NId < 0")
+                    dbSource.ExecuteNonQuery("UPDATE " & sMSAccessDBPrefix & "Area_Map_Metadata" & sNewLanguage & " Set Layer_NId = -Layer_NId WHERE Layer_NId < 0")
+                    dbSource.ExecuteNonQuery("UPDATE " & sMSAccessDBPrefix & "Element_XSLT" & " Set Element_NId = -Element_NId WHERE Element_NId < 0 AND Element_Type='A'")
                 Catch e As Exception
                     'Do nothing
                 End Try

@@ -212,6 +212,26 @@ Public Class ExportTests
     End Sub
 
     <Fact>
+    Public Sub Mdb_FromTheDataScreen_KeepsEachAreaOnItsOwnLayer()
+        ' A template whose layer numbering has moved on (a layer once added and deleted): the new
+        ' database numbers the sample's layers 1 and 2 as 2 and 3.
+        Using oDb As New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, gsFldrFileTemplates & "GaltaRio_v5.mdb", "", "", "")
+            oDb.ExecuteNonQuery("INSERT INTO UT_Area_Map_Layer (Layer_Size) VALUES ('0')")
+            oDb.ExecuteNonQuery("DELETE FROM UT_Area_Map_Layer")
+        End Using
+        msSaveAs = Path.Combine(gsAppPath, "Exported.mdb")
+        Dim oData As frmData = DataScreen()
+        msFormat = "MDB"
+        ClickToolBar(oData.DI5_ToolBar1, "Export")
+        Using oDb As New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, msSaveAs, "", "", "")
+            ' The sample maps area 1 on its layer 1 (size 485) and the other areas on layer 2 (1233).
+            Dim sLayerSize As String = "SELECT L.Layer_Size FROM UT_Area_Map M INNER JOIN UT_Area_Map_Layer L ON L.Layer_NId = M.Layer_NId WHERE M.Area_NId = "
+            Assert.Equal("485", oDb.ExecuteScalar(sLayerSize & "1"))
+            Assert.Equal("1233", oDb.ExecuteScalar(sLayerSize & "2"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Sdmx_FromTheIndicatorScreen_WritesTheObservationsOfTheSelectedIndicators()
         ' SDMX turned on in the copy's DI5UI.xml, which the start reads.
         Dim oIni As New DI5_INIFile.DI5_IniFileReader(Path.Combine(gsAppPath, "DI5UI.xml"))
