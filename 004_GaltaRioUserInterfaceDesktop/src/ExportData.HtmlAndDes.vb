@@ -427,7 +427,7 @@ Partial Module ExportData
                     objArrData(iDESRow, 2) = IIf(IsDBNull(.Item("Area_Name")) = True, " ", .Item("Area_Name"))
                     ' The value is converted to text with sDecimalSymbol as separator before
                     ' it goes into the sheet.
-                    objArrData(iDESRow, 3) = IIf(IsDBNull(.Item("Data_Value")) = True, " ", [Global].SetDecimalSeparator(CStr(.Item("Data_Value")), sDecimalSymbol))
+                    objArrData(iDESRow, 3) = If(IsDBNull(.Item("Data_Value")) = True, " ", [Global].SetDecimalSeparator(CStr(.Item("Data_Value")), sDecimalSymbol))
                     objArrData(iDESRow, 4) = IIf(IsDBNull(.Item("Subgroup_Val")) = True, " ", .Item("Subgroup_Val"))
                     objArrData(iDESRow, 5) = IIf(IsDBNull(.Item("IC_Name")) = True, " ", .Item("IC_Name"))
                     objArrData(iDESRow, 6) = IIf(IsDBNull(.Item("Footnote")) = True, " ", .Item("Footnote"))

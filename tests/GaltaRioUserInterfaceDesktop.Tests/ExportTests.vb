@@ -232,6 +232,21 @@ Public Class ExportTests
     End Sub
 
     <Fact>
+    Public Sub Des_FromTheDataScreen_WritesAnEmptyValueAsABlank()
+        ' The first value of indicator 1 left empty (NULL): every indicator and unit still gets its sheet.
+        ChangeSample("UPDATE UT_Data SET Data_Value = NULL WHERE Data_NId = 1")
+        msSaveAs = Path.Combine(gsAppPath, "Data_DevInfo.xls")
+        Dim oData As frmData = DataScreen()
+        msFormat = "DES"
+        ClickToolBar(oData.DI5_ToolBar1, "Export")
+        Using oStream As New FileStream(msSaveAs, FileMode.Open, FileAccess.Read)
+            Dim oBook As New NPOI.HSSF.UserModel.HSSFWorkbook(oStream)
+            Dim iPairs As Integer = CType(ExecuteMethod("AvailableDataView", True), DataView).ToTable(True, "Indicator_NId", "Unit_NId").Rows.Count
+            Assert.Equal(iPairs, Enumerable.Range(0, oBook.NumberOfSheets).Count(Function(i) oBook.GetSheetName(i).StartsWith("Data ")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Sdmx_FromTheIndicatorScreen_WritesTheObservationsOfTheSelectedIndicators()
         ' SDMX turned on in the copy's DI5UI.xml, which the start reads.
         Dim oIni As New DI5_INIFile.DI5_IniFileReader(Path.Combine(gsAppPath, "DI5UI.xml"))
