@@ -483,13 +483,15 @@ Partial Module ExportData
 
         ' ----- 14 Aug 2010
         If bPathSelected Then
+            ' Cleared first, so the next export asks for its file even when the folder can't
+            ' be opened.
+            bPathSelected = False
             Try
                 Dim p As System.Diagnostics.Process
                 ' Starting a directory path opens it in the shell's default folder viewer.
                 Dim psi As New System.Diagnostics.ProcessStartInfo(System.IO.Path.GetDirectoryName(sDestPath))
                 psi.WindowStyle = ProcessWindowStyle.Normal
                 p = UtilityComp.GaltaRio.StartShell(psi)
-                bPathSelected = False
             Catch ex As Exception
                 [Global].ShowErrorMessage(ex)
             End Try

@@ -247,6 +247,20 @@ Public Class ExportTests
     End Sub
 
     <Fact>
+    Public Sub Des_FromTheDataScreen_AsksForTheFileEachTime()
+        ' Exported twice, under two names, where the folder can't be opened afterwards (no
+        ' opener on the machine).
+        Dim oData As frmData = DataScreen()
+        msFormat = "DES"
+        msSaveAs = Path.Combine(gsAppPath, "First.xls")
+        ClickToolBar(oData.DI5_ToolBar1, "Export")
+        msSaveAs = Path.Combine(gsAppPath, "Second.xls")
+        ClickToolBar(oData.DI5_ToolBar1, "Export")
+        Assert.True(File.Exists(Path.Combine(gsAppPath, "First.xls")))
+        Assert.True(File.Exists(Path.Combine(gsAppPath, "Second.xls")))
+    End Sub
+
+    <Fact>
     Public Sub Sdmx_FromTheIndicatorScreen_WritesTheObservationsOfTheSelectedIndicators()
         ' SDMX turned on in the copy's DI5UI.xml, which the start reads.
         Dim oIni As New DI5_INIFile.DI5_IniFileReader(Path.Combine(gsAppPath, "DI5UI.xml"))
