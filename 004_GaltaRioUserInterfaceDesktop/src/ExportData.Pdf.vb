@@ -296,7 +296,7 @@ Partial Module ExportData
 
                             End If
 
-                            Dim cellvalue As String
+                            Dim cellvalue As String = ""
                             ' Metadata and classification cells are not read from the view. They
                             ' are looked up in per-key Hashtables by the row's Indicator_NId,
                             ' Area_Id or IC_NId (as strings) or by IUSNId (as the raw value). The
