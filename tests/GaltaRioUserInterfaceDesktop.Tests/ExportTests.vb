@@ -232,6 +232,20 @@ Public Class ExportTests
     End Sub
 
     <Fact>
+    Public Sub Mdb_FromTheDataScreen_HoldsTheAreasAndMapsOfDataFiledUnderNoClassification()
+        ChangeSample("DELETE FROM UT_Indicator_Classifications_IUS")
+        msSaveAs = Path.Combine(gsAppPath, "Exported.mdb")
+        Dim oData As frmData = DataScreen()
+        msFormat = "MDB"
+        ClickToolBar(oData.DI5_ToolBar1, "Export")
+        Using oDb As New DI5_DB.DataBase(DI5_DB.DBServerType.ACCESS, msSaveAs, "", "", "")
+            Assert.Equal(CLng(CType(ExecuteMethod("AvailableDataView", True), DataView).Count), oDb.ExecuteScalar("SELECT COUNT(*) FROM UT_Data"))
+            Assert.Equal(0L, oDb.ExecuteScalar("SELECT COUNT(*) FROM UT_Data D WHERE NOT EXISTS (SELECT * FROM UT_Area_en A WHERE A.Area_NId = D.Area_NId)"))
+            Assert.Equal(2L, oDb.ExecuteScalar("SELECT COUNT(*) FROM UT_Area_Map_Layer"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Des_FromTheDataScreen_WritesAnEmptyValueAsABlank()
         ' The first value of indicator 1 left empty (NULL): every indicator and unit still gets its sheet.
         ChangeSample("UPDATE UT_Data SET Data_Value = NULL WHERE Data_NId = 1")
