@@ -638,8 +638,9 @@ Namespace Infragistics.Win.UltraWinGrid
             Return moLayout.ViewStyleBand = ViewStyleBand.OutlookGroupBy AndAlso Not moLayout.GroupByBox.Hidden
         End Function
 
-        ''' <summary>Sorts the data by the band's sorted columns (group-by columns first) and groups it.</summary>
-        Friend Sub ApplySort()
+        ''' <summary>Sorts the data by the band's sorted columns (group-by columns first) and groups it;
+        ''' a sort the user changed in the grid (byUser) raises AfterSortChange.</summary>
+        Friend Sub ApplySort(Optional ByVal byUser As Boolean = False)
             Dim sSort As String = moLayout.Bands(0).SortedColumns.SortText(Me)
             Dim oView As DataView = TryCast(DataSource, DataView)
             If oView Is Nothing AndAlso TypeOf DataSource Is DataTable Then oView = DirectCast(DataSource, DataTable).DefaultView
@@ -652,7 +653,7 @@ Namespace Infragistics.Win.UltraWinGrid
                 End If
             End If
             BuildGroups()
-            RaiseEvent AfterSortChange(Me, New BandEventArgs(moLayout.Bands(0)))
+            If byUser Then RaiseEvent AfterSortChange(Me, New BandEventArgs(moLayout.Bands(0)))
         End Sub
 
         ''' <summary>Makes the group-by rows from the data rows in their order: a new group starts
@@ -864,7 +865,10 @@ Namespace Infragistics.Win.UltraWinGrid
             miDragColumn = -1
             MyBase.OnMouseUp(e)
             mbSuppressHeaderClick = False
-            If oAction IsNot Nothing Then oAction()
+            If oAction IsNot Nothing Then
+                oAction()
+                RaiseEvent AfterSortChange(Me, New BandEventArgs(moLayout.Bands(0)))
+            End If
         End Sub
 
         ''' <summary>While grouped, a header click sorts by its column within the groups.</summary>
@@ -888,7 +892,7 @@ Namespace Infragistics.Win.UltraWinGrid
                 oSorted.Toggle(oColumn)
             Else
                 oSorted.SortedBy(oColumn.Key, oSorted.IsSortedAscending(oColumn))
-                ApplySort()
+                ApplySort(True)
             End If
         End Sub
 #End Region
@@ -1267,7 +1271,7 @@ Namespace Infragistics.Win.UltraWinGrid
             Dim oSorted As SortedColumn = moSorted.Find(Function(s) s.Column Is column)
             If oSorted Is Nothing Then Return
             oSorted.Descending = Not oSorted.Descending
-            moGrid.ApplySort()
+            moGrid.ApplySort(True)
         End Sub
 
         ''' <summary>The sort as a DataView sorts: "[Key] ASC, [Key2] DESC".</summary>
@@ -1487,7 +1491,8 @@ Namespace Infragistics.Win.UltraWinGrid
             Dim oHit As DataGridView.HitTestInfo = moGrid.HitTest(point.X, point.Y)
             If oHit.ColumnIndex < 0 Then Return Me
             Dim oColumn As UltraGridColumn = moGrid.DisplayLayout.Bands(0).Columns(moGrid.Columns(oHit.ColumnIndex).Name)
-            If oHit.RowIndex < 0 Then Return New UIElement(Me, oColumn.Header, New Object() {oColumn})
+            ' The caption inside the column's header: like a group-by box's, it gives no column (a cell does).
+            If oHit.RowIndex < 0 Then Return New UIElement(New UIElement(Me, oColumn.Header, Nothing), Nothing, Nothing)
             Dim oRow As UltraGridRow = moGrid.RowFor(moGrid.BaseRows()(oHit.RowIndex))
             Return New UIElement(Me, oRow.Cells(oColumn.Key), New Object() {oColumn, oRow})
         End Function

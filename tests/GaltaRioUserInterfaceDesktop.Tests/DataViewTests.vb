@@ -103,6 +103,40 @@ Public Class DataViewTests
     End Sub
 
     <Fact>
+    Public Sub Sort_PagedBySexHeaderSortsTheWholeDataAndTheGroupByBoxButtonUngroups()
+        ' Ten rows a page: the 84 enrolment rows on 9 pages, the first holding Female rows only.
+        goUserSelection.PageSize = 10
+        Assert.True(LoadSearchResults("enrolment"))
+        moData.ChangeView(0)
+        Dim oGrid As Infragistics.Win.UltraWinGrid.UltraGrid = moData.dgdata
+        Dim oView As DataGridView = oGrid
+        Assert.Equal(9, moData.cmbPages.Items.Count)
+        ' The window made wide enough to show the subgroup columns (grid menu), Sex among them.
+        goFrmMain.Size = New Drawing.Size(1280, 800)
+        moData.mnuExpandSubgroup.PerformClick()
+        Application.DoEvents()
+        Dim rHeader As Drawing.Rectangle = oView.GetCellDisplayRectangle(oView.Columns("Subgroup_Sex").Index, -1, False)
+        Dim oHeader As New Drawing.Point(rHeader.Left + rHeader.Width \ 2, rHeader.Bottom - 6)
+        Dim oSexes As Func(Of String) = Function() String.Join(",", oView.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells("Subgroup_Sex").Value)))
+        Assert.Equal(String.Join(",", Enumerable.Repeat("Female", 10)), oSexes())
+        ' Each click on the header fetches page 1 of all the data sorted by sex: ascending, the
+        ' rows with no sex; again, descending, Male rows.
+        Click(oView, oHeader)
+        Assert.Equal("subgroup_val_sex ASC", goUserSelection.Sort)
+        Assert.Equal(String.Join(",", Enumerable.Repeat("", 10)), oSexes())
+        Click(oView, oHeader)
+        Assert.Equal("subgroup_val_sex DESC", goUserSelection.Sort)
+        Assert.Equal(String.Join(",", Enumerable.Repeat("Male", 10)), oSexes())
+        ' Grouped by Sex (header dropped on the group-by box), then the column's button in the box
+        ' clicked: the page is shown ungrouped again.
+        Drag(oView, oHeader, New Drawing.Point(40, 8))
+        Assert.Equal(1, oGrid.Rows.Count)
+        Click(oView, New Drawing.Point(20, 10))
+        Assert.Equal(10, oGrid.Rows.Count)
+        Assert.Equal(String.Join(",", Enumerable.Repeat("Male", 10)), oSexes())
+    End Sub
+
+    <Fact>
     Public Sub Footnotes_ShowTheFootnoteOfTheDataValue()
         Dim oFootnotes As New frmFootnotes
         oFootnotes.Data_NId = "5"
