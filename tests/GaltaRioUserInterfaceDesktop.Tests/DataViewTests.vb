@@ -111,25 +111,28 @@ Public Class DataViewTests
         Dim oGrid As Infragistics.Win.UltraWinGrid.UltraGrid = moData.dgdata
         Dim oView As DataGridView = oGrid
         Assert.Equal(9, moData.cmbPages.Items.Count)
-        ' The window made wide enough to show the subgroup columns (grid menu), Sex among them.
+        ' The window made wide enough to show the subgroup columns (grid menu, when hidden), Sex among them.
         goFrmMain.Size = New Drawing.Size(1280, 800)
-        moData.mnuExpandSubgroup.PerformClick()
+        If oGrid.DisplayLayout.Bands(0).Columns("Subgroup_Sex").Hidden Then moData.mnuExpandSubgroup.PerformClick()
         Application.DoEvents()
-        Dim rHeader As Drawing.Rectangle = oView.GetCellDisplayRectangle(oView.Columns("Subgroup_Sex").Index, -1, False)
-        Dim oHeader As New Drawing.Point(rHeader.Left + rHeader.Width \ 2, rHeader.Bottom - 6)
+        ' The header is found where it is drawn at each press, as the columns may be laid out again.
+        Dim oHeader As Func(Of Drawing.Point) = Function()
+                                                     Dim rHeader As Drawing.Rectangle = oView.GetCellDisplayRectangle(oView.Columns("Subgroup_Sex").Index, -1, False)
+                                                     Return New Drawing.Point(rHeader.Left + rHeader.Width \ 2, rHeader.Bottom - 6)
+                                                 End Function
         Dim oSexes As Func(Of String) = Function() String.Join(",", oView.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells("Subgroup_Sex").Value)))
         Assert.Equal(String.Join(",", Enumerable.Repeat("Female", 10)), oSexes())
         ' Each click on the header fetches page 1 of all the data sorted by sex: ascending, the
         ' rows with no sex; again, descending, Male rows.
-        Click(oView, oHeader)
+        Click(oView, oHeader())
         Assert.Equal("subgroup_val_sex ASC", goUserSelection.Sort)
         Assert.Equal(String.Join(",", Enumerable.Repeat("", 10)), oSexes())
-        Click(oView, oHeader)
+        Click(oView, oHeader())
         Assert.Equal("subgroup_val_sex DESC", goUserSelection.Sort)
         Assert.Equal(String.Join(",", Enumerable.Repeat("Male", 10)), oSexes())
         ' Grouped by Sex (header dropped on the group-by box), then the column's button in the box
         ' clicked: the page is shown ungrouped again.
-        Drag(oView, oHeader, New Drawing.Point(40, 8))
+        Drag(oView, oHeader(), New Drawing.Point(40, 8))
         Assert.Equal(1, oGrid.Rows.Count)
         Click(oView, New Drawing.Point(20, 10))
         Assert.Equal(10, oGrid.Rows.Count)
